@@ -1,0 +1,622 @@
+Imports Elvivex.LIB
+
+Public Class miniPtzControl
+
+    Dim m_ttCamera As New ToolTip
+
+    Dim m_ttUpLeft As New ToolTip
+    Dim m_ttUp As New ToolTip
+    Dim m_ttUpRight As New ToolTip
+    Dim m_ttLeft As New ToolTip
+    Dim m_ttStop As New ToolTip
+    Dim m_ttRight As New ToolTip
+    Dim m_ttDownLeft As New ToolTip
+    Dim m_ttDown As New ToolTip
+    Dim m_ttDownRight As New ToolTip
+    Dim m_ttZoomIn As New ToolTip
+    Dim m_ttZoomOut As New ToolTip
+    Dim m_ttOpen As New ToolTip
+    Dim m_ttClose As New ToolTip
+    Dim m_ttPreset As New ToolTip
+    Dim m_ttFocusNear As New ToolTip
+    Dim m_ttFocusFar As New ToolTip
+    Dim m_ttChangeCamera As New ToolTip
+    Dim m_ttChangePreset As New ToolTip
+    Dim m_aryLsi As ArrayList
+    Dim m_lsi As LocalServerItem
+    Dim m_aryPTZCameras As List(Of PTZ_Cam)
+    ''' <summary>
+    ''' Starting at -1 makes the first SetNextCamera land on index 0.
+    ''' </summary>
+    Dim m_iIndex As Integer = -1
+    Dim m_iPresetIndex As Integer = -1
+    Dim m_iCameraID As Integer
+    Dim m_bOnTop As Boolean
+    Private m_bContinuousCamera As Boolean = False
+
+    ''' <summary>
+    ''' The server list is only stored here and is read in Load, so changes made to it before Load
+    ''' are seen. bOnTop only sets TopMost.
+    ''' </summary>
+    Public Sub New(ByRef aryLsi As ArrayList, ByVal bOnTop As Boolean)
+
+        ' This call is required by the designer.
+        InitializeComponent()
+
+        m_aryLsi = aryLsi
+        Me.TopMost = bOnTop
+    End Sub
+
+    Private Sub miniPtzControl_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+        Me.Icon = My.Resources.OEMManagement.viewer()
+
+
+        ' These are each button's resting images. Every MouseLeave handler restores the same image
+        ' set here, so a change here must be repeated there.
+        btnLeftUp.Image = RES.ImageManagement.GetImage(302)
+        btnUp.Image = RES.ImageManagement.GetImage(306)
+        btnUpRight.Image = RES.ImageManagement.GetImage(310)
+        btnLeft.Image = RES.ImageManagement.GetImage(275)
+        btnStop.Image = RES.ImageManagement.GetImage(298)
+        btnRight.Image = RES.ImageManagement.GetImage(286)
+        btnLeftDown.Image = RES.ImageManagement.GetImage(251)
+        btnDown.Image = RES.ImageManagement.GetImage(255)
+        btnDownRight.Image = RES.ImageManagement.GetImage(259)
+        btnFocusFar.Image = RES.ImageManagement.GetImage(263)
+        btnFocusNear.Image = RES.ImageManagement.GetImage(267)
+        btnZoomIn.Image = RES.ImageManagement.GetImage(271)
+        btnZoomOut.Image = RES.ImageManagement.GetImage(279)
+        btnPreset.Image = RES.ImageManagement.GetImage(283)
+        btnCam.Image = RES.ImageManagement.GetImage(247)
+        btnOpen.Image = RES.ImageManagement.GetImage(294)
+        btnClose.Image = RES.ImageManagement.GetImage(290)
+
+        ' Each button gets its own ToolTip instance with a localized text from the resources.
+        m_ttUpLeft.SetToolTip(btnLeftUp, My.Resources.UpLeft)
+        m_ttUp.SetToolTip(btnUp, My.Resources.TiltUp)
+        m_ttUpRight.SetToolTip(btnUpRight, My.Resources.UpRight)
+        m_ttLeft.SetToolTip(btnLeft, My.Resources.PanLeft)
+        m_ttRight.SetToolTip(btnRight, My.Resources.PanRight)
+        m_ttDownLeft.SetToolTip(btnLeftDown, My.Resources.DownLeft)
+        m_ttDown.SetToolTip(btnDown, My.Resources.TiltDown)
+        m_ttDownRight.SetToolTip(btnDownRight, My.Resources.DownRight)
+        m_ttZoomIn.SetToolTip(btnZoomIn, My.Resources.ZoomIn)
+        m_ttZoomOut.SetToolTip(btnZoomOut, My.Resources.ZoomOut)
+        m_ttFocusFar.SetToolTip(btnFocusFar, My.Resources.FocusFar)
+        m_ttFocusNear.SetToolTip(btnFocusNear, My.Resources.FocusNear)
+        m_ttOpen.SetToolTip(btnOpen, My.Resources.OpenShutter)
+        m_ttClose.SetToolTip(btnClose, My.Resources.CloseShutter)
+        m_ttChangeCamera.SetToolTip(btnCam, My.Resources.ChangeCamera)
+        m_ttChangePreset.SetToolTip(btnPreset, My.Resources.ChangePreset)
+
+        ' Runs after the images and tooltips are set, because it may close the window or select
+        ' the first camera.
+        InitializeArray()
+    End Sub
+
+    Private Sub InitializeArray()
+        Dim ptz_cam As PTZ_Cam
+        m_aryPTZCameras = New List(Of PTZ_Cam)
+        For Each lsi As LocalServerItem In m_aryLsi
+            ' Server items without a Server object are skipped, so their cameras never appear.
+            If Not lsi.Server Is Nothing Then
+                For Each cam As Camera In lsi.Server.Cameras
+                    ' Only PTZ cameras whose CameraGroup is not -1 are offered. Both conditions
+                    ' are evaluated, because And does not short-circuit.
+                    If cam.IPCType.IsPTZ And cam.CameraGroup <> -1 Then
+                        ptz_cam = New PTZ_Cam
+                        ptz_cam.lsi = lsi
+                        ptz_cam.Cam = cam
+                        m_aryPTZCameras.Add(ptz_cam)
+                    End If
+                Next
+            End If
+        Next
+
+
+        ' With no movable camera the user is told and the window is closed. SetNextCamera is only
+        ' reached with at least one camera in the list.
+        If m_aryPTZCameras.Count < 1 Then
+            MessageBox.Show(My.Resources.PTZ_Error_No_Camera, My.Resources.IPServer, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Me.Close()
+        Else
+            SetNextCamera()
+        End If
+    End Sub
+
+#Region "event"
+    ''' <summary>
+    ''' Each direction button follows the same pattern. MouseDown shows the pressed image and may
+    ''' start a held move, MouseEnter shows the hover image, and MouseLeave restores the resting
+    ''' image and ends any held move.
+    ''' </summary>
+    Private Sub btnDown_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnDown.MouseDown
+        btnDown.Image = RES.ImageManagement.GetImage(257)
+        MouseDownOnButton(sender, e)
+    End Sub
+
+    Private Sub btnDown_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDown.MouseEnter
+        btnDown.Image = RES.ImageManagement.GetImage(258)
+    End Sub
+
+    ''' <summary>
+    ''' Without this stop, a move started by a press would keep running after the pointer leaves the
+    ''' button with the mouse still held.
+    ''' </summary>
+    Private Sub btnDown_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDown.MouseLeave
+        btnDown.Image = RES.ImageManagement.GetImage(255)
+        If m_bContinuousCamera Then
+            MouseUpOnButton(sender, e)
+        End If
+    End Sub
+
+    Private Sub btnDownRight_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnDownRight.MouseDown
+        btnDownRight.Image = RES.ImageManagement.GetImage(261)
+        MouseDownOnButton(sender, e)
+    End Sub
+
+    Private Sub btnDownRight_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDownRight.MouseEnter
+        btnDownRight.Image = RES.ImageManagement.GetImage(262)
+    End Sub
+
+    Private Sub btnDownRight_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDownRight.MouseLeave
+        btnDownRight.Image = RES.ImageManagement.GetImage(259)
+        If m_bContinuousCamera Then
+            MouseUpOnButton(sender, e)
+        End If
+    End Sub
+
+    Private Sub btnLeft_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnLeft.MouseDown
+        btnLeft.Image = RES.ImageManagement.GetImage(277)
+        MouseDownOnButton(sender, e)
+    End Sub
+
+    Private Sub btnLeft_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnLeft.MouseEnter
+        btnLeft.Image = RES.ImageManagement.GetImage(278)
+    End Sub
+
+    Private Sub btnLeft_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnLeft.MouseLeave
+        btnLeft.Image = RES.ImageManagement.GetImage(275)
+        If m_bContinuousCamera Then
+            MouseUpOnButton(sender, e)
+        End If
+    End Sub
+
+    Private Sub btnLeftDown_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnLeftDown.MouseDown
+        btnLeftDown.Image = RES.ImageManagement.GetImage(253)
+        MouseDownOnButton(sender, e)
+    End Sub
+
+    Private Sub btnLeftDown_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnLeftDown.MouseEnter
+        btnLeftDown.Image = RES.ImageManagement.GetImage(254)
+    End Sub
+
+    Private Sub btnLeftDown_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnLeftDown.MouseLeave
+        btnLeftDown.Image = RES.ImageManagement.GetImage(251)
+        If m_bContinuousCamera Then
+            MouseUpOnButton(sender, e)
+        End If
+    End Sub
+
+    Private Sub btnLeftUp_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnLeftUp.MouseDown
+        btnLeftUp.Image = RES.ImageManagement.GetImage(304)
+        MouseDownOnButton(sender, e)
+    End Sub
+
+    Private Sub btnLeftUp_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnLeftUp.MouseEnter
+        btnLeftUp.Image = RES.ImageManagement.GetImage(305)
+    End Sub
+
+    Private Sub btnLeftUp_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnLeftUp.MouseLeave
+        btnLeftUp.Image = RES.ImageManagement.GetImage(302)
+        If m_bContinuousCamera Then
+            MouseUpOnButton(sender, e)
+        End If
+    End Sub
+
+    Private Sub btnRight_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnRight.MouseDown
+        btnRight.Image = RES.ImageManagement.GetImage(288)
+        MouseDownOnButton(sender, e)
+    End Sub
+
+    Private Sub btnRight_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRight.MouseEnter
+        btnRight.Image = RES.ImageManagement.GetImage(289)
+    End Sub
+
+    Private Sub btnRight_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRight.MouseLeave
+        btnRight.Image = RES.ImageManagement.GetImage(286)
+        If m_bContinuousCamera Then
+            MouseUpOnButton(sender, e)
+        End If
+    End Sub
+
+    Private Sub btnUp_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnUp.MouseDown
+        btnUp.Image = RES.ImageManagement.GetImage(308)
+        MouseDownOnButton(sender, e)
+    End Sub
+
+    Private Sub btnUp_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUp.MouseEnter
+        btnUp.Image = RES.ImageManagement.GetImage(309)
+    End Sub
+
+    Private Sub btnUp_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUp.MouseLeave
+        btnUp.Image = RES.ImageManagement.GetImage(306)
+        If m_bContinuousCamera Then
+            MouseUpOnButton(sender, e)
+        End If
+    End Sub
+
+    Private Sub btnUpRight_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnUpRight.MouseDown
+        btnUpRight.Image = RES.ImageManagement.GetImage(312)
+        MouseDownOnButton(sender, e)
+    End Sub
+
+    Private Sub btnUpRight_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUpRight.MouseEnter
+        btnUpRight.Image = RES.ImageManagement.GetImage(313)
+    End Sub
+
+    Private Sub btnUpRight_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUpRight.MouseLeave
+        btnUpRight.Image = RES.ImageManagement.GetImage(310)
+        If m_bContinuousCamera Then
+            MouseUpOnButton(sender, e)
+        End If
+    End Sub
+
+    Private Sub btnCam_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnCam.MouseDown
+        btnCam.Image = RES.ImageManagement.GetImage(249)
+        MouseDownOnButton(sender, e)
+    End Sub
+
+    Private Sub btnCam_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCam.MouseEnter
+        btnCam.Image = RES.ImageManagement.GetImage(250)
+    End Sub
+
+    Private Sub btnCam_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCam.MouseLeave
+        btnCam.Image = RES.ImageManagement.GetImage(247)
+        If m_bContinuousCamera Then
+            MouseUpOnButton(sender, e)
+        End If
+    End Sub
+
+    Private Sub btnFocusFar_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnFocusFar.MouseDown
+        btnFocusFar.Image = RES.ImageManagement.GetImage(265)
+        MouseDownOnButton(sender, e)
+    End Sub
+
+    Private Sub btnFocusFar_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFocusFar.MouseEnter
+        btnFocusFar.Image = RES.ImageManagement.GetImage(266)
+    End Sub
+
+    Private Sub btnFocusFar_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFocusFar.MouseLeave
+        btnFocusFar.Image = RES.ImageManagement.GetImage(263)
+        If m_bContinuousCamera Then
+            MouseUpOnButton(sender, e)
+        End If
+    End Sub
+
+    Private Sub btnFocusNear_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnFocusNear.MouseDown
+        btnFocusNear.Image = RES.ImageManagement.GetImage(269)
+        MouseDownOnButton(sender, e)
+    End Sub
+
+    Private Sub btnFocusNear_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFocusNear.MouseEnter
+        btnFocusNear.Image = RES.ImageManagement.GetImage(270)
+    End Sub
+
+    Private Sub btnFocusNear_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFocusNear.MouseLeave
+        btnFocusNear.Image = RES.ImageManagement.GetImage(267)
+        If m_bContinuousCamera Then
+            MouseUpOnButton(sender, e)
+        End If
+    End Sub
+
+    Private Sub btnZoomIn_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnZoomIn.MouseDown
+        btnZoomIn.Image = RES.ImageManagement.GetImage(273)
+        MouseDownOnButton(sender, e)
+    End Sub
+
+    Private Sub btnZoomIn_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnZoomIn.MouseEnter
+        btnZoomIn.Image = RES.ImageManagement.GetImage(274)
+    End Sub
+
+    Private Sub btnZoomIn_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnZoomIn.MouseLeave
+        btnZoomIn.Image = RES.ImageManagement.GetImage(271)
+        If m_bContinuousCamera Then
+            MouseUpOnButton(sender, e)
+        End If
+    End Sub
+
+    Private Sub btnPreset_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnPreset.MouseDown
+        btnPreset.Image = RES.ImageManagement.GetImage(284)
+        MouseDownOnButton(sender, e)
+    End Sub
+
+    Private Sub btnPreset_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPreset.MouseEnter
+        btnPreset.Image = RES.ImageManagement.GetImage(285)
+    End Sub
+
+    Private Sub btnPreset_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPreset.MouseLeave
+        btnPreset.Image = RES.ImageManagement.GetImage(283)
+        If m_bContinuousCamera Then
+            MouseUpOnButton(sender, e)
+        End If
+    End Sub
+
+    Private Sub btnOpen_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnOpen.MouseDown
+        btnOpen.Image = RES.ImageManagement.GetImage(296)
+        MouseDownOnButton(sender, e)
+    End Sub
+
+    Private Sub btnOpen_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOpen.MouseEnter
+        btnOpen.Image = RES.ImageManagement.GetImage(297)
+    End Sub
+
+    Private Sub btnOpen_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOpen.MouseLeave
+        btnOpen.Image = RES.ImageManagement.GetImage(294)
+        If m_bContinuousCamera Then
+            MouseUpOnButton(sender, e)
+        End If
+    End Sub
+
+    Private Sub btnClose_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnClose.MouseDown
+        btnClose.Image = RES.ImageManagement.GetImage(292)
+        MouseDownOnButton(sender, e)
+    End Sub
+
+    Private Sub btnClose_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClose.MouseEnter
+        btnClose.Image = RES.ImageManagement.GetImage(293)
+    End Sub
+
+    Private Sub btnClose_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClose.MouseLeave
+        btnClose.Image = RES.ImageManagement.GetImage(290)
+        If m_bContinuousCamera Then
+            MouseUpOnButton(sender, e)
+        End If
+    End Sub
+
+    Private Sub btnZoomOut_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnZoomOut.MouseDown
+        btnZoomOut.Image = RES.ImageManagement.GetImage(281)
+        MouseDownOnButton(sender, e)
+    End Sub
+
+    Private Sub btnZoomOut_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnZoomOut.MouseEnter
+        btnZoomOut.Image = RES.ImageManagement.GetImage(282)
+    End Sub
+
+    Private Sub btnZoomOut_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnZoomOut.MouseLeave
+        btnZoomOut.Image = RES.ImageManagement.GetImage(279)
+        If m_bContinuousCamera Then
+            MouseUpOnButton(sender, e)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Home only shows the pressed image here and does not start a held move.
+    ''' </summary>
+    Private Sub btnStop_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnStop.MouseDown
+        btnStop.Image = RES.ImageManagement.GetImage(300)
+    End Sub
+
+    Private Sub btnStop_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnStop.MouseEnter
+        btnStop.Image = RES.ImageManagement.GetImage(301)
+    End Sub
+
+    Private Sub btnStop_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnStop.MouseLeave
+        btnStop.Image = RES.ImageManagement.GetImage(298)
+    End Sub
+#End Region
+
+    Private Sub btnLeftUp_Click(ByVal sender As Object, ByVal e As EventArgs) _
+        Handles btnLeftUp.Click, btnUp.Click, btnUpRight.Click, btnLeft.Click, btnRight.Click, btnLeftDown.Click, btnDown.Click, btnDownRight.Click, _
+            btnZoomIn.Click, btnZoomOut.Click, btnFocusFar.Click, btnFocusNear.Click, _
+            btnOpen.Click, btnClose.Click, btnStop.Click, btnStop.Click
+        If m_lsi Is Nothing Then
+            MessageBox.Show(My.Resources.PTZ_Error_No_Server, My.Resources.IPServer, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
+        End If
+
+        If m_lsi.Server Is Nothing Then
+            MessageBox.Show(My.Resources.PTZ_Error_No_Server, My.Resources.IPServer, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
+        End If
+
+        ' A camera ID of 0 means no camera is selected. m_iCameraID stays 0 until SetCurrentCamera
+        ' or SetInitialState assigns it.
+        If m_iCameraID = 0 Then
+            MessageBox.Show(My.Resources.PTZ_Error_No_Camera, My.Resources.IPServer, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
+        End If
+
+        ' If the current ID is not found on the server, the loop ends without returning and the
+        ' single step is still sent.
+        For Each cam As Camera In m_lsi.Server.Cameras
+            If cam.CameraID = m_iCameraID Then
+                If cam.IPCType.IsPTZContinuousMove Then
+                    ' Continuous-move cameras are driven by MouseDown and MouseUp instead.
+                    ' Returning here means a press on such a camera does not also send a single
+                    ' step when Click fires after MouseUp.
+                    Return
+                End If
+            End If
+        Next
+
+        ' The button's Tag is the command name, set in the designer. The click path only sends for
+        ' cameras without continuous move, because those cameras return at the check above.
+        CommandChannelCommands.SendPTZCommand(m_lsi, m_iCameraID, 50, 0, "PTZAction", CStr(CType(sender, PictureBox).Tag), "")
+    End Sub
+
+    Private Sub SetCurrentCamera()
+        ' With no valid index, the title shows the unknown-camera text and the buttons keep their
+        ' current visibility.
+        If m_iIndex >= 0 And m_aryPTZCameras.Count > 0 Then
+            Dim ptz_cam As PTZ_Cam = m_aryPTZCameras.Item(m_iIndex)
+            ' Each optional button pair is shown only if the camera type supports that feature.
+            ' This keeps commands from being offered to cameras that lack them.
+            If ptz_cam.Cam.IPCType.isZoom Then
+                btnZoomIn.Visible = True
+                btnZoomOut.Visible = True
+            Else
+                btnZoomIn.Visible = False
+                btnZoomOut.Visible = False
+            End If
+
+            If ptz_cam.Cam.IPCType.isShutter Then
+                btnOpen.Visible = True
+                btnClose.Visible = True
+            Else
+                btnOpen.Visible = False
+                btnClose.Visible = False
+            End If
+
+            If ptz_cam.Cam.IPCType.isFocus Then
+                btnFocusFar.Visible = True
+                btnFocusNear.Visible = True
+            Else
+                btnFocusFar.Visible = False
+                btnFocusNear.Visible = False
+            End If
+
+            ' btnStop carries the home command, so it is shown only for cameras with a home
+            ' position.
+            If ptz_cam.Cam.IPCType.isPTZHome Then
+                btnStop.Visible = True
+            Else
+                btnStop.Visible = False
+            End If
+
+            ' m_iCameraID and m_lsi together address every command this window sends. They are
+            ' updated together so a command never goes to a camera on the wrong server.
+            m_iCameraID = ptz_cam.Cam.CameraID
+            m_lsi = ptz_cam.lsi
+
+            Me.Text = My.Resources.Mini_Ptz_Title & ptz_cam.Cam.CameraName
+        Else
+            Me.Text = My.Resources.Mini_Ptz_Title & My.Resources.Unknown
+        End If
+
+    End Sub
+
+    Public Sub SetNextCamera()
+        m_iIndex += 1
+        ' The index wraps around. With three cameras it runs 0, 1, 2, then 0 again.
+        If m_iIndex >= m_aryPTZCameras.Count Then
+            m_iIndex = 0
+        End If
+        ' The preset position belongs to one camera, so it restarts whenever the camera changes.
+        m_iPresetIndex = -1
+        SetCurrentCamera()
+    End Sub
+
+    Private Sub SetNextPreset()
+        If m_iIndex >= 0 And m_aryPTZCameras.Count > 0 Then
+            Dim ptz_cam As PTZ_Cam = m_aryPTZCameras.Item(m_iIndex)
+        End If
+    End Sub
+
+    Private Sub btnCam_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCam.Click
+        SetNextCamera()
+    End Sub
+
+    Private Sub btnPreset_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnPreset.Click
+        SetNextPreset()
+    End Sub
+
+    ''' <summary>
+    ''' Selects a camera by ID across all servers, and the first match in list order wins. An ID not
+    ''' in the list leaves the current selection unchanged. This reads m_aryPTZCameras, which is
+    ''' only built during Load.
+    ''' </summary>
+    Public Sub SetInitialState(ByRef m_lsi As LocalServerItem, ByVal iCameraID As Integer)
+        Dim idx As Integer = 0
+        For Each ptz As PTZ_Cam In m_aryPTZCameras
+            If Not ptz.Cam Is Nothing Then
+                If ptz.Cam.CameraID = iCameraID Then
+                    m_iIndex = idx
+                    m_iCameraID = iCameraID
+                    m_lsi = m_lsi
+                    SetCurrentCamera()
+                    Exit Sub
+                End If
+            End If
+            idx += 1
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Starts a press-and-hold move. It returns silently on missing server, camera or continuous
+    ''' support, unlike the click path, which shows a message. For any one camera, either this or
+    ''' the click path sends, never both.
+    ''' </summary>
+    Private Sub MouseDownOnButton(ByVal sender As Object, ByVal e As EventArgs)
+
+        If m_lsi Is Nothing Then
+            Return
+        End If
+        If m_lsi.Server Is Nothing Then
+            Return
+        End If
+
+        If m_iCameraID = 0 Then
+            Return
+        End If
+        ' A camera that is not found here counts as continuous, so the move is started.
+        For Each cam As Camera In m_lsi.Server.Cameras
+            If cam.CameraID = m_iCameraID Then
+                If Not cam.IPCType.IsPTZContinuousMove Then
+                    Return
+                End If
+            End If
+        Next
+        ' Set only once the camera is known to support continuous move. The MouseLeave handlers
+        ' use it to decide whether a stop is owed.
+        m_bContinuousCamera = True
+        CommandChannelCommands.SendPTZCommand(m_lsi, m_iCameraID, 50, 0, "PTZAction", CStr(CType(sender, PictureBox).Tag), "")
+
+    End Sub
+
+    ''' <summary>
+    ''' Runs on MouseUp, and also from each MouseLeave while a held move is active. Dragging the
+    ''' pointer off a held button therefore stops the camera just as releasing it does.
+    ''' </summary>
+    Private Sub MouseUpOnButton(ByVal sender As Object, ByVal e As EventArgs) _
+        Handles btnLeftUp.MouseUp, btnUp.MouseUp, btnUpRight.MouseUp, btnLeft.MouseUp, btnStop.MouseUp, btnStop.MouseUp, _
+            btnRight.MouseUp, btnLeftDown.MouseUp, btnDown.MouseUp, btnDownRight.MouseUp, _
+            btnZoomIn.MouseUp, btnZoomOut.MouseUp, btnFocusNear.MouseUp, btnFocusFar.MouseUp, _
+            btnOpen.MouseUp, btnClose.MouseUp
+        If m_lsi Is Nothing Then
+            Return
+        End If
+        If m_lsi.Server Is Nothing Then
+            Return
+        End If
+
+        If m_iCameraID = 0 Then
+            Return
+        End If
+        For Each cam As Camera In m_lsi.Server.Cameras
+            If cam.CameraID = m_iCameraID Then
+                If Not cam.IPCType.IsPTZContinuousMove Then
+                    Return
+                End If
+            End If
+        Next
+        ' The flag is cleared before sending, so a MouseLeave after the MouseUp does not send the
+        ' stop a second time.
+        m_bContinuousCamera = False
+        ' The stop command is the button's Tag with "Stop" appended. For example, "cmdPanLeft"
+        ' becomes "cmdPanLeftStop".
+        CommandChannelCommands.SendPTZCommand(m_lsi, m_iCameraID, 50, 0, "PTZAction", CStr(CType(sender, PictureBox).Tag) & "Stop", "")
+    End Sub
+
+#Region "Class"
+    ''' <summary>
+    ''' Pairs a camera with the server item it came from, so commands for that camera go through the
+    ''' right server.
+    ''' </summary>
+    Private Class PTZ_Cam
+        Public Cam As Camera
+        Public lsi As LocalServerItem
+    End Class
+#End Region
+
+End Class
