@@ -94,6 +94,51 @@ Public Class ImageManagement
         HandArrow = 44
         Horizontal_Arrow = 45
         MoveAllDirections = 46
+        ' Names of the drag-to-move PTZ cursors by direction and length (L = the shortest, then 1 to 4),
+        ' and of the pan, zoom and move cursors, for the same cursor files.
+        LD = Ptz_Down_Small
+        D1 = Ptz_Down_Mid_Small
+        D2 = Ptz_Down_Mid
+        D3 = Ptz_Down_Mid_Large
+        D4 = Ptz_Down_Large
+        LU = Ptz_Up_Small
+        U1 = Ptz_UP_Mid_Small
+        U2 = Ptz_UP_Mid
+        U3 = Ptz_Up_Mid_Large
+        U4 = Ptz_Up_Large
+        LL = Ptz_Left_Small
+        L1 = Ptz_Left_Mid_Small
+        L2 = Ptz_Left_Mid
+        L3 = Ptz_Left_Mid_Large
+        L4 = Ptz_Left_Large
+        LR = Ptz_Right_Small
+        R1 = Ptz_Right_Mid_Small
+        R2 = Ptz_Right_Mid
+        R3 = Ptz_Right_Mid_Large
+        R4 = Ptz_Right_Large
+        LUL = Ptz_UpLft_Small
+        UL1 = Ptz_UpLft_Mid_Small
+        UL2 = Ptz_UpLft_Mid
+        UL3 = Ptz_UpLft_Mid_Large
+        UL4 = Ptz_UpLft_Large
+        LUR = Ptz_UpRt_Small
+        UR1 = Ptz_UpRt_Mid_Small
+        UR2 = Ptz_UpRt_Mid
+        UR3 = Ptz_UpRt_Mid_Large
+        UR4 = Ptz_UpRt_Large
+        LDL = Ptz_DnLft_Small
+        DL1 = Ptz_DnLft_Mid_Small
+        DL2 = Ptz_DnLft_Mid
+        DL3 = Ptz_DnLft_Mid_Large
+        DL4 = Ptz_DnLft_Large
+        LDR = Ptz_DnRt_Small
+        DR1 = Ptz_DnRt_Mid_Small
+        DR2 = Ptz_DnRt_Mid
+        DR3 = Ptz_DnRt_Mid_Large
+        DR4 = Ptz_DnRt_Large
+        Pan = HandMove
+        Zoom = Magnify
+        ArrowToMove = MoveAllDirections
     End Enum
 
     ''' <summary>
@@ -756,6 +801,106 @@ Public Class ImageManagement
         ''' changes the value it has.
         ''' </summary>
         Door_Locked
+        Door_closed_locked
+        PanicButtonCP
+        PreviousButton
+        alarm_exclamation
+        biggreendoor
+        bigorangedoor
+        bigreddoor
+        camera
+        heart
+        zoom_in_hover
+        zoom_in_off
+        zoom_in_press
+        zoom_out_hover
+        zoom_out_off
+        zoom_out_press
+    End Enum
+
+    ' Other names that callers pass to GetImage and GetAuxImage, for the same images.
+    Public Enum ButtonImageIndex
+        TiltUp = GeneralImageList.PTZ_Up
+        TiltUp_Down = GeneralImageList.PTZ_Up_Down
+        TiltUp_Over = GeneralImageList.PTZ_Up_Over
+        TiltDown = GeneralImageList.PTZ_Down
+        TiltDown_Down = GeneralImageList.PTZ_Down_Down
+        TiltDown_Over = GeneralImageList.PTZ_Down_Over
+        PanLeft = GeneralImageList.PTZ_Left
+        PanLeft_Down = GeneralImageList.PTZ_Left_Down
+        PanLeft_Over = GeneralImageList.PTZ_Left_Over
+        PanRight = GeneralImageList.PTZ_Right
+        PanRight_Down = GeneralImageList.PTZ_Right_Down
+        PanRight_Over = GeneralImageList.PTZ_Right_Over
+        UpLeft = GeneralImageList.PTZ_UpL
+        UpLeft_Down = GeneralImageList.PTZ_UpL_Down
+        UpLeft_Over = GeneralImageList.PTZ_UpL_Over
+        UpRight = GeneralImageList.PTZ_UpR
+        UpRight_Down = GeneralImageList.PTZ_UpR_Down
+        UpRight_Over = GeneralImageList.PTZ_UpR_Over
+        DownLeft = GeneralImageList.PTZ_DownL
+        DownLeft_Down = GeneralImageList.PTZ_DownL_Down
+        DownLeft_Over = GeneralImageList.PTZ_DownL_Over
+        DownRight = GeneralImageList.PTZ_DownR
+        DownRight_Down = GeneralImageList.PTZ_DownR_Down
+        DownRight_Over = GeneralImageList.PTZ_DownR_Over
+        Zoom_In = GeneralImageList.PTZ_In
+        Zoom_In_Down = GeneralImageList.PTZ_In_Down
+        Zoom_In_Over = GeneralImageList.PTZ_In_Over
+        Zoom_Out = GeneralImageList.PTZ_Out
+        Zoom_Out_Down = GeneralImageList.PTZ_Out_Down
+        Zoom_Out_Over = GeneralImageList.PTZ_Out_Over
+        Focus_Near = GeneralImageList.PTZ_FocusNear
+        Focus_Near_Down = GeneralImageList.PTZ_FocusNear_Down
+        Focus_Near_Over = GeneralImageList.PTZ_FocusNear_Over
+        Focus_Far = GeneralImageList.PTZ_FocusFar
+        Focus_Far_Down = GeneralImageList.PTZ_FocusFar_Down
+        Focus_Far_Over = GeneralImageList.PTZ_FocusFar_Over
+        Shutter_Open = GeneralImageList.PTZ_ShutterOpen
+        Shutter_Open_Down = GeneralImageList.PTZ_ShutterOpen_Down
+        Shutter_Open_Over = GeneralImageList.PTZ_ShutterOpen_Over
+        Shutter_Close = GeneralImageList.PTZ_ShutterClose
+        Shutter_Close_Down = GeneralImageList.PTZ_ShutterClose_Down
+        Shutter_Close_Over = GeneralImageList.PTZ_ShutterClose_Over
+        Home = GeneralImageList.PTZ_Camera
+        Home_Down = GeneralImageList.PTZ_Camera_Down
+        Home_Over = GeneralImageList.PTZ_Camera_Over
+    End Enum
+
+    Public Enum enumImageList
+        VideoPlayerMaxBtn = GeneralImageList.PopOut
+        VideoPlayerMaxBtnOver = GeneralImageList.PopOut_sel
+        VideoPlayerMinBtn = GeneralImageList.SmallWindow_Grey
+        VideoPlayerMinBtnOver = GeneralImageList.SmallWindow_Grey_Over
+        VideoPlayerDarkRect = GeneralImageList.Panel_Background
+        VideoPlayerDarkRectOver = GeneralImageList.Panel_Background_Sel
+        FINDBROWSE = GeneralImageList.BrowseFolder
+        FINDBROWSEDOWN = GeneralImageList.BrowseFolder_Down
+        FINDBROWSEOVER = GeneralImageList.BrowseFolder_Over
+        FINDSEARCH = GeneralImageList.Search
+        FINDSEARCHDOWN = GeneralImageList.Search_Down
+    End Enum
+
+    Public Enum Key
+        MonitorLayout16x9_small = GeneralImageList.WideScreen6x3_18
+        MonitorLayout16x9_big = GeneralImageList.WideScreen8x3_24
+        FACILITY_MAP = GeneralImageList.FacilityMapView
+        SHOW_LAYOUT = GeneralImageList.LayoutView
+        ENTERPRISE = GeneralImageList.EnterpriseView
+        LogoFull = GeneralImageList.BigG
+    End Enum
+
+    Public Enum BitmapIds
+        Pause = GeneralImageList.Pause
+    End Enum
+
+    Public Enum ImageContainer
+        Images399 = GeneralImageList.NoPhoto
+    End Enum
+
+    ' GetAuxImage's numbers are camera aux types 1 to 7; any other number gets the default aux images.
+    Public Enum AuxImages
+        Aux_Default = 0
     End Enum
     ''' <summary>
     ''' The Add order must follow ptzImgIndex exactly. Each "_over" resource fills the Pressed slot
@@ -1187,6 +1332,36 @@ Public Class ImageManagement
                 retimg = My.Resources.doorover
             Case GeneralImageList.Door_Locked
                 retimg = My.Resources.doorLocked
+            Case GeneralImageList.Door_closed_locked
+                retimg = My.Resources.Door_closed_locked
+            Case GeneralImageList.PanicButtonCP
+                retimg = My.Resources.PanicButtonCP
+            Case GeneralImageList.PreviousButton
+                retimg = My.Resources.PreviousButton
+            Case GeneralImageList.alarm_exclamation
+                retimg = My.Resources.alarm_exclamation
+            Case GeneralImageList.biggreendoor
+                retimg = My.Resources.biggreendoor
+            Case GeneralImageList.bigorangedoor
+                retimg = My.Resources.bigorangedoor
+            Case GeneralImageList.bigreddoor
+                retimg = My.Resources.bigreddoor
+            Case GeneralImageList.camera
+                retimg = My.Resources.camera
+            Case GeneralImageList.heart
+                retimg = My.Resources.heart
+            Case GeneralImageList.zoom_in_hover
+                retimg = My.Resources.zoom_in_hover
+            Case GeneralImageList.zoom_in_off
+                retimg = My.Resources.zoom_in_off
+            Case GeneralImageList.zoom_in_press
+                retimg = My.Resources.zoom_in_press
+            Case GeneralImageList.zoom_out_hover
+                retimg = My.Resources.zoom_out_hover
+            Case GeneralImageList.zoom_out_off
+                retimg = My.Resources.zoom_out_off
+            Case GeneralImageList.zoom_out_press
+                retimg = My.Resources.zoom_out_press
             Case GeneralImageList.Enter
                 retimg = My.Resources.Enter
             Case GeneralImageList.Enter_down

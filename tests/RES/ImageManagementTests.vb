@@ -7,10 +7,10 @@ Public Class ImageManagementTests
         ' PTZOperations asks for aux buttons, the players for tree and control images and cursors.
         Assert.NotNull(ImageManagement.GetAuxImage(2, ImageManagement.ButtonState.Normal))
         Assert.NotNull(ImageManagement.GetAuxImage(3, ImageManagement.ButtonState.Small))
-        Assert.NotNull(ImageManagement.GetImage(ImageManagement.GeneralImageList.Alarm_On))
+        Assert.NotNull(ImageManagement.GetImage(ImageManagement.ButtonImageIndex.TiltDown_Over))
         Assert.NotNull(ImageManagement.GetActionImg(ImageManagement.imgIndex.Layout19))
         Dim hand As Cursor = ImageManagement.GetCursor(ImageManagement.CursorName.HandMove)
-        Dim zoom As Cursor = ImageManagement.GetCursor(ImageManagement.CursorName.Magnify)
+        Dim zoom As Cursor = ImageManagement.GetCursor(ImageManagement.CursorName.D3)
         Assert.NotSame(Cursors.Default, hand)
         Assert.NotSame(hand, zoom)
     End Sub

@@ -2933,5 +2933,95 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property Door_closed_locked() As System.Drawing.Bitmap
+            Get
+                Return BlankImage()
+            End Get
+        End Property
+
+        Friend ReadOnly Property PanicButtonCP() As System.Drawing.Bitmap
+            Get
+                Return BlankImage()
+            End Get
+        End Property
+
+        Friend ReadOnly Property PreviousButton() As System.Drawing.Bitmap
+            Get
+                Return BlankImage()
+            End Get
+        End Property
+
+        Friend ReadOnly Property alarm_exclamation() As System.Drawing.Bitmap
+            Get
+                Return BlankImage()
+            End Get
+        End Property
+
+        Friend ReadOnly Property biggreendoor() As System.Drawing.Bitmap
+            Get
+                Return BlankImage()
+            End Get
+        End Property
+
+        Friend ReadOnly Property bigorangedoor() As System.Drawing.Bitmap
+            Get
+                Return BlankImage()
+            End Get
+        End Property
+
+        Friend ReadOnly Property bigreddoor() As System.Drawing.Bitmap
+            Get
+                Return BlankImage()
+            End Get
+        End Property
+
+        Friend ReadOnly Property camera() As System.Drawing.Bitmap
+            Get
+                Return BlankImage()
+            End Get
+        End Property
+
+        Friend ReadOnly Property heart() As System.Drawing.Bitmap
+            Get
+                Return BlankImage()
+            End Get
+        End Property
+
+        Friend ReadOnly Property zoom_in_hover() As System.Drawing.Bitmap
+            Get
+                Return BlankImage()
+            End Get
+        End Property
+
+        Friend ReadOnly Property zoom_in_off() As System.Drawing.Bitmap
+            Get
+                Return BlankImage()
+            End Get
+        End Property
+
+        Friend ReadOnly Property zoom_in_press() As System.Drawing.Bitmap
+            Get
+                Return BlankImage()
+            End Get
+        End Property
+
+        Friend ReadOnly Property zoom_out_hover() As System.Drawing.Bitmap
+            Get
+                Return BlankImage()
+            End Get
+        End Property
+
+        Friend ReadOnly Property zoom_out_off() As System.Drawing.Bitmap
+            Get
+                Return BlankImage()
+            End Get
+        End Property
+
+        Friend ReadOnly Property zoom_out_press() As System.Drawing.Bitmap
+            Get
+                Return BlankImage()
+            End Get
+        End Property
+
     End Module
 End Namespace
