@@ -53,7 +53,7 @@ Public Class MaintenanceSettingsTab
     ''' </summary>
     ''' <param name="camIn">The Camera to load</param>
     ''' <remarks></remarks>
-    Public Sub LoadCamera(ByRef camIn As Camera, ByRef lsi As LocalServerItem)
+    Public Sub LoadCamera(ByRef camIn As Camera, ByRef lsi As LocalServerItem) Implements TabSetupInterface.LoadCamera
 
         grpMain.Text = My.Resources.CameraInformation
         lblName.Text = My.Resources.CameraName
@@ -361,7 +361,7 @@ Public Class MaintenanceSettingsTab
 
 #Region "Functions From Tab Control Setup that are similar to the interface but need to be done separately"
 
-    Public Sub LoadServer(ByRef servIn As Server, ByRef lsi As LocalServerItem) Implements TabSetupInterface.LoadServer, ServerSetupInterface.LoadServer
+    Public Sub LoadServer(ByRef servIn As Server, ByRef lsi As LocalServerItem) Implements ServerSetupInterface.LoadServer
         If servIn Is Nothing = False Then
             txtCameraName.Text = servIn.ServerName
             ' The server's own contact info is set first, so the call below keeps it and does not
@@ -389,7 +389,7 @@ Public Class MaintenanceSettingsTab
         Return m_bChanged
     End Function
 
-    Public Sub GetServerChanges(ByRef svr As Server) Implements TabSetupInterface.GetServerChanges, ServerSetupInterface.GetServerChanges
+    Public Sub GetServerChanges(ByRef svr As Server) Implements ServerSetupInterface.GetServerChanges
 
         ' As with cameras, a fresh object is filled from the boxes and sent to the server at once.
         m_ContactInfo = New ContactInformation
@@ -427,7 +427,7 @@ Public Class MaintenanceSettingsTab
         End Set
     End Property
 
-    Public Function GetCameraID() As Integer
+    Public Function GetCameraID() As Integer Implements TabSetupInterface.GetCameraID
         Return m_iCameraID
     End Function
 

@@ -2,11 +2,11 @@ Imports Elvivex.LIB
 
 Public Class ActionAlarmWindow
     Implements ActionSetupInterface
-    Private m_lsi As Elvivex.LIB.LocalServerItem
+    Private m_lsi As LocalServerItem
     Private m_MsgInst_Action As Elvivex.LIB.AlarmWindow_Action
     Private m_bLoaded As Boolean = False
 
-    Public Sub Initialize(ByVal ta As Elvivex.LIB.TaskAction, ByRef lsi As Elvivex.LIB.LocalServerItem) Implements ActionSetupInterface.Initialize
+    Public Sub Initialize(ByVal ta As Elvivex.LIB.TaskAction, ByRef lsi As LocalServerItem) Implements ActionSetupInterface.Initialize
         m_lsi = lsi
         m_MsgInst_Action = ta
 

@@ -139,7 +139,7 @@ Public Class AdvancedServerTab
         End If
     End Sub
 
-    Public Sub GetServerChanges(ByRef svr As Server)
+    Public Sub GetServerChanges(ByRef svr As Server) Implements UI.ServerSetupInterface.GetServerChanges
         With svr
             .MotionLogSwitch = chkMotionLog.Checked
             .MotionLogHistory = numMotionLog.Value

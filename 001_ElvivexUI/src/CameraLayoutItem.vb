@@ -1668,7 +1668,7 @@ Public Class CameraLayoutItem
                             If VICameraAux.IsAuxFunction(ctlChild.Tag.ToString) Then
                                 Dim iType As Integer = VICameraAux.GetTypeIndex(ctlChild.Tag.ToString)
                                 ctlChild.Left = m_HeaderControl.Width - VICameraAux.GetRightIndex(ctlChild.Tag.ToString)
-                                CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetAuxImage(iType, ImageManagement.ButtonState.On)
+                                CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetAuxImage(iType, ImageManagement.ButtonState.Normal)
                             ElseIf VICameraAux.IsPtzDisableFunction(ctlChild.Tag.ToString) Then
                                 ctlChild.Left = m_HeaderControl.Width - VICameraAux.GetGenericIndex(ctlChild.Tag.ToString)
                                 If (bSelected) Then

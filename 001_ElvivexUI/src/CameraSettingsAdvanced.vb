@@ -115,7 +115,7 @@ Public Class CameraSettingsAdvanced
         m_btnApply = btnApply
     End Sub
 
-    Public Sub LoadCameraInfo() Implements TabSetupInterface.LoadCameraInfo
+    Public Sub LoadCameraInfo()
 
 
         ' With no camera, m_bLoaded stays False, so edits never enable Apply.
@@ -272,7 +272,7 @@ Public Class CameraSettingsAdvanced
     End Sub
 
     Private Const TAB_HELP As String = "Advanced"
-    Public Sub ProcessHelp(ByVal sender As Object, ByVal helpArgs As System.Windows.Forms.HelpEventArgs) Implements TabSetupInterface.ProcessHelp
+    Public Sub ProcessHelp(ByVal sender As Object, ByVal helpArgs As System.Windows.Forms.HelpEventArgs)
         Dim navigator As HelpNavigator = HelpNavigator.KeywordIndex
         Help.ShowHelp(Me, My.Resources.HelpFileName, navigator, TAB_HELP)
     End Sub
@@ -296,7 +296,7 @@ Public Class CameraSettingsAdvanced
     ''' <summary>
     ''' Only the storage controls and the log browse button follow this flag.
     ''' </summary>
-    Public Sub SetEnabled(ByVal bIn As Boolean) Implements TabSetupInterface.SetEnabled
+    Public Sub SetEnabled(ByVal bIn As Boolean)
         btnBrowse.Enabled = bIn
         btnBrowseLog.Enabled = bIn
         numFileSize.Enabled = bIn

@@ -397,7 +397,7 @@ Public Class CameraVideoSettings
     ''' <summary>
     ''' Passing Nothing as the new layout only removes the current one.
     ''' </summary>
-    Public Sub Destroy() Implements TabSetupInterface.Destroy
+    Public Sub Destroy()
         If Not m_CurrentVIUniversalLayout Is Nothing Then
             'remove previous layout
             DataStreamingManager.LocalDataStreamManager.AddRemoveUniveralLayout(m_CurrentVIUniversalLayout, Nothing)

@@ -327,7 +327,7 @@ Public Class CameraVideoSettingsAdvanced : Implements TabSetupInterface
         End If
     End Sub
 
-    Public Sub RestoreCameraSettings() Implements TabSetupInterface.RestoreCameraSettings
+    Public Sub RestoreCameraSettings()
         ' This undoes the live pushes. It resends the stored value only for enabled combos whose
         ' current selection differs from the camera record.
         If (cboGainStyle.Enabled AndAlso CameraSetting.Video.getGainStyleEnum(cboGainStyle.Items(cboGainStyle.SelectedIndex)) <> m_cCamera.VideoSettings.GainStyle) Then

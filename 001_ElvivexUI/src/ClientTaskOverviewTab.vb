@@ -54,7 +54,7 @@ Public Partial Class ClientTaskOverviewTab
     AddHandler HelpRequested, AddressOf ProcessHelp
   End Sub
 
-  Public Sub ProcessHelp(sender As Object, helpArgs As System.Windows.Forms.HelpEventArgs) Implements ServerSetupInterface.ProcessHelp
+  Public Sub ProcessHelp(sender As Object, helpArgs As System.Windows.Forms.HelpEventArgs)
     Dim hn As HelpNavigator = HelpNavigator.KeywordIndex
     Help.ShowHelp(Me, My.Resources.HelpFileName, hn, TAB_HELP)
   End Sub

@@ -193,7 +193,7 @@ Public Class DataStreamingUnit
     ''' The marker length, which is skipped before the header in each frame.
     ''' </summary>
     Private m_LeftReserved As Integer = VIBytes.Length
-    Private m_DefaultStreamingMode As VITypes.StreamingMode = CType(255, VITypes.StreamingMode)
+    Friend m_DefaultStreamingMode As VITypes.StreamingMode = CType(255, VITypes.StreamingMode)
 #Region "Layout Management"
 
     Private m_CameraLayoutList As New List(Of CameraLayoutItem)

@@ -92,7 +92,7 @@ Partial Public Class GeneralTab
         Return Me
     End Function
 
-    Public Sub NewCamera() Implements TabSetupInterface.NewCamera
+    Public Sub NewCamera()
         SetEnabled(True)
         Me.txtCameraName.Text = My.Resources.NewCamera
         Me.txtUrl.Text = "http://"
@@ -105,7 +105,7 @@ Partial Public Class GeneralTab
     ''' Without a server item, the camera is only updated in memory and its ID read back. With one,
     ''' it is sent as either a new or an existing camera. Returns whether the name was edited.
     ''' </summary>
-    Public Function SaveCameraInfo() As Boolean
+    Public Function SaveCameraInfo() As Boolean Implements TabSetupInterface.SaveCameraInfo
         If m_lsi Is Nothing Then
             If m_cCamera Is Nothing Then
                 m_cCamera = New Camera
@@ -348,7 +348,7 @@ Partial Public Class GeneralTab
     ''' Fills the controls from c. A Nothing camera, or an ID of 0 or less, clears the form for a
     ''' new entry.
     ''' </summary>
-    Public Sub LoadCamera(ByRef c As Camera, ByRef lsi As LocalServerItem)
+    Public Sub LoadCamera(ByRef c As Camera, ByRef lsi As LocalServerItem) Implements TabSetupInterface.LoadCamera
         ''remember the server item object if it has one
         m_lsi = lsi
         LoadTypeBox(m_lsi)
@@ -625,7 +625,7 @@ Partial Public Class GeneralTab
     ''' Copies the controls into cCamera. A model must be selected, because m_curIPCType is read
     ''' without a check.
     ''' </summary>
-    Public Sub GetCameraChanges(ByRef cCamera As Camera)
+    Public Sub GetCameraChanges(ByRef cCamera As Camera) Implements TabSetupInterface.GetCameraChanges
         With cCamera
             .CameraName = txtCameraName.Text
 

@@ -690,7 +690,7 @@ Public Class MotionSettingsTab : Inherits Form : Implements TabSetupInterface
     ''' <summary>
     ''' Trigger level is stored as shown. Sensitivity is stored inverted: a slider at 70 saves 30.
     ''' </summary>
-    Public Sub GetCameraChanges(ByRef cCamera As Camera)
+    Public Sub GetCameraChanges(ByRef cCamera As Camera) Implements TabSetupInterface.GetCameraChanges
         With cCamera
             .MotionPercentImageArea = trkEvent.Value
             .MotionSensitivity = 100 - trkSensitivity.Value
@@ -731,7 +731,7 @@ Public Class MotionSettingsTab : Inherits Form : Implements TabSetupInterface
     ''' <summary>
     ''' Clearing the field makes repeated calls, and the later Disposed handler, do nothing.
     ''' </summary>
-    Public Sub Destroy() Implements TabSetupInterface.Destroy
+    Public Sub Destroy()
         If Not m_CurrentVIUniversalLayout Is Nothing Then
             DataStreamingManager.LocalDataStreamManager.AddRemoveUniveralLayout(Me.m_CurrentVIUniversalLayout, Nothing)
             m_CurrentVIUniversalLayout = Nothing

@@ -1122,7 +1122,7 @@ Public Class PTZOperations
     ''' Images for the aux buttons are looked up by the aux value in Tag, for each button state.
     ''' </summary>
     Private Sub picAux1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picAux1.MouseDown, picAux2.MouseDown, picAux3.MouseDown
-        DirectCast(sender, PictureBox).Image = RES.ImageManagement.GetAuxImage(CType(DirectCast(sender, PictureBox).Tag, Integer), RES.ImageManagement.ButtonState.Selected)
+        DirectCast(sender, PictureBox).Image = RES.ImageManagement.GetAuxImage(CType(DirectCast(sender, PictureBox).Tag, Integer), RES.ImageManagement.ButtonState.Down)
     End Sub
 
     Private Sub picAux1_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picAux1.MouseEnter, picAux2.MouseEnter, picAux3.MouseEnter

@@ -103,7 +103,7 @@ Partial Public Class RecordTab
     Public Function GetSetupForm() As System.Windows.Forms.Form Implements TabSetupInterface.GetSetupForm
         Return Me
     End Function
-    Public Property NewCameraID() As Integer Implements TabSetupInterface.NewCameraID
+    Public Property NewCameraID() As Integer
         Set(ByVal value As Integer)
             m_iCameraID = value
         End Set
@@ -112,7 +112,7 @@ Partial Public Class RecordTab
         End Get
     End Property
 
-    Public Property Camera() As Elvivex.LIB.Camera Implements TabSetupInterface.Camera
+    Public Property Camera() As Elvivex.LIB.Camera
         Set(ByVal value As Elvivex.LIB.Camera)
             m_cCamera = value
         End Set
@@ -360,7 +360,7 @@ Partial Public Class RecordTab
 
     End Sub
 
-    Public Sub InitializeTab(ByVal strDefaultDir As String) Implements TabSetupInterface.InitializeTab
+    Public Sub InitializeTab(ByVal strDefaultDir As String)
 
     End Sub
 
@@ -465,7 +465,7 @@ Partial Public Class RecordTab
 
     End Sub
 
-    Public Sub GetCameraChanges(ByRef cCamera As Elvivex.LIB.Camera)
+    Public Sub GetCameraChanges(ByRef cCamera As Elvivex.LIB.Camera) Implements TabSetupInterface.GetCameraChanges
 
         With cCamera
             ' This reverses the unit conversion in LoadCameraInfo. For example, 30 per minute

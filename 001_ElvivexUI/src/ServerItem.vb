@@ -159,6 +159,18 @@ Public Class LocalServerItem
         NOT_ACTIVATED
         LOGIN_ERROR
         LICENSE_VIOLATION
+        Paused
+        FriendlyRegistered
+        Disconnected = NOT_CONNECTED
+        ConnectionFailure = NOT_CONNECTED
+        eOffline = NOT_CONNECTED
+        eConnected = CONNECTED
+        GoodConnection = CONNECTED
+        InvalidPassword = LOGIN_ERROR
+        Denied = LOGIN_ERROR
+        eRejected = LOGIN_ERROR
+        LicenseExceeded = LICENSE_VIOLATION
+        eExceeded = LICENSE_VIOLATION
     End Enum
     Public Property Status() As ConnectionStatus
         Get

@@ -13,10 +13,6 @@ Partial Public Class iPlayerLocalControl
 
 #Region "Member Variables"
 
-    ''' <summary>
-    ''' The value lies in the WM_APP range, so it cannot collide with system messages.
-    ''' </summary>
-    Private Const WM_GRAPHNOTIFY As Integer = &H8001            ' Our private graph event message
 
 
 

@@ -17,8 +17,6 @@ Partial Public Class iPlayerLocalControl
 #Region "Member variables"
 
     ' DirectShow interfaces
-    ' DirectShow event code for graph changes
-    Private Const WM_GRAPHNOTIFY As Integer = &H8001 ' message from graph
 
     ' the simple wmv core used to retrieve key frame 
     ' the image pointer to the retrieved frame 

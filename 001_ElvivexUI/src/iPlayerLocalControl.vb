@@ -61,7 +61,7 @@ Partial Public Class iPlayerLocalControl
     ''' <summary>
     ''' ArrayList holds untyped Object entries, so every read must cast back to the node type.
     ''' </summary>
-    Private m_FileNodesArray As ArrayList
+    Private m_FileNodesArray As New ArrayList
     Private m_CurFileNodeIndex As Integer
 
     'POINTS FOR THE RECTANGLE
@@ -212,8 +212,8 @@ Partial Public Class iPlayerLocalControl
     ''' width the visible thumbnails need.
     ''' </summary>
     Private Const PicGapWidth As Integer = 5  ' gap between pics
-    Private m_ThumbNailArrayList As ArrayList
-    Private m_ThumbNailPanelArrayList As ArrayList
+    Private m_ThumbNailArrayList As New ArrayList
+    Private m_ThumbNailPanelArrayList As New ArrayList
 
     Private m_CurShownThumbNailStart As Integer
     Private m_CurShownThumbNailEnd As Integer

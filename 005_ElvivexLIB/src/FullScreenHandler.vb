@@ -1,0 +1,73 @@
+''' <summary>
+''' Takes the window that holds a control to full screen (no border, the whole screen, on top)
+''' and back to its earlier border, bounds and state.
+''' </summary>
+Public Class FullScreenHandler
+
+    Private ReadOnly m_hWnd As IntPtr
+    Private m_bIsFullScreen As Boolean
+    Private m_Border As FormBorderStyle
+    Private m_State As FormWindowState
+    Private m_Bounds As Rectangle
+    Private m_bTopMost As Boolean
+
+    Public Sub New(ByVal hWnd As IntPtr)
+        m_hWnd = hWnd
+    End Sub
+
+    Public ReadOnly Property bIsFullScreen() As Boolean
+        Get
+            Return m_bIsFullScreen
+        End Get
+    End Property
+
+    Private Function GetForm() As Form
+        Dim ctl As Control = Control.FromHandle(m_hWnd)
+        If ctl Is Nothing Then Return Nothing
+        If TypeOf ctl Is Form Then Return CType(ctl, Form)
+        Return ctl.FindForm()
+    End Function
+
+    ''' <summary>
+    ''' Switches between full screen and the window as it was.
+    ''' </summary>
+    Public Sub SetFullScreen()
+        Dim frm As Form = GetForm()
+        If frm Is Nothing Then Exit Sub
+        If m_bIsFullScreen Then
+            Restore(frm)
+        Else
+            m_Border = frm.FormBorderStyle
+            m_State = frm.WindowState
+            m_Bounds = frm.Bounds
+            m_bTopMost = frm.TopMost
+            frm.WindowState = FormWindowState.Normal
+            frm.FormBorderStyle = FormBorderStyle.None
+            frm.Bounds = Screen.FromControl(frm).Bounds
+            frm.TopMost = True
+            m_bIsFullScreen = True
+        End If
+    End Sub
+
+    Private Sub Restore(ByVal frm As Form)
+        frm.TopMost = m_bTopMost
+        frm.FormBorderStyle = m_Border
+        frm.Bounds = m_Bounds
+        frm.WindowState = m_State
+        m_bIsFullScreen = False
+    End Sub
+
+    ''' <summary>
+    ''' Leaves full screen if the window is in it.
+    ''' </summary>
+    Public Sub Close()
+        If Not m_bIsFullScreen Then Exit Sub
+        Dim frm As Form = GetForm()
+        If frm Is Nothing OrElse frm.IsDisposed Then
+            m_bIsFullScreen = False
+        Else
+            Restore(frm)
+        End If
+    End Sub
+
+End Class

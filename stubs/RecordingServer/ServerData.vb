@@ -1,0 +1,606 @@
+' What the recording server stand-in knows: read from its data file and changed by the Set, Update
+' and Delete commands while it runs (nothing is written back). Each element of the data file names
+' an Elvivex.LIB class and its attributes set that class's members; a child element sets the member
+' of its name or, failing that, is handed to the parent's Add<name> (so a Camera inside the Server
+' goes to Server.AddCamera). <User>, <Config>, <RecordedFile> and <Table> (rows of a log or report
+' that the client reads as a DataSet) are the stand-in's own.
+Imports System.Globalization
+Imports System.Reflection
+Imports Elvivex.LIB
+Imports Elvivex.LIB.VITypes
+
+Public Class ServerData
+
+    Public Const LoginError As String = "Login Error"
+
+    ''' <summary>Bytes that go back as they are, not serialized.</summary>
+    Public Class RawReply
+        Public Bytes As Byte()
+        Public Sub New(ByVal b As Byte())
+            Bytes = b
+        End Sub
+    End Class
+
+    ''' <summary>A list the client reads and changes: its class, its ID member and its reply form.</summary>
+    Private Class Kind
+        Public TypeName As String
+        Public IdMember As String
+        Public AsArrayList As Boolean
+        Public AsDataSet As Boolean
+        Public Items As New List(Of Object)
+    End Class
+
+    Private Class User
+        Public Name As String
+        Public Password As String
+        Public Groups As String
+        Public UID As Long
+    End Class
+
+    Private ReadOnly m_Lock As New Object
+    Private ReadOnly m_Lib As [Assembly] = GetType(VISerialization).Assembly
+    Private ReadOnly m_Kinds As New Dictionary(Of String, Kind)(StringComparer.OrdinalIgnoreCase)
+    Private ReadOnly m_Users As New List(Of User)
+    Private ReadOnly m_Config As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+    Private ReadOnly m_Tables As New Dictionary(Of String, DataTable)(StringComparer.OrdinalIgnoreCase)
+    Private ReadOnly m_Unassigned As New Cameras
+    Private m_Server As Server
+    Private m_UserSetup As UserSetup
+    Private m_AccessControl As AccessControlOptions
+
+    Public ReadOnly RecordedFiles As New List(Of VideoPicture.RecordedFile)
+
+    ' The lists the client reads and changes: class, ID member and, unless the reply is a
+    ' List(Of class), ArrayList or DataSet.
+    Private Shared ReadOnly KindTable As String() = {
+        "DoorItem DoorID", "LayoutClass LayoutID DataSet", "LayoutGroup LayoutGroupID", "FaciltyMap FacilityMapID ArrayList",
+        "ClientTask ClientTaskID", "ClientTaskQueue QueueID", "ClientTaskReport ClientTaskID", "VIPlugin.PlugInBase PlugInID",
+        "PTZCycleItem CameraID ArrayList", "LicensePlateGroupItem PlateGroupID ArrayList", "LicensePlateItem LicenseID ArrayList",
+        "ServerEventItem EventID", "VITask TaskID", "LiveView LiveViewID", "VideoWallItem Name", "PTZPriority CameraID",
+        "NetworkDecoder DecoderID", "LocationServerItem LocationID", "ServerConnectionInformation ServerName"}
+
+    Public Sub New()
+        For Each strLine As String In KindTable
+            Dim k As String() = strLine.Split(" "c)
+            m_Kinds(k(0)) = New Kind With {.TypeName = k(0), .IdMember = k(1), .AsArrayList = k.Length > 2 AndAlso k(2) = "ArrayList", .AsDataSet = k.Length > 2 AndAlso k(2) = "DataSet"}
+        Next
+    End Sub
+
+#Region "Data file"
+
+    Public Shared Function Load(ByVal strFile As String) As ServerData
+        Dim data As New ServerData
+        For Each el As XElement In XDocument.Load(strFile).Root.Elements()
+            Try
+                Select Case el.Name.LocalName
+                    Case "User"
+                        data.m_Users.Add(New User With {.Name = el.@Name, .Password = el.@Password, .Groups = If(el.@Groups, String.Empty)})
+                    Case "Config"
+                        data.m_Config(el.@Name) = el.@Value
+                    Case "RecordedFile"
+                        data.RecordedFiles.Add(New VideoPicture.RecordedFile(CInt(el.@CameraID), DateTime.Parse(el.@Start, CultureInfo.InvariantCulture), CInt(el.@Seconds)))
+                    Case "Table"
+                        data.m_Tables(el.@Name) = LoadTable(el)
+                    Case "Server"
+                        data.m_Server = CType(data.Build(el), Server)
+                    Case "UserSetup"
+                        data.m_UserSetup = CType(data.Build(el), UserSetup)
+                    Case "AccessControlOptions"
+                        data.m_AccessControl = CType(data.Build(el), AccessControlOptions)
+                    Case Else
+                        data.m_Kinds(el.Name.LocalName).Items.Add(data.Build(el))
+                End Select
+            Catch ex As InvalidDataException
+                Console.WriteLine("Skipped <" & el.Name.LocalName & ">: " & ex.Message)
+            End Try
+        Next
+        Return data
+    End Function
+
+    Private Shared Function LoadTable(ByVal el As XElement) As DataTable
+        Dim dt As New DataTable(el.@Name)
+        For Each row As XElement In el.Elements("Row")
+            Dim dr As DataRow = dt.NewRow()
+            For Each a As XAttribute In row.Attributes()
+                If Not dt.Columns.Contains(a.Name.LocalName) Then dt.Columns.Add(a.Name.LocalName, GetType(String))
+                dr(a.Name.LocalName) = a.Value
+            Next
+            dt.Rows.Add(dr)
+        Next
+        Return dt
+    End Function
+
+    Private Function LibType(ByVal strName As String) As Type
+        Dim t As Type = m_Lib.GetType("Elvivex.LIB." & strName)
+        If t Is Nothing AndAlso strName.Contains(".") Then t = m_Lib.GetType("Elvivex.LIB." & strName.Replace(".", "+"))
+        If t Is Nothing Then Throw New InvalidDataException("Elvivex.LIB has no class " & strName)
+        Return t
+    End Function
+
+    Private Function Build(ByVal el As XElement) As Object
+        Dim o As Object = Activator.CreateInstance(LibType(el.Name.LocalName))
+        For Each a As XAttribute In el.Attributes()
+            SetMember(o, a.Name.LocalName, a.Value)
+        Next
+        For Each child As XElement In el.Elements()
+            Dim value As Object = Build(child)
+            If FindMember(o.GetType(), child.Name.LocalName) IsNot Nothing Then
+                SetMember(o, child.Name.LocalName, value)
+            Else
+                CallByName(o, "Add" & child.Name.LocalName, CallType.Method, value)
+            End If
+        Next
+        Return o
+    End Function
+
+    Private Shared Function FindMember(ByVal t As Type, ByVal strName As String) As MemberInfo
+        For Each m As MemberInfo In t.GetMember(strName, MemberTypes.Field Or MemberTypes.Property, BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase)
+            Return m
+        Next
+        Return Nothing
+    End Function
+
+    Private Shared Function MemberType(ByVal m As MemberInfo) As Type
+        Return If(TypeOf m Is FieldInfo, CType(m, FieldInfo).FieldType, CType(m, PropertyInfo).PropertyType)
+    End Function
+
+    Private Shared Function GetMember(ByVal o As Object, ByVal strName As String) As Object
+        Dim m As MemberInfo = FindMember(o.GetType(), strName)
+        If m Is Nothing Then Return Nothing
+        Return If(TypeOf m Is FieldInfo, CType(m, FieldInfo).GetValue(o), CType(m, PropertyInfo).GetValue(o, Nothing))
+    End Function
+
+    ''' <summary>
+    ''' Sets the member, turning text into the member's type. A member the class lacks is skipped.
+    ''' </summary>
+    Private Shared Sub SetMember(ByVal o As Object, ByVal strName As String, ByVal value As Object)
+        Dim m As MemberInfo = FindMember(o.GetType(), strName)
+        If m Is Nothing Then Exit Sub
+        Dim t As Type = MemberType(m)
+        If TypeOf value Is String AndAlso t IsNot GetType(String) Then
+            If t.IsEnum Then
+                value = [Enum].Parse(t, CStr(value), True)
+            ElseIf t Is GetType(DateTime) Then
+                value = DateTime.Parse(CStr(value), CultureInfo.InvariantCulture)
+            Else
+                value = Convert.ChangeType(value, t, CultureInfo.InvariantCulture)
+            End If
+        End If
+        If TypeOf m Is FieldInfo Then
+            CType(m, FieldInfo).SetValue(o, value)
+        ElseIf CType(m, PropertyInfo).CanWrite Then
+            CType(m, PropertyInfo).SetValue(o, value, Nothing)
+        End If
+    End Sub
+
+#End Region
+
+#Region "Lists"
+
+    Private Function IdOf(ByVal k As Kind, ByVal o As Object) As String
+        Return CStr(If(GetMember(o, k.IdMember), String.Empty))
+    End Function
+
+    ''' <summary>
+    ''' The kind's items in the container the client reads: List(Of T), ArrayList or a DataSet
+    ''' whose one table has a column for each member of plain type.
+    ''' </summary>
+    Private Function ListReply(ByVal strKind As String, Optional ByVal match As Predicate(Of Object) = Nothing) As Object
+        Dim k As Kind = m_Kinds(strKind)
+        Dim t As Type = LibType(k.TypeName)
+        Dim items As List(Of Object) = If(match Is Nothing, k.Items, k.Items.FindAll(match))
+        If k.AsArrayList Then Return New ArrayList(items)
+        If k.AsDataSet Then
+            Dim dt As New DataTable(k.TypeName)
+            Dim members As New List(Of MemberInfo)
+            For Each m As MemberInfo In t.GetMembers(BindingFlags.Public Or BindingFlags.Instance)
+                If (TypeOf m Is FieldInfo OrElse (TypeOf m Is PropertyInfo AndAlso CType(m, PropertyInfo).GetIndexParameters().Length = 0)) AndAlso
+                        (MemberType(m).IsPrimitive OrElse MemberType(m).IsEnum OrElse MemberType(m) Is GetType(String) OrElse MemberType(m) Is GetType(DateTime)) Then
+                    members.Add(m)
+                    dt.Columns.Add(m.Name, If(MemberType(m).IsEnum, GetType(Integer), MemberType(m)))
+                End If
+            Next
+            For Each o As Object In items
+                Dim dr As DataRow = dt.NewRow()
+                For Each m As MemberInfo In members
+                    Dim v As Object = GetMember(o, m.Name)
+                    dr(m.Name) = If(v Is Nothing, DBNull.Value, If(MemberType(m).IsEnum, CInt(v), v))
+                Next
+                dt.Rows.Add(dr)
+            Next
+            Dim ds As New DataSet
+            ds.Tables.Add(dt)
+            Return ds
+        End If
+        Dim lst As IList = CType(Activator.CreateInstance(GetType(List(Of )).MakeGenericType(t)), IList)
+        For Each o As Object In items
+            lst.Add(o)
+        Next
+        Return lst
+    End Function
+
+    ''' <summary>
+    ''' Replaces the item with the same ID or adds it; an item with no ID yet gets the next free
+    ''' one. Returns the ID.
+    ''' </summary>
+    Private Function SaveItem(ByVal strKind As String, ByVal o As Object) As Object
+        Dim k As Kind = m_Kinds(strKind)
+        If FindMember(o.GetType(), k.IdMember) Is Nothing Then
+            k.Items.Add(o)
+            Return Nothing
+        End If
+        Dim id As Object = GetMember(o, k.IdMember)
+        If TypeOf id Is Integer AndAlso CInt(id) <= 0 Then
+            Dim iMax As Integer = 0
+            For Each item As Object In k.Items
+                iMax = Math.Max(iMax, CInt(GetMember(item, k.IdMember)))
+            Next
+            id = iMax + 1
+            SetMember(o, k.IdMember, id)
+        End If
+        Dim i As Integer = k.Items.FindIndex(Function(item) IdOf(k, item) = IdOf(k, o))
+        If i >= 0 Then k.Items(i) = o Else k.Items.Add(o)
+        Return id
+    End Function
+
+    Private Sub RemoveItem(ByVal strKind As String, ByVal id As Object)
+        Dim k As Kind = m_Kinds(strKind)
+        If String.IsNullOrEmpty(CStr(id)) Then Exit Sub
+        k.Items.RemoveAll(Function(item) IdOf(k, item) = CStr(id))
+    End Sub
+
+    Private Sub ReplaceAll(ByVal strKind As String, ByVal items As IEnumerable)
+        m_Kinds(strKind).Items.Clear()
+        If items Is Nothing Then Exit Sub
+        For Each o As Object In items
+            m_Kinds(strKind).Items.Add(o)
+        Next
+    End Sub
+
+#End Region
+
+#Region "Requests"
+
+    Public Function CheckLogin(ByVal strUser As String, ByVal strPassword As String) As Boolean
+        Return m_Users.Exists(Function(u) String.Equals(u.Name, strUser, StringComparison.OrdinalIgnoreCase) AndAlso u.Password = strPassword)
+    End Function
+
+    Public ReadOnly Property Cameras() As Cameras
+        Get
+            Return m_Server.Cameras
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The reply to one request of a user who logged in: the object to serialize, a RawReply, or
+    ''' Nothing when the command sends nothing back.
+    ''' </summary>
+    Public Function Answer(ByVal req As ClientRequestHeader) As Object
+        Dim cmd As CommonCMDHeader = TryCast(req.Payload, CommonCMDHeader)
+        SyncLock m_Lock
+            Select Case req.CommandCode
+                Case CommandCodes.Server_Registered
+                    Return Login(req)
+                Case CommandCodes.Server_GetVersion
+                    Return m_Server.Version
+                Case CommandCodes.Server_GetQuickConnectionTest
+                    Return "OK"
+                Case CommandCodes.Server_GetStatus
+                    Return Status()
+                Case CommandCodes.Server_SetSettings
+                    m_Server = CType(req.Payload, Server)
+                Case CommandCodes.Registration_Get, CommandCodes.Registration_Set, CommandCodes.SerialNumber_Get
+                    ' Registration, activation and licences are refused: nothing comes back.
+                    Return Nothing
+
+                Case CommandCodes.Camera_Add
+                    Dim cam As Camera = CType(req.Payload, Camera)
+                    Dim iMax As Integer = 0
+                    For Each c As Camera In m_Server.Cameras
+                        iMax = Math.Max(iMax, c.CameraID)
+                    Next
+                    cam.CameraID = iMax + 1
+                    cam.ServerID = m_Server.ServerID
+                    m_Server.AddCamera(cam)
+                    Return cam
+                Case CommandCodes.Camera_SettingsUpdate
+                    m_Server.AddCamera(CType(req.Payload, Camera))
+                Case CommandCodes.Camera_Delete, CommandCodes.Camera_RemoveFromServer
+                    For Each id As Object In CType(req.Payload, IEnumerable)
+                        Dim cam As Camera = m_Server.Cameras.GetCameraID(CInt(id))
+                        m_Server.Cameras.Remove(CInt(id))
+                        If cam IsNot Nothing AndAlso req.CommandCode = CommandCodes.Camera_RemoveFromServer Then
+                            cam.ServerID = 0
+                            m_Unassigned.Add(cam)
+                        End If
+                    Next
+                Case CommandCodes.Camera_GetListOfUnassigned
+                    Return m_Unassigned
+                Case CommandCodes.Camera_GetSetting
+                    Return m_Server.Cameras.GetCameraID(cmd.IntParameter1)
+                Case CommandCodes.Camera_TypeList
+                    Dim col As New Collection
+                    For Each cam As Camera In m_Server.Cameras
+                        If cam.IPCType IsNot Nothing Then col.Add(cam.IPCType)
+                    Next
+                    Return col
+                Case CommandCodes.Camera_GetLiveSnapshot
+                    Dim cam As Camera = m_Server.Cameras.GetCameraID(cmd.IntParameter1)
+                    If cam Is Nothing Then Return Nothing
+                    Return VideoPicture.Jpeg(cam.CameraName, DateTime.Now)
+                Case CommandCodes.Media_GetLast30SecondFile
+                    Return Last30SecondFile(cmd.IntParameter1)
+
+                Case CommandCodes.Layout_GetServerLayouts
+                    Return ListReply("LayoutClass")
+                Case CommandCodes.Layout_SetServerLayout
+                    Return SaveItem("LayoutClass", req.Payload)
+                Case CommandCodes.Layout_DeleteServerLayout
+                    RemoveItem("LayoutClass", req.Payload)
+                Case CommandCodes.Layout_GetPopulatedLayoutGroups
+                    Return ListReply("LayoutGroup")
+                Case CommandCodes.LayoutGroup_Update
+                    SaveItem("LayoutGroup", req.Payload)
+                Case CommandCodes.LayoutGroup_Delete
+                    RemoveItem("LayoutGroup", req.Payload)
+
+                Case CommandCodes.DoorItem_GetAll, CommandCodes.DoorItem_GetAvailableDoors, CommandCodes.DoorItem_Import
+                    Return ListReply("DoorItem")
+                Case CommandCodes.DoorItem_Update
+                    SaveItem("DoorItem", req.Payload)
+                Case CommandCodes.DoorItem_UpdateList
+                    ReplaceAll("DoorItem", CType(req.Payload, IEnumerable))
+                Case CommandCodes.DoorItem_Delete
+                    RemoveItem("DoorItem", IdOf(m_Kinds("DoorItem"), req.Payload))
+                    Return ListReply("DoorItem")
+                Case CommandCodes.DoorItem_DeleteAll
+                    ReplaceAll("DoorItem", Nothing)
+                    Return ListReply("DoorItem")
+                Case CommandCodes.AccessControlOptions_Get
+                    Return m_AccessControl
+                Case CommandCodes.AccessControlOptions_Set
+                    m_AccessControl = CType(req.Payload, AccessControlOptions)
+                Case CommandCodes.AccessControl_IsDoorPresent, CommandCodes.AccessControl_IsPhotoPresent
+                    ' No access control system is attached to this server.
+                    Return False
+                Case CommandCodes.AccessControl_TestConnection
+                    Return "No access control system is attached to this server."
+
+                Case CommandCodes.FacilityMaps_GetAll
+                    Return ListReply("FaciltyMap")
+                Case CommandCodes.FacilityMap_GetMap
+                    Return m_Kinds("FaciltyMap").Items.Find(Function(o) IdOf(m_Kinds("FaciltyMap"), o) = CStr(cmd.IntParameter1))
+                Case CommandCodes.FacilityMap_SetMap
+                    SaveItem("FaciltyMap", req.Payload)
+                Case CommandCodes.FacilityMap_Delete
+                    RemoveItem("FaciltyMap", req.Payload)
+
+                Case CommandCodes.UserSetup_Get
+                    Return m_UserSetup
+                Case CommandCodes.UserSetup_Update
+                    m_UserSetup = CType(req.Payload, UserSetup)
+                Case CommandCodes.Users_GetLists
+                    Return String.Join(",", m_Users.ConvertAll(Function(u) u.Name))
+                Case CommandCodes.User_GetGroups
+                    Return m_Users.Find(Function(u) String.Equals(u.Name, req.UserName, StringComparison.OrdinalIgnoreCase)).Groups
+                Case CommandCodes.Users_GetOnlineUsers
+                    Return m_Users.FindAll(Function(u) u.UID <> 0).ConvertAll(Function(u) u.Name)
+
+                Case CommandCodes.ClientTasks_Get
+                    Return ListReply("ClientTask")
+                Case CommandCodes.ClientTasks_Update
+                    SaveItem("ClientTask", req.Payload)
+                Case CommandCodes.ClientTasks_Delete
+                    RemoveItem("ClientTask", req.Payload)
+                Case CommandCodes.ClientTasksQueue_GetByUser
+                    Return ListReply("ClientTaskQueue", Function(o) String.Equals(CType(o, ClientTaskQueue).UserName, CStr(req.Payload), StringComparison.OrdinalIgnoreCase))
+                Case CommandCodes.ClientTasksQueue_Update
+                    SaveItem("ClientTaskQueue", req.Payload)
+                Case CommandCodes.ClientTasksQueue_Delete
+                    RemoveItem("ClientTaskQueue", req.Payload)
+                Case CommandCodes.ClientTasksReports_Get
+                    Return ListReply("ClientTaskReport")
+                Case CommandCodes.ClientTasksReports_Update
+                    SaveItem("ClientTaskReport", req.Payload)
+                Case CommandCodes.ClientTasksReports_Delete
+                    RemoveItem("ClientTaskReport", req.Payload)
+                Case CommandCodes.ClientTasks_GenerateGuardTourReport
+                    Return TableReply("GuardTour").Tables(0).Copy()
+                Case CommandCodes.Task_Get
+                    Return ListReply("VITask")
+                Case CommandCodes.Task_Update
+                    SaveItem("VITask", req.Payload)
+                Case CommandCodes.Task_Delete
+                    RemoveItem("VITask", IdOf(m_Kinds("VITask"), req.Payload))
+
+                Case CommandCodes.PlugIn_GetListOfAllPlugins
+                    Return ListReply("VIPlugin.PlugInBase")
+                Case CommandCodes.PlugIn_Add, CommandCodes.Plugin_Update
+                    SaveItem("VIPlugin.PlugInBase", req.Payload)
+                    Return ListReply("VIPlugin.PlugInBase")
+                Case CommandCodes.Plugin_Delete
+                    RemoveItem("VIPlugin.PlugInBase", IdOf(m_Kinds("VIPlugin.PlugInBase"), req.Payload))
+                    Return ListReply("VIPlugin.PlugInBase")
+                Case CommandCodes.PTZCycleItem_Get
+                    Return ListReply("PTZCycleItem")
+
+                Case CommandCodes.LPItemGroup_List
+                    Return ListReply("LicensePlateGroupItem")
+                Case CommandCodes.LPItemGroup_Add
+                    SaveItem("LicensePlateGroupItem", req.Payload)
+                Case CommandCodes.LPItemGroup_Remove
+                    RemoveItem("LicensePlateGroupItem", cmd.IntParameter1)
+                Case CommandCodes.LPNItem_List
+                    Return ListReply("LicensePlateItem", Function(o) CType(o, LicensePlateItem).LicenseGroups = cmd.IntParameter1)
+                Case CommandCodes.LPNItem_Add
+                    SaveItem("LicensePlateItem", req.Payload)
+                Case CommandCodes.LPNItem_Remove_list
+                    For Each strPlate As String In cmd.StrParameter1.Split(","c)
+                        m_Kinds("LicensePlateItem").Items.RemoveAll(Function(o) String.Equals(CType(o, LicensePlateItem).LicensePlate, strPlate.Trim(), StringComparison.OrdinalIgnoreCase))
+                    Next
+
+                Case CommandCodes.ServerAlarms_GetServerAlarms
+                    Return ListReply("ServerEventItem")
+                Case CommandCodes.SerevrAlarms_SetServerAlarmState
+                    ' An acknowledged alarm leaves the list of open alarms.
+                    If cmd.IntParameter2 <> 0 Then RemoveItem("ServerEventItem", cmd.IntParameter1)
+                Case CommandCodes.AlarmLog_GetDataSet
+                    Return TableReply("AlarmLog")
+                Case CommandCodes.AlarmLog_Update, CommandCodes.AlarmLog_SetDescriptionByLogID
+                    For Each dr As DataRow In m_Tables("AlarmLog").Select("LogID = '" & cmd.IntParameter1 & "'")
+                        dr("Description") = cmd.StrParameter1
+                    Next
+                Case CommandCodes.AlarmLog_Delete
+                    m_Tables("AlarmLog").Rows.Clear()
+                Case CommandCodes.SystemLog_Get
+                    Return TableReply("SystemLog")
+                Case CommandCodes.SystemLog_Clear
+                    m_Tables("SystemLog").Rows.Clear()
+                Case CommandCodes.ServerStartStopHistory_Get
+                    Return TableReply("StartStopHistory")
+                Case CommandCodes.ActivityReport_GetInformation, CommandCodes.VideoInfo_GetInformation
+                    Return TableReply("VideoInfo")
+
+                Case CommandCodes.GeneralVIConfigValue_Get
+                    Dim strValue As String = Nothing
+                    m_Config.TryGetValue(CStr(req.Payload), strValue)
+                    Return If(strValue, String.Empty)
+                Case CommandCodes.GeneralVIConfigValue_Set
+                    m_Config(cmd.StrParameter1) = cmd.StrParameter2
+                Case CommandCodes.Database_Test
+                    Return "This server keeps no database."
+
+                Case CommandCodes.LiveView_GetAll
+                    Return ListReply("LiveView")
+                Case CommandCodes.LiveView_Set
+                    SaveItem("LiveView", req.Payload)
+                Case CommandCodes.LiveView_Delete
+                    RemoveItem("LiveView", cmd.IntParameter1)
+                Case CommandCodes.VideoWall_GetAll
+                    Return ListReply("VideoWallItem")
+                Case CommandCodes.ptzPriority_GetAll
+                    Return ListReply("PTZPriority")
+                Case CommandCodes.ptzPriority_Save
+                    ReplaceAll("PTZPriority", CType(req.Payload, IEnumerable))
+                Case CommandCodes.ptzPriority_Delete
+                    RemoveItem("PTZPriority", IdOf(m_Kinds("PTZPriority"), req.Payload))
+                Case CommandCodes.NetworkDecoder_GetNetworkDecoders, CommandCodes.NetworkDecoder_GetVideoSources
+                    Return ListReply("NetworkDecoder")
+                Case CommandCodes.NetworkDecoder_SetNetworkDecoder
+                    SaveItem("NetworkDecoder", req.Payload)
+                Case CommandCodes.NetworkDecoder_DeleteNetworkDecoder
+                    RemoveItem("NetworkDecoder", IdOf(m_Kinds("NetworkDecoder"), req.Payload))
+                Case CommandCodes.LocationServerItem_Get
+                    Return ListReply("LocationServerItem")
+                Case CommandCodes.LocationServerItems_Set
+                    ReplaceAll("LocationServerItem", CType(req.Payload, IEnumerable))
+                Case CommandCodes.ServerConnection_Get
+                    Return ListReply("ServerConnectionInformation")
+
+                Case CommandCodes.VideoFile_GetForDate, CommandCodes.FM_GETVIDEOSESSION
+                    Return VideoPicture.FileList(Me, cmd.IntParameter1, New DateTime(CLng(cmd.StrParameter1)), req.CommandCode = CommandCodes.VideoFile_GetForDate)
+                Case CommandCodes.FM_GETVIDEOSESSIONFRAMERATE_Batch
+                    Return VideoPicture.FrameRates(Me, cmd.StrParameter1.Split(";"c))
+                Case CommandCodes.FM_GETVFILESTREAMINGINFO, CommandCodes.QueryFileMediaInfo, CommandCodes.QueryFileMediaInfoEx
+                    Return VideoPicture.FileInfo(Me, cmd.StrParameter1)
+                Case CommandCodes.FM_GETVFILESTREAMINGBLOCK, CommandCodes.MediaFileStreaming, CommandCodes.MediaFileStreamingEx
+                    Return VideoPicture.FileBlock(Me, cmd.StrParameter1, cmd.IntParameter1, cmd.IntParameter2)
+                Case CommandCodes.LogFile_GetListofFilesAndFolders
+                    Return RecordedDays(cmd.IntParameter2)
+                Case CommandCodes.FileSystem_GetFileStorageSize
+                    If cmd.IntParameter1 = 1 Then Return 0L
+                    Return "0 MB"
+            End Select
+        End SyncLock
+        ' Commands for the cameras (PTZ, relays, recording modes, tests) have no camera to reach
+        ' here and send nothing back.
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' The Server for a user who logged in. Where one login per user is the rule, a user already
+    ''' logged in from another client (another UID) gets 100.
+    ''' </summary>
+    Private Function Login(ByVal req As ClientRequestHeader) As Object
+        Dim u As User = m_Users.Find(Function(x) String.Equals(x.Name, req.UserName, StringComparison.OrdinalIgnoreCase))
+        If m_Server.OneLoginPerUser AndAlso u.UID <> 0 AndAlso u.UID <> req.UID AndAlso CStr(req.Payload) <> "NOLOGIN" Then Return 100
+        u.UID = req.UID
+        Return m_Server
+    End Function
+
+    ''' <summary>
+    ''' The server's health: every camera sends the generated picture.
+    ''' </summary>
+    Private Function Status() As HealthMonitorStatus
+        Dim hms As New HealthMonitorStatus With {.UniqueServerID = m_Server.UniqueServerID, .Version = m_Server.Version,
+                                                 .IPAddress = m_Server.IPAddress, .Port = m_Server.CommandPort,
+                                                 .MaxCameras = m_Server.Cameras.Count, .AvialableCameras = m_Server.Cameras.Count}
+        For Each cam As Camera In m_Server.Cameras
+            hms.Cameras.Add(New HealthCamera With {.ID = cam.CameraID, .CameraName = cam.CameraName, .FrameWidth = VideoPicture.PictureWidth,
+                                                   .FrameHeight = VideoPicture.PictureHeight, .FrameRate = VideoPicture.FramesPerSecond,
+                                                   .IsReceivingVideo = True, .LastRecievedTime = DateTime.Now})
+        Next
+        Return hms
+    End Function
+
+    Private Function TableReply(ByVal strName As String) As DataSet
+        If Not m_Tables.ContainsKey(strName) Then m_Tables(strName) = New DataTable(strName)
+        Dim ds As New DataSet
+        ds.Tables.Add(m_Tables(strName).Copy())
+        Return ds
+    End Function
+
+    ''' <summary>
+    ''' The days (yyyy-MM-dd) on which the camera has recorded files, oldest first.
+    ''' </summary>
+    Private Function RecordedDays(ByVal iCameraID As Integer) As String()
+        Dim days As New SortedSet(Of String)
+        For Each f As VideoPicture.RecordedFile In RecordedFiles
+            If f.CameraID = iCameraID Then days.Add(f.Start.ToString("yyyy-MM-dd", CultureInfo.InvariantCulture))
+        Next
+        Return days.ToArray()
+    End Function
+
+    ''' <summary>
+    ''' Start and end frame of the last 30 seconds and the name of the camera's newest recorded
+    ''' file, as raw bytes; nothing when the camera has recorded nothing.
+    ''' </summary>
+    Private Function Last30SecondFile(ByVal iCameraID As Integer) As Object
+        Dim newest As VideoPicture.RecordedFile = Nothing
+        For Each f As VideoPicture.RecordedFile In RecordedFiles
+            If f.CameraID = iCameraID AndAlso (newest Is Nothing OrElse f.Start > newest.Start) Then newest = f
+        Next
+        If newest Is Nothing Then Return Nothing
+        Dim iFrames As Integer = newest.Frames
+        Dim iStart As Integer = Math.Max(0, iFrames - 30 * VideoPicture.FramesPerSecond)
+        Dim name As Byte() = Text.Encoding.ASCII.GetBytes(newest.Name)
+        Dim reply(7 + name.Length) As Byte
+        BitConverter.GetBytes(iStart).CopyTo(reply, 0)
+        BitConverter.GetBytes(iFrames - 1).CopyTo(reply, 4)
+        name.CopyTo(reply, 8)
+        Return New RawReply(reply)
+    End Function
+
+    ''' <summary>
+    ''' An event from a console line: EventType [iData1 [iData2 [iData3 [strData1|strData2|strData3]]]].
+    ''' Nothing when the event type is unknown.
+    ''' </summary>
+    Public Function EventFromLine(ByVal strLine As String) As ServerEventItem
+        Dim parts As String() = strLine.Trim().Split(New Char() {" "c}, 5, StringSplitOptions.RemoveEmptyEntries)
+        Dim sei As New ServerEventItem With {.ServerUniqueID = m_Server.UniqueServerID}
+        If Not [Enum].TryParse(parts(0), True, sei.GetEvent) Then Return Nothing
+        For i As Integer = 1 To Math.Min(3, parts.Length - 1)
+            SetMember(sei, "iData" & i, parts(i))
+        Next
+        If parts.Length > 4 Then
+            Dim texts As String() = parts(4).Split("|"c)
+            For i As Integer = 0 To Math.Min(2, texts.Length - 1)
+                SetMember(sei, "strData" & (i + 1), texts(i))
+            Next
+        End If
+        Return sei
+    End Function
+
+#End Region
+
+End Class
