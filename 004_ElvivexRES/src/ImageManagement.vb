@@ -2308,3 +2308,28 @@ Public Class ImageManagement
     End Function
 
 End Class
+
+' Names that callers pass to ImageManagement.GetImage without the class name, for the same images.
+Public Enum ResFiles
+    StateImagePrevious = ImageManagement.GeneralImageList.PrevFile
+    StateImagePreviousMouseOver = ImageManagement.GeneralImageList.PrevFile_Over
+    StateImagePreviousMouseDown = ImageManagement.GeneralImageList.PrevFile_Down
+    StateImageNext = ImageManagement.GeneralImageList.NextFile
+    StateImageNextMouseOver = ImageManagement.GeneralImageList.NextFile_Over
+    StateImageNextMouseDown = ImageManagement.GeneralImageList.NextFile_Down
+End Enum
+
+Public Enum ImageID
+    ArrowUp = ImageManagement.GeneralImageList.ArrowUP_Control
+    ArrowUpSelected = ImageManagement.GeneralImageList.Conrtol_Up_Sel
+    ArrowDown = ImageManagement.GeneralImageList.ArrowDown_Control
+    ArrowDownSelected = ImageManagement.GeneralImageList.Control_Down_Sel
+    AlarmTitleBar = ImageManagement.GeneralImageList.Panel_Background
+    AlarmTitleBarSelected = ImageManagement.GeneralImageList.Panel_Background_Sel
+End Enum
+
+Public Enum ImageProperty
+    MainBigLiveClose = ImageManagement.GeneralImageList.StopButton
+    MainBigLiveSelectClose = ImageManagement.GeneralImageList.StopButton
+    MainBigLiveSelectDown = ImageManagement.GeneralImageList.StopButton_Down
+End Enum
