@@ -126,7 +126,7 @@ Partial Public Class RecordTab
     ''' </summary>
     Public Function SaveCameraInfo() As Boolean Implements TabSetupInterface.SaveCameraInfo
         GetCameraChanges(m_cCamera)
-        SaveCameraToSystem(m_cCamera, m_lsi)
+        CommandChannelCommands.SaveCameraToSystem(m_cCamera, m_lsi)
     End Function
 
     Private Sub RecordTab_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -536,7 +536,7 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
               FileFormat.ElvivexAVI, _
               FileTypeFormat.VideoAudioFile, _
               3, _
-              False, 0, AudioFormatTag.WAVE_FORMAT_UNKNOWN, VITypes.IPCType.PanoramaCameraType.None, Nothing, False)
+              False, 0, AudioFormatTag.WAVE_FORMAT_UNKNOWN, IPCType.PanoramaCameraType.None, Nothing, False)
             Try
                 Dim i As Integer
                 Dim oneFrame As VideoFrame

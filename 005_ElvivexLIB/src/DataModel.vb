@@ -195,8 +195,18 @@ Public Class LayoutClass
     End Function
 End Class
 
+''' <summary>
+''' A named group of a server's layouts.
+''' </summary>
 <Serializable()> _
 Public Class LayoutGroup
+    Public Property LayoutGroupID As Integer
+    Public Property Name As String = String.Empty
+    Public Property Layouts As New List(Of LayoutClass)
+
+    Public Overrides Function ToString() As String
+        Return Name
+    End Function
 End Class
 
 ''' <summary>

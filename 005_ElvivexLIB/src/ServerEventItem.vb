@@ -107,6 +107,8 @@ Public Class ServerEventItem
     End Enum
 
 
+    ' The server's number of the event (an alarm is acknowledged by it).
+    Public Property EventID As Integer
     Public Property GetEvent As EventType
     Public Property ServerUniqueID As Long
     Public Property iData1 As Integer

@@ -5,6 +5,8 @@
 ''' </summary>
 <Serializable()> _
 Public Class VITask
+    ' The server's number of the task.
+    Public Property TaskID As Integer
     Public Property Enabled As Boolean = True
     Public Property Conditions As New List(Of TaskCondition)
 End Class
@@ -127,12 +129,16 @@ Public Class VwMonitorItem
     Public Property VideoWallID As Integer
 End Class
 
+' A live view saved on the server.
 <Serializable()> _
 Public Class LiveView
+    Public Property LiveViewID As Integer
 End Class
 
+' Which client's PTZ commands a camera obeys first.
 <Serializable()> _
 Public Class PTZPriority
+    Public Property CameraID As Integer
 End Class
 
 ''' <summary>

@@ -282,22 +282,17 @@ Public Class MediaTests
     <Fact>
     Public Sub TheFisheyeCircleIsFoundWhereTheBrightDiscIs()
         Dim pic() As Byte
-        Using bmp As New Bitmap(200, 100), g As Graphics = Graphics.FromImage(bmp)
+        Using bmp As New Bitmap(200, 100), g As Graphics = Graphics.FromImage(bmp), ms As New MemoryStream
             g.Clear(Color.Black)
             g.FillEllipse(Brushes.White, 120 - 30, 40 - 30, 60, 60)
-            Dim p As IntPtr = Marshal.AllocHGlobal(200 * 3 * 100)
-            Try
-                ' The decoders' layout: bottom-up RGB24 rows.
-                Dim d As VI_Decoder = MediaShare.GetDecoder(200, 100, 24, 24, MediaShare.FourCCValue.MJPG, 0, 1, 1, VI_Decoder.CodecsType.Native, True, False)
-                Dim ms As New MemoryStream
-                bmp.Save(ms, ImageFormat.Jpeg)
-                Dim n, w, h As Integer, key As Boolean
-                Assert.True(d.DecodingOneFrm(ms.ToArray(), CInt(ms.Length), p, key, n, w, h, False, MediaShare.ScalableQuality.Full))
-                pic = New Byte(n - 1) {}
-                Marshal.Copy(p, pic, 0, n)
-            Finally
-                Marshal.FreeHGlobal(p)
-            End Try
+            bmp.Save(ms, ImageFormat.Jpeg)
+            ' The decoders' layout: bottom-up RGB24 rows.
+            Dim d As VI_Decoder = MediaShare.GetDecoder(200, 100, 24, 24, MediaShare.FourCCValue.MJPG, 0, 1, 1, VI_Decoder.CodecsType.Native, True, False)
+            Dim p As IntPtr, n, w, h As Integer, key As Boolean
+            Assert.True(d.DecodingOneFrm(ms.ToArray(), CInt(ms.Length), p, key, n, w, h, False, MediaShare.ScalableQuality.Full))
+            pic = New Byte(n - 1) {}
+            Marshal.Copy(p, pic, 0, n)
+            d.Close()
         End Using
         Dim cx, cy, r As Integer
         Assert.True(New VIDeWarp().GetSphereParams(pic, pic.Length, 200, 100, cx, cy, r))

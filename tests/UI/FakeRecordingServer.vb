@@ -80,6 +80,8 @@ Public Class FakeRecordingServer
             End While
         Catch ex As SocketException
         Catch ex As ObjectDisposedException
+        Catch ex As InvalidOperationException
+            ' Dispose stopped the listener.
         End Try
     End Sub
 

@@ -42,11 +42,15 @@ Public Class SetupTabTests
     Public Sub TheContactTabGivesACameraWithoutContactANewOneFromItsBoxes()
         Using srv As New FakeRecordingServer()
             Dim lsi As LocalServerItem = srv.NewLsi()
-            Dim cam As New Camera With {.CameraID = 12, .CameraName = "Dock door"}
+            Dim cam As New Camera With {.CameraID = 12, .CameraName = "Dock door", .IPAddress = "127.0.0.1"}
+            cam.IPCType = New IPCType With {.Brand = "Axis", .Description = "Dome"}
             Using tab As New ContactSettingsTab(lsi)
                 Dim iface As TabSetupInterface = tab
                 iface.LoadCamera(cam, lsi)
                 Assert.Equal(12, iface.GetCameraID())
+                ' The building and city boxes show the camera's model.
+                Assert.Equal("Dome", Box(tab, "txtBuilding").Text)
+                Assert.Equal("Axis", Box(tab, "txtCity").Text)
                 Box(tab, "txtRoom").Text = "B12"
                 Box(tab, "txtNotes").Text = "Mounted high"
                 iface.GetCameraChanges(cam)
@@ -57,6 +61,83 @@ Public Class SetupTabTests
             Assert.Equal("Mounted high", cam.ContactInfo.Notes)
             Dim sent As ContactInformation = CType(srv.Received(VITypes.CommandCodes.ContactInformtion_Set).Single().Payload, ContactInformation)
             Assert.Equal("B12", sent.Room)
+        End Using
+    End Sub
+    Private Shared Function Ctl(Of T As Control)(ByVal f As Control, ByVal strName As String) As T
+        Return CType(f.Controls.Find(strName, True)(0), T)
+    End Function
+
+    Private Shared Function NewServer() As Server
+        Return New Server With {.ServerID = 3, .ServerName = "South", .Version = "4.2.0.1", .MotionLogHistory = 5000, .SystemLogHistory = 30,
+                                .ReservedDiskSpace = 1, .FileSize = 10, .StreamingMode = 0, .ClientStreamingTimeout = 20}
+    End Function
+
+    <Fact>
+    Public Sub TheAdvancedTabClampsTheStoredValuesAndSavesTheBoxesToTheServer()
+        Using srv As New FakeRecordingServer()
+            Dim lsi As LocalServerItem = srv.NewLsi()
+            lsi.Server = NewServer()
+            Using tab As New AdvancedServerTab(lsi)
+                Dim iface As ServerSetupInterface = tab
+                iface.LoadServer(lsi.Server, lsi)
+                ' The log history is kept within the box's range, the disk reserve at least 5.
+                Assert.Equal(1000, lsi.Server.MotionLogHistory)
+                Assert.Equal(5, lsi.Server.ReservedDiskSpace)
+                Assert.True(Ctl(Of RadioButton)(tab, "rdoFavorCPU").Checked)
+
+                Ctl(Of CheckBox)(tab, "chkSingleLogin").Checked = True
+                Ctl(Of RadioButton)(tab, "rdoFavorBandwidth").Checked = True
+                Ctl(Of NumericUpDown)(tab, "numTimeout").Value = 45
+                iface.SaveServerInfo()
+            End Using
+
+            Dim sent As Server = CType(srv.Received(VITypes.CommandCodes.Server_SetSettings).Single().Payload, Server)
+            Assert.Equal(3, sent.ServerID)
+            Assert.True(sent.OneLoginPerUser)
+            Assert.Equal(1000, sent.MotionLogHistory)
+            Assert.Equal(VITypes.StreamingMode.FavorBandwidth, CType(sent.StreamingMode, VITypes.StreamingMode))
+            Assert.Equal(45, sent.ClientStreamingTimeout)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheAdvancedTabLeavesTheTimeoutOfAnOldServerAlone()
+        Using srv As New FakeRecordingServer()
+            Dim lsi As LocalServerItem = srv.NewLsi()
+            lsi.Server = NewServer()
+            lsi.Server.Version = "4.1.4.0"
+            Using tab As New AdvancedServerTab(lsi)
+                Ctl(Of NumericUpDown)(tab, "numTimeout").Value = 45
+                CType(tab, ServerSetupInterface).SaveServerInfo()
+            End Using
+            Dim sent As Server = CType(srv.Received(VITypes.CommandCodes.Server_SetSettings).Single().Payload, Server)
+            Assert.Equal(20, sent.ClientStreamingTimeout)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheVideoTabOffersTheCamerasTransformsAndSavesTheChosenOne()
+        Using srv As New FakeRecordingServer()
+            Dim lsi As LocalServerItem = srv.NewLsi()
+            Dim cam As New Camera With {.CameraID = 4, .CameraName = "Yard", .ImageTransform = VITypes.eImageTransformMethod.TRANS_ROT180}
+            cam.IPCType = New IPCType With {.IsTransformImageRotate180 = True}
+            Using tab As New CameraVideoSettings()
+                Dim iface As TabSetupInterface = tab
+                iface.LoadCamera(cam, lsi)
+                Dim cbo As ComboBox = Ctl(Of ComboBox)(tab, "cboRotate")
+                ' Use camera setting, no rotation, flip (the model turns pictures) and 180 degrees.
+                Assert.Equal(4, cbo.Items.Count)
+                Assert.Equal(3, cbo.SelectedIndex)
+                ' Loading saves nothing.
+                Assert.Empty(srv.Received(VITypes.CommandCodes.Camera_SettingsUpdate))
+
+                cbo.SelectedIndex = 1
+                iface.SaveCameraInfo()
+                tab.Destroy()
+            End Using
+            Assert.Equal(VITypes.eImageTransformMethod.TRANS_NONE, cam.ImageTransform)
+            Dim sent As Camera = CType(srv.Received(VITypes.CommandCodes.Camera_SettingsUpdate).Last().Payload, Camera)
+            Assert.Equal(VITypes.eImageTransformMethod.TRANS_NONE, sent.ImageTransform)
         End Using
     End Sub
 End Class

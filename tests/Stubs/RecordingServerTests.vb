@@ -1,0 +1,71 @@
+Imports System.IO
+Imports System.Linq
+Imports System.Net
+Imports Elvivex.LIB
+Imports Elvivex.UI
+
+''' <summary>
+''' The client's own requests (CommandChannelCommands) against the recording server stand-in.
+''' </summary>
+Public Class RecordingServerTests
+
+    Private Shared ReadOnly ServerPort As Integer = StartServer()
+
+    ''' <summary>
+    ''' Starts the stand-in (stubs/RecordingServer, built with the solution) in this process on a
+    ''' free port of 127.0.0.1.
+    ''' </summary>
+    Private Shared Function StartServer() As Integer
+        Dim dir As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While dir IsNot Nothing AndAlso Not Directory.Exists(Path.Combine(dir.FullName, "stubs", "RecordingServer"))
+            dir = dir.Parent
+        End While
+        If dir Is Nothing Then Throw New DirectoryNotFoundException("stubs/RecordingServer is not above the test folder.")
+        Dim strBin As String = Path.Combine(dir.FullName, "stubs", "RecordingServer", "bin", "Debug", "net48")
+        Dim program As Type = Reflection.Assembly.LoadFrom(Path.Combine(strBin, "RecordingServer.exe")).GetType("RecordingServer.Program", True)
+        Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        Dim iPort As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
+        probe.Stop()
+        program.GetMethod("Start").Invoke(Nothing, New Object() {iPort, Path.Combine(strBin, "RecordingServer.xml")})
+        Return iPort
+    End Function
+
+    Private Shared Function ServerItem(ByVal strUser As String, ByVal strPassword As String) As LocalServerItem
+        Dim lsi As New LocalServerItem With {.IPAddress = "127.0.0.1", .Port = ServerPort, .UserName = strUser, .Password = strPassword, .UID = 1}
+        lsi.SetLocalIDWithoutSaving(1)
+        Return lsi
+    End Function
+
+    <Fact>
+    Public Sub LoginGetsTheServerWithItsCameras()
+        Dim lsi As LocalServerItem = ServerItem("admin", "admin")
+        Dim svr As Server = CommandChannelCommands.GetServerClass(lsi)
+        Assert.Equal("Test Recorder", svr.ServerName)
+        Assert.Equal(3, svr.Cameras.Count)
+        Assert.True(svr.Cameras.GetCameraID(3).IPCType.IsPTZ)
+        Assert.Equal(LocalServerItem.ConnectionStatus.CONNECTED, lsi.Status)
+    End Sub
+
+    <Fact>
+    Public Sub WrongPasswordGetsTheLoginError()
+        Dim lsi As LocalServerItem = ServerItem("admin", "not-the-password")
+        Assert.Null(CommandChannelCommands.GetServerClass(lsi))
+        Assert.Equal(LocalServerItem.ConnectionStatus.LOGIN_ERROR, lsi.Status)
+    End Sub
+
+    <Fact>
+    Public Sub SavedLayoutIsReadBackWithTheOthers()
+        Dim lsi As LocalServerItem = ServerItem("admin", "admin")
+        CommandChannelCommands.GetServerClass(lsi)
+        Dim iBefore As Integer = CommandChannelCommands.GetServerLayouts(lsi).Tables(0).Rows.Count
+        Dim layout As New LayoutClass With {.Name = "Night Shift", .Cameras = "2,3", .LayoutGrid = 4}
+        Dim iID As Integer = CommandChannelCommands.SetServerLayout(layout, lsi)
+        Assert.True(iID > 0)
+        Assert.Equal(iBefore + 1, lsi.LayoutArray.Count)
+        Dim saved As LayoutClass = lsi.LayoutArray.Cast(Of LayoutClass)().Single(Function(l) l.LayoutID = iID)
+        Assert.Equal("Night Shift", saved.Name)
+        Assert.Equal("2,3", saved.Cameras)
+    End Sub
+
+End Class
