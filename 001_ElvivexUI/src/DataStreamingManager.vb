@@ -13,6 +13,7 @@ Public Class DataStreamingManager
 
     Private m_DefaultStreamingMode As VITypes.StreamingMode = CType(255, VITypes.StreamingMode)
     Private ReadOnly m_Units As New Dictionary(Of VIUniversalLayout, List(Of DataStreamingUnit))
+    Private ReadOnly m_UnitOfServer As New Dictionary(Of ServerLayoutItem, DataStreamingUnit)
     Private ReadOnly m_locker As New Object
 
     ''' <summary>The streaming mode asked of the server for layouts added from now on.</summary>
@@ -38,6 +39,9 @@ Public Class DataStreamingManager
                         dsu.Close()
                     Next
                     m_Units.Remove(oldLayout)
+                    For Each sli As ServerLayoutItem In oldLayout.ServerLayoutCollection.Values
+                        m_UnitOfServer.Remove(sli)
+                    Next
                 End If
             End If
             If newLayout IsNot Nothing AndAlso Not m_Units.ContainsKey(newLayout) Then
@@ -51,11 +55,28 @@ Public Class DataStreamingManager
                     Next
                     dsu.Start()
                     units.Add(dsu)
+                    m_UnitOfServer(sli) = dsu
                 Next
                 m_Units.Add(newLayout, units)
             End If
         End SyncLock
     End Sub
+
+    ''' <summary>The layouts streamed now.</summary>
+    Protected Function Layouts() As List(Of VIUniversalLayout)
+        SyncLock m_locker
+            Return m_Units.Keys.ToList()
+        End SyncLock
+    End Function
+
+    ''' <summary>The unit streaming a server's cells, or Nothing.</summary>
+    Protected Function UnitOf(ByVal sli As ServerLayoutItem) As DataStreamingUnit
+        SyncLock m_locker
+            Dim dsu As DataStreamingUnit = Nothing
+            m_UnitOfServer.TryGetValue(sli, dsu)
+            Return dsu
+        End SyncLock
+    End Function
 
     Private Function AllUnits() As List(Of DataStreamingUnit)
         SyncLock m_locker
@@ -81,9 +102,35 @@ Public Class DataStreamingManager
         Dim units As List(Of DataStreamingUnit) = AllUnits()
         SyncLock m_locker
             m_Units.Clear()
+            m_UnitOfServer.Clear()
         End SyncLock
         For Each dsu As DataStreamingUnit In units
             dsu.Close()
         Next
+    End Sub
+End Class
+
+''' <summary>
+''' The streaming of the main window, which shows one layout at a time: a layout added replaces
+''' the one shown, each of its servers streamed by a unit on its own thread.
+''' </summary>
+Public Class DataStreamingManagerMultiThread
+    Inherits DataStreamingManager
+
+    ''' <summary>
+    ''' Streams vul in place of the layouts streamed so far. The kind of machine and whether the
+    ''' layout runs camera tours do not change how it is streamed here.
+    ''' </summary>
+    Public Sub AddUniveralLayout(ByVal vul As VIUniversalLayout, ByVal machineType As VITypes.MachineType, Optional ByVal bTour As Boolean = False)
+        For Each old As VIUniversalLayout In Layouts()
+            If old IsNot vul Then AddRemoveUniveralLayout(old, Nothing)
+        Next
+        AddRemoveUniveralLayout(Nothing, vul)
+    End Sub
+
+    ''' <summary>After cells of a server were paused or resumed, its unit asks for the new set of cameras.</summary>
+    Public Sub ResetPause(ByVal sli As ServerLayoutItem)
+        Dim dsu As DataStreamingUnit = UnitOf(sli)
+        If dsu IsNot Nothing Then dsu.ResetPause()
     End Sub
 End Class

@@ -121,7 +121,7 @@ Public Class FacilityMapOverview
             Dim intMapID As Integer = CInt(Val(row.Cells("clmMapID").Value))
             Try
                 Me.Cursor = Cursors.WaitCursor
-                map = GetFacilityMap(intMapID, m_lsi)
+                map = CommandChannelCommands.GetFacilityMap(intMapID, m_lsi)
             Catch eR As Exception
                 'Throws an error did not load
             Finally
@@ -154,7 +154,7 @@ Public Class FacilityMapOverview
             m_lsi = item.lsi
             Try
                 Me.Cursor = Cursors.WaitCursor
-                oMaps = GetAllFacilityMaps(m_lsi)
+                oMaps = CommandChannelCommands.GetAllFacilityMaps(m_lsi)
             Catch eR As Exception
                 'wasn't able to get the list
             Finally
@@ -188,7 +188,7 @@ Public Class FacilityMapOverview
         If row Is Nothing Then Exit Sub
         Try
             Me.Cursor = Cursors.WaitCursor
-            map = GetFacilityMap(CInt(Val(row.Cells("clmMapID").Value)), m_lsi)
+            map = CommandChannelCommands.GetFacilityMap(CInt(Val(row.Cells("clmMapID").Value)), m_lsi)
         Catch eR As Exception
             'error getting the map
         Finally
@@ -200,7 +200,7 @@ Public Class FacilityMapOverview
             map.Name = frmRename.txtNewName.Text
             Try
                 Me.Cursor = Cursors.WaitCursor
-                SetFacilityMap(map, m_lsi)
+                CommandChannelCommands.SetFacilityMap(map, m_lsi)
                 LoadDataGrid()
             Catch ex As Exception
                 Me.Cursor = Cursors.Default
@@ -236,7 +236,7 @@ Public Class FacilityMapOverview
         If MessageBox.Show(res, My.Resources.OEMManagement.MonitorStation(), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.No Then Exit Sub
         Try
             Me.Cursor = Cursors.WaitCursor
-            DeleteFacilityMap(intMapID, m_lsi)
+            CommandChannelCommands.DeleteFacilityMap(intMapID, m_lsi)
         Catch eR As Exception
             'delete failed
         Finally

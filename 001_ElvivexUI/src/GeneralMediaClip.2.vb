@@ -47,9 +47,3 @@ Public Class GeneralVideoClip
         MyBase.New(strSrcFile, lStartPos, lStopPos, bIsFrameBased, bIsStreamingClip, lsi, trace, msbManager, InxSeq, IPCType.PanoramaCameraType.None, Nothing, Nothing)
     End Sub
 End Class
-
-Namespace Global.Elvivex.LIB
-    ''' <summary>The video cores that a clip export has open.</summary>
-    Public Class VideoCoreManager
-    End Class
-End Namespace

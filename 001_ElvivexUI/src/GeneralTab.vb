@@ -391,7 +391,7 @@ Partial Public Class GeneralTab
 
             ' Types unknown to the resource client fall back to the generic HTTP type.
             If curIPCType Is Nothing Then
-                curIPCType = IPCTypeResourceClient.GetIPCType("generichttp", "")
+                curIPCType = IPCTypeResourceClient.GetIPCType(ipcVersion, "generichttp")
             End If
 
             ' Selecting the brand raises the brand change handler, which reloads cboModel, so the

@@ -67,6 +67,8 @@ Namespace DShowNET
     End Interface
 
     Public Interface IBasicAudio
+        Function put_Volume(ByVal lVolume As Integer) As Integer
+        Function get_Volume(ByRef plVolume As Integer) As Integer
     End Interface
 
     Public Interface IMediaPosition
@@ -93,6 +95,8 @@ Namespace DShowNET
         Private m_Width As Integer
         Private m_Height As Integer
         Private m_Visible As Integer = -1
+        ' In hundredths of a decibel, from -10000 (silent) to 0 (full), as DirectShow's.
+        Private m_Volume As Integer
 
         Public Function RenderFile(ByVal lpcwstrFile As String, ByVal lpcwstrPlayList As String) As Integer Implements IGraphBuilder.RenderFile
             If Not File.Exists(lpcwstrFile) Then Return VFW_E_NOT_FOUND
@@ -198,6 +202,16 @@ Namespace DShowNET
             If m_Width <= 0 Then Return E_NOINTERFACE
             pWidth = m_Width
             pHeight = m_Height
+            Return S_OK
+        End Function
+
+        Public Function put_Volume(ByVal lVolume As Integer) As Integer Implements IBasicAudio.put_Volume
+            m_Volume = Math.Max(-10000, Math.Min(0, lVolume))
+            Return S_OK
+        End Function
+
+        Public Function get_Volume(ByRef plVolume As Integer) As Integer Implements IBasicAudio.get_Volume
+            plVolume = m_Volume
             Return S_OK
         End Function
 

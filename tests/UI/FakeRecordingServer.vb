@@ -3,6 +3,8 @@ Imports System.Net.Sockets
 Imports System.Threading
 Imports Elvivex.LIB
 
+Namespace UI
+
 ''' <summary>
 ''' Stands in for the recording server in the tests: listens on 127.0.0.1, takes the requests of
 ''' the client's command channel one connection at a time, answers each with the reply the test
@@ -89,3 +91,5 @@ Public Class FakeRecordingServer
         m_Listener.Stop()
     End Sub
 End Class
+
+End Namespace

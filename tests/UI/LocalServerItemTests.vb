@@ -1,6 +1,8 @@
 Imports Elvivex.LIB
 Imports Elvivex.UI
 
+Namespace UI
+
 ''' <summary>The list of saved servers: LocalServerItem.SaveLocalServerItems and GetLocalServerItems.</summary>
 <Collection("Configuration")>
 Public Class LocalServerItemTests
@@ -64,3 +66,5 @@ Public Class LocalServerItemTests
         Assert.Empty(LocalServerItem.GetLocalServerItems())
     End Sub
 End Class
+
+End Namespace

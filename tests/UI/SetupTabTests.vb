@@ -1,6 +1,8 @@
 Imports Elvivex.LIB
 Imports Elvivex.UI
 
+Namespace UI
+
 ''' <summary>
 ''' The setup tabs: each is loaded with a server or a camera as the properties dialogs load it,
 ''' edited in its boxes, and saved, and the tests look at what reaches the server.
@@ -140,4 +142,40 @@ Public Class SetupTabTests
             Assert.Equal(VITypes.eImageTransformMethod.TRANS_NONE, sent.ImageTransform)
         End Using
     End Sub
+    <Fact>
+    Public Sub TheGeneralTabSendsANewCameraAsAnAddAndAKnownOneAsAnUpdate()
+        Using srv As New FakeRecordingServer()
+            Dim lsi As LocalServerItem = srv.NewLsi()
+            lsi.Server = NewServer()
+            Using tab As New GeneralTab()
+                Dim iface As TabSetupInterface = tab
+                iface.LoadCamera(New Camera, lsi)
+                tab.NewCamera()
+                Ctl(Of TextBox)(tab, "txtCameraName").Text = "Loading bay"
+                Ctl(Of TextBox)(tab, "txtIPAddress").Text = " 127.0.0.1 "
+                iface.SaveCameraInfo()
+
+                Dim added As Camera = CType(srv.Received(VITypes.CommandCodes.Camera_Add).Single().Payload, Camera)
+                Assert.Equal("Loading bay", added.CameraName)
+                Assert.Equal("127.0.0.1", added.IPAddress)
+                Assert.False(String.IsNullOrEmpty(added.TypeKey))
+            End Using
+
+            Using tab As New GeneralTab()
+                Dim iface As TabSetupInterface = tab
+                Dim cam As New Camera With {.CameraID = 9, .CameraName = "Gate", .IPAddress = "127.0.0.1", .Active = True, .TypeKey = "generichttp"}
+                cam.IPCType = IPCTypeResourceClient.GetIPCType("", "generichttp")
+                iface.LoadCamera(cam, lsi)
+                Assert.Equal("Gate", Ctl(Of TextBox)(tab, "txtCameraName").Text)
+                Ctl(Of TextBox)(tab, "txtCameraName").Text = "Gate west"
+                iface.SaveCameraInfo()
+                tab.Destroy()
+            End Using
+            Dim updated As Camera = CType(srv.Received(VITypes.CommandCodes.Camera_SettingsUpdate).Single().Payload, Camera)
+            Assert.Equal(9, updated.CameraID)
+            Assert.Equal("Gate west", updated.CameraName)
+        End Using
+    End Sub
 End Class
+
+End Namespace
