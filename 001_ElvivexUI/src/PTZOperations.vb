@@ -1012,8 +1012,8 @@ Public Class PTZOperations
         End If
 
         ' The live window is modeless and gets the same server list, opened on the current server
-        ' and camera with its selectors hidden.
-        Dim live As New LiveWindowEx(m_aryLsi)
+        ' and camera with its selectors hidden. It is the program's window, so it is found by name.
+        Dim live As Object = Activator.CreateInstance(Type.GetType("Elvivex.UI.LiveWindowEx, MonitorStation", True), New Object() {m_aryLsi})
         live.UniqueServerID = m_lsi.Server.UniqueServerID
         live.CameraID = m_iCameraID
 
