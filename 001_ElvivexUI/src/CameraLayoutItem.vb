@@ -577,6 +577,12 @@ Public Class CameraLayoutItem
         End Set
     End Property
 
+    ''' <summary>ZoomType values: the region is zoomed out to the full frame or zoomed in on.</summary>
+    Public Enum Zoom_Region_Enum
+        ZoomOut = 2
+        ZoomIn = 3
+    End Enum
+
     Public Property ZoomType() As Integer
         Get
             Return m_Zoomtype

@@ -38,10 +38,16 @@ Public Class CommandChannelCommands
     End Sub
 
     Public Shared Sub SetDoorState(ByVal strDoorID As String, ByVal iDoorState As Integer, ByVal iType As Integer, ByRef lsi As LocalServerItem)
+        SetDoorState(strDoorID, "", iDoorState, iType, lsi)
+    End Sub
+
+    ''' <summary>The same for a door reached through an access-control device: its address goes in StrParameter2.</summary>
+    Public Shared Sub SetDoorState(ByVal strDoorID As String, ByVal strDeviceAddressID As String, ByVal iDoorState As Integer, ByVal iType As Integer, ByRef lsi As LocalServerItem)
         Dim Header As New CommonCMDHeader
         Header.IntParameter1 = iDoorState
         Header.IntParameter2 = iType
         Header.StrParameter1 = strDoorID
+        Header.StrParameter2 = strDeviceAddressID
 
         Dim mHeader As Byte() = VI.SetRequestHeaderObj(VITypes.ClientType.ClientType_WindowsClient, CommandCodes.Lock_SetDoorState, lsi.UserName, lsi.Password, lsi.UID, Header)
         VI.SendRemoteRequest(lsi.IPAddress, mHeader, lsi.Port)
@@ -432,6 +438,14 @@ Public Class CommandChannelCommands
     ''' <summary>
     ''' Gets the ptz cycling based on the items in the db.  These items are live and not a log.
     ''' </summary>
+    ''' <summary>The edge storage jobs: list 0 holds the finished ones, lists 1 onward the running queues.</summary>
+    Public Shared Function GetEdgeStorageTSItems(ByRef lsi As LocalServerItem) As List(Of List(Of EdgeStorage.ESTimeSpanItem))
+        Dim mHeader As Byte() = VI.SetRequestHeaderObj(VITypes.ClientType.ClientType_WindowsClient, CommandCodes.EdgeStorage_GetTimeSpanItems, lsi.UserName, lsi.Password, lsi.UID, "")
+        Dim bResponse As Byte() = VI.GetRemoteRequest(lsi.IPAddress, mHeader, lsi.Port)
+        If bResponse Is Nothing Then Return Nothing
+        Return TryCast(VISerialization.DeserializeObject(bResponse, 0, bResponse.Length), List(Of List(Of EdgeStorage.ESTimeSpanItem)))
+    End Function
+
     Public Shared Function GetPtzCycling(ByRef lsi As LocalServerItem) As List(Of PTZCycleItem)
         Dim mHeader As Byte() = VI.SetRequestHeaderObj(VITypes.ClientType.ClientType_WindowsClient, CommandCodes.PTZCycleItem_Get, lsi.UserName, lsi.Password, lsi.UID, "")
         Dim bResponse As Byte() = VI.GetRemoteRequest(lsi.IPAddress, mHeader, lsi.Port)

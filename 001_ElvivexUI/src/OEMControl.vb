@@ -23,6 +23,7 @@ Public Class OEMControl
         m_OEMEnabled = False
     End Sub
     Public Enum OEMProductType
+        None = -1
         MS
         IPSM
         IPServer

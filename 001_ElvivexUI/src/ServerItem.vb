@@ -355,6 +355,14 @@ Public Class LocalServerItem
         End Set
     End Property
 
+    ''' <summary>Marks the server for a complete update: its settings and its cameras.</summary>
+    Public WriteOnly Property NeedsCompleteUpdate() As Boolean
+        Set(ByVal newValue As Boolean)
+            m_bNeedUpdate = newValue
+            m_bNeedUpdateCameras = newValue
+        End Set
+    End Property
+
 
     Public Property NeedsUpdateTasks() As Boolean
         Get

@@ -6,7 +6,7 @@ Public Class LayoutElementTreeNode
 
     Public Const NODE_TAG As String = "LAYOUTELEMENT_NODE"
 
-    Private ReadOnly m_Layout As LayoutClass
+    Private m_Layout As LayoutClass
     Private ReadOnly m_lsi As LocalServerItem
 
     Public Sub New(ByVal lc As LayoutClass, ByVal lsi As LocalServerItem, ByVal bLoadCameras As Boolean)
@@ -19,10 +19,13 @@ Public Class LayoutElementTreeNode
         If bLoadCameras AndAlso lsi IsNot Nothing Then LoadCameraNodes(New ArrayList From {lsi})
     End Sub
 
-    Public ReadOnly Property NodeLayout() As LayoutClass
+    Public Property NodeLayout() As LayoutClass
         Get
             Return m_Layout
         End Get
+        Set(ByVal value As LayoutClass)
+            m_Layout = value
+        End Set
     End Property
 
     Public ReadOnly Property LSI() As LocalServerItem

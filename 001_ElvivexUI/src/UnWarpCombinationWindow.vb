@@ -16,6 +16,7 @@ Public Class UnWarpCombinationWindow_Live
         Standard
         QuadView
         Panorama
+        Quad = QuadView
     End Enum
 
     Private ReadOnly m_picViews(2) As PictureBox

@@ -30,6 +30,7 @@ Partial Public Class VIMediaPlayerLocalControl
             Return False
         End Try
         LoadFileNodes()
+        EnablePlayback()
         UpdateMainTitle()
         If Not PlayMediaFile() Then Return False
         If bStartPaused Then

@@ -163,7 +163,7 @@ Public Class MonitorServerItem
                 m_lsi.PTZCycles = UI.CommandChannelCommands.GetPtzCycling(m_lsi)
                 m_lsi.LicenseGroups = UI.CommandChannelCommands.GetLicenseGroupList(m_lsi)
                 m_lsi.LicenseItems = UI.CommandChannelCommands.GetLicenseList(0, m_lsi)
-                m_lsi.RegistrationItem = UI.CommandChannelCommands.GetRegistrationInformation(m_lsi)
+                m_lsi.RegInformation = UI.CommandChannelCommands.GetServerRegistrationInformation(m_lsi)
                 Dim map As New Hashtable
                 If Not (m_serLocal Is Nothing) Then
                     For Each cih As Camera In m_serLocal.Cameras

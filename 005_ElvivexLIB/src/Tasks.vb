@@ -160,6 +160,18 @@ Public Class AccessControlEventData
     Public Property UserName As String = String.Empty
     Public Property DoorName As String = String.Empty
     Public Property EventMessage As String = String.Empty
+
+    ''' <summary>
+    ''' Reads an access-control event from the ZoneIDs text of an alarm log row: the user's ID, the
+    ''' user's name, the door's name and the message, separated by "|".
+    ''' </summary>
+    Public Sub New(ByVal strZoneIDs As String)
+        Dim aryFields As String() = (strZoneIDs & "|||").Split("|"c)
+        Integer.TryParse(aryFields(0), UserID)
+        UserName = aryFields(1)
+        DoorName = aryFields(2)
+        EventMessage = aryFields(3)
+    End Sub
 End Class
 
 Namespace AccessControl

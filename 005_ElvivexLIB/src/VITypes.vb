@@ -170,6 +170,7 @@ Public Module VITypes
         [VIMedia_FixIndex] = 151
         [VIServer_RestartService] = 152
         [VOD_REQUESTFRAMEINDEX] = 153
+        [EdgeStorage_GetTimeSpanItems] = 154
     End Enum
 
     Public Enum ForcedRecordMode
