@@ -832,9 +832,9 @@ Partial Public Class VIMediaPlayerLocalControl
 
         If m_CurFile IsNot Nothing AndAlso m_CurFile.Length > 7 Then
             m_PrevPath = m_CurPath
-            ' The folder keeps its trailing backslash. Paths of 7 characters or fewer leave
+            ' The folder keeps its trailing separator. Paths of 7 characters or fewer leave
             ' m_CurPath and m_PrevPath unchanged.
-            m_CurPath = m_CurFile.Substring(0, m_CurFile.LastIndexOf("\") + 1)
+            m_CurPath = m_CurFile.Substring(0, m_CurFile.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
         End If
     End Sub
 

@@ -406,6 +406,8 @@ done:
         m_bShowThumbNail = True
         mnuThumbnail.Checked = True
         ThumbNailPanel.Visible = True
+        ' The strip was hidden while the control was sized, so it is placed above the control bar here.
+        ThumbNailPanel.SetBounds(0, controlPanel.Top - ThumbNailPanel.Height, controlPanel.Width, ThumbNailPanel.Height)
         ' PlayPanel gives up exactly the thumbnail panel's height here and DisableThumbNail gives
         ' it back, so the two calls must alternate or the play panel height drifts.
         PlayPanel.Height = PlayPanel.Height - ThumbNailPanel.Height

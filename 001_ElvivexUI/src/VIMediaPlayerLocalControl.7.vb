@@ -19,10 +19,10 @@ Partial Public Class VIMediaPlayerLocalControl
             If m_VICore.HaveError OrElse m_VICore.SrcTotalFrames <= 0 Then Throw New IO.InvalidDataException(strFileName)
             m_TotalNumFrames = m_VICore.SrcTotalFrames
             m_FrameRate = m_VICore.FrameRate
-            m_PlayWidth = m_VICore.Width
-            m_PlayHeight = m_VICore.Height
+            m_Width = m_VICore.Width
+            m_Height = m_VICore.Height
             m_Draw = If(iNoDirect3D = 0 AndAlso VIDisplayDX3D.bSupportDx3d(), CType(New VIDisplayDX3D(CInt(m_FrameRate)), VIDisplay), New VIDisplayDrawDib)
-            m_GenLPlayer = New GeneralLocalPlayer(m_VICore, m_Draw, PlayPanel)
+            m_GenLPlayer = New GeneralLocalPlayer(m_VICore, m_Draw, PlayPanel, MediaTrackBar)
             m_GenLPlayer.PlayStartFrameIndex = Math.Max(0, Math.Min(m_VICore.SrcTotalFrames - 1, iStartFrameIndex))
         Catch ex As Exception
             MessageBox.Show(Me, My.Resources.ErrorPlayingFile & ex.Message, My.Resources.iPlayer, MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -3,12 +3,14 @@ Imports System.Threading
 ''' <summary>
 ''' Plays a local clip: a thread takes the frames of a video core in order, at the clip's rate
 ''' times the play speed (negative plays backwards), between the clip start and end marks, and
-''' draws each into the panel.
+''' draws each into the panel. A track bar given to it (Value, Maximum) follows the frame shown
+''' and tells where a seek goes.
 ''' </summary>
 Public Class GeneralLocalPlayer
     Private ReadOnly m_Core As VideoCoreBase
     Private ReadOnly m_Display As VIDisplay
     Private ReadOnly m_Handle As IntPtr
+    Private ReadOnly m_TrackBar As Control
     Private ReadOnly m_FrameMs As Double
     Private m_Thread As Thread
     Private m_Playing As Boolean
@@ -22,8 +24,9 @@ Public Class GeneralLocalPlayer
     ''' <summary>Part of the frame shown, in pixels; empty for the whole frame.</summary>
     Public CurSrcRect As Rectangle
 
-    Public Sub New(ByVal core As VideoCoreBase, ByVal display As VIDisplay, ByVal panel As Control)
+    Public Sub New(ByVal core As VideoCoreBase, ByVal display As VIDisplay, ByVal panel As Control, Optional ByVal trackBar As Control = Nothing)
         m_Core = core
+        m_TrackBar = trackBar
         m_Display = display
         m_Handle = panel.Handle
         m_FrameMs = 1000.0 / Math.Max(0.1, core.FrameRate)
@@ -32,12 +35,13 @@ Public Class GeneralLocalPlayer
         m_Height = panel.Height
     End Sub
 
-    ''' <summary>Where in the panel the picture goes.</summary>
+    ''' <summary>Where in the panel the picture goes; while not playing the frame is drawn there again.</summary>
     Public Sub UpdateDisplayParam(ByVal panelW As Integer, ByVal panelH As Integer, ByVal left As Integer, ByVal top As Integer, ByVal w As Integer, ByVal h As Integer)
         m_Left = left
         m_Top = top
         m_Width = If(w > 0, w, panelW)
         m_Height = If(h > 0, h, panelH)
+        If Not m_Playing Then ShowFrame(CurDisplayFrameIndex)
     End Sub
 
     Public Sub SetPlaySpeed(ByVal speed As Double)
@@ -99,15 +103,23 @@ Public Class GeneralLocalPlayer
         PausePlay()
     End Sub
 
-    ''' <summary>Shows frame index while the slider moves; a negative index the current frame.</summary>
+    ''' <summary>Shows frame index while the slider moves; a negative index the slider's frame.</summary>
     Public Sub TrackBarMove(ByVal index As Integer)
-        ShowFrame(If(index < 0, CurDisplayFrameIndex, Math.Max(m_ClipStart, Math.Min(m_ClipEnd, index))))
+        ShowFrame(Math.Max(m_ClipStart, Math.Min(m_ClipEnd, If(index < 0, TrackBarFrame(), index))))
     End Sub
 
-    ''' <summary>Ends a slider drag; with bShow the start frame is shown at once.</summary>
+    ''' <summary>Ends a slider drag: play goes on from the slider's frame; with bShow it is shown at once.</summary>
     Public Sub TrackBarMouseUp(ByVal bShow As Boolean)
-        If bShow Then ShowFrame(Math.Max(m_ClipStart, Math.Min(m_ClipEnd, PlayStartFrameIndex)))
+        PlayStartFrameIndex = Math.Max(m_ClipStart, Math.Min(m_ClipEnd, TrackBarFrame()))
+        If bShow Then ShowFrame(PlayStartFrameIndex)
     End Sub
+
+    ''' <summary>The frame the slider points at, the one shown without a slider.</summary>
+    Private Function TrackBarFrame() As Integer
+        Dim tb As Object = m_TrackBar
+        If tb Is Nothing OrElse tb.Maximum <= 0 Then Return CurDisplayFrameIndex
+        Return CInt(m_Core.SrcTotalFrames * tb.Value / tb.Maximum)
+    End Function
 
     Public Sub CloseAll()
         PausePlay()
@@ -125,9 +137,9 @@ Public Class GeneralLocalPlayer
                 m_Playing = False
                 Exit While
             End If
-            CurDisplayFrameIndex = nextIndex
             Dim wait As Double = m_FrameMs / Math.Abs(CurPlaySpeed) - (sw.Elapsed.TotalMilliseconds - started)
             If wait > 0 Then Thread.Sleep(CInt(wait))
+            If m_Playing Then CurDisplayFrameIndex = nextIndex
         End While
     End Sub
 
@@ -135,6 +147,10 @@ Public Class GeneralLocalPlayer
         Dim p As IntPtr, n As Integer, key As Boolean
         If Not m_Core.GetOneFrame(index, VideoCoreBase.ReturnImageFormat.RGB24, p, n, key) Then Exit Sub
         CurDisplayFrameIndex = index
+        If m_TrackBar IsNot Nothing AndAlso m_TrackBar.IsHandleCreated AndAlso m_Core.SrcTotalFrames > 0 Then
+            Dim tb As Object = m_TrackBar
+            m_TrackBar.BeginInvoke(New MethodInvoker(Sub() tb.Value = CLng(index * tb.Maximum / m_Core.SrcTotalFrames)))
+        End If
         Dim w As Integer = m_Core.ScaleDecWidth, h As Integer = m_Core.ScaleDecHeight
         m_Display.Draw(p, n, m_Handle, m_Left, m_Top, m_Width, m_Height, CurSrcRect.X, CurSrcRect.Y, CurSrcRect.Width, CurSrcRect.Height,
                        w, h, MediaShare.FourCCValue.RGB, 24, False)

@@ -5,7 +5,7 @@ Imports System.Runtime.InteropServices
 
 ''' <summary>
 ''' Reads the frames of a recorded clip. Frames come back as the format asked for: the stored
-''' data (RAW_JPEG, or JPG/JPEG when it is JPEG already), RGB24 rows, a DIB or a whole .bmp.
+''' data (RAW_JPEG, or JPG/JPEG when it is JPEG already), RGB24 rows (also for DIB) or a whole .bmp.
 ''' Returned memory belongs to the core until the next call or Close.
 ''' </summary>
 Public MustInherit Class VideoCoreBase
@@ -102,7 +102,7 @@ Public MustInherit Class VideoCoreBase
             Select Case fmt
                 Case ReturnImageFormat.JPEG
                     result = CompressorMJPEG.EncodeJpeg(p, w, h, 90)
-                Case ReturnImageFormat.DIB, ReturnImageFormat.BMP
+                Case ReturnImageFormat.BMP
                     result = MakeDib(p, n, w, h, fmt = ReturnImageFormat.BMP)
                 Case Else
                     result = New Byte(n - 1) {}

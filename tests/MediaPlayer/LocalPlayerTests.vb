@@ -1,0 +1,79 @@
+Imports System.IO
+Imports Elvivex.LIB
+Imports Elvivex.UI
+
+Namespace MediaPlayer
+
+''' <summary>
+''' The stand-alone player reads back what the export writes: a recording is cut with the export's
+''' clip generator and opened in the player control the player window holds.
+''' </summary>
+Public Class LocalPlayerTests
+
+    Private Shared ReadOnly Colours() As Color = {Color.Red, Color.Lime, Color.Blue, Color.Yellow, Color.Magenta, Color.Cyan}
+
+    ''' <summary>A one-frame-a-second recording of the colours, cut to frames 1 to 5 as the export does.</summary>
+    Private Shared Function ExportedClip(ByVal folder As String) As String
+        Dim src As String = Path.Combine(folder, "rec.avi"), dst As String = Path.Combine(folder, "File.avi")
+        Dim wr As New GenWriter(src, 32, 24, 1000, 1000, MediaShare.FourCCValue.MJPG, 24, VITypes.FileFormat.AVIFORMAT, VITypes.FileTypeFormat.AVIFILE_NORMAL, 0)
+        For Each c As Color In Colours
+            Dim jpg() As Byte = MediaTests.TwoColourJpeg(32, 24, c, c)
+            wr.WriteOneFrameToAviFile(jpg, jpg.Length, Date.Now, True, 1000, 1000, 32, 24, 0)
+        Next
+        wr.Close()
+        Dim gen As New AviClipGenerator(False, False)
+        Assert.True(gen.GenerateClip(src, dst, VideoClipFormatType.AVIFILE_NORMAL, 1, 5, Nothing, True, True))
+        File.Delete(src)
+        Return dst
+    End Function
+
+    Private Shared Function Shown(ByVal player As VIMediaPlayerLocalControl) As Color
+        Dim bmp As Bitmap = Nothing
+        player.GetCurrentImageInBmp(bmp)
+        Return bmp.GetPixel(16, 12)
+    End Function
+
+    Private Shared Sub AssertNear(ByVal expected As Color, ByVal actual As Color)
+        Assert.InRange(CInt(actual.R), expected.R - 40, expected.R + 40)
+        Assert.InRange(CInt(actual.G), expected.G - 40, expected.G + 40)
+        Assert.InRange(CInt(actual.B), expected.B - 40, expected.B + 40)
+    End Sub
+
+    <Fact>
+    Public Sub TheExportedClipPlaysBackFrameForFrameAndTheSeekBarMovesPlay()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Dim form As New Form With {.ClientSize = New Size(600, 440)}
+        Dim player As New VIMediaPlayerLocalControl
+        Try
+            form.Controls.Add(player)
+            form.Show()
+            Assert.True(player.OpenMediaFile(ExportedClip(folder), 0, 1, True))
+            Application.DoEvents()
+            Dim bar As MSTrackBar = CType(player.Controls.Find("MediaTrackBar", True)(0), MSTrackBar)
+            Assert.Equal(5L, bar.Maximum)
+            AssertNear(Colours(1), Shown(player))
+            player.NextFrame_Click()
+            player.NextFrame_Click()
+            AssertNear(Colours(3), Shown(player))
+            player.PreviousFrame_Click()
+            AssertNear(Colours(2), Shown(player))
+            Application.DoEvents()
+            Assert.Equal(1L, bar.Value)
+
+            ' A slider let go at 4 plays on from the clip's fifth frame.
+            bar.Value = 4
+            player.MediaTrackBar_MouseUp(bar, Nothing)
+            player.PlayPauseHandling()
+            Assert.Equal(VIMediaPlayerLocalControl.PlayState.Paused, player.CurPlayState)
+            AssertNear(Colours(5), Shown(player))
+        Finally
+            player.CloseFile()
+            form.Close()
+            Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+End Class
+
+End Namespace
