@@ -1347,6 +1347,10 @@ Public Class GeneralMediaClip
                 File.Copy(source & "\ElviVex.Lib.dll", tempZipDir & "\ElviVex.Lib.dll", True)
                 File.Copy(source & "\ElviVex.UI.dll", tempZipDir & "\ElviVex.UI.dll", True)
                 File.Copy(source & "\ElviVex.Res.dll", tempZipDir & "\ElviVex.Res.dll", True)
+                ' The libraries these three load (resources, stand-ins, packages) go with them.
+                For Each strLibrary As String In Directory.GetFiles(source, "*.dll")
+                    File.Copy(strLibrary, tempZipDir & "\" & Path.GetFileName(strLibrary), True)
+                Next
 
                 If Not File.Exists(tempZipDir & "\VIMediaPlayer.exe") Then
                     File.Copy(source & "\VIPlayer\VIMediaPlayer.exe", tempZipDir & "\VIMediaPlayer.exe", False)
