@@ -161,8 +161,8 @@ Partial Public Class iPlayerLocalControl
         Dim graphType As Type = Nothing
         Dim obj As Object = Nothing
 
-        ' Get the type from the CLSID
-        graphType = Type.GetTypeFromCLSID(DShowNET.Clsid.FilterGraph)
+        ' The filter graph is the DShowNET stand-in's (there is no COM to get it from its CLSID)
+        graphType = GetType(DShowNET.FilterGraph)
 
         ' Make sure we got the type
         If graphType Is Nothing Then

@@ -124,7 +124,7 @@ Partial Public Class iPlayerLocalControl
             m_videoStep = Nothing
             m_BasicAudio = Nothing
             If m_GraphBuilder IsNot Nothing Then
-                Marshal.ReleaseComObject(m_GraphBuilder)
+                If Marshal.IsComObject(m_GraphBuilder) Then Marshal.ReleaseComObject(m_GraphBuilder)
                 m_GraphBuilder = Nothing
             End If
             m_CurPlayState = PlayState.Init

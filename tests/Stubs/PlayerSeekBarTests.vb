@@ -1,0 +1,48 @@
+Imports System.IO
+Imports Elvivex.UI
+
+''' <summary>
+''' The local player's seek bar on the stand-in DirectShow graph.
+''' </summary>
+Public Class PlayerSeekBarTests
+
+    ''' <summary>
+    ''' An AVI main header: 250 frames of 40 ms (10 s), 320 x 240.
+    ''' </summary>
+    Private Shared Function WriteClip() As String
+        Dim b(71) As Byte
+        Text.Encoding.ASCII.GetBytes("RIFF").CopyTo(b, 0)
+        Text.Encoding.ASCII.GetBytes("AVI LIST").CopyTo(b, 8)
+        Text.Encoding.ASCII.GetBytes("hdrlavih").CopyTo(b, 20)
+        BitConverter.GetBytes(40000).CopyTo(b, 32)
+        BitConverter.GetBytes(250).CopyTo(b, 48)
+        BitConverter.GetBytes(320).CopyTo(b, 64)
+        BitConverter.GetBytes(240).CopyTo(b, 68)
+        Dim strFile As String = Path.Combine(Path.GetTempPath(), "seek-clip-" & Guid.NewGuid().ToString("N") & ".avi")
+        File.WriteAllBytes(strFile, b)
+        Return strFile
+    End Function
+
+    <Fact>
+    Public Sub ScrollingSeeksTheFileInProportion()
+        Dim strClip As String = WriteClip()
+        Try
+            Using frm As New Form, player As New iPlayerLocalControl
+                frm.Controls.Add(player)
+                frm.Show()
+                Assert.True(player.OpenMediaFile(strClip, -1, -1))
+                Dim tbSeek As Object = Member(player, "tbSeek")
+                tbSeek.Value = tbSeek.Minimum + (tbSeek.Maximum - tbSeek.Minimum) \ 4
+                player.tbSeek_Scroll(tbSeek, EventArgs.Empty)
+                Dim lCur As Long, lStop As Long
+                CType(Member(player, "m_MediaSeek"), DShowNET.IMediaSeeking).GetPositions(lCur, lStop)
+                Dim lExpected As Long = lStop * CLng(tbSeek.Value) \ CLng(tbSeek.Maximum)
+                Assert.Equal(100000000L, lStop)
+                Assert.InRange(lCur, lExpected - 100000L, lExpected + 100000L)
+            End Using
+        Finally
+            File.Delete(strClip)
+        End Try
+    End Sub
+
+End Class
