@@ -542,6 +542,15 @@ Partial Public Class AxisJoystickSupport
     End Sub
 
     ''' <summary>
+    ''' Gives the joystick the loaded sensitivity and direction of each axis.
+    ''' </summary>
+    Private Sub ActivateJoystick(ByVal iJoystickID As Integer)
+        SetConfiguration(AxisJoystickModuleLib.JOYSTICK_AXIS.JOYSTICK_AXIS_X, m_iPan, m_bPanInvert)
+        SetConfiguration(AxisJoystickModuleLib.JOYSTICK_AXIS.JOYSTICK_AXIS_Y, m_iTilt, m_bTiltInvert)
+        SetConfiguration(AxisJoystickModuleLib.JOYSTICK_AXIS.JOYSTICK_AXIS_Z, m_iZoom, m_bZoomInvert)
+    End Sub
+
+    ''' <summary>
     ''' These defaults apply when a setting is missing or empty.
     ''' </summary>
     Const DefaultSensitivity As Integer = 1

@@ -150,6 +150,21 @@ Public Class CustomLayoutCycle
     ''' </summary>
     <Serializable()> _
     Public Class MyListboxItem
+        ''' <summary>Type 0 is a custom layout's grid; 1 on are the standard layouts in config list order.</summary>
+        Public Enum ListboxType
+            Grid = 0
+            Layout_1
+            Layout_4
+            Layout_8
+            Layout_9
+            Layout_10
+            Layout_13
+            Layout_13b
+            Layout_16
+            Layout_19
+            Layout_25
+            Layout_36
+        End Enum
         Public Name As String
         Public Type As Integer
         Public LayoutGrid As Integer

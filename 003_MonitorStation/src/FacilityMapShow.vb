@@ -140,6 +140,21 @@ Public Class FacilityMapShow
 
     Private m_doorList As Dictionary(Of Integer, DoorItem)
 
+    ''' <summary>
+    ''' ctl is the panel of the main window that the map's layouts are shown in.
+    ''' </summary>
+    Public Sub New(ByVal fm As FaciltyMap, ByVal lsi As LocalServerItem, ByVal ctl As Control, ByVal mlc As MainLayoutControl, ByVal aryLsi As ArrayList)
+        InitializeComponent()
+        m_fmLocal = fm
+        m_lsi = lsi
+        m_ctl = ctl
+        m_Layout = mlc
+        Me.AryLsi = aryLsi
+        m_lstPrevious = New List(Of FaciltyMap)
+        m_doorList = New Dictionary(Of Integer, DoorItem)
+        m_Font = Font
+    End Sub
+
     Public Property Integrated() As Boolean
         Get
             Return m_bIntegrated

@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports AxisJoystickModuleLib
-Imports PTZTestApp = MonitorStation
+Imports PTZTestApp = MonitorStation.MonitorStation
 
 Public Class JoystickConfig
     Public Sub New(ByRef ajs As AxisJoystickSupport)

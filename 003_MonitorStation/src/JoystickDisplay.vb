@@ -18,6 +18,11 @@ Public Class JoystickDisplay
 
   End Sub
 
+  Private Sub JoystickDisplay_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    LoadComboBoxes()
+    AddHandler m_ajs.JoystickMoveEvent, AddressOf JoystickMove
+  End Sub
+
   Public Sub LoadComboBoxes()
 
     Dim j As AxisJoystick

@@ -5,7 +5,7 @@ Public Class LiveWindow
     Private m_lsi As Elvivex.UI.LocalServerItem = Nothing
     Private m_iCameraID As Integer = 0
     Private m_iLayoutID As Integer = 0
-    Private m_CurrentVIUniversalLayout As Elvivex.UI.VIUniversalLayout = Nothing
+    Protected m_CurrentVIUniversalLayout As Elvivex.UI.VIUniversalLayout = Nothing
     Private m_aryLsi As ArrayList
     Private m_bLoaded As Boolean = False
     Private m_lblLive As Label

@@ -145,8 +145,8 @@ Partial Public Class MainLayoutControl
                     ' camera ID.
                     AddHandler cli.GenericWarpWindow.PtzMouseUp, AddressOf HandlePanamorphMouseUp
 
-                    If m_mOptions(cli.CameraID) IsNot Nothing Then
-                        ps = m_mOptions(cli.CameraID)
+                    If m_mOptions.PanamorphConfiguration(cli.CameraID) IsNot Nothing Then
+                        ps = m_mOptions.PanamorphConfiguration(cli.CameraID)
                         If ps IsNot Nothing Then
                             lenModel = ps.lenModel
                             ' Restores the four views saved by HandlePanamorphMouseUp. Lens model
@@ -235,7 +235,7 @@ Partial Public Class MainLayoutControl
 
             ' Settings are keyed by camera ID only, so the same camera on another server shares
             ' them.
-            m_mOptions(cam.CameraID) = ps
+            m_mOptions.PanamorphConfiguration(cam.CameraID) = ps
         End If
 
     End Sub

@@ -423,7 +423,7 @@ Partial Public Class MainLayoutControl
                     ' Set before the dialog opens; the image is read only after the user confirms,
                     ' with no readiness wait here.
                     cli.TriggerSaveImage = True
-                    If dlg.ShowDialog() = DialogResult.OK Then
+                    If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
                         Dim aryB() As Byte = Nothing
                         aryB = cli.CurrentImage
                         If aryB IsNot Nothing Then
@@ -517,7 +517,7 @@ Partial Public Class MainLayoutControl
         ' time.
         m_bmpPrint = bmp
         DiaShow.Document = docm
-        If DiaShow.ShowDialog() = DialogResult.OK Then
+        If DiaShow.ShowDialog() = Windows.Forms.DialogResult.OK Then
             docm.Print()
         End If
     End Sub

@@ -118,7 +118,7 @@ Public Class MonitorServerItem
             If (m_serLocal IsNot Nothing) Then
                 sFilter = New ServerFilter(m_serLocal.ServerFilter)
             Else
-                sFilter = New ServerFilter("")
+                sFilter = New ServerFilter(0)
 
             End If
 

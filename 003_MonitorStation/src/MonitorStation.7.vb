@@ -559,7 +559,7 @@ Partial Public Class MonitorStation
                 End If
             Next
             For Each v As ForceRecordValue In forceRecordValuesToRemove
-                CommandChannelCommands.ForceRecordMode(v.iCameraID, ForceRecordValue.ForceRecordModes.None, MainLayoutControl.GetLsiByCameraID(m_aryLsi, v.iCameraID))
+                CommandChannelCommands.ForceRecordMode(v.iCameraID, VITypes.ForcedRecordMode.None, MainLayoutControl.GetLsiByCameraID(m_aryLsi, v.iCameraID))
                 Elvivex.UI.DataStreamingControl.CameraStatus.SetForceRecord(v.iCameraID, MainLayoutControl.GetLsiByCameraID(m_aryLsi, v.iCameraID).Server.UniqueServerID, False)
                 ' The key is kept with a Nothing value rather than removed. The countdown loop
                 ' skips Nothing values.

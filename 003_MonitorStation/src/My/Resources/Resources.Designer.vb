@@ -1739,5 +1739,32 @@ Namespace My.Resources
                 Return ResourceManager.GetString("ZoomOut", resourceCulture)
             End Get
         End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property TaskManager_Action_InstantReplay_Desc() As String
+            Get
+                Return ResourceManager.GetString("TaskManager_Action_InstantReplay_Desc", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property TaskManager_Action_LiveWindow_Desc() As String
+            Get
+                Return ResourceManager.GetString("TaskManager_Action_LiveWindow_Desc", resourceCulture)
+            End Get
+        End Property
+
+        '''<summary>
+        '''  Looks up a localized string.
+        '''</summary>
+        Friend ReadOnly Property TaskManager_Action_SwitchCamera_Desc() As String
+            Get
+                Return ResourceManager.GetString("TaskManager_Action_SwitchCamera_Desc", resourceCulture)
+            End Get
+        End Property
     End Module
 End Namespace

@@ -1,0 +1,37 @@
+Imports Elvivex.LIB
+
+Namespace Global.Elvivex.UI
+    ''' <summary>
+    ''' How the server serves its clients: streaming mode, streaming timeout and whether a user
+    ''' may be logged in only once.
+    ''' </summary>
+    Public Class ServerClientTab
+        Inherits Global.MonitorStation.SetupTabForm
+
+        Private cboStreaming As ComboBox = AddField("Streaming mode", New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList})
+        Private numTimeout As NumericUpDown = AddField("Client streaming timeout (s)", NewNumber(3600))
+        Private chkOneLogin As CheckBox = AddField("One login per user", New CheckBox)
+
+        Public Sub New()
+            cboStreaming.Items.AddRange([Enum].GetNames(GetType(VITypes.StreamingMode)))
+        End Sub
+
+        Public Overrides Function GetName() As String
+            Return "Clients"
+        End Function
+
+        Protected Overrides Sub ShowServer()
+            cboStreaming.SelectedItem = [Enum].GetName(GetType(VITypes.StreamingMode), m_server.StreamingMode)
+            SetNumber(numTimeout, m_server.ClientStreamingTimeout)
+            chkOneLogin.Checked = m_server.OneLoginPerUser
+        End Sub
+
+        Public Overrides Sub GetServerChanges(ByRef svr As Server)
+            If cboStreaming.SelectedItem IsNot Nothing Then
+                svr.StreamingMode = [Enum].Parse(GetType(VITypes.StreamingMode), cboStreaming.SelectedItem)
+            End If
+            svr.ClientStreamingTimeout = numTimeout.Value
+            svr.OneLoginPerUser = chkOneLogin.Checked
+        End Sub
+    End Class
+End Namespace

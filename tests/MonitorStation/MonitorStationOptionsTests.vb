@@ -1,0 +1,62 @@
+Imports System.IO
+Imports Elvivex.LIB
+Imports MonitorStation
+
+' The options live in the process-wide VIConfig, so these tests share its collection.
+<Collection("VIConfig")>
+Public Class MonitorStationOptionsTests
+    Implements IDisposable
+
+    Private ReadOnly m_strXml As String = Path.Combine(Path.GetTempPath, "monitorstation-options-" & Guid.NewGuid.ToString("N") & ".xml")
+
+    Public Sub New()
+        VIConfig.SetConfigMode(VIConfig.ConfigSource.XmlFileMode, m_strXml, "MonitorStation")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        File.Delete(m_strXml)
+    End Sub
+
+    <Fact>
+    Public Sub OptionsSetAreLoadedAtTheNextStart()
+        Dim opts As New MonitorStationOptions
+        opts.LayoutServerName = True
+        opts.UseMaintenaceMode = False
+        opts.LastStartMaximized = False
+        opts.CurrentAudioMode = CType(1, VITypes.AudioMode)
+        opts.AutoLoginPass = "s3cret"
+        opts.LoginDatabaseConnection = "SERVER=127.0.0.1; UID=viewer;PWD=pw;Database=Station"
+
+        ' Secrets are stored encrypted.
+        Assert.NotEqual("s3cret", VIConfig.VIGetConfigureValue("AutoLoginPass"))
+        Assert.DoesNotContain("viewer", VIConfig.VIGetConfigureValue("LoginDatabaseConnection"))
+
+        Dim optsNext As New MonitorStationOptions
+        Assert.True(optsNext.LayoutServerName)
+        Assert.False(optsNext.UseMaintenaceMode)
+        Assert.False(optsNext.LastStartMaximized)
+        Assert.Equal(CType(1, VITypes.AudioMode), optsNext.CurrentAudioMode)
+        Assert.Equal("s3cret", optsNext.AutoLoginPass)
+        Assert.Equal("SERVER=127.0.0.1; UID=viewer;PWD=pw;Database=Station", optsNext.LoginDatabaseConnection)
+    End Sub
+
+    <Fact>
+    Public Sub MissingOptionsGiveTheDefaults()
+        Dim opts As New MonitorStationOptions
+        Assert.True(opts.LastStartMaximized)
+        Assert.True(opts.UseMaintenaceMode)
+        Assert.True(opts.ExitConfirm)
+        Assert.False(opts.LayoutServerName)
+        Assert.Equal(CType(2, VITypes.AudioMode), opts.CurrentAudioMode)
+        Assert.Equal(MonitorStationOptions.LoginMode.AdministratorMode, opts.LoginModeType)
+    End Sub
+
+    <Fact>
+    Public Sub AnUnknownLoginModeFallsBackToAdministratorMode()
+        VIConfig.VISetConfigureValue("UserLoginMode", CStr(CInt(MonitorStationOptions.LoginMode.ActiveDirectoryLoginServerMode) + 1))
+        Assert.Equal(MonitorStationOptions.LoginMode.AdministratorMode, New MonitorStationOptions().LoginModeType)
+
+        VIConfig.VISetConfigureValue("UserLoginMode", CStr(CInt(MonitorStationOptions.LoginMode.DatabaseMode)))
+        Assert.Equal(MonitorStationOptions.LoginMode.DatabaseMode, New MonitorStationOptions().LoginModeType)
+    End Sub
+End Class
