@@ -4,7 +4,7 @@ Imports Elvivex.UI
 Namespace UI
 
 ''' <summary>The list of saved servers: LocalServerItem.SaveLocalServerItems and GetLocalServerItems.</summary>
-<Collection("Configuration")>
+<Collection("VIConfig")>
 Public Class LocalServerItemTests
     Implements IDisposable
 
@@ -14,8 +14,11 @@ Public Class LocalServerItemTests
         VIConfig.SetConfigMode(VIConfig.ConfigSource.XmlFileMode, m_strConfig, "Settings")
     End Sub
 
+    Private ReadOnly m_strKey As String = "Software\ElvivexTests\" & Guid.NewGuid().ToString("N")
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If IO.File.Exists(m_strConfig) Then IO.File.Delete(m_strConfig)
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(m_strKey, False)
     End Sub
 
     Private Shared Function NewItem(ByVal lID As Long, ByVal strIP As String, ByVal strName As String, ByVal strPass As String) As LocalServerItem
@@ -29,8 +32,11 @@ Public Class LocalServerItemTests
         Return lsi
     End Function
 
-    <Fact>
-    Public Sub SavedServersComeBackWithTheirAddressNameAndLogin()
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub SavedServersComeBackWithTheirAddressNameAndLogin(ByVal bRegistry As Boolean)
+        If bRegistry Then VIConfig.SetConfigMode(VIConfig.ConfigSource.Registry, m_strKey, Nothing)
         Dim ary As New ArrayList From {NewItem(1, "127.0.0.1", "Lobby", "secret"), NewItem(3, "localhost", "Dock", "p;w")}
         LocalServerItem.SaveLocalServerItems(ary)
 
