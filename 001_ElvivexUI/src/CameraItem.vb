@@ -89,6 +89,8 @@ Public Class CameraItem
         If aryFolders IsNot Nothing Then
             For Each strSub As String In aryFolders
                 Dim tnFolder As New TreeNode(IO.Path.GetFileName(strSub.TrimEnd("\"c, "/"c)))
+                ' The folder's server path; the tree handlers read every node's Tag.
+                tnFolder.Tag = strSub
                 Dim strPath As String = strSub
                 Dim aryFiles() As String = CommandChannelCommands.GetDirectoryInfo(strPath, iCameraID, m_lsi, False)
                 If aryFiles IsNot Nothing Then

@@ -106,7 +106,7 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
     Const MinWidth As Integer = 320
     Const MinHeight As Integer = 240
     '(number of multiply of QCIF, add additional 2 freedom size combination)
-    Private m_WebPlayerDimension As Integer(,)
+    Private m_WebPlayerDimension As Integer(,) = {{MinWidth, MinHeight}, {2 * MinWidth, 2 * MinHeight}, {3 * MinWidth, 3 * MinHeight}, {4 * MinWidth, 4 * MinHeight}, {MaxWidth, MaxHeight}}
     Private m_CurrentDimension As Integer
 
     Private m_offsetX As Integer
@@ -144,7 +144,7 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
 
 #Region "Streaming Media"
     Private m_bStreaming As Boolean
-    Private m_StreamingTrace As Elvivex.LIB.MediaStreamingTrace
+    Private m_StreamingTrace As New Elvivex.LIB.MediaStreamingTrace
     Private m_StreamingDisplayThread As System.Threading.Thread
 
     Private m_MaxStreamingSeconds As Integer
@@ -271,7 +271,7 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
     Private m_bIsSingleStepStatus As Boolean
     Private m_ClipTrackBarValue As Integer
     Private m_PrevClipArrowUpdateTime As Date
-    Private m_Screen As System.Windows.Forms.Screen
+    Private m_Screen As System.Windows.Forms.Screen = System.Windows.Forms.Screen.PrimaryScreen
     Private m_ScreenCornerMargin As Integer
     Private m_ParentWindowX As Integer
     Private m_ParentWindowY As Integer

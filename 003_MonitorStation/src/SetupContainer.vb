@@ -208,10 +208,12 @@ Public Class SetupContainer
     End Sub
 
     ''' <summary>
-    ''' Saves every changed tab of the shown item.
+    ''' Saves every changed tab of the shown item. A tab never opened holds no edit: its form has not
+    ''' loaded (a form's Load reads its values and clears the flag that filling the fields set).
     ''' </summary>
     Private Sub SaveTabs()
         For Each tp As TabPage In tabSetup.TabPages
+            If tp.Controls.Count > 0 AndAlso Not tp.Controls(0).Created Then Continue For
             If TypeOf tp.Tag Is TabSetupInterface Then
                 Dim dTab As TabSetupInterface = CType(tp.Tag, TabSetupInterface)
                 If dTab.IsTabChanged Then dTab.SaveCameraInfo()

@@ -1,8 +1,8 @@
 ' What the recording server stand-in knows: read from its data file and changed by the Set, Update
 ' and Delete commands while it runs (nothing is written back). Each element of the data file names
 ' an Elvivex.LIB class and its attributes set that class's members; a child element sets the member
-' of its name or, failing that, is handed to the parent's Add<name> (so a Camera inside the Server
-' goes to Server.AddCamera). <User>, <Config>, <RecordedFile> and <Table> (rows of a log or report
+' of its name (a list member takes the child's own elements) or, failing that, is handed to the
+' parent's Add<name> (so a Camera inside the Server goes to Server.AddCamera). <User>, <Config>, <RecordedFile> and <Table> (rows of a log or report
 ' that the client reads as a DataSet) are the stand-in's own.
 Imports System.Globalization
 Imports System.Reflection
@@ -88,13 +88,33 @@ Public Class ServerData
                     Case "AccessControlOptions"
                         data.m_AccessControl = CType(data.Build(el), AccessControlOptions)
                     Case Else
-                        data.m_Kinds(el.Name.LocalName).Items.Add(data.Build(el))
+                        Dim item As Object = data.Build(el)
+                        If TypeOf item Is FaciltyMap AndAlso CType(item, FaciltyMap).MapImage Is Nothing Then CType(item, FaciltyMap).MapImage = VideoPicture.MapPicture(CType(item, FaciltyMap).Name)
+                        data.m_Kinds(el.Name.LocalName).Items.Add(item)
                 End Select
             Catch ex As InvalidDataException
                 Console.WriteLine("Skipped <" & el.Name.LocalName & ">: " & ex.Message)
             End Try
         Next
+        If data.m_UserSetup Is Nothing Then data.m_UserSetup = data.UsersSetup()
         Return data
+    End Function
+
+    ''' <summary>
+    ''' The users' setup made from the User elements: each user, an administrator when one of its
+    ''' groups is Administrators, and each group named.
+    ''' </summary>
+    Private Function UsersSetup() As UserSetup
+        Dim us As New UserSetup
+        For Each u As User In m_Users
+            Dim groups As String() = u.Groups.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
+            us.Users.Add(New Setup_User With {.UserID = us.Users.Count + 1, .UserName = u.Name, .Password = u.Password,
+                                              .IsAdministrator = Array.Exists(groups, Function(g) g.Trim().Equals("Administrators", StringComparison.OrdinalIgnoreCase))})
+            For Each g As String In groups
+                If Not us.Groups.Exists(Function(x) x.GroupName = g.Trim()) Then us.Groups.Add(New Setup_Group With {.GroupID = us.Groups.Count + 1, .GroupName = g.Trim()})
+            Next
+        Next
+        Return us
     End Function
 
     Private Shared Function LoadTable(ByVal el As XElement) As DataTable
@@ -123,10 +143,15 @@ Public Class ServerData
             SetMember(o, a.Name.LocalName, a.Value)
         Next
         For Each child As XElement In el.Elements()
-            Dim value As Object = Build(child)
-            If FindMember(o.GetType(), child.Name.LocalName) IsNot Nothing Then
-                SetMember(o, child.Name.LocalName, value)
+            Dim m As MemberInfo = FindMember(o.GetType(), child.Name.LocalName)
+            If m IsNot Nothing AndAlso GetType(IList).IsAssignableFrom(MemberType(m)) Then
+                For Each item As XElement In child.Elements()
+                    CType(GetMember(o, m.Name), IList).Add(Build(item))
+                Next
+            ElseIf m IsNot Nothing Then
+                SetMember(o, child.Name.LocalName, Build(child))
             Else
+                Dim value As Object = Build(child)
                 CallByName(o, "Add" & child.Name.LocalName, CallType.Method, value)
             End If
         Next
@@ -518,13 +543,15 @@ Public Class ServerData
     End Function
 
     ''' <summary>
-    ''' The Server for a user who logged in. Where one login per user is the rule, a user already
-    ''' logged in from another client (another UID) gets 100.
+    ''' The Server, with the users' setup for this user, for a user who logged in. Where one login
+    ''' per user is the rule, a user already logged in from another client (another UID) gets 100.
     ''' </summary>
     Private Function Login(ByVal req As ClientRequestHeader) As Object
         Dim u As User = m_Users.Find(Function(x) String.Equals(x.Name, req.UserName, StringComparison.OrdinalIgnoreCase))
         If m_Server.OneLoginPerUser AndAlso u.UID <> 0 AndAlso u.UID <> req.UID AndAlso CStr(req.Payload) <> "NOLOGIN" Then Return 100
         u.UID = req.UID
+        m_UserSetup.CurrentUserName = u.Name
+        m_Server.AllUserData = m_UserSetup
         Return m_Server
     End Function
 

@@ -3,7 +3,8 @@
 ' in the stream format that the client's DataStreamingUnit reads: "VA", a DataFrameHeader
 ' (Elvivex.LIB), the JPEG and two closing bytes, TotalLength counting all of them. A recorded file
 ' is a span of time of one camera; its frames are the pictures of those times, read in the blocks
-' that the client's SyncPlayerClipCameraControl parses.
+' that the client's SyncPlayerClipCameraControl parses. A facility map without a picture gets a
+' plain generated floor.
 Imports System.Globalization
 Imports System.Drawing.Imaging
 Imports System.Net.Sockets
@@ -62,6 +63,24 @@ Public Module VideoPicture
             bmp.Save(ms, ImageFormat.Jpeg)
             Return ms.ToArray()
         End Using
+    End Function
+
+    ''' <summary>
+    ''' A facility map's picture: the map's name on a plain floor with a grid of rooms.
+    ''' </summary>
+    Public Function MapPicture(ByVal strName As String) As Image
+        Dim bmp As New Bitmap(640, 480)
+        Using g As Graphics = Graphics.FromImage(bmp), f As New Font(FontFamily.GenericSansSerif, 14)
+            g.Clear(Color.Beige)
+            For x As Integer = 0 To bmp.Width Step 160
+                g.DrawLine(Pens.Gray, x, 0, x, bmp.Height)
+            Next
+            For y As Integer = 0 To bmp.Height Step 160
+                g.DrawLine(Pens.Gray, 0, y, bmp.Width, y)
+            Next
+            g.DrawString(strName, f, Brushes.Black, 8, 8)
+        End Using
+        Return bmp
     End Function
 
     ''' <summary>

@@ -68,4 +68,30 @@ Public Class RecordingServerTests
         Assert.Equal("2,3", saved.Cameras)
     End Sub
 
+    ''' <summary>
+    ''' The setup tabs open for a server with security on only when the user data the login brings
+    ''' names the user an administrator.
+    ''' </summary>
+    <Fact>
+    Public Sub LoginBringsTheUserDataThatTellsAnAdministrator()
+        Dim svr As Server = CommandChannelCommands.GetServerClass(ServerItem("admin", "admin"))
+        Assert.True(svr.SecurityEnabled)
+        Assert.True(svr.AllUserData.ClientSide_IsAdministrator("admin", "admin"))
+        Assert.False(svr.AllUserData.ClientSide_IsAdministrator("operator", "operator"))
+    End Sub
+
+    ''' <summary>
+    ''' The main window's layout parser finds every camera of the server's layouts.
+    ''' </summary>
+    <Fact>
+    Public Sub ServerLayoutsGiveTheirCamerasToTheLayoutParser()
+        Dim lsi As LocalServerItem = ServerItem("admin", "admin")
+        lsi.Server = CommandChannelCommands.GetServerClass(lsi)
+        Dim row As DataRow = CommandChannelCommands.GetServerLayouts(lsi).Tables(0).Select("Name = 'All Cameras'")(0)
+        Dim parse As Reflection.MethodInfo = GetType(MonitorStation.MainLayoutControl).GetMethod("GetCamerasFromMultiClassString", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim standard As Object = [Enum].ToObject(parse.GetParameters()(1).ParameterType, 0)
+        Dim cams As ArrayList = CType(parse.Invoke(Nothing, New Object() {CStr(row("Cameras")), standard, 0, New ArrayList From {lsi}, 36}), ArrayList)
+        Assert.Equal(New String() {"Front Door", "Parking Lot", "Lobby Dome"}, cams.Cast(Of CamLayout)().Select(Function(cl) cl.c.CameraName).ToArray())
+    End Sub
+
 End Class
