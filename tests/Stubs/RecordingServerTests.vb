@@ -94,4 +94,14 @@ Public Class RecordingServerTests
         Assert.Equal(New String() {"Front Door", "Parking Lot", "Lobby Dome"}, cams.Cast(Of CamLayout)().Select(Function(cl) cl.c.CameraName).ToArray())
     End Sub
 
+    ''' <summary>
+    ''' A facility map window sizes itself to the map's picture, so every map comes with one.
+    ''' </summary>
+    <Fact>
+    Public Sub FacilityMapsComeWithTheirPicture()
+        Dim maps As ArrayList = CommandChannelCommands.GetAllFacilityMaps(ServerItem("admin", "admin"))
+        Assert.NotEmpty(maps)
+        Assert.All(maps.Cast(Of FaciltyMap)(), Sub(fm) Assert.True(fm.MapImage.Width > 0))
+    End Sub
+
 End Class
