@@ -108,13 +108,16 @@ Public MustInherit Class VIDisplay
         End If
     End Sub
 
+    ''' <summary>
+    ''' Graphics of the window's control; Nothing once the control or its form is closing, as the
+    ''' stream threads go on drawing for a moment after a window closes.
+    ''' </summary>
     Protected Shared Function GraphicsOf(ByVal hwnd As IntPtr) As Graphics
         Dim ctl As Control = Control.FromHandle(hwnd)
-        If ctl IsNot Nothing Then
-            If ctl.IsDisposed Then Return Nothing
-            Return ctl.CreateGraphics()
-        End If
-        Return Graphics.FromHwnd(hwnd)
+        If ctl Is Nothing OrElse ctl.IsDisposed OrElse ctl.Disposing OrElse Not ctl.IsHandleCreated Then Return Nothing
+        Dim frm As Form = ctl.FindForm()
+        If frm IsNot Nothing AndAlso (frm.IsDisposed OrElse frm.Disposing OrElse Not frm.Visible) Then Return Nothing
+        Return ctl.CreateGraphics()
     End Function
 
     ''' <summary>The picture as a Bitmap: JPEG bytes are decoded, RGB24 is copied.</summary>
