@@ -445,6 +445,10 @@ Public Class EventChannel
                         End If
                     End If
                 Next
+            Case Else
+                ' The main window's timer services the other events (alarm windows, live alarms,
+                ' layout switches, messages ...).
+                m_aryActionsToService.Add(sei)
         End Select
     End Sub
 
