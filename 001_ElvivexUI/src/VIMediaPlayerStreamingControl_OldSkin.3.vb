@@ -436,6 +436,11 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
                 If (m_VIDisplay Is Nothing) Then
                     m_VIDisplay = GetVIDisplay(m_StreamingTrace.StreamingWidth, m_StreamingTrace.StreamingHeight)
                 End If
+                If Not m_bInitGrahpics Then
+                    ' The pictures are drawn into the playback label's window.
+                    m_H = lblPlayback.Handle
+                    m_bInitGrahpics = True
+                End If
 
                 If m_StreamingTrace.HasAudio AndAlso m_bHasValidSoundCard Then
 
