@@ -20,6 +20,8 @@ Public Class MonitorStationStartupTests
         If m_server IsNot Nothing AndAlso Not m_server.HasExited Then m_server.Kill()
         VIConfig.VISetRegistryValue(REG_KEY, "UseXML", If(m_strOldXml, String.Empty))
         File.Delete(m_strXml)
+        ' Closing the main window drops the process-wide stream manager; later tests need one.
+        Elvivex.UI.DataStreamingManager.LocalDataStreamManager = New Elvivex.UI.DataStreamingManager
     End Sub
 
     Private Shared Function FreePort() As Integer
