@@ -78,6 +78,14 @@ Public Class ServerBrowser
     End Sub
 
     ''' <summary>Selects the node of the file now played, when the tree holds it.</summary>
+    ''' <summary>
+    ''' A camera opened with a double click shows its recording folders and files, read once.
+    ''' </summary>
+    Private Sub tvNetwork_NodeMouseDoubleClick(ByVal sender As Object, ByVal e As TreeNodeMouseClickEventArgs) Handles tvNetwork.NodeMouseDoubleClick
+        Dim ci As CameraItem = TryCast(e.Node, CameraItem)
+        If ci IsNot Nothing AndAlso ci.Nodes.Count = 0 Then ci.LoadDirectoryInfo(True)
+    End Sub
+
     Public Sub FileNameChanged(ByVal strFileName As String)
         Dim tn As TreeNode = FindFileNode(tvNetwork.Nodes, strFileName)
         If tn IsNot Nothing Then tvNetwork.SelectedNode = tn

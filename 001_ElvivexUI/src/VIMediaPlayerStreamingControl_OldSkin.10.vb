@@ -38,7 +38,8 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
     ''' <summary>
     ''' Reads the reply to QueryFileMediaInfoEx: width, height, frame rate x 1000, frame count,
     ''' file format and GOP size (its top byte a lens type), then for a panoramic lens its extra
-    ''' words, then an audio flag with the wave format. False when the reply is too short.
+    ''' words, then an audio flag with the wave format and the time index. False when the reply is
+    ''' too short.
     ''' </summary>
     Private Function Get43UpServerFileStreamingInfo(ByVal aRetBuf As Byte(), ByVal fileName As String, ByRef st As MediaStreamingTrace) As Boolean
         Dim nIndex As Integer
@@ -71,9 +72,27 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
             st.TotalAudioSamples = BitConverter.ToInt32(aRetBuf, nIndex + 18)
             st.TotalDurationInMs = BitConverter.ToInt32(aRetBuf, nIndex + 22)
             st.HasAudio = True
+            m_TotalAudioSamples = st.TotalAudioSamples
+            m_TotalDurationMs = st.TotalDurationInMs
+            m_MSBManager.UpdateMediaFileParams(m_TotalNumFrames, m_TotalAudioSamples)
+            nIndex += 26
+        Else
+            nIndex += 2
         End If
+        ReadFileIndex(aRetBuf, nIndex)
         Return True
     End Function
+
+    ''' <summary>
+    ''' The file's time index after the header: the start time's ticks (Int64), then each later
+    ''' frame's offset from it in milliseconds (Int32), so frame k's offset is at byte (k + 1) * 4.
+    ''' </summary>
+    Private Sub ReadFileIndex(ByVal aRetBuf As Byte(), ByVal nIndex As Integer)
+        If aRetBuf.Length < nIndex + 8 Then Exit Sub
+        m_CurFileStartTime = New DateTime(BitConverter.ToInt64(aRetBuf, nIndex))
+        ReDim m_CurFileTimeOffsets(aRetBuf.Length - nIndex - 1)
+        Array.Copy(aRetBuf, nIndex, m_CurFileTimeOffsets, 0, m_CurFileTimeOffsets.Length)
+    End Sub
 
     ''' <summary>Reads the reply to QueryFileMediaInfo: the first five words of the extended reply.</summary>
     Private Function GetOldServerFileStreamingInfo(ByVal aRetBuf As Byte(), ByVal fileName As String, ByRef st As MediaStreamingTrace) As Boolean
@@ -81,14 +100,33 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
         Return ReadFileHeader(aRetBuf, st, nIndex)
     End Function
 
-    Private Shared Function ReadFileHeader(ByVal aRetBuf As Byte(), ByVal st As MediaStreamingTrace, ByRef nIndex As Integer) As Boolean
+    ''' <summary>
+    ''' Also takes the file's size, rate and frame count for the player, sets the track bar to the
+    ''' file's frames and starts an empty buffer for them.
+    ''' </summary>
+    Private Function ReadFileHeader(ByVal aRetBuf As Byte(), ByVal st As MediaStreamingTrace, ByRef nIndex As Integer) As Boolean
         If aRetBuf Is Nothing OrElse aRetBuf.Length < 20 Then Return False
         st.StreamingWidth = BitConverter.ToInt32(aRetBuf, 0)
         st.StreamingHeight = BitConverter.ToInt32(aRetBuf, 4)
         st.StreamingFrameRate = Math.Max(0.1, Math.Min(60, BitConverter.ToInt32(aRetBuf, 8) / 1000))
         st.StreamingTotalFrameNumber = BitConverter.ToInt32(aRetBuf, 12)
-        st.VideoFourCC = MediaShare.FileFormat2Fourcc(CType(BitConverter.ToInt32(aRetBuf, 16), VITypes.FileFormat))
+        st.StreamingVideoFormat = CType(BitConverter.ToInt32(aRetBuf, 16), VITypes.FileFormat)
+        st.VideoFourCC = MediaShare.FileFormat2Fourcc(st.StreamingVideoFormat)
         nIndex = 20
+        m_FrameWidth = st.StreamingWidth
+        m_FrameHeight = st.StreamingHeight
+        m_FrameRate = st.StreamingFrameRate
+        m_TotalNumFrames = st.StreamingTotalFrameNumber
+        m_CurFileTimeOffsets = Nothing
+        m_MSBManager = New MediaFileStreamingBufferManager
+        m_MSBManager.UpdateMediaFileParams(m_TotalNumFrames, 0)
+        SyncLock MediaTrackBar
+            MediaTrackBar.Minimum = 0
+            MediaTrackBar.Maximum = Math.Max(0, m_TotalNumFrames - 1)
+            MediaTrackBar.StartPos = 0
+            MediaTrackBar.StopPos = Math.Max(0, m_TotalNumFrames - 1)
+            MediaTrackBar.Value = 0
+        End SyncLock
         Return True
     End Function
 #End Region

@@ -413,6 +413,12 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
             m_MediaStreamingThread.Start()
         End If
 
+        If Not m_bInitGrahpics Then
+            ' The pictures are drawn into the playback label's window.
+            m_H = lblPlayback.Handle
+            m_bInitGrahpics = True
+        End If
+
         ' At normal speed with audio, the synced player draws the frames; in every other case a
         ' display thread does.
         If m_StreamingTrace.HasAudio AndAlso speed = 0 Then
@@ -435,11 +441,6 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
                 End If
                 If (m_VIDisplay Is Nothing) Then
                     m_VIDisplay = GetVIDisplay(m_StreamingTrace.StreamingWidth, m_StreamingTrace.StreamingHeight)
-                End If
-                If Not m_bInitGrahpics Then
-                    ' The pictures are drawn into the playback label's window.
-                    m_H = lblPlayback.Handle
-                    m_bInitGrahpics = True
                 End If
 
                 If m_StreamingTrace.HasAudio AndAlso m_bHasValidSoundCard Then

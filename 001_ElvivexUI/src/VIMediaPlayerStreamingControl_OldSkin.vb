@@ -258,7 +258,7 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
 
 #Region "Notify Play state changed event"
 
-    Private m_dLock As Object
+    Private m_dLock As New Object
     Private m_rTime As Date
 
 #End Region

@@ -484,6 +484,8 @@ Public Class ServerData
                 Case CommandCodes.ServerStartStopHistory_Get
                     Return TableReply("StartStopHistory")
                 Case CommandCodes.ActivityReport_GetInformation, CommandCodes.VideoInfo_GetInformation
+                    Dim dtAt As DateTime
+                    If DateTime.TryParseExact(cmd.StrParameter2, "M/d/yyyy H:mm:ss", CultureInfo.InvariantCulture, DateTimeStyles.None, dtAt) Then Return VideoAt(cmd.IntParameter1, dtAt)
                     Return TableReply("VideoInfo")
 
                 Case CommandCodes.GeneralVIConfigValue_Get
@@ -530,7 +532,10 @@ Public Class ServerData
                     Return VideoPicture.FileInfo(Me, cmd.StrParameter1)
                 Case CommandCodes.FM_GETVFILESTREAMINGBLOCK, CommandCodes.MediaFileStreaming, CommandCodes.MediaFileStreamingEx
                     Return VideoPicture.FileBlock(Me, cmd.StrParameter1, cmd.IntParameter1, cmd.IntParameter2)
+                Case CommandCodes.Video_GetTimeStamp
+                    Return RecordedMinutes(cmd.IntParameter1, cmd.StrParameter1)
                 Case CommandCodes.LogFile_GetListofFilesAndFolders
+                    If cmd.IntParameter1 = 0 Then Return RecordedFilesOfDay(cmd.IntParameter2, cmd.StrParameter1)
                     Return RecordedDays(cmd.IntParameter2)
                 Case CommandCodes.FileSystem_GetFileStorageSize
                     If cmd.IntParameter1 = 1 Then Return 0L
@@ -586,6 +591,56 @@ Public Class ServerData
             If f.CameraID = iCameraID Then days.Add(f.Start.ToString("yyyy-MM-dd", CultureInfo.InvariantCulture))
         Next
         Return days.ToArray()
+    End Function
+
+    ''' <summary>
+    ''' The names of the camera's recorded files of one day folder (its last part yyyy-MM-dd),
+    ''' oldest first.
+    ''' </summary>
+    Private Function RecordedFilesOfDay(ByVal iCameraID As Integer, ByVal strFolder As String) As String()
+        Dim strDay As String = If(strFolder, String.Empty).Replace("/"c, "\"c).TrimEnd("\"c).Split("\"c).Last()
+        Dim files As List(Of VideoPicture.RecordedFile) = RecordedFiles.FindAll(Function(f) f.CameraID = iCameraID AndAlso f.Start.ToString("yyyy-MM-dd", CultureInfo.InvariantCulture) = strDay)
+        files.Sort(Function(a, b) a.Start.CompareTo(b.Start))
+        Return files.ConvertAll(Function(f) f.Name).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' The minutes of the day (yyyy-MM-dd) in which the camera recorded, one bit a minute from
+    ''' midnight (bit m Mod 8 of byte m \ 8), as the raw 192 bytes.
+    ''' </summary>
+    Private Function RecordedMinutes(ByVal iCameraID As Integer, ByVal strDay As String) As RawReply
+        Dim bits(191) As Byte
+        Dim dtDay As DateTime
+        If DateTime.TryParseExact(strDay, "yyyy-MM-dd", CultureInfo.InvariantCulture, DateTimeStyles.None, dtDay) Then
+            For Each f As VideoPicture.RecordedFile In RecordedFiles
+                If f.CameraID <> iCameraID Then Continue For
+                Dim dtFrom As DateTime = If(f.Start < dtDay, dtDay, f.Start)
+                Dim dtTo As DateTime = f.Start.AddSeconds(f.Seconds)
+                Dim dtEnd As DateTime = dtDay.AddDays(1)
+                If dtTo > dtEnd Then dtTo = dtEnd
+                For m As Integer = CInt(Math.Floor((dtFrom - dtDay).TotalMinutes)) To CInt(Math.Ceiling((dtTo - dtDay).TotalMinutes)) - 1
+                    bits(m \ 8) = bits(m \ 8) Or CByte(1 << (m Mod 8))
+                Next
+            Next
+        End If
+        Return New RawReply(bits)
+    End Function
+
+    ''' <summary>
+    ''' The recorded file of the camera that holds the time dtAt, from the frame at that time to
+    ''' its last: FileName, CameraID, StartFrame, EndFrame (no row when none holds it).
+    ''' </summary>
+    Private Function VideoAt(ByVal iCameraID As Integer, ByVal dtAt As DateTime) As DataSet
+        Dim dt As New DataTable("VideoInfo")
+        dt.Columns.Add("FileName", GetType(String))
+        dt.Columns.Add("CameraID", GetType(Integer))
+        dt.Columns.Add("StartFrame", GetType(Integer))
+        dt.Columns.Add("EndFrame", GetType(Integer))
+        Dim f As VideoPicture.RecordedFile = RecordedFiles.Find(Function(x) x.CameraID = iCameraID AndAlso x.Start <= dtAt AndAlso dtAt < x.Start.AddSeconds(x.Seconds))
+        If f IsNot Nothing Then dt.Rows.Add(f.Name, iCameraID, CInt((dtAt - f.Start).TotalSeconds) * VideoPicture.FramesPerSecond, f.Frames - 1)
+        Dim ds As New DataSet
+        ds.Tables.Add(dt)
+        Return ds
     End Function
 
     ''' <summary>

@@ -98,6 +98,24 @@ Public Class RecordingServerTests
     ''' A facility map window sizes itself to the map's picture, so every map comes with one.
     ''' </summary>
     <Fact>
+    Public Sub RecordedFilePlaysInTheStreamingPlayer()
+        Dim lsi As LocalServerItem = ServerItem("admin", "admin")
+        lsi.Server = CommandChannelCommands.GetServerClass(lsi)
+        Dim file As New VITypes.MediaFileFolder With {.FullPath = "1\2026-01-05\080000.avi"}
+        Using player As New VIMediaPlayerStreamingControl_OldSkin(lsi, file, 1, False, False)
+            Dim bar As Object = player.Controls.Find("MediaTrackBar", True)(0)
+            Assert.Equal(600 * 5 - 1, CLng(bar.Maximum))
+            ' The shown frame moves the bar on as the pictures play.
+            Dim dtUntil As DateTime = DateTime.Now.AddSeconds(10)
+            While CLng(bar.Value) = 0 AndAlso DateTime.Now < dtUntil
+                Threading.Thread.Sleep(100)
+            End While
+            Assert.True(CLng(bar.Value) > 0)
+            player.CloseMediaPlayer()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FacilityMapsComeWithTheirPicture()
         Dim maps As ArrayList = CommandChannelCommands.GetAllFacilityMaps(ServerItem("admin", "admin"))
         Assert.NotEmpty(maps)

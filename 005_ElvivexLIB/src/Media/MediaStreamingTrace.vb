@@ -42,14 +42,15 @@ Public Class MediaStreamingTrace
 
     ''' <summary>
     ''' True when the next frame is due. Its distance from the shown one comes from the file's
-    ''' time offsets (an Int32 of milliseconds per frame) where they cover it, else from the frame
-    ''' rate; play speed s shows 2^s times as fast.
+    ''' time offsets where they cover it (the start's ticks, then an Int32 of milliseconds per
+    ''' later frame: frame k's at byte (k + 1) * 4), else from the frame rate; play speed s shows
+    ''' 2^s times as fast.
     ''' </summary>
     Public Function OKtoDisplay(Optional ByVal timeOffsets() As Byte = Nothing, Optional ByVal playSpeed As Integer = 0) As Boolean
         Dim interval As Double = FrameInterval
         Dim i As Integer = CurrentDisplayIndex
-        If timeOffsets IsNot Nothing AndAlso i >= 0 AndAlso (i + 2) * 4 <= timeOffsets.Length Then
-            Dim d As Integer = BitConverter.ToInt32(timeOffsets, (i + 1) * 4) - BitConverter.ToInt32(timeOffsets, i * 4)
+        If timeOffsets IsNot Nothing AndAlso i >= 0 AndAlso (i + 3) * 4 <= timeOffsets.Length Then
+            Dim d As Integer = BitConverter.ToInt32(timeOffsets, (i + 2) * 4) - If(i = 0, 0, BitConverter.ToInt32(timeOffsets, (i + 1) * 4))
             If d > 0 Then interval = d
         End If
         interval /= Math.Pow(2, playSpeed)
