@@ -249,27 +249,27 @@ Partial Public Class iPlayerLocalControl
 
 #Region "File buttons"
     Private Sub picNextFile_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles picNextFile.MouseDown
-        picNextFile.Image = ImageManagement.GetImage(220)
+        picNextFile.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.NextFile_Down)
     End Sub
 
     Private Sub picNextFile_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles picNextFile.MouseEnter
-        picNextFile.Image = ImageManagement.GetImage(219)
+        picNextFile.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.NextFile_Over)
     End Sub
 
     Private Sub picNextFile_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles picNextFile.MouseLeave
-        picNextFile.Image = ImageManagement.GetImage(218)
+        picNextFile.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.NextFile)
     End Sub
 
     Private Sub picPreviousFile_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles picPreviousFile.MouseDown
-        picPreviousFile.Image = ImageManagement.GetImage(245)
+        picPreviousFile.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.PrevFile_Down)
     End Sub
 
     Private Sub picPreviousFile_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles picPreviousFile.MouseEnter
-        picPreviousFile.Image = ImageManagement.GetImage(244)
+        picPreviousFile.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.PrevFile_Over)
     End Sub
 
     Private Sub picPreviousFile_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles picPreviousFile.MouseLeave
-        picPreviousFile.Image = ImageManagement.GetImage(243)
+        picPreviousFile.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.PrevFile)
     End Sub
 #End Region
 
