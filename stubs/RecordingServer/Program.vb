@@ -4,7 +4,9 @@
 ' VI.SetRequestHeaderObj / VISerialization) and answers them from RecordingServer.xml beside it;
 ' what Set, Update and Delete commands change is kept while it runs (see ServerData). It keeps the
 ' event channel open and sends every event typed on its console; it streams generated JPEG
-' pictures as the cameras' live video. Registration, activation and licence requests are refused.
+' pictures as the cameras' live video and their recorded frames to the synchronized player. A
+' console line that is no event is reported and skipped. Registration, activation and licence
+' requests are refused.
 '
 '   RecordingServer.exe [port] [data file]        the port is 4011 unless given
 '
@@ -31,12 +33,16 @@ Public Module Program
         Dim strLine As String = Console.ReadLine()
         While strLine IsNot Nothing
             If strLine.Trim().Length > 0 Then
-                Dim sei As ServerEventItem = m_Data.EventFromLine(strLine)
-                If sei Is Nothing Then
-                    Console.WriteLine("Unknown event type: " & strLine)
-                Else
-                    Console.WriteLine("Sent to " & SendEvent(sei) & " event channel(s).")
-                End If
+                Try
+                    Dim sei As ServerEventItem = m_Data.EventFromLine(strLine)
+                    If sei Is Nothing Then
+                        Console.WriteLine("Unknown event type: " & strLine)
+                    Else
+                        Console.WriteLine("Sent to " & SendEvent(sei) & " event channel(s).")
+                    End If
+                Catch ex As Exception When TypeOf ex Is FormatException OrElse TypeOf ex Is OverflowException
+                    Console.WriteLine("Bad line, a number field is no number (" & ex.Message & "): " & strLine)
+                End Try
             End If
             strLine = Console.ReadLine()
         End While
@@ -49,6 +55,7 @@ Public Module Program
     ''' </summary>
     Public Sub Start(ByVal iPort As Integer, ByVal strFile As String)
         m_Data = ServerData.Load(strFile)
+        m_Data.SetPort(iPort)
         Dim listener As New TcpListener(IPAddress.Loopback, iPort)
         listener.Start()
         Dim acceptor As New Thread(Sub() AcceptLoop(listener))
@@ -83,7 +90,11 @@ Public Module Program
                     End SyncLock
                     bKeep = True
                 Case VITypes.CommandCodes.RequestStream
-                    If bLogin Then VideoPicture.Stream(sock, m_Data, req.Payload)
+                    If bLogin AndAlso TypeOf req.Payload Is VISPlayer.SPCommandRequest Then
+                        VideoPicture.SyncStream(sock, m_Data, CType(req.Payload, VISPlayer.SPCommandRequest))
+                    ElseIf bLogin Then
+                        VideoPicture.Stream(sock, m_Data, req.Payload)
+                    End If
                 Case Else
                     Dim reply As Object = If(bLogin, m_Data.Answer(req), ServerData.LoginError)
                     If req.CommandCode = VITypes.CommandCodes.SystemEvents_SendEvent AndAlso bLogin Then SendEvent(req.Payload)
@@ -101,10 +112,11 @@ Public Module Program
     End Sub
 
     ''' <summary>
-    ''' Reads one frame (a 4-byte length and the serialized request) and returns its object.
+    ''' Reads one frame (a 4-byte length and the serialized request) and returns its object,
+    ''' waiting iTimeout ms at most for each part (0: as long as it takes).
     ''' </summary>
-    Private Function ReadRequest(ByVal sock As Socket) As Object
-        sock.ReceiveTimeout = 30000
+    Friend Function ReadRequest(ByVal sock As Socket, Optional ByVal iTimeout As Integer = 30000) As Object
+        sock.ReceiveTimeout = iTimeout
         Dim lenBytes As Byte() = ReadBytes(sock, 4)
         If lenBytes Is Nothing Then Return Nothing
         Dim iLen As Integer = BitConverter.ToInt32(lenBytes, 0)

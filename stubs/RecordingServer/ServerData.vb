@@ -2,8 +2,11 @@
 ' and Delete commands while it runs (nothing is written back). Each element of the data file names
 ' an Elvivex.LIB class and its attributes set that class's members; a child element sets the member
 ' of its name (a list member takes the child's own elements) or, failing that, is handed to the
-' parent's Add<name> (so a Camera inside the Server goes to Server.AddCamera). <User>, <Config>, <RecordedFile> and <Table> (rows of a log or report
-' that the client reads as a DataSet) are the stand-in's own.
+' parent's Add<name> (so a Camera inside the Server goes to Server.AddCamera). A ContactInformation
+' goes to its camera (CameraID) or to the server. <User>, <Config>, <RecordedFile> and <Table>
+' (rows of a log or report that the client reads as a DataSet; the VideoLog table holds the access
+' entries and other logged events of the video log, motion comes from the pictures) are the
+' stand-in's own.
 Imports System.Globalization
 Imports System.Reflection
 Imports Elvivex.LIB
@@ -47,6 +50,7 @@ Public Class ServerData
     Private m_Server As Server
     Private m_UserSetup As UserSetup
     Private m_AccessControl As AccessControlOptions
+    Private ReadOnly m_ForcedSince As New Dictionary(Of Integer, DateTime)
 
     Public ReadOnly RecordedFiles As New List(Of VideoPicture.RecordedFile)
 
@@ -87,6 +91,8 @@ Public Class ServerData
                         data.m_UserSetup = CType(data.Build(el), UserSetup)
                     Case "AccessControlOptions"
                         data.m_AccessControl = CType(data.Build(el), AccessControlOptions)
+                    Case "ContactInformation"
+                        data.SetContact(CType(data.Build(el), ContactInformation))
                     Case Else
                         Dim item As Object = data.Build(el)
                         If TypeOf item Is FaciltyMap AndAlso CType(item, FaciltyMap).MapImage Is Nothing Then CType(item, FaciltyMap).MapImage = VideoPicture.MapPicture(CType(item, FaciltyMap).Name)
@@ -145,6 +151,7 @@ Public Class ServerData
         For Each child As XElement In el.Elements()
             Dim m As MemberInfo = FindMember(o.GetType(), child.Name.LocalName)
             If m IsNot Nothing AndAlso GetType(IList).IsAssignableFrom(MemberType(m)) Then
+                If GetMember(o, m.Name) Is Nothing Then SetMember(o, m.Name, Activator.CreateInstance(MemberType(m)))
                 For Each item As XElement In child.Elements()
                     CType(GetMember(o, m.Name), IList).Add(Build(item))
                 Next
@@ -385,11 +392,16 @@ Public Class ServerData
                     Return m_AccessControl
                 Case CommandCodes.AccessControlOptions_Set
                     m_AccessControl = CType(req.Payload, AccessControlOptions)
-                Case CommandCodes.AccessControl_IsDoorPresent, CommandCodes.AccessControl_IsPhotoPresent
-                    ' No access control system is attached to this server.
+                Case CommandCodes.Lock_SetDoorState
+                    SetDoorState(cmd)
+                Case CommandCodes.AccessControl_IsDoorPresent
+                    Return m_AccessControl IsNot Nothing AndAlso m_AccessControl.Enabled AndAlso m_Kinds("DoorItem").Items.Count > 0
+                Case CommandCodes.AccessControl_IsPhotoPresent
+                    ' The access control system here keeps no photos.
                     Return False
                 Case CommandCodes.AccessControl_TestConnection
-                    Return "No access control system is attached to this server."
+                    If m_AccessControl Is Nothing OrElse Not m_AccessControl.Enabled Then Return "Access control is off on this server."
+                    Return "Access control answers with " & m_Kinds("DoorItem").Items.Count & " door(s)."
 
                 Case CommandCodes.FacilityMaps_GetAll
                     Return ListReply("FaciltyMap")
@@ -456,7 +468,8 @@ Public Class ServerData
                 Case CommandCodes.LPItemGroup_Remove
                     RemoveItem("LicensePlateGroupItem", cmd.IntParameter1)
                 Case CommandCodes.LPNItem_List
-                    Return ListReply("LicensePlateItem", Function(o) CType(o, LicensePlateItem).LicenseGroups = cmd.IntParameter1)
+                    ' Group 0 asks for every plate.
+                    Return ListReply("LicensePlateItem", Function(o) cmd.IntParameter1 = 0 OrElse CType(o, LicensePlateItem).LicenseGroups = cmd.IntParameter1)
                 Case CommandCodes.LPNItem_Add
                     SaveItem("LicensePlateItem", req.Payload)
                 Case CommandCodes.LPNItem_Remove_list
@@ -485,8 +498,8 @@ Public Class ServerData
                     Return TableReply("StartStopHistory")
                 Case CommandCodes.ActivityReport_GetInformation, CommandCodes.VideoInfo_GetInformation
                     Dim dtAt As DateTime
-                    If DateTime.TryParseExact(cmd.StrParameter2, "M/d/yyyy H:mm:ss", CultureInfo.InvariantCulture, DateTimeStyles.None, dtAt) Then Return VideoAt(cmd.IntParameter1, dtAt)
-                    Return TableReply("VideoInfo")
+                    If cmd.IntParameter1 > 0 AndAlso cmd.StrParameter1 = "" AndAlso DateTime.TryParseExact(cmd.StrParameter2, "M/d/yyyy H:mm:ss", CultureInfo.InvariantCulture, DateTimeStyles.None, dtAt) Then Return VideoAt(cmd.IntParameter1, dtAt)
+                    Return VideoLog(cmd)
 
                 Case CommandCodes.GeneralVIConfigValue_Get
                     Dim strValue As String = Nothing
@@ -537,13 +550,31 @@ Public Class ServerData
                 Case CommandCodes.LogFile_GetListofFilesAndFolders
                     If cmd.IntParameter1 = 0 Then Return RecordedFilesOfDay(cmd.IntParameter2, cmd.StrParameter1)
                     Return RecordedDays(cmd.IntParameter2)
+                Case CommandCodes.GetFile_Type1
+                    Return VideoPicture.AviFile(Me, cmd.StrParameter1)
+                Case CommandCodes.FileSystem_RenameFile
+                    Return RenameFile(cmd.StrParameter1, cmd.StrParameter2)
+                Case CommandCodes.VIMedia_FixIndex
+                    FixIndex(CType(req.Payload, FixOptions))
+                Case CommandCodes.VideoInfo_GetCurrentMotionStatusString
+                    Return MotionStatus()
+                Case CommandCodes.PTZ_Command
+                    Return PtzCommand(cmd)
+                Case CommandCodes.ForcedRecordMode_Set
+                    ForceRecord(cmd.IntParameter1, cmd.IntParameter2)
+                Case CommandCodes.VIServer_RestartService
+                    Restart()
+                Case CommandCodes.ContactInformtion_Get
+                    Return Contact(cmd.IntParameter1, cmd.IntParameter2)
+                Case CommandCodes.ContactInformtion_Set
+                    SetContact(CType(req.Payload, ContactInformation))
                 Case CommandCodes.FileSystem_GetFileStorageSize
                     If cmd.IntParameter1 = 1 Then Return 0L
                     Return "0 MB"
             End Select
         End SyncLock
-        ' Commands for the cameras (PTZ, relays, recording modes, tests) have no camera to reach
-        ' here and send nothing back.
+        ' Other commands for the cameras (relays, tests) have no camera to reach here and send
+        ' nothing back.
         Return Nothing
     End Function
 
@@ -561,18 +592,237 @@ Public Class ServerData
     End Function
 
     ''' <summary>
-    ''' The server's health: every camera sends the generated picture.
+    ''' The server's health: every camera sends the generated picture. Of the cameras it may have
+    ''' (Config MaxCameras, else as many as it has) those it has not are free.
     ''' </summary>
     Private Function Status() As HealthMonitorStatus
+        Dim strMax As String = Nothing
+        Dim iMax As Integer = m_Server.Cameras.Count
+        If m_Config.TryGetValue("MaxCameras", strMax) Then iMax = CInt(strMax)
         Dim hms As New HealthMonitorStatus With {.UniqueServerID = m_Server.UniqueServerID, .Version = m_Server.Version,
                                                  .IPAddress = m_Server.IPAddress, .Port = m_Server.CommandPort,
-                                                 .MaxCameras = m_Server.Cameras.Count, .AvialableCameras = m_Server.Cameras.Count}
+                                                 .MaxCameras = iMax, .AvialableCameras = Math.Max(0, iMax - m_Server.Cameras.Count)}
         For Each cam As Camera In m_Server.Cameras
             hms.Cameras.Add(New HealthCamera With {.ID = cam.CameraID, .CameraName = cam.CameraName, .FrameWidth = VideoPicture.PictureWidth,
                                                    .FrameHeight = VideoPicture.PictureHeight, .FrameRate = VideoPicture.FramesPerSecond,
                                                    .IsReceivingVideo = True, .LastRecievedTime = DateTime.Now})
         Next
         Return hms
+    End Function
+
+    ''' <summary>The server answers on this port: its settings say so to the client.</summary>
+    Public Sub SetPort(ByVal iPort As Integer)
+        m_Server.CommandPort = iPort
+        m_Server.DefaultPort = iPort
+    End Sub
+
+    ''' <summary>
+    ''' The contact of a camera (iType 0) or of the server: the one kept, or an empty one for it.
+    ''' </summary>
+    Private Function Contact(ByVal iType As Integer, ByVal iID As Integer) As ContactInformation
+        If iType = ContactType.ContactType_Camera Then
+            Dim cam As Camera = m_Server.Cameras.GetCameraID(iID)
+            If cam Is Nothing Then Return Nothing
+            If cam.ContactInfo Is Nothing Then cam.ContactInfo = New ContactInformation With {.CameraID = iID, .ServerID = m_Server.ServerID}
+            Return cam.ContactInfo
+        End If
+        If m_Server.ContactInfo Is Nothing Then m_Server.ContactInfo = New ContactInformation With {.ServerID = iID}
+        Return m_Server.ContactInfo
+    End Function
+
+    ''' <summary>Keeps the contact with its camera, or with the server when it names no camera.</summary>
+    Private Sub SetContact(ByVal ci As ContactInformation)
+        Dim cam As Camera = If(ci.CameraID > 0, m_Server.Cameras.GetCameraID(ci.CameraID), Nothing)
+        If cam IsNot Nothing Then
+            cam.ContactInfo = ci
+        ElseIf ci.CameraID <= 0 Then
+            m_Server.ContactInfo = ci
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Renames a recorded file (the new name in the same folder). False when there is no such
+    ''' file or another has the new name.
+    ''' </summary>
+    Private Function RenameFile(ByVal strOld As String, ByVal strNew As String) As Boolean
+        Dim f As VideoPicture.RecordedFile = VideoPicture.FindFile(Me, strOld)
+        If f Is Nothing OrElse String.IsNullOrEmpty(strNew) OrElse (VideoPicture.FindFile(Me, strNew) IsNot Nothing AndAlso Not String.Equals(strOld, strNew, StringComparison.OrdinalIgnoreCase)) Then Return False
+        f.Name = strNew
+        Console.WriteLine("Renamed " & strOld & " to " & strNew)
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' The cameras in motion now, as "cameraID,1" pairs joined by commas.
+    ''' </summary>
+    Private Function MotionStatus() As String
+        Dim parts As New List(Of String)
+        If VideoPicture.InMotion(DateTime.Now) Then
+            For Each cam As Camera In m_Server.Cameras
+                If cam.Active Then parts.Add(cam.CameraID & ",1")
+            Next
+        End If
+        Return String.Join(",", parts)
+    End Function
+
+    ''' <summary>
+    ''' PTZ commands: GetPresets, SetPreset (ID -1 adds one with the next free ID, another ID
+    ''' renames that one) and DeletePreset answer with the camera's presets; moves and recalls are
+    ''' printed.
+    ''' </summary>
+    Private Function PtzCommand(ByVal cmd As CommonCMDHeader) As Object
+        Dim cam As Camera = m_Server.Cameras.GetCameraID(cmd.IntParameter1)
+        If cam Is Nothing OrElse cam.IPCType Is Nothing OrElse Not cam.IPCType.IsPTZ Then Return Nothing
+        If cam.CameraServerPresetCollection Is Nothing Then cam.CameraServerPresetCollection = New ArrayList
+        Dim presets As ArrayList = cam.CameraServerPresetCollection
+        Dim iID As Integer
+        Integer.TryParse(cmd.StrParameter2, iID)
+        Select Case cmd.StrParameter1
+            Case "GetPresets"
+            Case "SetPreset"
+                Dim p As IPCPreset = presets.Cast(Of IPCPreset)().FirstOrDefault(Function(x) x.PresetID = iID)
+                If p Is Nothing Then
+                    p = New IPCPreset With {.PresetID = If(iID > 0, iID, 1 + presets.Cast(Of IPCPreset)().Select(Function(x) x.PresetID).DefaultIfEmpty(0).Max())}
+                    presets.Add(p)
+                End If
+                p.PresetName = cmd.StrParameter3
+            Case "DeletePreset"
+                presets.Remove(presets.Cast(Of IPCPreset)().FirstOrDefault(Function(x) x.PresetID = iID))
+            Case Else
+                Console.WriteLine(cam.CameraName & ": PTZ " & cmd.StrParameter1 & " " & cmd.StrParameter2)
+                Return Nothing
+        End Select
+        Return New ArrayList(presets)
+    End Function
+
+    ''' <summary>
+    ''' Forced full-frame recording: from the time it is set until it is cleared the camera records
+    ''' a file of its own.
+    ''' </summary>
+    Private Sub ForceRecord(ByVal iCameraID As Integer, ByVal iMode As Integer)
+        Dim cam As Camera = m_Server.Cameras.GetCameraID(iCameraID)
+        If cam Is Nothing Then Exit Sub
+        If iMode <> ForcedRecordMode.None Then
+            If Not m_ForcedSince.ContainsKey(iCameraID) Then m_ForcedSince(iCameraID) = DateTime.Now
+            Console.WriteLine(cam.CameraName & ": forced recording on")
+        ElseIf m_ForcedSince.ContainsKey(iCameraID) Then
+            Dim dtFrom As DateTime = m_ForcedSince(iCameraID)
+            m_ForcedSince.Remove(iCameraID)
+            Dim iSeconds As Integer = Math.Max(1, CInt((DateTime.Now - dtFrom).TotalSeconds))
+            RecordedFiles.Add(New VideoPicture.RecordedFile(iCameraID, dtFrom.AddTicks(-(dtFrom.Ticks Mod TimeSpan.TicksPerSecond)), iSeconds))
+            Console.WriteLine(cam.CameraName & ": forced recording off, " & iSeconds & " s recorded")
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A restart of the service: forced recordings end, every user is logged out, and the stop
+    ''' and the start go into the history.
+    ''' </summary>
+    Private Sub Restart()
+        For Each id As Integer In m_ForcedSince.Keys.ToList()
+            ForceRecord(id, ForcedRecordMode.None)
+        Next
+        For Each u As User In m_Users
+            u.UID = 0
+        Next
+        Dim strNow As String = DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)
+        For Each strEvent As String In {"Stop", "Start"}
+            LogRow("StartStopHistory", "LogTime", strNow, "EventType", strEvent)
+        Next
+        LogRow("SystemLog", "LogTime", strNow, "Component", "Server", "Description", "Service restarted")
+        Console.WriteLine("Service restarted")
+    End Sub
+
+    ''' <summary>
+    ''' Rebuilds the index of a recorded file of the camera (named in full, or by its last part):
+    ''' its frames are counted again and the result goes into the system log.
+    ''' </summary>
+    Private Sub FixIndex(ByVal fo As FixOptions)
+        Dim f As VideoPicture.RecordedFile = VideoPicture.FindFile(Me, fo.FileName)
+        If f Is Nothing Then f = RecordedFiles.Find(Function(x) x.CameraID = fo.CameraID AndAlso x.Name.EndsWith("\" & fo.FileName.Replace("/"c, "\"c).Split("\"c).Last(), StringComparison.OrdinalIgnoreCase))
+        Dim strResult As String = If(f Is Nothing, "Index not rebuilt, no such file: " & fo.FileName, "Index rebuilt: " & f.Name & ", " & f.Frames & " frames")
+        LogRow("SystemLog", "LogTime", DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture), "Component", "Media", "Description", strResult)
+        Console.WriteLine(strResult)
+    End Sub
+
+    Private Sub LogRow(ByVal strTable As String, ByVal ParamArray nameValues As String())
+        If Not m_Tables.ContainsKey(strTable) Then m_Tables(strTable) = New DataTable(strTable)
+        Dim dt As DataTable = m_Tables(strTable)
+        Dim dr As DataRow = dt.NewRow()
+        For i As Integer = 0 To nameValues.Length - 2 Step 2
+            If Not dt.Columns.Contains(nameValues(i)) Then dt.Columns.Add(nameValues(i), GetType(String))
+            dr(nameValues(i)) = nameValues(i + 1)
+        Next
+        dt.Rows.Add(dr)
+    End Sub
+
+    ''' <summary>
+    ''' Locks or unlocks the doors the request names (its ID, device address or name in
+    ''' StrParameter1, "0" for all): unlock and admit open the lock, the other states close it.
+    ''' </summary>
+    Private Sub SetDoorState(ByVal cmd As CommonCMDHeader)
+        Dim bLocked As Boolean = cmd.IntParameter1 <> AccessControl.DoorState.Unlock AndAlso cmd.IntParameter1 <> AccessControl.DoorState.SetAdmit
+        For Each di As DoorItem In m_Kinds("DoorItem").Items
+            If cmd.StrParameter1 = "0" OrElse cmd.StrParameter1 = CStr(di.DoorID) OrElse cmd.StrParameter1 = di.DeviceAddressID OrElse cmd.StrParameter1 = di.DoorName Then
+                di.DoorLocked = bLocked
+                Console.WriteLine(di.DoorName & If(bLocked, ": locked", ": unlocked"))
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The video log of the cameras asked for (IntParameter1, else the list in StrParameter3, else
+    ''' all) between the times given: motion events (type 1 or MotionEnd) are the spans in which
+    ''' the recorded pictures move; other types are the rows of the VideoLog table of that type.
+    ''' Each row names the recorded file and frames that hold its time.
+    ''' </summary>
+    Private Function VideoLog(ByVal cmd As CommonCMDHeader) As DataSet
+        Dim cams As New List(Of Integer)
+        If cmd.IntParameter1 > 0 Then
+            cams.Add(cmd.IntParameter1)
+        Else
+            For Each s As String In If(cmd.StrParameter3, String.Empty).Split(","c)
+                Dim id As Integer
+                If Integer.TryParse(s.Trim(), id) Then cams.Add(id)
+            Next
+        End If
+        Dim dtFrom, dtTo As DateTime
+        If Not DateTime.TryParse(cmd.StrParameter1, CultureInfo.InvariantCulture, DateTimeStyles.None, dtFrom) Then dtFrom = DateTime.MinValue
+        If Not DateTime.TryParse(cmd.StrParameter2, CultureInfo.InvariantCulture, DateTimeStyles.None, dtTo) Then dtTo = DateTime.MaxValue
+        Dim dt As New DataTable("VideoLog")
+        For Each col As String In {"LogID:I", "LogType:I", "CameraID:I", "StartTime:D", "FileName", "StartFrame:I", "EndFrame:I", "HighestMotionPercent:F", "UID_STR", "ZoneIDs"}
+            Dim p As String() = col.Split(":"c)
+            dt.Columns.Add(p(0), If(p.Length = 1, GetType(String), If(p(1) = "I", GetType(Integer), If(p(1) = "D", GetType(DateTime), GetType(Double)))))
+        Next
+        Dim wanted As Func(Of Integer, DateTime, Boolean) = Function(iCam, dtAt) (cams.Count = 0 OrElse cams.Contains(iCam)) AndAlso dtAt >= dtFrom AndAlso dtAt <= dtTo
+        If cmd.IntParameter2 = 1 OrElse cmd.IntParameter2 = LogType.MotionEnd Then
+            For i As Integer = 0 To RecordedFiles.Count - 1
+                Dim f As VideoPicture.RecordedFile = RecordedFiles(i)
+                Dim spans As List(Of DateTime()) = VideoPicture.MotionSpans(f)
+                For j As Integer = 0 To spans.Count - 1
+                    If Not wanted(f.CameraID, spans(j)(0)) Then Continue For
+                    dt.Rows.Add(100000 + i * 1000 + j, cmd.IntParameter2, f.CameraID, spans(j)(0), f.Name, FrameOf(f, spans(j)(0)), FrameOf(f, spans(j)(1)),
+                                VideoPicture.MotionPercent(), String.Empty, String.Empty)
+                Next
+            Next
+        ElseIf m_Tables.ContainsKey("VideoLog") Then
+            For Each row As DataRow In m_Tables("VideoLog").Rows
+                Dim dtAt As DateTime = DateTime.Parse(CStr(row("StartTime")), CultureInfo.InvariantCulture)
+                Dim iCam As Integer = CInt(row("CameraID"))
+                If CInt(row("LogType")) <> cmd.IntParameter2 OrElse Not wanted(iCam, dtAt) Then Continue For
+                Dim f As VideoPicture.RecordedFile = RecordedFiles.Find(Function(x) x.CameraID = iCam AndAlso x.Start <= dtAt AndAlso dtAt < x.Start.AddSeconds(x.Seconds))
+                dt.Rows.Add(CInt(row("LogID")), cmd.IntParameter2, iCam, dtAt, If(f Is Nothing, String.Empty, f.Name), If(f Is Nothing, 0, FrameOf(f, dtAt)),
+                            If(f Is Nothing, 0, f.Frames - 1), 0.0, If(row.Table.Columns.Contains("UID_STR"), row("UID_STR"), String.Empty),
+                            If(row.Table.Columns.Contains("ZoneIDs"), row("ZoneIDs"), String.Empty))
+            Next
+        End If
+        Dim ds As New DataSet
+        ds.Tables.Add(dt)
+        Return ds
+    End Function
+
+    Private Shared Function FrameOf(ByVal f As VideoPicture.RecordedFile, ByVal dtAt As DateTime) As Integer
+        Return Math.Max(0, Math.Min(f.Frames - 1, CInt(Math.Floor((dtAt - f.Start).TotalMilliseconds * VideoPicture.FramesPerSecond / 1000))))
     End Function
 
     Private Function TableReply(ByVal strName As String) As DataSet

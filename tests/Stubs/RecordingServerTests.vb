@@ -7,7 +7,7 @@ Imports Elvivex.UI
 ''' <summary>
 ''' The client's own requests (CommandChannelCommands) against the recording server stand-in.
 ''' </summary>
-Public Class RecordingServerTests
+Partial Public Class RecordingServerTests
 
     Private Shared ReadOnly ServerPort As Integer = StartServer()
 
