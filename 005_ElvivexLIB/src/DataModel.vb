@@ -152,6 +152,8 @@ Public Class LayoutClass
     Private Shared ReadOnly m_StandardNames As String() = {"1 Camera", "4 Cameras", "8 Cameras", "9 Cameras", "10 Cameras", "13 Cameras (A)", _
                                                            "13 Cameras (B)", "16 Cameras", "19 Cameras", "25 Cameras", "36 Cameras"}
     Private Shared ReadOnly m_StandardCounts As Integer() = {1, 4, 8, 9, 10, 13, 13, 16, 19, 25, 36}
+    ' Their grids, as the layout buttons pass them.
+    Private Shared ReadOnly m_StandardGrids As Integer() = {1, 2, 9, 201, 4, 13, 113, 7, 19, 25, 36}
     Private Const CUSTOM_NAME As String = "Custom"
 
     Public Property LayoutID As Integer
@@ -159,7 +161,19 @@ Public Class LayoutClass
     Public Property Name As String = String.Empty
     Public Property Cameras As String = String.Empty
     Public Property LayoutGrid As Integer
+
+    ''' <summary>
+    ''' The layout's index in GetConfigList order, which the layout tour and the map views set
+    ''' and read: setting it sets the grid of that standard layout; a grid of none reads -1.
+    ''' </summary>
     Public Property LayoutType As Integer
+        Get
+            Return Array.IndexOf(m_StandardGrids, LayoutGrid)
+        End Get
+        Set(ByVal value As Integer)
+            If value >= 0 AndAlso value < m_StandardGrids.Length Then LayoutGrid = m_StandardGrids(value)
+        End Set
+    End Property
     Public Property Priority As Integer
 
     ''' <summary>

@@ -9,9 +9,10 @@ Public Class IPCType
         [None] = 0
         [NoPanoramaCamera] = 0
         [Normal] = 0
-        [Standard] = 0
-        [StandardPanoCamera] = 0
-        [NullCamera] = 1
+        [NullCamera] = 0
+        ' The standard panorama lens (unwarped by centre and radius).
+        [Standard] = 1
+        [StandardPanoCamera] = 1
         [PTZ] = 2
         [Center] = 3
         [Quad] = 4

@@ -97,8 +97,10 @@ Public Class ServerEventItem
         [UserGroupChanged] = 88
         [UserLogin] = 89
         [UserLogout] = 90
-        [USERS_CAMERA] = 91
-        [USERS_LAYOUT] = 92
+        ' A camera or a layout sent to users: the server hands them on as a live window of the
+        ' camera (server, iData2 the camera) and as a layout switch (iData1 server, iData2 layout).
+        [USERS_CAMERA] = LaunchLiveWindow
+        [USERS_LAYOUT] = SendSwitchLayout
         [VideoLoss] = 93
         [ViewingPauseCompletely] = 94
         [ViewingResume] = 95

@@ -16,8 +16,10 @@ End Class
 ''' </summary>
 <Serializable()> _
 Public Class TaskCondition
+    ' The condition a task button fulfils, under the three names the tree nodes and the map
+    ' use for it.
     Public Enum CONDITION_TYPE
-        DIGITAL_INPUT = 0
+        DIGITAL_INPUT = 1
     End Enum
 
     Public Enum ConditionType
@@ -25,7 +27,7 @@ Public Class TaskCondition
     End Enum
 
     Public Enum ConditionTypes
-        CUSTOM_ALARM = 2
+        CUSTOM_ALARM = 1
     End Enum
 
     Public Property Type As Integer
@@ -162,15 +164,18 @@ Public Class AccessControlEventData
     Public Property EventMessage As String = String.Empty
 
     ''' <summary>
-    ''' Reads an access-control event from the ZoneIDs text of an alarm log row: the user's ID, the
-    ''' user's name, the door's name and the message, separated by "|".
+    ''' Reads an access-control event from the ZoneIDs text of an alarm log row, in the form the
+    ''' access view's filter splits: "UserID~DoorName|UserName|UserID~UserName~Message" (the
+    ''' filter offers the last field as the entry's user name and as the alarm's message).
     ''' </summary>
     Public Sub New(ByVal strZoneIDs As String)
-        Dim aryFields As String() = (strZoneIDs & "|||").Split("|"c)
-        Integer.TryParse(aryFields(0), UserID)
+        Dim aryFields As String() = (strZoneIDs & "||").Split("|"c)
+        Dim aryLeft As String() = (aryFields(0) & "~").Split("~"c)
+        Dim aryRight As String() = (aryFields(2) & "~~").Split("~"c)
+        Integer.TryParse(aryLeft(0), UserID)
+        DoorName = aryLeft(1)
         UserName = aryFields(1)
-        DoorName = aryFields(2)
-        EventMessage = aryFields(3)
+        EventMessage = aryRight(2)
     End Sub
 End Class
 

@@ -41,32 +41,43 @@ Public Module VIConfig
     End Sub
 
     ''' <summary>
-    ''' The text value of strName; Nothing when it is not set or holds an object.
+    ''' The text value of strName; Nothing when it is not set. An object comes as the Base64
+    ''' text of its bytes, which VISetConfigureValue takes back (the settings export does so).
     ''' </summary>
     Public Function VIGetConfigureValue(ByVal strName As String) As String
         Dim o As Object = ReadValue(strName)
-        If o Is Nothing OrElse TypeOf o Is Byte() Then Return Nothing
+        If o Is Nothing Then Return Nothing
+        If TypeOf o Is Byte() Then Return Convert.ToBase64String(CType(o, Byte()))
         Return o.ToString
     End Function
 
     ''' <summary>
     ''' Stores value under strName: a String, number, Boolean or enum as text (an enum as its
-    ''' number), any other value serialized.
+    ''' number), bytes as they are (a caller's own serialized object), any other value
+    ''' serialized.
     ''' </summary>
     Public Sub VISetConfigureValue(ByVal strName As String, ByVal value As Object)
         If value Is Nothing Then value = String.Empty
         If TypeOf value Is String OrElse value.GetType.IsPrimitive OrElse value.GetType.IsEnum Then
             WriteValue(strName, If(value.GetType.IsEnum, Convert.ToInt64(value).ToString, Convert.ToString(value, Globalization.CultureInfo.InvariantCulture)))
         Else
-            WriteValue(strName, VISerialization.SerializeToArray(value))
+            WriteValue(strName, If(TypeOf value Is Byte(), value, VISerialization.SerializeToArray(value)))
         End If
     End Sub
 
     ''' <summary>
-    ''' The object that VISetConfigureValue stored serialized under strName; Nothing when none.
+    ''' The object that VISetConfigureValue stored serialized under strName, or given as the
+    ''' Base64 text of its bytes (an imported setting); Nothing when none.
     ''' </summary>
     Public Function VIGetSerializedObject(ByVal strName As String) As Object
-        Dim buf As Byte() = TryCast(ReadValue(strName), Byte())
+        Dim o As Object = ReadValue(strName)
+        Dim buf As Byte() = TryCast(o, Byte())
+        If buf Is Nothing AndAlso TypeOf o Is String Then
+            Try
+                buf = Convert.FromBase64String(CStr(o))
+            Catch ex As FormatException
+            End Try
+        End If
         If buf Is Nothing Then Return Nothing
         Return VISerialization.DeserializeObject(buf, 0, buf.Length)
     End Function

@@ -213,16 +213,18 @@ Public Module VITypes
         [Wmv] = 8
     End Enum
 
+    ' The grid codes as the program passes and stores them: 1 one camera, 2 four, 4 ten, 7
+    ' sixteen, 201 nine (the synchronized-player layouts test 1, 2, 201 and 7).
     Public Enum LAYOUT_GRID
         [_1] = 1
         [EightPresentation] = 8
-        [FourPresentation] = 4
+        [FourPresentation] = 2
         [Glayoutmode_1] = 1
         [Grid1x1] = 1
         [Grid_1] = 1
         [GRID_13A] = 13
         [GRID_13B] = 113
-        [GRID_16] = 16
+        [GRID_16] = 7
         [GRID_19] = 19
         [GRID_1X1] = 1
         [GRID_25] = 25
@@ -233,17 +235,17 @@ Public Module VITypes
         [GRID_WIDE_24] = 24
         [LAYOUT_1X1] = 1
         [Nine] = 9
-        [NinePresentation] = 9
+        [NinePresentation] = 201
         [NineteenPresentation] = 19
         [OneByOne] = 1
         [OnePlusFiveHotSpot] = 106
         [OnePlusSevenHotSpot] = 108
-        [Quad] = 4
+        [Quad] = 2
         [Single] = 1
         [SinglePresentation] = 1
         [SixteenPlusNineHotSpot] = 125
-        [SixteenPresentation] = 16
-        [TenPresentation] = 10
+        [SixteenPresentation] = 7
+        [TenPresentation] = 4
         [TwentyFivePresentation] = 25
     End Enum
 
@@ -312,12 +314,13 @@ Public Module VITypes
         [VS_SHARPNESS] = 19
     End Enum
 
+    ' A camera item of a map is a camera hot spot: both names have one value.
     Public Enum FacilityMapItemTypes
         [Access] = 0
         [AccessControlCMD] = 1
         [Alarm] = 2
         [Camera] = 3
-        [CameraLink_Hotspot] = 4
+        [CameraLink_Hotspot] = 3
         [CustomStationMon] = 5
         [FacilityMap] = 6
         [Layout] = 7
@@ -348,16 +351,18 @@ Public Module VITypes
         [SystemSettings] = 7
     End Enum
 
+    ' The codes of the camera's recording setting as the record tab offers them: 1 off, 2
+    ' always, 3 on motion (its fourth choice, the schedule, it stores as 1).
     Public Enum RecordingType
-        [AllTheTime] = 1
-        [Always] = 1
-        [AlwaysRecord] = 1
-        [Continuous] = 1
+        [AllTheTime] = 2
+        [Always] = 2
+        [AlwaysRecord] = 2
+        [Continuous] = 2
         [Events] = 3
-        [Motion] = 2
+        [Motion] = 3
         [MotionAndContinuous] = 4
-        [None] = 0
-        [Off] = 0
+        [None] = 1
+        [Off] = 1
     End Enum
 
     Public Enum eImageTransformMethod

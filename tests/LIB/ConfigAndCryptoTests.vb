@@ -12,6 +12,8 @@ Public Class ConfigAndCryptoTests
     Public Sub Dispose() Implements IDisposable.Dispose
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(m_strKey, False)
         File.Delete(m_strXml)
+        File.Delete(m_strXml & ".export")
+        File.Delete(m_strXml & ".other")
         VIConfig.SetConfigMode(VIConfig.ConfigSource.Registry, m_strKey, Nothing)
     End Sub
 
@@ -45,6 +47,32 @@ Public Class ConfigAndCryptoTests
         ' Another section of the same file does not see them.
         VIConfig.SetConfigMode(VIConfig.ConfigSource.Xml_File, m_strXml, "OtherProgram")
         Assert.Null(VIConfig.VIGetConfigureValue("LastStartX"))
+    End Sub
+
+    <Fact>
+    Public Sub TheEventViewersFilterIsKeptForTheNextStart()
+        VIConfig.SetConfigMode(VIConfig.ConfigSource.Registry, m_strKey, "MonitorStation")
+        Dim efi As New MonitorStation.EventFilterInfo
+        efi.CameraMotion = False
+        efi.DBDown = False
+        efi.Save()
+        Dim back As New MonitorStation.EventFilterInfo
+        Assert.False(back.CameraMotion)
+        Assert.False(back.DBDown)
+        Assert.True(back.CameraDown)
+    End Sub
+
+    <Fact>
+    Public Sub TheSettingsExportTakesACustomToolbarToAnotherStation()
+        VIConfig.SetConfigMode(VIConfig.ConfigSource.XmlFileMode, m_strXml, "MonitorStation")
+        MonitorStation.CustomToolbar.AddNewToolbar(New MonitorStation.CustomToolbar With {.Name = "7", .Buttons = "Play,Stop"})
+        MonitorStation.XMLArchive.SaveToXmlFile(m_strXml & ".export")
+
+        VIConfig.SetConfigMode(VIConfig.ConfigSource.XmlFileMode, m_strXml & ".other", "MonitorStation")
+        Assert.True(MonitorStation.XMLArchive.LoadFromXMLFile(m_strXml & ".export"))
+        Dim dt As DataTable = MonitorStation.CustomToolbar.GetAllToolbars().Tables(0)
+        Assert.Equal(1, dt.Rows.Count)
+        Assert.Equal("Play,Stop", dt.Rows(0)("Buttons"))
     End Sub
 
     <Fact>

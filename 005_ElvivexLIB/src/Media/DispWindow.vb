@@ -134,13 +134,13 @@ Public Class DispWindow
         Dim cols, rows As Integer
         Dim bigs As New List(Of Rectangle)
         Select Case layout
-            Case 4 : cols = 2 : rows = 2
+            Case 2 : cols = 2 : rows = 2
             Case 6, 106 : cols = 3 : rows = 3 : bigs.Add(New Rectangle(0, 0, 2, 2))
             Case 8, 108 : cols = 4 : rows = 4 : bigs.Add(New Rectangle(0, 0, 3, 3))
-            Case 9 : cols = 3 : rows = 3
-            Case 10 : cols = 4 : rows = 4 : bigs.Add(New Rectangle(0, 0, 2, 2)) : bigs.Add(New Rectangle(2, 0, 2, 2))
+            Case 9, 201 : cols = 3 : rows = 3
+            Case 4 : cols = 4 : rows = 4 : bigs.Add(New Rectangle(0, 0, 2, 2)) : bigs.Add(New Rectangle(2, 0, 2, 2))
             Case 13, 113 : cols = 4 : rows = 4 : bigs.Add(New Rectangle(1, 1, 2, 2))
-            Case 16 : cols = 4 : rows = 4
+            Case 7 : cols = 4 : rows = 4
             Case 18 : cols = 6 : rows = 3
             Case 19 : cols = 5 : rows = 5 : bigs.Add(New Rectangle(0, 0, 2, 2)) : bigs.Add(New Rectangle(2, 0, 2, 2))
             Case 24 : cols = 6 : rows = 4

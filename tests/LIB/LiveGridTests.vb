@@ -1,0 +1,105 @@
+Imports System.IO
+Imports Elvivex.LIB
+Imports Elvivex.UI
+Imports MonitorStation
+
+' The live grid of the main window as MainLayoutControl builds it, with the cameras of the
+' stand-in's server. The options read VIConfig, which is process-wide, hence the collection.
+<Collection("VIConfig")>
+Public Class LiveGridTests
+    Implements IDisposable
+
+    Private ReadOnly m_strXml As String = Path.Combine(Path.GetTempPath, "livegrid-" & Guid.NewGuid.ToString("N") & ".xml")
+    Private ReadOnly m_Server As New StandInServer
+    Private ReadOnly m_pnl As New Panel With {.Size = New Size(800, 600)}
+
+    Public Sub New()
+        VIConfig.SetConfigMode(VIConfig.ConfigSource.XmlFileMode, m_strXml, "MonitorStation")
+        MonitorStation.MonitorStation.m_mOptions = New MonitorStationOptions
+        ' A main window closed by an earlier test drops the grid's stream manager.
+        Dim fi As Reflection.FieldInfo = GetType(MainLayoutControl).GetField("m_MainDataStreamManager", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        If fi.GetValue(Nothing) Is Nothing Then fi.SetValue(Nothing, New DataStreamingManagerMultiThread)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_pnl.Dispose()
+        m_Server.Dispose()
+        File.Delete(m_strXml)
+    End Sub
+
+    ' The stand-in's server, connected, with its cameras and as many more as iCount asks for.
+    Private Function ConnectedServer(ByVal iCount As Integer) As LocalServerItem
+        Dim lsi As LocalServerItem = m_Server.NewLsi()
+        lsi.Server = CommandChannelCommands.GetServerClass(lsi)
+        lsi.Status = LocalServerItem.ConnectionStatus.Connected
+        While lsi.Server.Cameras.Count < iCount
+            Dim n As Integer = lsi.Server.Cameras.Count + 1
+            lsi.Server.Cameras.Add(New Camera With {.CameraID = n, .CameraName = "Camera " & n, .CameraPosition = n})
+        End While
+        While lsi.Server.Cameras.Count > iCount
+            lsi.Server.Cameras.RemoveAt(lsi.Server.Cameras.Count - 1)
+        End While
+        Return lsi
+    End Function
+
+    ' Where the grid put the pictures of its cameras.
+    Private Function Cells() As List(Of Rectangle)
+        Return m_pnl.Controls.Cast(Of Control).Where(Function(c) c.Name.StartsWith("lblDisplayCtrl_")).Select(Function(c) c.Bounds).ToList()
+    End Function
+
+    <Fact>
+    Public Sub LayoutButtonsEightNineAndTenShowEachCameraInItsOwnCell()
+        Dim aryLsi As New ArrayList From {ConnectedServer(10)}
+        Dim mlc As New MainLayoutControl(aryLsi)
+        Dim ctl As Control = m_pnl
+        mlc.UpdateCameras(aryLsi, ctl)
+        Dim presses As New Dictionary(Of Integer, Action) From {{8, Sub() mlc.LayoutButton8Pressed(ctl)}, {9, Sub() mlc.LayoutButton9Pressed(ctl)}, {10, Sub() mlc.LayoutButton10Pressed(ctl)}}
+        For Each press As KeyValuePair(Of Integer, Action) In presses
+            press.Value.Invoke()
+            Dim lst As List(Of Rectangle) = Cells()
+            Assert.Equal(press.Key, lst.Count)
+            For i As Integer = 0 To lst.Count - 1
+                Assert.True(m_pnl.ClientRectangle.Contains(lst(i)), press.Key & " cameras: cell " & i & " " & lst(i).ToString)
+                For j As Integer = i + 1 To lst.Count - 1
+                    Assert.False(lst(i).IntersectsWith(lst(j)), press.Key & " cameras: cells " & i & " and " & j & " overlap")
+                Next
+            Next
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub AServerWithOneOrdinaryCameraShowsItInTheNormalGrid()
+        Dim lsi As LocalServerItem = ConnectedServer(1)
+        Assert.Equal(IPCType.PanoramaCameraType.None, lsi.Server.Cameras(0).CurPanoramaCameraType)
+        Dim ctl As Control = m_pnl
+        MainLayoutControl.ChangeLayoutToServer(lsi, ctl, True)
+        ' The unwarp view would have drawn no display label into the grid.
+        Dim lst As List(Of Rectangle) = Cells()
+        Assert.Equal(1, lst.Count)
+        Assert.True(lst(0).Width > m_pnl.Width \ 2)
+    End Sub
+
+    <Fact>
+    Public Sub AServersLayoutInTheCustomTourShowsItsCamerasInItsGrid()
+        Dim lsi As LocalServerItem = ConnectedServer(4)
+        lsi.LayoutArray.Add(New LayoutClass With {.LayoutID = 5, .ServerID = lsi.Server.ServerID, .Name = "Lot", .LayoutGrid = VITypes.LAYOUT_GRID.Quad, .Cameras = "1-1,1-2,1-3,1-4"})
+        Dim aryLsi As New ArrayList From {lsi}
+        Dim ctl As Control = m_pnl
+        Dim mlc As New MainLayoutControl(aryLsi)
+        Using ccl As New CustomLayoutCycle(aryLsi), mini As New miniCycleLayout(ctl, mlc, aryLsi, False)
+            ccl.Show()
+            Dim entry As Object = CType(ccl.Controls.Find("lvCustom", True)(0), ListBox).Items(0)
+            ' The tour's own state, as its dialog leaves it in custom mode with this entry.
+            Dim t As Type = GetType(miniCycleLayout)
+            Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            t.GetField("m_aryCycle", flags).SetValue(mini, New ArrayList From {entry})
+            Dim fiMode As Reflection.FieldInfo = t.GetField("m_Mode", flags)
+            fiMode.SetValue(mini, [Enum].Parse(fiMode.FieldType, "Custom_Layout"))
+            t.GetMethod("tmrMain_Tick", flags).Invoke(mini, New Object() {Nothing, EventArgs.Empty})
+        End Using
+        Dim lst As List(Of Rectangle) = Cells()
+        Assert.Equal(4, lst.Count)
+        Assert.Equal(4, lst.Select(Function(r) r.Location).Distinct().Count())
+    End Sub
+
+End Class
