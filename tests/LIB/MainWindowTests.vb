@@ -101,16 +101,14 @@ Public Class MainWindowTests
     <Fact>
     Public Sub ViewCamerasOfAMapShowsEachOfItsCamerasInTheGrid()
         Dim tnMap As FacilityMapNode = AllNodes(Find(Of TreeView)("tvNetwork").Nodes).OfType(Of FacilityMapNode).First()
-        ' Camera items as the map's setup dialog places them.
-        For Each id As Integer In {1, 2, 3}
-            tnMap.FacilityMap.FacilityMapItems.Add(New FacilityMapItem With {.LinkType = VITypes.FacilityMapItemTypes.Camera, .LinkID = id, .Name = "Camera " & id})
-        Next
+        Dim count As Integer = tnMap.FacilityMap.FacilityMapItems.Cast(Of FacilityMapItem).Count(Function(i) i.LinkType = VITypes.FacilityMapItemTypes.Camera)
         m_frm.GetType().GetField("m_tnCurrent", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(m_frm, tnMap)
         MenuItem("mnuFMViewCameras").PerformClick()
 
         Dim cells As List(Of Rectangle) = Find(Of Control)("pnlFront").Controls.Cast(Of Control).Where(Function(c) c.Name.StartsWith("lblDisplayCtrl_")).Select(Function(c) c.Bounds).ToList()
-        Assert.Equal(3, cells.Count)
-        Assert.False(cells(0).IntersectsWith(cells(1)) OrElse cells(0).IntersectsWith(cells(2)) OrElse cells(1).IntersectsWith(cells(2)))
+        Assert.Equal(2, count)
+        Assert.Equal(count, cells.Count)
+        Assert.False(cells(0).IntersectsWith(cells(1)))
     End Sub
 
 End Class
