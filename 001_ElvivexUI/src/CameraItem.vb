@@ -3,7 +3,7 @@ Imports Elvivex.LIB
 ''' <summary>
 ''' Tree node for one camera of a server. With folders shown, it holds the camera's recording
 ''' folders and their video files, read from the server the first time the node opens (until then
-''' a "Loading..." child stands in).
+''' a "Loading..." child stands in, tagged with its text as the tree's other nodes are tagged).
 ''' </summary>
 Public Class CameraItem
     Inherits TreeNode
@@ -28,7 +28,7 @@ Public Class CameraItem
         m_lsi = lsi
         Text = cam.CameraName
         SetCameraStatus(cam.IsOnline)
-        If bShowFolders Then Nodes.Add(LOADING_TEXT)
+        If bShowFolders Then Nodes.Add(New TreeNode(LOADING_TEXT) With {.Tag = LOADING_TEXT})
     End Sub
 
     Public ReadOnly Property Camera() As Camera

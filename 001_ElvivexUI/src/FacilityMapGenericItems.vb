@@ -10,6 +10,12 @@ Public Class FacilityMapGenericItems
     Public Sub New()
         Me.InitializeComponent()
     End Sub
+    ''' <summary>The server list is kept and its connected servers listed, as in FacilityMapOverview.</summary>
+    Public Sub New(ByRef aryLsi As ArrayList)
+        Me.New()
+        m_aryLsi = aryLsi
+        LoadComboBox()
+    End Sub
     Public Function GetName() As String Implements ServerSetupInterface.GetName
         Return My.Resources.FacilityMapGenericItems
     End Function

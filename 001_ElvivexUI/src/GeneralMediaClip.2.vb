@@ -21,6 +21,9 @@ Partial Public Class GeneralMediaClip
         m_StreamingTrace = trace
         m_rMSBManager = msbManager
         m_InxSeq = InxSeq
+        ' The time index begins with the recording's start time (its ticks), which the player read
+        ' from it; frame k's offset from that time lies at byte (k + 1) * 4.
+        If InxSeq IsNot Nothing AndAlso InxSeq.Length >= 8 Then m_FileStartTime = New DateTime(BitConverter.ToInt64(InxSeq, 0))
         m_bGenerateTimestamp = InxSeq IsNot Nothing
         m_PanoramaType = panoramaType
         m_Camera = cam

@@ -43,6 +43,7 @@ Public Class ServerItem
             m_tInitThread.Start()
 
         Else
+            Me.Text = lsi.Name
             m_bCamerasOnly = True
             m_CameraIDToExpand = CameraIDToExpand
             InitCameras(m_CameraIDToExpand)

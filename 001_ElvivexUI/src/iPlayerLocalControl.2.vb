@@ -198,6 +198,13 @@ Partial Public Class iPlayerLocalControl
 
         m_BasicAudio = CType(m_GraphBuilder, DShowNET.IBasicAudio)
 
+        ' The file's frame rate and frame count, for the time label and fast forward/reverse.
+        Dim dTimePerFrame As Double, lCurPos As Long, lStopPos As Long
+        m_BasicVideo.get_AvgTimePerFrame(dTimePerFrame)
+        m_MediaSeek.GetPositions(lCurPos, lStopPos)
+        m_FrameRate = If(dTimePerFrame > 0, 1 / dTimePerFrame, 0.0R)
+        m_TotalNumFrames = CLng(lStopPos / 10000000.0R * m_FrameRate)
+
         Return True
     End Function
     Private Function GetFrameStepInterface() As Boolean

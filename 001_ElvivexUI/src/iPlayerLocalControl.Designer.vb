@@ -411,6 +411,7 @@ Partial Class iPlayerLocalControl
         '
         resources.ApplyResources(Me.PlayPanel, "PlayPanel")
         Me.PlayPanel.BackColor = System.Drawing.SystemColors.ControlText
+        Me.PlayPanel.ContextMenu = Me.cmnuGeneric
         Me.PlayPanel.Name = "PlayPanel"
         '
         'TimerFastForward
@@ -420,6 +421,8 @@ Partial Class iPlayerLocalControl
         'mnuMain
         '
         Me.mnuMain.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuFile, Me.MenuItem1, Me.mnuTools, Me.mnuHelp})
+        ' A control shows no main menu: its items are offered by the play panel's context menu.
+        Me.cmnuGeneric.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuFile, Me.MenuItem1, Me.mnuTools, Me.mnuHelp})
         '
         'TimerFastReverse
         '

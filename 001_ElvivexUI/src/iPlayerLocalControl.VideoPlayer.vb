@@ -550,7 +550,7 @@ Partial Public Class iPlayerLocalControl
         ' the folder changed.
         If Not m_CurFile Is Nothing AndAlso m_CurFile.Length > 7 Then
             m_PrevPath = m_CurPath
-            m_CurPath = m_CurFile.Substring(0, m_CurFile.LastIndexOf("\") + 1)
+            m_CurPath = m_CurFile.Substring(0, m_CurFile.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
         End If
     End Sub
 

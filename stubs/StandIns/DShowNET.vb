@@ -1,7 +1,8 @@
 ' Stands in for DShowNET, the DirectShow wrapper through which the local player plays a file.
 ' DirectShow is a renderer that can't be had here: FilterGraph draws nothing and keeps the graph's
 ' state, duration and position as the calls set them, the position running on the clock while the
-' graph runs. It renders AVI files, whose main header gives the duration and the picture size.
+' graph runs. It renders AVI files, whose main header gives the frame time, the duration and the
+' picture size.
 Imports System.IO
 Imports System.Runtime.InteropServices
 
@@ -60,6 +61,7 @@ Namespace DShowNET
 
     Public Interface IBasicVideo2
         Function GetVideoSize(ByRef pWidth As Integer, ByRef pHeight As Integer) As Integer
+        Function get_AvgTimePerFrame(ByRef pAvgTimePerFrame As Double) As Integer
     End Interface
 
     Public Interface IVideoFrameStep
@@ -89,6 +91,7 @@ Namespace DShowNET
 
         Private m_State As FilterState = FilterState.Stopped
         Private m_Duration As Long
+        Private m_TimePerFrame As Long
         Private m_Stop As Long
         Private m_Position As Long
         Private m_RunStart As DateTime
@@ -109,7 +112,8 @@ Namespace DShowNET
             If sig.Substring(0, 4) <> "RIFF" OrElse sig.Substring(8, 4) <> "AVI " OrElse sig.Substring(24, 4) <> "avih" Then
                 Return VFW_E_UNSUPPORTED_STREAM
             End If
-            m_Duration = CLng(BitConverter.ToUInt32(head, 32)) * BitConverter.ToUInt32(head, 48) * 10
+            m_TimePerFrame = CLng(BitConverter.ToUInt32(head, 32)) * 10
+            m_Duration = m_TimePerFrame * BitConverter.ToUInt32(head, 48)
             m_Width = BitConverter.ToInt32(head, 64)
             m_Height = BitConverter.ToInt32(head, 68)
             m_Stop = m_Duration
@@ -202,6 +206,13 @@ Namespace DShowNET
             If m_Width <= 0 Then Return E_NOINTERFACE
             pWidth = m_Width
             pHeight = m_Height
+            Return S_OK
+        End Function
+
+        ' The time of one frame in seconds, as DirectShow's REFTIME.
+        Public Function get_AvgTimePerFrame(ByRef pAvgTimePerFrame As Double) As Integer Implements IBasicVideo2.get_AvgTimePerFrame
+            If m_Width <= 0 Then Return E_NOINTERFACE
+            pAvgTimePerFrame = m_TimePerFrame / 10000000.0R
             Return S_OK
         End Function
 

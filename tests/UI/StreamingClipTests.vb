@@ -1,0 +1,60 @@
+Imports System.IO
+Imports Elvivex.LIB
+Imports Elvivex.UI
+
+Namespace UI
+
+''' <summary>
+''' The clip dialog of the streaming player, made as the player makes it: the recording's frames
+''' in the streaming buffer and its time index (start time, then each later frame's offset).
+''' </summary>
+Public Class StreamingClipTests
+
+    <Fact>
+    Public Sub AClipsFramesAreStampedFromTheRecordingsStartTime()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Dim tStart As New DateTime(2026, 3, 5, 8, 30, 0)
+        Dim jpg() As Byte = MediaTests.TwoColourJpeg(32, 24, Color.Red, Color.Blue)
+        Dim trace As New MediaStreamingTrace With {.StreamingWidth = 32, .StreamingHeight = 24, .StreamingFrameRate = 1, .StreamingTotalFrameNumber = 3,
+                                                   .StreamingVideoFormat = VITypes.FileFormat.AVIFORMAT, .VideoFourCC = MediaShare.FourCCValue.MJPG}
+        Dim msb As New MediaFileStreamingBufferManager
+        msb.UpdateMediaFileParams(3, 0)
+        For i As Integer = 0 To 2
+            msb.AddOneFrame(jpg, i, jpg.Length, True)
+        Next
+        Dim index As New List(Of Byte)(BitConverter.GetBytes(tStart.Ticks))
+        index.AddRange(BitConverter.GetBytes(1000))
+        index.AddRange(BitConverter.GetBytes(2000))
+
+        ' The dialog reports the saved clip in a message box, which is closed here.
+        Dim closer As New Timer With {.Interval = 200}
+        Try
+            Using srv As New FakeRecordingServer(),
+                  clip As New GeneralMediaClip("rec.avi", 0, 2, True, True, srv.NewLsi(), trace, msb, index.ToArray(), IPCType.PanoramaCameraType.None, Nothing, Nothing)
+                AddHandler closer.Tick, Sub()
+                                            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                                If f IsNot clip Then f.Close()
+                                            Next
+                                        End Sub
+                clip.SetToSimplifiedMode(False, False)
+                clip.Show()
+                clip.Controls.Find("txtFileName", True)(0).Text = "clip.avi"
+                clip.Controls.Find("txtFolderName", True)(0).Text = folder
+                closer.Start()
+                CType(clip.Controls.Find("btnOK", True)(0), Button).PerformClick()
+            End Using
+
+            Dim written As New AviCore(Path.Combine(folder, "clip.avi"))
+            Assert.Equal(tStart, written.FrameCaptureTime(0))
+            Assert.Equal(tStart.AddSeconds(2), written.FrameCaptureTime(2))
+            written.Close()
+        Finally
+            closer.Dispose()
+            Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+End Class
+
+End Namespace
