@@ -1401,7 +1401,7 @@ Public Class GeneralMediaClip
 
                 Dim exePro As Process
                 Dim ProcInf As New ProcessStartInfo
-                ProcInf.FileName = "Chilkatzipse.exe"
+                ProcInf.FileName = tempExeDir & "\chilkatzipse.exe"
                 ProcInf.Arguments = "-u UNLOCK_CODE_PLACEHOLDER -cfg Zip2exeConfig.xml -ea File.avi"
                 ' The config, zip and icon are named relative to this folder.
                 ProcInf.WorkingDirectory = tempExeDir

@@ -61,7 +61,7 @@ Public Class GuardTourForm
         For Each row As DataRow In ds.Tables(0).Rows
             ' StartTime fills both the Day and Time columns.
             Dim values() As String = New String() {row("LogID").ToString, CDate(row("StartTime")).ToShortDateString, CDate(row("StartTime")).ToString("HH:mm:ss"), CStr(row("HighestMotionPercent")), VI.GetVideoFileDisplayName(row("FileName").ToString), m_lsi.Server.Cameras.GetCameraID(CInt(row("CameraID"))).CameraName, row("StartFrame").ToString, row("EndFrame").ToString}
-            gridMotionEvents.Rows.Add(values)
+            gridMotionEvents.Rows.Add(values.Take(gridMotionEvents.ColumnCount).ToArray())
         Next
     End Sub
 

@@ -185,7 +185,7 @@ Public Class MotionEventControl
                     ' Values are positional. Their order must follow the designer's column order
                     ' of dgLPR, with the log ID first.
                     sRow = New String() {r("LogID").ToString, CDate(r("StartTime")).ToShortDateString, CDate(r("StartTime")).ToString("HH:mm:ss"), CStr(r("UID_STR")), m_lsi.Server.Cameras.GetCameraID(CInt(r("CameraID"))).CameraName, VI.GetVideoFileDisplayName(r("FileName").ToString), r("StartFrame").ToString, r("EndFrame").ToString}
-                    dgLPR.Rows.Add(sRow)
+                    dgLPR.Rows.Add(sRow.Take(dgLPR.ColumnCount).ToArray())
                 Next
 
                 If dgLPR.RowCount < 1 Then
@@ -199,7 +199,7 @@ Public Class MotionEventControl
                     ' Values are positional and follow the column order of dgEvents: log ID, day,
                     ' time, motion, file, camera.
                     sRow = New String() {r("LogID").ToString, CDate(r("StartTime")).ToShortDateString, CDate(r("StartTime")).ToString("HH:mm:ss"), CStr(r("HighestMotionPercent")), VI.GetVideoFileDisplayName(r("FileName").ToString), m_lsi.Server.Cameras.GetCameraID(CInt(r("CameraID"))).CameraName, r("StartFrame").ToString, r("EndFrame").ToString}
-                    dgEvents.Rows.Add(sRow)
+                    dgEvents.Rows.Add(sRow.Take(dgEvents.ColumnCount).ToArray())
                 Next
 
                 If dgEvents.RowCount < 1 Then

@@ -47,6 +47,9 @@ Public Module IPCTypeResourceClient
         Dim ptz As IPCType = NewType("viserverptz", "Elvivex", "Elvivex Server PTZ Camera")
         ptz.IsPTZ = True
         ptz.isPreset = True
+        ptz.isPresetAdd = True
+        ptz.isPresetDelete = True
+        ptz.IsPTZContinuousMove = True
         ptz.isZoom = True
         lst.Add(ptz)
         Return lst
