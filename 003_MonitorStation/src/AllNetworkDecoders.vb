@@ -22,7 +22,7 @@ Public Class AllNetworkDecoders
         For Each lsi As LocalServerItem In m_aryLsi
             If lsi.Server Is Nothing OrElse lsi.Server.NetworkDecoders Is Nothing Then Continue For
             For Each nd As NetworkDecoder In lsi.Server.NetworkDecoders
-                Nodes.Add(New TreeNode(lsi.Name & " - " & nd.DecoderID) With {.Tag = nd})
+                Nodes.Add(New TreeNode(lsi.Name & " - " & nd.DecoderID) With {.Tag = DecoderTreeNode.NODE_TAG})
             Next
         Next
     End Sub

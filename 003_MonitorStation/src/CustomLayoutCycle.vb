@@ -15,6 +15,7 @@ Public Class CustomLayoutCycle
 
         ' 在 InitializeComponent() 调用之后添加任何初始化。
         m_aryLsi = aryLsi
+        m_lsi = CType(aryLsi(0), LocalServerItem)
     End Sub
     Private Sub CustomLayoutCycle_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 

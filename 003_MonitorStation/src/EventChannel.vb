@@ -199,6 +199,7 @@ Public Class EventChannel
     ''' <remarks></remarks>
     Private Sub HandleReceivedEvent(ByRef sei As [LIB].ServerEventItem)
         ' Write event to event viewer.
+        EventsNode.AddNewEvent(sei)
         Dim seiext As New [LIB].ServerEventItemExtended
         seiext.ServerItem = sei
         Select Case sei.GetEvent

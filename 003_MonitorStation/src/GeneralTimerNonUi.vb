@@ -13,6 +13,7 @@ Public Class GeneralTimerNonUi
     Sub Start()
         m_tThread = New Thread(AddressOf GeneralTimer)
         m_tThread.IsBackground = True
+        m_tThread.Start()
 
     End Sub
     Sub CloseThread()

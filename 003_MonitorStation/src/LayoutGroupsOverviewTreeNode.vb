@@ -24,7 +24,7 @@ Public Class LayoutGroupsOverviewTreeNode
         For Each lsi As LocalServerItem In m_aryLsi
             If lsi.LayoutGroups Is Nothing Then Continue For
             For Each lg As LayoutGroup In lsi.LayoutGroups
-                Dim tnGroup As New TreeNode(lg.Name) With {.Tag = lg}
+                Dim tnGroup As New TreeNode(lg.Name) With {.Tag = LayoutsTreeNode.NODE_TAG}
                 If lg.Layouts IsNot Nothing Then
                     For Each lay As LayoutClass In lg.Layouts
                         Dim tn As New LayoutElementTreeNode(lay, lsi, False)

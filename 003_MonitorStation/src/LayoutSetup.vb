@@ -10,7 +10,7 @@ Public Class LayoutSetup
     Inherits System.Windows.Forms.Form
 
     ''' <summary>The grid of each standard layout, in the order of LayoutClass.GetConfigList.</summary>
-    Private Shared ReadOnly m_Grids As Integer() = {1, 4, 8, 9, 10, 13, 113, 16, 19, 25, 36}
+    Private Shared ReadOnly m_Grids As Integer() = {1, 2, 9, 201, 4, 13, 113, 7, 19, 25, 36}
 
     Private m_lsi As LocalServerItem
     Private m_aryLsi As ArrayList
@@ -84,10 +84,9 @@ Public Class LayoutSetup
             aryPairs.Add(entry.Pair)
         Next
         m_lc.Cameras = String.Join(",", aryPairs.ToArray)
+        ' Storing the layout reloads the server's layout list, which then holds it.
         If bNew Then
             m_lc.LayoutID = CommandChannelCommands.SetServerLayout(m_lc, m_lsi)
-            m_lsi.LayoutArray.Add(m_lc)
-            m_lsi.NeedsUpdateLayouts = True
         End If
     End Sub
 

@@ -396,12 +396,12 @@ Public Class MonitorOptionsUserBased
     End Sub
 
     ''' <summary>
-    ''' Opens one new LiveWindow for each stored entry and adds it to lstIn. A stored value that
+    ''' Opens one new LiveWindowEx for each stored entry and adds it to lstIn. A stored value that
     ''' cannot be assigned to the list type throws inside the Try, and then no window is opened.
     ''' </summary>
-    Public Sub LoadLiveWindows(ByRef lstIn As List(Of LiveWindow), ByRef aryLsi As ArrayList)
+    Public Sub LoadLiveWindows(ByRef lstIn As List(Of LiveWindowEx), ByRef aryLsi As ArrayList)
         Dim dary As List(Of LiveWindowStatusInfo) = Nothing
-        Dim ctl As LiveWindow
+        Dim ctl As LiveWindowEx
         Dim objTemp As Object
 
         Try
@@ -425,7 +425,7 @@ Public Class MonitorOptionsUserBased
         If dary Is Nothing = True Then Return
 
         For Each dsi As LiveWindowStatusInfo In dary
-            ctl = New LiveWindow(aryLsi)
+            ctl = New LiveWindowEx(aryLsi)
             ctl.Left = dsi.Left
             ctl.Top = dsi.Top
             ctl.Width = dsi.Width

@@ -528,7 +528,7 @@ Partial Class MonitorStation
         '
         'mnuToolbars
         '
-        Me.mnuToolbars.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FilePrintOptionsToolStripMenuItem, Me.mnuToolbarLayouts, Me.mnuToolbarsLogin, Me.mnuToolbarWidescreen})
+        Me.mnuToolbars.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FilePrintOptionsToolStripMenuItem, Me.mnuToolbarLayouts, Me.mnuToolbarsLogin, Me.mnuToolbarWidescreen, Me.mnuCustomToolbars})
         Me.mnuToolbars.Name = "mnuToolbars"
         resources.ApplyResources(Me.mnuToolbars, "mnuToolbars")
         '

@@ -430,6 +430,9 @@ Partial Public Class MonitorStation
             Me.mnuEventViewer_Click(Nothing, Nothing)
         End If
 
+        'Toolbars and live windows as they were left at the last exit
+        Me.m_mOptions.LoadUserOptions(Me.tscMainToolsStripContainer, Me.m_aryLiveWindows, Me.m_aryLsi)
+
         m_DoorStatusManager = New DoorStatusManager(Me.m_aryLsi)
 
         ' Set only after every step above has completed.

@@ -250,6 +250,9 @@ Partial Public Class MonitorStation
                                 If (lsi.Port = items.iData1 And lsi.IPAddress = items.strData1) Then
                                 End If
                             Next
+                        Case ServerEventItem.EventType.ViewingPauseCompletely, ServerEventItem.EventType.ViewingResume
+                            ' The event channel lost or regained a server: each server's status is checked again.
+                            PollServers()
                         Case ServerEventItem.EventType.CannotWriteToRemoteDB
                             For Each lsi As LocalServerItem In m_aryLsi
                                 If (Not lsi.Server Is Nothing) Then

@@ -212,6 +212,7 @@ Partial Public Class MonitorStation
             ' SET THE CAMERA PROPERTIES AND SHOW
             lwx.CameraID = CType(m_tnCurrent, CameraItem).CameraID
             lwx.ShowSelectors = False
+            m_aryLiveWindows.Add(lwx)
             lwx.Show()
 
         End If
@@ -244,7 +245,7 @@ Partial Public Class MonitorStation
             ' SET THE SERVER TOUR MODE
             lwx.ServerInit = True
             lwx.ShowSelectors = False
-            ' Server and layout windows are kept in m_aryLiveWindows.
+            ' Live windows are kept in m_aryLiveWindows.
             m_aryLiveWindows.Add(lwx)
 
             ' SHOW THE LIVE WINDOW

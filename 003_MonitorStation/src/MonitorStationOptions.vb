@@ -1559,7 +1559,7 @@ Public Class MonitorStationOptions
             Return m_strAutoLoginPass
         End Get
         Set(ByVal value As String)
-            m_strAutoLoginPass = value
+            m_strAutoLoginPass = Crypto.EncryptString(value)
             VIConfig.VISetConfigureValue("AutoLoginPass", Crypto.EncryptString(value))
         End Set
     End Property
@@ -2331,7 +2331,7 @@ Public Class MonitorStationOptions
     ''' </summary>
     Public Sub AutoUpdate()
         VIConfig.VISetConfigureValue("ExitConfirm", IIf(m_bExitConfirm, "1", "0").ToString())
-        VIConfig.VISetConfigureValue("StandardSecuirtyLevel", IIf(m_bEnableSecurity, VALID_SECURE_KEY, "").ToString())
+        VIConfig.VISetConfigureValue("StandardSecurityLevel", IIf(m_bEnableSecurity, VALID_SECURE_KEY, "").ToString())
         VIConfig.VISetConfigureValue("LayoutToolbarView", IIf(m_bLayoutsToolbar, "1", "0").ToString())
         VIConfig.VISetConfigureValue("ArchiveTree", IIf(m_bArchiveTree, "1", "0").ToString())
         VIConfig.VISetConfigureValue("LoginToolbar", IIf(m_bLoginToolbar, "1", "0").ToString())
@@ -2389,7 +2389,7 @@ Public Class MonitorStationOptions
     ''' Save in user options
     ''' </summary>
     ''' <param name="tss">The toolstripcontainer</param>
-    Public Sub LoadUserOptions(ByRef tss As System.Windows.Forms.ToolStripContainer, ByRef aryLiveWindows As System.Collections.Generic.List(Of LiveWindow), ByRef aryLsi As ArrayList)
+    Public Sub LoadUserOptions(ByRef tss As System.Windows.Forms.ToolStripContainer, ByRef aryLiveWindows As System.Collections.Generic.List(Of LiveWindowEx), ByRef aryLsi As ArrayList)
         m_userOptions.LoadUserOptions(tss)
         m_userOptions.LoadLiveWindows(aryLiveWindows, aryLsi)
     End Sub

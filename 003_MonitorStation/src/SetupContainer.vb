@@ -12,6 +12,8 @@ Public Class SetupContainer
     Private m_bHideCustomerInfo As Boolean
     Private m_bMaintenanceMode As Boolean
     Private m_eFormSize As VITypes.SetupContainerFormSize = VITypes.SetupContainerFormSize.sizeAndMenu
+    Private m_camShown As Camera
+    Private m_lsiShown As LocalServerItem
 
     Private WithEvents tvSetup As New TreeView
     Private WithEvents tabSetup As New TabControl
@@ -164,6 +166,8 @@ Public Class SetupContainer
 
     Private Sub ShowCameraTabs(ByVal cam As Camera, ByVal lsi As LocalServerItem)
         ClearTabs()
+        m_camShown = cam
+        m_lsiShown = lsi
         Dim tabs As New List(Of TabSetupInterface)
         tabs.Add(New GeneralTab)
         tabs.Add(New RecordTab(lsi))
@@ -210,18 +214,24 @@ Public Class SetupContainer
     ''' <summary>
     ''' Saves every changed tab of the shown item. A tab never opened holds no edit: its form has not
     ''' loaded (a form's Load reads its values and clears the flag that filling the fields set).
+    ''' Camera tabs copy their changes into the camera they share, which is then sent once.
     ''' </summary>
     Private Sub SaveTabs()
+        Dim bCameraSaved As Boolean = False
         For Each tp As TabPage In tabSetup.TabPages
             If tp.Controls.Count > 0 AndAlso Not tp.Controls(0).Created Then Continue For
             If TypeOf tp.Tag Is TabSetupInterface Then
                 Dim dTab As TabSetupInterface = CType(tp.Tag, TabSetupInterface)
-                If dTab.IsTabChanged Then dTab.SaveCameraInfo()
+                If dTab.IsTabChanged Then
+                    dTab.SaveCameraInfo()
+                    bCameraSaved = True
+                End If
             ElseIf TypeOf tp.Tag Is ServerSetupInterface Then
                 Dim dTab As ServerSetupInterface = CType(tp.Tag, ServerSetupInterface)
                 If dTab.IsTabChanged Then dTab.SaveServerInfo()
             End If
         Next
+        If bCameraSaved Then CommandChannelCommands.SaveCameraToSystem(m_camShown, m_lsiShown)
         btnApply.Enabled = False
     End Sub
 

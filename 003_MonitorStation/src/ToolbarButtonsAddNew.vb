@@ -8,6 +8,7 @@ Public Class ToolbarButtonsAddNew
 
         btnNew.Name = txtName.Text
         btnNew.BubbleText = txtMouseOver.Text
+        btnNew.ShowText = chkShowText.Checked
         ' This needs an image selected; with an empty list SelectedIndex is -1.
         btnNew.ImageName = cboImages.Items(cboImages.SelectedIndex)
         '---get the type of action

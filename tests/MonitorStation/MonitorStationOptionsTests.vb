@@ -41,6 +41,40 @@ Public Class MonitorStationOptionsTests
     End Sub
 
     <Fact>
+    Public Sub AnAutoLoginPasswordSetIsReadBackAndTheOptionsDialogShowsEveryOption()
+        Dim opts As New MonitorStationOptions
+        opts.LayoutServerName = True
+        opts.AutoLoginPass = "s3cret"
+        Assert.Equal("s3cret", opts.AutoLoginPass)
+
+        ' The options dialog the station opens on the options it keeps.
+        Using frm As New MonitorOptions(opts, New ArrayList)
+            frm.Show()
+            Assert.Equal("s3cret", frm.Controls.Find("txtPassword", True)(0).Text)
+            Assert.True(CType(frm.Controls.Find("chkLayoutServerName", True)(0), CheckBox).Checked)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheSecurityLevelSavedIsTheOneTheSettingsExportCarries()
+        Dim opts As New MonitorStationOptions
+        opts.BypassSecurity = False
+        opts.AutoUpdate()
+        Dim strSaved As String = VIConfig.VIGetConfigureValue("StandardSecurityLevel")
+        Assert.False(String.IsNullOrEmpty(strSaved))
+
+        Dim strExport As String = Path.Combine(Path.GetTempPath, "monitorstation-export-" & Guid.NewGuid.ToString("N") & ".xml")
+        Try
+            XMLArchive.SaveToXmlFile(strExport)
+            Dim ds As New System.Data.DataSet
+            ds.ReadXml(strExport)
+            Assert.Equal(strSaved, ds.Tables(0).Select("Key = 'StandardSecurityLevel'").Single()("Value"))
+        Finally
+            File.Delete(strExport)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub MissingOptionsGiveTheDefaults()
         Dim opts As New MonitorStationOptions
         Assert.True(opts.LastStartMaximized)

@@ -1,0 +1,139 @@
+Imports System.Reflection
+Imports Elvivex.LIB
+Imports Elvivex.UI
+Imports MonitorStation
+
+' Jobs of the station run as a user runs them, against the recording server stand-in on a free
+' port. VIConfig is process-wide, hence the collection.
+<Collection("VIConfig")>
+Public Class MonitorStationJobsTests
+
+    Private Shared Function OpenForm(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().FirstOrDefault()
+    End Function
+
+    <Fact>
+    Public Sub AStoppedServerShowsOfflineAndReconnectsWhenItComesBack()
+        Using st As New StationWithStandIn
+            st.StartStation()
+            Dim lsi As LocalServerItem = st.ServerNode.LSI
+            Dim lblStatus As ToolStripItem = CType(Member(st.Station, "tsslblServerStatus"), ToolStripItem)
+
+            st.StopServer()
+            Assert.True(StationWithStandIn.WaitFor(Function() lsi.Status = LocalServerItem.ConnectionStatus.NOT_CONNECTED AndAlso st.ServerNode.Nodes.Count = 0), "The server never showed offline.")
+            Assert.True(StationWithStandIn.WaitFor(Function() lblStatus.Text.EndsWith("0"), 10), lblStatus.Text)
+
+            st.StartServer()
+            Assert.True(StationWithStandIn.WaitFor(Function() lsi.Status = LocalServerItem.ConnectionStatus.CONNECTED AndAlso StationWithStandIn.CameraNodes(st.ServerNode).Count = 3, 90), "The server never reconnected.")
+            Assert.True(StationWithStandIn.WaitFor(Function() lblStatus.Text.EndsWith("1"), 10), lblStatus.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ApplyInTheSetupWindowSendsTheMotionSettingsOfTheShownCamera()
+        Using st As New StationWithStandIn
+            Dim lsi As LocalServerItem = st.NewLsi()
+            CommandChannelCommands.GetServerClass(lsi)
+            Using frm As New SetupContainer(New ArrayList From {lsi}, "admin", "admin", False)
+                frm.Show()
+                Dim tv As TreeView = CType(Member(frm, "tvSetup"), TreeView)
+                tv.SelectedNode = tv.Nodes(0).Nodes(0)
+                Dim tabs As TabControl = CType(Member(frm, "tabSetup"), TabControl)
+                Dim tp As TabPage = tabs.TabPages.Cast(Of TabPage).First(Function(p) TypeOf p.Tag Is MotionSettingsTab)
+                tabs.SelectedTab = tp
+                Application.DoEvents()
+                Dim trk As TrackBar = CType(tp.Controls.Find("trkSensitivity", True)(0), TrackBar)
+                trk.Value = 70
+                ' As the user's drag of the slider does.
+                GetType(TrackBar).GetMethod("OnScroll", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(trk, New Object() {EventArgs.Empty})
+                CType(Member(frm, "btnApply"), Button).PerformClick()
+            End Using
+            Dim camSaved As Camera = CommandChannelCommands.GetServerClass(st.NewLsi()).Cameras.GetCameraID(1)
+            Assert.Equal(30, camSaved.MotionSensitivity)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LayoutPropertiesOfTheCustomTourMakesANewLayoutOnTheFirstServer()
+        Using st As New StationWithStandIn
+            Dim lsi As LocalServerItem = st.NewLsi()
+            CommandChannelCommands.GetServerClass(lsi)
+            lsi.InitializeLayouts()
+            Using ccl As New CustomLayoutCycle(New ArrayList From {lsi})
+                ccl.Show()
+                ' The layout dialog is modal: it is filled in once it shows.
+                Dim tmr As New Timer With {.Interval = 200}
+                AddHandler tmr.Tick, Sub()
+                                         Dim frmSetup As LayoutSetup = OpenForm(Of LayoutSetup)()
+                                         If frmSetup Is Nothing OrElse Not frmSetup.Visible Then Return
+                                         tmr.Stop()
+                                         frmSetup.Controls.OfType(Of TextBox).First().Text = "Lot Pair"
+                                         CType(Member(frmSetup, "btnOK"), Button).PerformClick()
+                                     End Sub
+                tmr.Start()
+                CType(Member(ccl, "btnLayouts"), Button).PerformClick()
+                tmr.Dispose()
+                Dim lvCustom As ListBox = CType(Member(ccl, "lvCustom"), ListBox)
+                Assert.Single(lvCustom.Items.Cast(Of Object), Function(o) o.ToString = "Test Recorder\Lot Pair")
+            End Using
+            Dim lsiNext As LocalServerItem = st.NewLsi()
+            lsiNext.InitializeLayouts()
+            Assert.Contains("Lot Pair", lsiNext.LayoutArray.Cast(Of LayoutClass).Select(Function(l) l.Name))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ACameraLiveWindowLeftOpenAtExitReopensWhereItWasAtTheNextStart()
+        Using st As New StationWithStandIn
+            st.StartStation()
+            Dim tnCamera As CameraItem = StationWithStandIn.CameraNodes(st.ServerNode).First(Function(c) c.CameraID = 2)
+            ' The camera's context menu acts on the node last pressed in the tree.
+            GetType(MonitorStation.MonitorStation).GetField("m_tnCurrent", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(st.Station, tnCamera)
+            CType(Member(st.Station, "mnuCameraLiveWindow"), ToolStripMenuItem).PerformClick()
+            Dim lw As LiveWindowEx = OpenForm(Of LiveWindowEx)()
+            Assert.NotNull(lw)
+            lw.Location = New Point(310, 220)
+            st.CloseStation()
+            Assert.Null(OpenForm(Of LiveWindowEx)())
+
+            st.StartStation()
+            lw = OpenForm(Of LiveWindowEx)()
+            Assert.NotNull(lw)
+            Assert.Equal(New Point(310, 220), lw.Location)
+            Assert.Equal(2, lw.CameraID)
+            Assert.Equal("127.0.0.1", lw.Lsi.IPAddress)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ANewCustomToolbarButtonShowsItsTextAndOpensItsWindowWhenPressed()
+        Using st As New StationWithStandIn
+            Using dlg As New ToolbarButtonsAddNew
+                dlg.Show()
+                CType(Member(dlg, "chkShowText"), CheckBox).Checked = True
+                CType(Member(dlg, "lstAction"), ListBox).SelectedItem = "Event Display"
+                CustomToolbarButton.AddButtonToConfigure(dlg.GetCustomButton())
+            End Using
+            CustomToolbar.AddNewToolbar(New CustomToolbar With {.Name = "Toolbar 1", .Buttons = "Button 1"})
+
+            st.StartStation()
+            Dim tsc As ToolStripContainer = CType(Member(st.Station, "tscMainToolsStripContainer"), ToolStripContainer)
+            Dim btn As ToolStripItem = tsc.TopToolStripPanel.Controls.OfType(Of ToolStrip).SelectMany(Function(ts) ts.Items.Cast(Of ToolStripItem)).FirstOrDefault(Function(i) i.Text = "Button 1")
+            Assert.NotNull(btn)
+            btn.PerformClick()
+            Assert.NotNull(OpenForm(Of EventDisplay)())
+            OpenForm(Of EventDisplay)().Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EveryEventTheChannelReceivesGoesIntoTheEventLog()
+        Using st As New StationWithStandIn
+            st.StartStation()
+            Assert.Equal(0, EventsNode.LoadCurrentEvents().Tables(0).Rows.Count)
+            st.SendEvent("UpdateAllViewers 0 3")
+            Assert.True(StationWithStandIn.WaitFor(Function() EventsNode.LoadCurrentEvents().Tables(0).Rows.Count = 1, 20), "No event reached the log.")
+            Assert.Equal("3", EventsNode.LoadCurrentEvents().Tables(0).Rows(0)("Server"))
+        End Using
+    End Sub
+End Class
