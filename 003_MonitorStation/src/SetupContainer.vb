@@ -152,7 +152,7 @@ Public Class SetupContainer
             tabs.Add(New ClientTaskOverviewTab(m_aryLsi))
             tabs.Add(New ConnectionProfileOverview(m_aryLsi))
             tabs.Add(New FacilityMapOverview(m_aryLsi))
-            tabs.Add(New FacilityMapGenericItems)
+            tabs.Add(New FacilityMapGenericItems(m_aryLsi))
             tabs.Add(New HealthMonitorToolsTab)
             If m_bMaintenanceMode Then tabs.Add(New MaintenanceSettingsTab(lsi))
         End If

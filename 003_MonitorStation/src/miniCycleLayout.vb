@@ -250,7 +250,7 @@ Public Class miniCycleLayout
             ' The sequence is replaced only on OK. m_iCycleIndex is not reset; the wrap in
             ' tmrMain_Tick covers a shorter list.
             m_aryCycle = ccl.GetLayouts
-            VIConfig.VISetConfigureValue("CustomCycleLayouts", m_aryCycle)
+            VIConfig.VISetConfigureValue("MiniCycleLayouts", m_aryCycle)
         End If
     End Sub
 End Class

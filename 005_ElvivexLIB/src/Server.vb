@@ -42,8 +42,10 @@ Public Class Server
     ''' Adds the camera, or replaces the one with the same ID.
     ''' </summary>
     Public Sub AddCamera(ByVal cam As Camera)
-        Cameras.Remove(cam.CameraID)
-        Cameras.Add(cam)
+        ' A camera of the same ID is replaced where it stands, so the cameras keep their order.
+        Dim lst As IList = Cameras
+        Dim old As Camera = Cameras.GetCameraID(cam.CameraID)
+        If old Is Nothing Then lst.Add(cam) Else lst(lst.IndexOf(old)) = cam
     End Sub
 
     Public Function CheckMinVersion(ByVal iMajor As Integer, ByVal iMinor As Integer, ByVal iBuild As Integer, ByVal iRevision As Integer) As Boolean
