@@ -1,0 +1,71 @@
+Imports Elvivex.LIB
+Imports Elvivex.UI
+
+Namespace Jobs
+
+''' <summary>
+''' Events the recording server pushes (typed on the stand-in's console) and the windows that
+''' show them, from the main window connected to the stand-in.
+''' </summary>
+<Collection("VIConfig")>
+Public Class EventJobsTests
+
+    Private Shared Function Rows(ByVal dg As Object) As List(Of DataGridViewRow)
+        Return CType(dg, DataGridView).Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList
+    End Function
+
+    ''' <summary>The server's PlayAudio event gives the audio panel the camera it names.</summary>
+    <Fact>
+    Public Sub PlayAudioEventGivesTheAudioPanelItsCamera()
+        Using st As New Station
+            Dim wpc As WavePlayerControl = CType(Member(st.Form, "wpcAudio"), WavePlayerControl)
+            st.SendEvent("PlayAudio 1 2")
+            Station.Until(Function() wpc.CameraID = 2)
+            Assert.Equal(2, wpc.CameraID)
+            Assert.Equal(Station.Resource("WavePlayerMessage") & "Parking Lot", CType(Member(wpc, "lstStatus"), ListBox).Items(0))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' An alarm the server pushes shows in the event viewer and is written to the event log
+    ''' (Tools > Event log).
+    ''' </summary>
+    <Fact>
+    Public Sub PushedAlarmShowsInTheEventViewerAndTheEventLog()
+        Using st As New Station
+            st.Click("mnuEventViewer")
+            Dim viewer As Control = st.Form.Controls.Find("dgEvents", True).First
+            st.SendEvent("AlarmChange 1 1 0 Front Door|Door forced|Alarm")
+            Dim alarm = Function(r As DataGridViewRow) CStr(r.Cells(1).Value) = ServerEventItem.EventType.AlarmChange.ToString
+            Station.Until(Function() Rows(viewer).Any(alarm))
+            Assert.Contains(Rows(viewer), alarm)
+
+            st.Click("mnuEventLog")
+            Dim log As MonitorStation.EventDisplay = st.Opened(Of MonitorStation.EventDisplay)()
+            Assert.NotEmpty(Rows(Member(log, "dgEvent")))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' An alarm window the server launches lists the alarm with the server's open alarms, and
+    ''' acknowledging the one shown (Space) takes it off the list.
+    ''' </summary>
+    <Fact>
+    Public Sub AlarmWindowListsTheLaunchedAlarmAndAcknowledgesIt()
+        Using st As New Station
+            st.SendEvent("LaunchAlarmWindow 0 1 0 Front Door|Door forced")
+            Dim aw As MonitorStation.AlarmWindowShow = st.Opened(Of MonitorStation.AlarmWindowShow)()
+            Dim forced = Function(r As DataGridViewRow) CStr(r.Cells("clmAlarm").Value) = "Door forced"
+            Station.Until(Function() Rows(Member(aw, "dgAlarms")).Any(forced))
+            Assert.Contains(Rows(Member(aw, "dgAlarms")), forced)
+            Station.Until(Function() CInt(Member(aw, "m_iCurrentlySelected")) = 0)
+            Dim iListed As Integer = Rows(Member(aw, "dgAlarms")).Count
+            Dim keyDown As Reflection.MethodInfo = aw.GetType.GetMethod("txtControl_KeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            keyDown.Invoke(aw, New Object() {Member(aw, "txtControl"), New KeyEventArgs(Keys.Space)})
+            Assert.Equal(iListed - 1, Rows(Member(aw, "dgAlarms")).Count)
+        End Using
+    End Sub
+
+End Class
+
+End Namespace

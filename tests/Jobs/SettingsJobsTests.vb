@@ -1,0 +1,91 @@
+Imports System.IO
+Imports Elvivex.LIB
+Imports Elvivex.UI
+
+Namespace Jobs
+
+''' <summary>
+''' Help and the station's settings files, from the main window connected to the stand-in.
+''' </summary>
+<Collection("VIConfig")>
+Public Class SettingsJobsTests
+
+    Private Shared Function TempFile(ByVal strExt As String) As String
+        Return Path.Combine(Path.GetTempPath, "jobs-" & Guid.NewGuid.ToString("N") & strExt)
+    End Function
+
+    ''' <summary>
+    ''' About names the company and the program's version; the licence agreement says which file
+    ''' it could not load when eula.txt is not beside the program.
+    ''' </summary>
+    <Fact>
+    Public Sub AboutShowsTheCompanyAndVersionAndTheLicenceShowsItsFile()
+        Using st As New Station
+            Dim strCompany As String = Nothing, strVersion As String = Nothing
+            st.Answer(Of AboutDialog)(Sub(a)
+                                          strCompany = Member(a, "txtCompany").Text
+                                          strVersion = Member(a, "txtVersion").Text
+                                          a.Close()
+                                      End Sub)
+            st.Click("mnuAbout")
+            Assert.Equal(OEMControl.glbOEMControl.CompanyName, strCompany)
+            Assert.Equal(Application.ProductVersion, strVersion)
+
+            st.Click("mnuLicenseAgreement")
+            Dim lic As MonitorStation.LicAgreement = st.Opened(Of MonitorStation.LicAgreement)()
+            Dim strText As String = CType(Member(lic, "txtLicense"), RichTextBox).Text
+            ' The test runner's folder has no eula.txt.
+            Assert.EndsWith(" " & Path.Combine(Application.StartupPath, "eula.txt"), strText)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' File > Export writes the station's servers and toolbars to XML, and File > Import brings
+    ''' them back after they were changed.
+    ''' </summary>
+    <Fact>
+    Public Sub ExportedSettingsComeBackOnImport()
+        Using st As New Station
+            MonitorStation.CustomToolbar.AddNewToolbar(New MonitorStation.CustomToolbar With {.Name = "Night"})
+            Dim strServers As String = VIConfig.VIGetConfigureValue(LocalServerItem.LOCAL_SERVER_ITEM)
+            st.FileAnswer = TempFile(".xml")
+            st.Click("mnuExportXml")
+            Station.Until(Function() st.Messages.Count = 1)
+            Dim ds As New DataSet
+            ds.ReadXml(st.FileAnswer)
+            Dim rows = ds.Tables(0).Rows.Cast(Of DataRow).ToDictionary(Function(r) CStr(r("Key")), Function(r) CStr(r("Value")))
+            Assert.Equal(strServers, rows(LocalServerItem.LOCAL_SERVER_ITEM))
+
+            LocalServerItem.SaveLocalServerItems(New ArrayList)
+            MonitorStation.CustomToolbar.SaveAllToolbars(MonitorStation.CustomToolbar.MakeDataSet)
+            st.Click("mnuImportXml")
+            Station.Until(Function() st.Messages.Count = 2)
+            File.Delete(st.FileAnswer)
+            Assert.Equal(st.Port, LocalServerItem.GetLocalServerItems.Cast(Of LocalServerItem).Single.Port)
+            Assert.Equal("Night", MonitorStation.CustomToolbar.GetAllToolbars.Tables(0).Rows(0)("Name"))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Export security data writes each user and group of the server, administrators marked.
+    ''' </summary>
+    <Fact>
+    Public Sub SecurityExportWritesTheServersUsersAndGroups()
+        Using st As New Station
+            st.Click("mnuExportData")
+            Dim frm As MonitorStation.ExportSecurityData = st.Opened(Of MonitorStation.ExportSecurityData)()
+            st.FileAnswer = TempFile(".csv")
+            CType(Member(frm, "btnExport"), Button).PerformClick()
+            Station.Until(Function() st.Messages.Count = 1)
+            Dim lines As String() = File.ReadAllLines(st.FileAnswer)
+            File.Delete(st.FileAnswer)
+            Dim strServer As String = """" & st.Lsi.Name & ""","
+            Assert.Contains(strServer & "User,""admin"",True,", lines(1) & lines(2))
+            Assert.Contains(strServer & "User,""operator"",False,", lines(1) & lines(2))
+            Assert.Contains(strServer & "Group,""Administrators"",,,", lines)
+        End Using
+    End Sub
+
+End Class
+
+End Namespace

@@ -1,0 +1,101 @@
+Imports Elvivex.LIB
+Imports Elvivex.UI
+
+Namespace Jobs
+
+''' <summary>
+''' Guard tours, task buttons and sending to other users, from the main window connected to the
+''' stand-in.
+''' </summary>
+<Collection("VIConfig")>
+Public Class TaskJobsTests
+
+    Private Shared Sub Press(ByVal f As Object, ByVal strButton As String)
+        CType(Member(f, strButton), Button).PerformClick()
+        Station.Pump(200)
+    End Sub
+
+    ''' <summary>
+    ''' Run guard tour asks for a tour when none is chosen and runs the chosen one in its window;
+    ''' the guard tour report offers the server's tours and writes its report.
+    ''' </summary>
+    <Fact>
+    Public Sub GuardTourRunsTheChosenTourAndTheReportShowsIt()
+        Using st As New Station
+            st.Click("mnuRunGuardTour")
+            Dim launcher As GuardTourLauncher = st.Opened(Of GuardTourLauncher)()
+            Dim grid As DataGridView = CType(Member(launcher, "gridGuardTours"), DataGridView)
+            Station.Until(Function() grid.Rows.Count > 0)
+            Assert.Equal("Evening Round", CType(grid.Rows(0).DataBoundItem, ClientTask).Name)
+            grid.ClearSelection()
+            Press(launcher, "btnRunTours")
+            Station.Until(Function() st.Messages.Count = 1)
+            Assert.Equal("Please select a Guard Tour.", st.Messages.Single)
+
+            grid.Rows(0).Selected = True
+            Press(launcher, "btnRunTours")
+            Assert.NotNull(st.Opened(Of GuardTourForm)())
+            Assert.Single(st.Messages)
+
+            st.Click("mnuGuardTourReport")
+            Dim report As GuardTourReport = st.Opened(Of GuardTourReport)()
+            Dim tours As ComboBox = CType(Member(report, "cboGuardTourName"), ComboBox)
+            Assert.Equal({"All", "Evening Round"}, tours.Items.Cast(Of ClientTask).Select(Function(t) t.Name))
+            Press(report, "btnViewReport")
+            Assert.NotEmpty(CType(Member(report, "txtReport"), RichTextBox).Text)
+        End Using
+    End Sub
+
+    ''' <summary>The server's task buttons show under its task buttons node.</summary>
+    <Fact>
+    Public Sub TaskButtonsOfTheServerShowInTheTree()
+        Using st As New Station
+            Dim buttons As Func(Of IEnumerable(Of TreeNode)) = Function() st.ServerNode.Nodes.Cast(Of TreeNode).Where(Function(tn) CStr(tn.Tag) = "TASKBUTTONS_NODE").SelectMany(Function(tn) tn.Nodes.Cast(Of TreeNode))
+            Station.Until(Function() buttons().Any)
+            Assert.NotEmpty(buttons().OfType(Of TaskButtonNode))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A camera sent to a user, a camera sent to a group and a layout sent to everyone reach the
+    ''' server as events naming them.
+    ''' </summary>
+    <Fact>
+    Public Sub CameraOrLayoutSentToAUserOrGroupReachesTheServer()
+        Using st As New Station, srv As New UI.FakeRecordingServer
+            Dim layoutNode As TreeNode = st.ServerNode.Nodes.Cast(Of TreeNode).First(Function(tn) CStr(tn.Tag) = LayoutsTreeNode.NODE_TAG).Nodes(0)
+            st.Lsi.Port = srv.Port
+            st.SelectNode(st.CameraNode("Parking Lot"))
+            st.Click("mnuSendCamera")
+            Dim toUser As SendToUser = st.Opened(Of SendToUser)()
+            Dim users As CheckedListBox = CType(Member(toUser, "chkUsers"), CheckedListBox)
+            CType(Member(toUser, "chkAll"), CheckBox).Checked = False
+            users.SetItemChecked(users.Items.IndexOf("operator"), True)
+            Press(toUser, "btnOk")
+
+            st.Click("mnuSendToGroup")
+            Dim toGroup As SendToGroup = st.Opened(Of SendToGroup)()
+            Dim groups As CheckedListBox = CType(Member(toGroup, "chkGroups"), CheckedListBox)
+            CType(Member(toGroup, "chkAll"), CheckBox).Checked = False
+            groups.SetItemChecked(groups.Items.IndexOf("Operators"), True)
+            Press(toGroup, "btnOk")
+
+            st.SelectNode(layoutNode)
+            st.Click("mnuSendLayoutToUser")
+            Dim layoutToAll As SendToUser = st.Opened(Of SendToUser)()
+            CType(Member(layoutToAll, "chkAll"), CheckBox).Checked = True
+            Press(layoutToAll, "btnOk")
+
+            Station.Until(Function() srv.Received(VITypes.CommandCodes.SystemEvents_SendEvent).Count = 3)
+            Dim sent As String() = srv.Received(VITypes.CommandCodes.SystemEvents_SendEvent).Select(Function(r) CType(r.Payload, ServerEventItem)).
+                Select(Function(e) e.GetEvent.ToString & " " & e.iData1 & " " & e.iData2 & " " & e.iData3 & " " & e.strData1).ToArray
+            Dim iLayoutID As Integer = CType(layoutNode, LayoutElementTreeNode).NodeLayout.LayoutID
+            Assert.Equal({ServerEventItem.EventType.USERS_CAMERA.ToString & " 1 2 0 operator",
+                          ServerEventItem.EventType.USERS_CAMERA.ToString & " 2 2 0 Operators",
+                          ServerEventItem.EventType.USERS_LAYOUT.ToString & " 1 " & iLayoutID & " 1 "}, sent)
+        End Using
+    End Sub
+
+End Class
+
+End Namespace

@@ -1,0 +1,129 @@
+Imports System.IO
+Imports Elvivex.LIB
+Imports Elvivex.UI
+
+Namespace Jobs
+
+''' <summary>
+''' Jobs of a live tile of the main grid (its menu, its header and the mouse on its picture),
+''' from the main window connected to the stand-in.
+''' </summary>
+<Collection("VIConfig")>
+Public Class TileJobsTests
+
+    ''' <summary>The stand-in's own view of its camera, read through a new login.</summary>
+    Private Shared Function ServerCamera(ByVal st As Station, ByVal iCameraID As Integer) As Camera
+        Dim lsi As New LocalServerItem With {.IPAddress = "127.0.0.1", .Port = st.Port, .UserName = "admin", .Password = "admin"}
+        Return CommandChannelCommands.GetServerClass(lsi).Cameras.GetCameraID(iCameraID)
+    End Function
+
+    ''' <summary>Save image writes the picture the tile shows as a JPEG file.</summary>
+    <Fact>
+    Public Sub SaveImageWritesTheTilesPicture()
+        Using st As New Station
+            Dim cli As CameraLayoutItem = st.Tile(2)
+            Station.Until(Function() cli.LastSampleGetTime > DateTime.Now.AddSeconds(-2), 60)
+            st.FileAnswer = Path.Combine(Path.GetTempPath, "tile-" & Guid.NewGuid.ToString("N") & ".jpg")
+            st.TileMenu(cli, "SaveImage")
+            Using img As Image = Image.FromFile(st.FileAnswer)
+                Assert.Equal(Imaging.ImageFormat.Jpeg.Guid, img.RawFormat.Guid)
+                Assert.True(img.Width > 0)
+            End Using
+            File.Delete(st.FileAnswer)
+        End Using
+    End Sub
+
+    ''' <summary>A privacy zone added in the tile's properties reaches the server with Apply.</summary>
+    <Fact>
+    Public Sub PrivacyZoneOfTheTilesPropertiesIsSavedOnTheServer()
+        Using st As New Station
+            st.TileMenu(st.Tile(1), "Properties")
+            Dim setup As MonitorStation.SetupContainer = st.Opened(Of MonitorStation.SetupContainer)()
+            Dim privacy As PrivacySettingsForm = Nothing
+            Station.Until(Function()
+                              privacy = Descendants(setup).OfType(Of PrivacySettingsForm).FirstOrDefault
+                              Return privacy IsNot Nothing
+                          End Function)
+            CType(privacy.Parent.Parent, TabControl).SelectedTab = CType(privacy.Parent, TabPage)
+            Station.Pump(200)
+            CType(Member(privacy, "numLeft"), NumericUpDown).Value = 10
+            CType(Member(privacy, "numTop"), NumericUpDown).Value = 20
+            CType(Member(privacy, "numRight"), NumericUpDown).Value = 50
+            CType(Member(privacy, "numBottom"), NumericUpDown).Value = 60
+            CType(Member(privacy, "btnAdd"), Button).PerformClick()
+            CType(Member(setup, "btnApply"), Button).PerformClick()
+            Dim zone As MotionZone = ServerCamera(st, 1).MotionZones.Cast(Of MotionZone).Single(Function(z) z.ZoneType = VITypes.MotionZoneType.Privacy)
+            Assert.Equal({10000, 20000, 50000, 60000}, {zone.X1, zone.Y1, zone.X2, zone.Y2})
+        End Using
+    End Sub
+
+    Private Shared Iterator Function Descendants(ByVal ctl As Control) As IEnumerable(Of Control)
+        For Each c As Control In ctl.Controls
+            Yield c
+            For Each d As Control In Descendants(c)
+                Yield d
+            Next
+        Next
+    End Function
+
+    ''' <summary>
+    ''' Force record of a tile sends full-frame recording of its camera to the server, and a
+    ''' second time sends its end.
+    ''' </summary>
+    <Fact>
+    Public Sub ForceRecordOfATileIsSentToTheServer()
+        Using st As New Station, srv As New UI.FakeRecordingServer
+            Dim cli As CameraLayoutItem = st.Tile(1)
+            cli.SetCurrentLabel(Station.TilePicture(cli), New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+            st.Lsi.Port = srv.Port
+            MonitorStation.MainLayoutControl.ChangeRecordType(Nothing, EventArgs.Empty)
+            MonitorStation.MainLayoutControl.ChangeRecordType(Nothing, EventArgs.Empty)
+            Station.Until(Function() srv.Received(VITypes.CommandCodes.ForcedRecordMode_Set).Count = 2)
+            Dim sent = srv.Received(VITypes.CommandCodes.ForcedRecordMode_Set).Select(Function(r) CType(r.Payload, CommonCMDHeader)).ToList
+            Assert.Equal({1, CInt(VITypes.ForcedRecordMode.FullFrame)}, {sent(0).IntParameter1, sent(0).IntParameter2})
+            Assert.Equal({1, CInt(VITypes.ForcedRecordMode.None)}, {sent(1).IntParameter1, sent(1).IntParameter2})
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Recent history of a tile plays the camera's last 30 seconds; a camera that recorded
+    ''' nothing gets the message that there is too little video.
+    ''' </summary>
+    <Fact>
+    Public Sub InstantReplayPlaysTheLast30SecondsOrSaysThereIsTooLittleVideo()
+        Using st As New Station
+            st.TileMenu(st.Tile(1), "RecentHistory")
+            Dim replay As MonitorStation.Last30SecVideo = st.Opened(Of MonitorStation.Last30SecVideo)()
+            Assert.Equal(st.Lsi.Server.ServerName & ".  Front Door" & Station.Resource("ThirtySecond"), replay.Text)
+            Assert.IsType(Of VIMediaPlayerStreamingControl_OldSkin)(CType(Member(replay, "PlayPanel"), Control).Controls(0))
+            replay.Close()
+
+            st.TileMenu(st.Tile(3), "RecentHistory")
+            Station.Until(Function() st.Messages.Count = 1)
+            Assert.Equal(Station.Resource("ErrorInsufficentvideo"), st.Messages.Single)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' On a PTZ camera's tile a press sends the move and the release its stop; a camera without
+    ''' PTZ sends nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub PtzPressAndReleaseOnATileReachTheServerOnlyForAPtzCamera()
+        Using st As New Station, srv As New UI.FakeRecordingServer
+            Dim tiles As CameraLayoutItem() = {st.Tile(1), st.Tile(3)}
+            st.Lsi.Port = srv.Port
+            For Each cli As CameraLayoutItem In tiles
+                Dim ctl As Control = Station.TilePicture(cli)
+                Dim ptRight As New Point(ctl.Width - 2, ctl.Height \ 2)
+                cli.SetCurrentLabel(ctl, New MouseEventArgs(MouseButtons.Left, 1, ptRight.X, ptRight.Y, 0))
+                cli.SendMouseEvent(ctl, New MouseEventArgs(MouseButtons.Left, 1, ptRight.X, ptRight.Y, 0))
+            Next
+            Dim sent = srv.Received(VITypes.CommandCodes.PTZ_Command).Select(Function(r) CType(r.Payload, CommonCMDHeader)).ToList
+            Assert.Equal({"3 cmdPanRight", "3 cmdPanRightStop"}, sent.Select(Function(h) h.IntParameter1 & " " & h.StrParameter2).ToArray)
+        End Using
+    End Sub
+
+End Class
+
+End Namespace
