@@ -200,6 +200,11 @@ Public Class Station
             End Sub))
     End Sub
 
+    ''' <summary>Drops the answers no window has taken (a dialog the job did not open).</summary>
+    Public Sub ForgetAnswers()
+        m_answers.Clear()
+    End Sub
+
     Private Sub m_tmrBoxes_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_tmrBoxes.Tick
         For Each f As System.Windows.Forms.Form In Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToArray
             Dim ans = m_answers.FirstOrDefault(Function(a) a.Key Is f.GetType)

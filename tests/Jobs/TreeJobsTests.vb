@@ -13,11 +13,11 @@ Public Class TreeJobsTests
     ''' Runs Find with the text and the search option; gives the names the results list shows
     ''' (OK takes the first), none when no list was shown.
     ''' </summary>
-    Private Shared Function Find(ByVal st As Station, ByVal strText As String, ByVal strOption As String) As List(Of String)
+    Private Shared Function Find(ByVal st As Station, ByVal strText As String, ByVal strOption As String, Optional ByVal strChoose As String = "btnOk") As List(Of String)
         Dim found As New List(Of String)
         st.Answer(Of MonitorStation.SearchResults)(Sub(r)
                                                       found = CType(Member(r, "lvFound"), ListView).Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToList
-                                                      CType(Member(r, "btnOk"), Button).PerformClick()
+                                                      CType(Member(r, strChoose), Button).PerformClick()
                                                   End Sub)
         st.Answer(Of MonitorStation.SearchWindow)(Sub(w)
                                                      CType(Member(w, strOption), RadioButton).Checked = True
@@ -25,6 +25,7 @@ Public Class TreeJobsTests
                                                      CType(Member(w, "btnSearch"), Button).PerformClick()
                                                  End Sub)
         st.Click("mnuFind")
+        st.ForgetAnswers()
         Return found
     End Function
 
@@ -49,10 +50,11 @@ Public Class TreeJobsTests
                         Next
                     End Sub
             count(st.Tree.Nodes)
-            Assert.Equal(iAll, Find(st, "", "rdoAll").Count)
+            Assert.Equal(iAll, Find(st, "", "rdoAll", "btnCancel").Count)
             Assert.Empty(st.Errors)
-            Assert.Superset(New HashSet(Of String) From {"Lobby Dome", "Parking Lot", "Ground Floor"}, Find(st, "lo", "rdoAll").ToHashSet)
-            Assert.Equal({"Front Door", "Parking Lot", "Lobby Dome"}, Find(st, "127.0.0.1", "rdoCameraIP"))
+            Assert.Superset(New HashSet(Of String) From {"Lobby Dome", "Parking Lot", "Ground Floor"}, Find(st, "lo", "rdoAll", "btnCancel").ToHashSet)
+            ' The server's cameras, then those of its facility map.
+            Assert.Equal({"Front Door", "Parking Lot", "Lobby Dome", "Front Door", "Parking Lot"}, Find(st, "127.0.0.1", "rdoCameraIP"))
             Assert.Same(st.CameraNode("Front Door"), st.Tree.SelectedNode)
             Assert.Empty(st.Errors)
         End Using

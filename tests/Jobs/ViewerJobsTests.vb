@@ -70,6 +70,7 @@ Public Class ViewerJobsTests
                                                              strUser = CStr(cboUser.SelectedItem)
                                                              Press(f, "btnOK")
                                                          End Sub)
+            CType(Member(av, "tabMain"), TabControl).SelectedTab = CType(Member(av, "tabEntry"), TabPage)
             Press(av, "btnEntryFilter")
             Assert.Empty(st.Errors)
             Dim kept As List(Of DataGridViewRow) = Rows(Member(av, "dgHistory"))
