@@ -10,10 +10,6 @@ Namespace Jobs
 <Collection("VIConfig")>
 Public Class EventJobsTests
 
-    Private Shared Function Rows(ByVal dg As Object) As List(Of DataGridViewRow)
-        Return CType(dg, DataGridView).Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList
-    End Function
-
     ''' <summary>The server's PlayAudio event gives the audio panel the camera it names.</summary>
     <Fact>
     Public Sub PlayAudioEventGivesTheAudioPanelItsCamera()
@@ -37,12 +33,12 @@ Public Class EventJobsTests
             Dim viewer As Control = st.Form.Controls.Find("dgEvents", True).First
             st.SendEvent("AlarmChange 1 1 0 Front Door|Door forced|Alarm")
             Dim alarm = Function(r As DataGridViewRow) CStr(r.Cells(1).Value) = ServerEventItem.EventType.AlarmChange.ToString
-            Station.Until(Function() Rows(viewer).Any(alarm))
-            Assert.Contains(Rows(viewer), alarm)
+            Station.Until(Function() Station.Rows(viewer).Any(alarm))
+            Assert.Contains(Station.Rows(viewer), alarm)
 
             st.Click("mnuEventLog")
             Dim log As MonitorStation.EventDisplay = st.Opened(Of MonitorStation.EventDisplay)()
-            Assert.NotEmpty(Rows(Member(log, "dgEvent")))
+            Assert.NotEmpty(Station.Rows(Member(log, "dgEvent")))
         End Using
     End Sub
 
@@ -56,13 +52,13 @@ Public Class EventJobsTests
             st.SendEvent("LaunchAlarmWindow 0 1 0 Front Door|Door forced")
             Dim aw As MonitorStation.AlarmWindowShow = st.Opened(Of MonitorStation.AlarmWindowShow)()
             Dim forced = Function(r As DataGridViewRow) CStr(r.Cells("clmAlarm").Value) = "Door forced"
-            Station.Until(Function() Rows(Member(aw, "dgAlarms")).Any(forced))
-            Assert.Contains(Rows(Member(aw, "dgAlarms")), forced)
+            Station.Until(Function() Station.Rows(Member(aw, "dgAlarms")).Any(forced))
+            Assert.Contains(Station.Rows(Member(aw, "dgAlarms")), forced)
             Station.Until(Function() CInt(Member(aw, "m_iCurrentlySelected")) = 0)
-            Dim iListed As Integer = Rows(Member(aw, "dgAlarms")).Count
+            Dim iListed As Integer = Station.Rows(Member(aw, "dgAlarms")).Count
             Dim keyDown As Reflection.MethodInfo = aw.GetType.GetMethod("txtControl_KeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
             keyDown.Invoke(aw, New Object() {Member(aw, "txtControl"), New KeyEventArgs(Keys.Space)})
-            Assert.Equal(iListed - 1, Rows(Member(aw, "dgAlarms")).Count)
+            Assert.Equal(iListed - 1, Station.Rows(Member(aw, "dgAlarms")).Count)
         End Using
     End Sub
 

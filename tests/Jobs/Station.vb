@@ -1,6 +1,3 @@
-Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
 Imports Elvivex.LIB
 Imports Elvivex.UI
 Imports MonitorStation
@@ -10,21 +7,16 @@ Namespace Jobs
 ''' <summary>
 ''' The program's main window logged in automatically and connected to the recording server
 ''' stand-in of stubs/ on a free port, started as MonitorStationStartupTests starts it. Message
-''' boxes that a job shows are noted and closed; the stand-in's console lines are kept.
+''' boxes that a job shows are noted and closed.
 ''' </summary>
 Public Class Station
     Implements IDisposable
 
-    Private Const REG_KEY As String = "Software\Elvivex\MonitorStation"
-    Private ReadOnly m_strXml As String = Path.Combine(Path.GetTempPath, "monitorstation-jobs-" & Guid.NewGuid.ToString("N") & ".xml")
-    Private ReadOnly m_strOldXml As String = VIConfig.VIGetRegistryValue(REG_KEY, "UseXML")
-    Private ReadOnly m_server As Process
+    Private ReadOnly m_st As New StationWithStandIn
     Private WithEvents m_tmrBoxes As New Timer With {.Interval = 100}
-    Public ReadOnly Port As Integer
     Public ReadOnly Form As MonitorStation.MonitorStation
-    Public ServerNode As ServerItem
+    Public ReadOnly ServerNode As ServerItem
     Public ReadOnly Messages As New List(Of String)
-    Public ReadOnly ConsoleLines As New List(Of String)
     ''' <summary>Exceptions that reached the window's message loop unhandled.</summary>
     Public ReadOnly Errors As New List(Of Exception)
     ''' <summary>The file that a file dialog of the job is given (Cancel while it is Nothing).</summary>
@@ -33,49 +25,22 @@ Public Class Station
     Private ReadOnly m_answers As New List(Of KeyValuePair(Of Type, Action(Of System.Windows.Forms.Form)))
 
     Public Sub New()
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Port = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
-        Dim dir As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not Directory.Exists(Path.Combine(dir.FullName, "stubs", "RecordingServer"))
-            dir = dir.Parent
-        End While
-        Dim strExe As String = Path.Combine(dir.FullName, "stubs", "RecordingServer", "bin", "Debug", "net48", "RecordingServer.exe")
-        m_server = Process.Start(New ProcessStartInfo("mono", """" & strExe & """ " & Port) With {.UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
-        AddHandler m_server.OutputDataReceived, Sub(s, e) If e.Data IsNot Nothing Then SyncLock ConsoleLines : ConsoleLines.Add(e.Data) : End SyncLock
-        m_server.BeginOutputReadLine()
-        Until(Function()
-                  Try
-                      Using c As New TcpClient("127.0.0.1", Port)
-                          Return True
-                      End Using
-                  Catch ex As SocketException
-                      Return False
-                  End Try
-              End Function, 20)
-
-        VIConfig.VISetRegistryValue(REG_KEY, "UseXML", m_strXml)
-        VIConfig.SetConfigMode(VIConfig.ConfigSource.XmlFileMode, m_strXml, "MonitorStation")
-        Dim opts As New MonitorStationOptions With {.AutoLoginUser = "admin", .AutoLoginPass = "admin", .EnableAutoLogin = True, .AutoUpgrade = False}
-        LocalServerItem.SaveLocalServerItems(New ArrayList From {New LocalServerItem With {.IPAddress = "127.0.0.1", .Port = Port, .Name = "Stand-in", .UserName = "admin", .Password = "admin"}})
         m_tmrBoxes.Start()
-        FreshProcessState()
         AddHandler Application.ThreadException, AddressOf Unhandled
-        Form = New MonitorStation.MonitorStation
-        Form.Show()
-        Until(Function()
-                  For Each tn As TreeNode In Tree.Nodes
-                      If CStr(tn.Tag) = ServersTreeNode.NODE_TAG AndAlso tn.Nodes.Count > 0 Then ServerNode = TryCast(tn.Nodes(0), ServerItem)
-                  Next
-                  Return ServerNode IsNot Nothing AndAlso ServerNode.LSI.Status = LocalServerItem.ConnectionStatus.CONNECTED AndAlso
-                         ServerNode.Nodes.Cast(Of TreeNode).Count(Function(tn) CStr(tn.Tag) = CameraItem.NODE_TAG) = 3
-              End Function, 60)
+        m_st.ShowStation()
+        Form = m_st.Station
+        ServerNode = m_st.ServerNode
     End Sub
+
+    Public ReadOnly Property Port As Integer
+        Get
+            Return m_st.Server.Port
+        End Get
+    End Property
 
     Public ReadOnly Property Tree As TreeView
         Get
-            Return CType(Form.Controls.Find("tvNetwork", True)(0), TreeView)
+            Return m_st.Tree
         End Get
     End Property
 
@@ -87,19 +52,24 @@ Public Class Station
 
     ''' <summary>Runs the window's messages until the condition holds (False after the seconds).</summary>
     Public Shared Function Until(ByVal cond As Func(Of Boolean), Optional ByVal iSeconds As Integer = 10) As Boolean
-        Dim tEnd As DateTime = DateTime.Now.AddSeconds(iSeconds)
-        While Not cond()
-            If DateTime.Now > tEnd Then Return False
-            Application.DoEvents()
-            Threading.Thread.Sleep(50)
-        End While
-        Return True
+        Return StandInServer.WaitFor(cond, iSeconds)
     End Function
 
     Public Shared Sub Pump(ByVal iMilliseconds As Integer)
         Dim tEnd As DateTime = DateTime.Now.AddMilliseconds(iMilliseconds)
         Until(Function() DateTime.Now > tEnd, 600)
     End Sub
+
+    ''' <summary>Clicks a button of the window as a user would.</summary>
+    Public Shared Sub Press(ByVal f As Object, ByVal strButton As String)
+        CType(Member(f, strButton), Button).PerformClick()
+        Pump(200)
+    End Sub
+
+    ''' <summary>The grid's rows but the empty one for a new row.</summary>
+    Public Shared Function Rows(ByVal dg As Object) As List(Of DataGridViewRow)
+        Return CType(dg, DataGridView).Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList
+    End Function
 
     ''' <summary>Clicks a menu item or button of the main window as a user would.</summary>
     Public Sub Click(ByVal strName As String)
@@ -121,14 +91,7 @@ Public Class Station
     ''' <summary>Types an event on the stand-in's console, which sends it on the event channel.</summary>
     ''' Typed again while no event channel has joined yet.
     Public Sub SendEvent(ByVal strLine As String)
-        For i As Integer = 1 To 40
-            Dim iLines As Integer = ConsoleLines.Count
-            m_server.StandardInput.WriteLine(strLine)
-            m_server.StandardInput.Flush()
-            Until(Function() ConsoleLines.Count > iLines)
-            If Not ConsoleLines.Last.StartsWith("Sent to 0 ") Then Return
-            Pump(250)
-        Next
+        m_st.Server.SendEvent(strLine)
     End Sub
 
     ''' <summary>Makes the node the one the tree's menus act on, as a click on it does.</summary>
@@ -223,22 +186,6 @@ Public Class Station
         Next
     End Sub
 
-    ''' <summary>
-    ''' The main window's process-wide state as a new process has it; an earlier window of these
-    ''' tests shut it down when it closed.
-    ''' </summary>
-    Private Shared Sub FreshProcessState()
-        MonitorStation.MonitorStation.m_bShutDown = False
-        MonitorStation.MainLayoutControl.m_iLastSelectedServerID = 0
-        Dim t As Type = GetType(MonitorStation.MainLayoutControl)
-        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic
-        Dim fManager As Reflection.FieldInfo = t.GetField("m_MainDataStreamManager", flags)
-        fManager.SetValue(Nothing, Activator.CreateInstance(fManager.FieldType))
-        t.GetField("m_CurrentVIUniversalLayout", flags).SetValue(Nothing, Nothing)
-        t.GetField("m_tmpVIUniversalLayout", flags).SetValue(Nothing, Nothing)
-        t.GetField("m_bPaused", flags).SetValue(Nothing, False)
-    End Sub
-
     ''' <summary>True once, a second after the dialog showed, as a user takes a moment.</summary>
     Private Function Answerable(ByVal f As System.Windows.Forms.Form) As Boolean
         If Not m_seen.ContainsKey(f) Then m_seen(f) = DateTime.Now
@@ -254,15 +201,7 @@ Public Class Station
     Public Sub Dispose() Implements IDisposable.Dispose
         m_tmrBoxes.Stop()
         RemoveHandler Application.ThreadException, AddressOf Unhandled
-        MonitorStation.MonitorStation.m_mOptions.ExitConfirm = False
-        For Each f As System.Windows.Forms.Form In Application.OpenForms.Cast(Of System.Windows.Forms.Form).ToArray
-            If f IsNot Form Then f.Close()
-        Next
-        Form.Close()
-        If Not m_server.HasExited Then m_server.Kill()
-        VIConfig.VISetRegistryValue(REG_KEY, "UseXML", If(m_strOldXml, String.Empty))
-        File.Delete(m_strXml)
-        Elvivex.UI.DataStreamingManager.LocalDataStreamManager = New Elvivex.UI.DataStreamingManager
+        m_st.Dispose()
     End Sub
 End Class
 

@@ -10,11 +10,6 @@ Namespace Jobs
 <Collection("VIConfig")>
 Public Class TaskJobsTests
 
-    Private Shared Sub Press(ByVal f As Object, ByVal strButton As String)
-        CType(Member(f, strButton), Button).PerformClick()
-        Station.Pump(200)
-    End Sub
-
     ''' <summary>
     ''' Run guard tour asks for a tour when none is chosen and runs the chosen one in its window;
     ''' the guard tour report offers the server's tours and writes its report.
@@ -28,12 +23,12 @@ Public Class TaskJobsTests
             Station.Until(Function() grid.Rows.Count > 0)
             Assert.Equal("Evening Round", CType(grid.Rows(0).DataBoundItem, ClientTask).Name)
             grid.ClearSelection()
-            Press(launcher, "btnRunTours")
+            Station.Press(launcher, "btnRunTours")
             Station.Until(Function() st.Messages.Count = 1)
             Assert.Equal("Please select a Guard Tour.", st.Messages.Single)
 
             grid.Rows(0).Selected = True
-            Press(launcher, "btnRunTours")
+            Station.Press(launcher, "btnRunTours")
             Assert.NotNull(st.Opened(Of GuardTourForm)())
             Assert.Single(st.Messages)
 
@@ -41,7 +36,7 @@ Public Class TaskJobsTests
             Dim report As GuardTourReport = st.Opened(Of GuardTourReport)()
             Dim tours As ComboBox = CType(Member(report, "cboGuardTourName"), ComboBox)
             Assert.Equal({"All", "Evening Round"}, tours.Items.Cast(Of ClientTask).Select(Function(t) t.Name))
-            Press(report, "btnViewReport")
+            Station.Press(report, "btnViewReport")
             Assert.NotEmpty(CType(Member(report, "txtReport"), RichTextBox).Text)
         End Using
     End Sub
@@ -71,20 +66,20 @@ Public Class TaskJobsTests
             Dim users As CheckedListBox = CType(Member(toUser, "chkUsers"), CheckedListBox)
             CType(Member(toUser, "chkAll"), CheckBox).Checked = False
             users.SetItemChecked(users.Items.IndexOf("operator"), True)
-            Press(toUser, "btnOk")
+            Station.Press(toUser, "btnOk")
 
             st.Click("mnuSendToGroup")
             Dim toGroup As SendToGroup = st.Opened(Of SendToGroup)()
             Dim groups As CheckedListBox = CType(Member(toGroup, "chkGroups"), CheckedListBox)
             CType(Member(toGroup, "chkAll"), CheckBox).Checked = False
             groups.SetItemChecked(groups.Items.IndexOf("Operators"), True)
-            Press(toGroup, "btnOk")
+            Station.Press(toGroup, "btnOk")
 
             st.SelectNode(layoutNode)
             st.Click("mnuSendLayoutToUser")
             Dim layoutToAll As SendToUser = st.Opened(Of SendToUser)()
             CType(Member(layoutToAll, "chkAll"), CheckBox).Checked = True
-            Press(layoutToAll, "btnOk")
+            Station.Press(layoutToAll, "btnOk")
 
             Station.Until(Function() srv.Received(VITypes.CommandCodes.SystemEvents_SendEvent).Count = 3)
             Dim sent As String() = srv.Received(VITypes.CommandCodes.SystemEvents_SendEvent).Select(Function(r) CType(r.Payload, ServerEventItem)).

@@ -10,15 +10,6 @@ Namespace Jobs
 <Collection("VIConfig")>
 Public Class ViewerJobsTests
 
-    Private Shared Function Rows(ByVal dg As Object) As List(Of DataGridViewRow)
-        Return CType(dg, DataGridView).Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList
-    End Function
-
-    Private Shared Sub Press(ByVal f As Object, ByVal strButton As String)
-        CType(Member(f, strButton), Button).PerformClick()
-        Station.Pump(200)
-    End Sub
-
     ''' <summary>
     ''' The system log shows the server's rows, Clear empties it, and a server not connected gets
     ''' the not-connected error.
@@ -28,10 +19,10 @@ Public Class ViewerJobsTests
         Using st As New Station
             st.Click("mnuSystemLog")
             Dim viewer As SystemLogViewer = st.Opened(Of SystemLogViewer)()
-            Station.Until(Function() Rows(Member(viewer, "dgvLog")).Count > 0)
-            Assert.Contains(Rows(Member(viewer, "dgvLog")), Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.Value) = "Service started"))
-            Press(viewer, "btnClear")
-            Assert.Empty(Rows(Member(viewer, "dgvLog")))
+            Station.Until(Function() Station.Rows(Member(viewer, "dgvLog")).Count > 0)
+            Assert.Contains(Station.Rows(Member(viewer, "dgvLog")), Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.Value) = "Service started"))
+            Station.Press(viewer, "btnClear")
+            Assert.Empty(Station.Rows(Member(viewer, "dgvLog")))
 
             viewer.InitializeServer(New LocalServerItem With {.IPAddress = "127.0.0.1", .Port = st.Port})
             Station.Until(Function() st.Messages.Count = 1)
@@ -56,24 +47,24 @@ Public Class ViewerJobsTests
 
             cbo.SelectedIndex = doors.FindIndex(Function(d) d.DoorID = door.DoorID)
             Dim locked = Function() CommandChannelCommands.GetAllDoorItems(st.Lsi).Single(Function(d) d.DoorID = door.DoorID).DoorLocked
-            Press(av, "btnLock")
+            Station.Press(av, "btnLock")
             Assert.True(locked())
-            Press(av, "btnUnlock")
+            Station.Press(av, "btnUnlock")
             Assert.False(locked())
 
             cbo.SelectedIndex = 0
-            Station.Until(Function() Rows(Member(av, "dgHistory")).Count > 0)
+            Station.Until(Function() Station.Rows(Member(av, "dgHistory")).Count > 0)
             Dim strUser As String = Nothing
             st.Answer(Of MonitorStation.AccessViewFilter)(Sub(f)
                                                              Dim cboUser As ComboBox = CType(Member(f, "cboEvent"), ComboBox)
                                                              cboUser.SelectedIndex = 1
                                                              strUser = CStr(cboUser.SelectedItem)
-                                                             Press(f, "btnOK")
+                                                             Station.Press(f, "btnOK")
                                                          End Sub)
             CType(Member(av, "tabMain"), TabControl).SelectedTab = CType(Member(av, "tabEntry"), TabPage)
-            Press(av, "btnEntryFilter")
+            Station.Press(av, "btnEntryFilter")
             Assert.Empty(st.Errors)
-            Dim kept As List(Of DataGridViewRow) = Rows(Member(av, "dgHistory"))
+            Dim kept As List(Of DataGridViewRow) = Station.Rows(Member(av, "dgHistory"))
             Assert.NotEmpty(kept)
             Assert.All(kept, Sub(r) Assert.Equal(strUser, CStr(r.Cells("clmCust_FullName").Value)))
         End Using
@@ -90,11 +81,11 @@ Public Class ViewerJobsTests
             st.Click("mnuLicensePlate")
             Dim lpr As LicensePlateRecognition = st.Opened(Of LicensePlateRecognition)()
             CType(Member(lpr, "tabMain"), TabControl).SelectedTab = CType(Member(lpr, "tabSetup"), TabPage)
-            Press(lpr, "btnAddLpr")
+            Station.Press(lpr, "btnAddLpr")
             Station.Until(Function() st.Messages.Count = 1)
             Assert.Single(st.Messages)
             Assert.Empty(Application.OpenForms.OfType(Of AddServerPlugin))
-            Assert.Empty(Rows(Member(lpr, "dgCameras")))
+            Assert.Empty(Station.Rows(Member(lpr, "dgCameras")))
         End Using
     End Sub
 

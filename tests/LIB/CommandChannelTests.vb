@@ -7,14 +7,6 @@ Imports Elvivex.UI
 
 Public Class CommandChannelTests
 
-    Private Shared Function FreePort() As Integer
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Dim iPort As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
-        Return iPort
-    End Function
-
     Private Shared Function LoopbackServer(ByVal iPort As Integer) As LocalServerItem
         Dim lsi As New LocalServerItem
         lsi.IPAddress = "127.0.0.1"
@@ -26,7 +18,7 @@ Public Class CommandChannelTests
 
     <Fact>
     Public Sub QuickConnectionTestFailsWhereNobodyListens()
-        Dim lsi As LocalServerItem = LoopbackServer(FreePort())
+        Dim lsi As LocalServerItem = LoopbackServer(StandInServer.FreePort())
         Assert.False(CommandChannelCommands.QuickConnectionTest(lsi))
         Assert.False(VI.SendRemoteRequest(lsi.IPAddress, VI.SetRequestHeaderObj(ClientType.ClientType_WindowsClient, CommandCodes.Lock_SetDoorState, "a", "b", 1, ""), lsi.Port))
     End Sub

@@ -1,4 +1,3 @@
-Imports System.IO
 Imports System.Reflection
 Imports Elvivex.LIB
 Imports Elvivex.UI
@@ -10,51 +9,15 @@ Imports MonitorStation
 Public Class MainWindowTests
     Implements IDisposable
 
-    Private Const REG_KEY As String = "Software\Elvivex\MonitorStation"
-    Private ReadOnly m_strXml As String = Path.Combine(Path.GetTempPath, "mainwindow-" & Guid.NewGuid.ToString("N") & ".xml")
-    Private ReadOnly m_strOldXml As String = VIConfig.VIGetRegistryValue(REG_KEY, "UseXML")
-    Private ReadOnly m_Server As New StandInServer
-    Private ReadOnly m_frm As MonitorStation.MonitorStation
-
-    Public Sub New()
-        VIConfig.VISetRegistryValue(REG_KEY, "UseXML", m_strXml)
-        VIConfig.SetConfigMode(VIConfig.ConfigSource.XmlFileMode, m_strXml, "MonitorStation")
-        Dim opts As New MonitorStationOptions
-        opts.AutoLoginUser = "admin"
-        opts.AutoLoginPass = "admin"
-        opts.EnableAutoLogin = True
-        opts.AutoUpgrade = False
-        LocalServerItem.SaveLocalServerItems(New ArrayList From {m_Server.NewLsi()})
-        ' A main window closed by an earlier test left the shut-down flag set.
-        MonitorStation.MonitorStation.m_bShutDown = False
-        m_frm = New MonitorStation.MonitorStation
-        m_frm.Show()
-        Assert.True(StandInServer.WaitFor(Function() ServerNode() IsNot Nothing AndAlso ServerNode().LSI.Status = LocalServerItem.ConnectionStatus.CONNECTED AndAlso ServerNode().Nodes.Count >= 3, 60))
-    End Sub
+    Private ReadOnly m_st As New StationWithStandIn
+    Private ReadOnly m_frm As MonitorStation.MonitorStation = m_st.StartStation()
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If f IsNot m_frm Then f.Close()
-        Next
-        MonitorStation.MonitorStation.m_mOptions.ExitConfirm = False
-        m_frm.Close()
-        m_Server.Dispose()
-        VIConfig.VISetRegistryValue(REG_KEY, "UseXML", If(m_strOldXml, String.Empty))
-        File.Delete(m_strXml)
-        ' Closing the main window drops the process-wide stream managers; later tests need them.
-        DataStreamingManager.LocalDataStreamManager = New DataStreamingManager
-        GetType(MainLayoutControl).GetField("m_MainDataStreamManager", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New DataStreamingManagerMultiThread)
+        m_st.Dispose()
     End Sub
 
     Private Function Find(Of T As Control)(ByVal strName As String) As T
         Return CType(m_frm.Controls.Find(strName, True)(0), T)
-    End Function
-
-    Private Function ServerNode() As ServerItem
-        For Each tn As TreeNode In Find(Of TreeView)("tvNetwork").Nodes
-            If CStr(tn.Tag) = ServersTreeNode.NODE_TAG AndAlso tn.Nodes.Count > 0 Then Return TryCast(tn.Nodes(0), ServerItem)
-        Next
-        Return Nothing
     End Function
 
     Private Function AllNodes(ByVal nodes As TreeNodeCollection) As IEnumerable(Of TreeNode)
@@ -68,7 +31,7 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub ACameraSentToAllUsersOpensInALiveWindow()
-        Assert.True(m_Server.WaitForEventChannel(), "no event channel")
+        Assert.True(m_st.Server.WaitForEventChannel(), "no event channel")
         Using dlg As New SendToUser(MainLayoutControl.m_aryLsi)
             dlg.CameraID = 2
             dlg.Show()

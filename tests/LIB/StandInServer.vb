@@ -10,25 +10,36 @@ Imports Elvivex.UI
 Public Class StandInServer
     Implements IDisposable
 
-    Public ReadOnly Port As Integer
-    Private ReadOnly m_Process As Process
-    ' The last line it wrote that tells to how many event channels an event went.
-    Private m_strSentTo As String
+    Public ReadOnly Port As Integer = FreePort()
+    ''' <summary>The lines it wrote on its console, oldest first.</summary>
+    Public ReadOnly ConsoleLines As New List(Of String)
+    Private m_Process As Process
 
     Public Sub New()
+        Start()
+    End Sub
+
+    Public Shared Function FreePort() As Integer
         Dim l As New TcpListener(IPAddress.Loopback, 0)
         l.Start()
-        Port = CType(l.LocalEndpoint, IPEndPoint).Port
+        Dim iPort As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
         l.Stop()
+        Return iPort
+    End Function
+
+    ''' <summary>Starts the stand-in on its port (again after Kill) and waits until it takes connections.</summary>
+    Public Sub Start()
         ' The stand-in is built beside the tests: stubs/ is found above the test's folder.
         Dim dir As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
         While dir IsNot Nothing AndAlso Not Directory.Exists(Path.Combine(dir.FullName, "stubs", "RecordingServer"))
             dir = dir.Parent
         End While
+        If dir Is Nothing Then Throw New DirectoryNotFoundException("No stubs/RecordingServer above " & AppDomain.CurrentDomain.BaseDirectory)
         Dim strExe As String = Path.Combine(dir.FullName, "stubs", "RecordingServer", "bin", "Debug", "net48", "RecordingServer.exe")
+        If Not File.Exists(strExe) Then Throw New FileNotFoundException("The recording server stand-in is not built.", strExe)
         m_Process = Process.Start(New ProcessStartInfo("mono", """" & strExe & """ " & Port) With {.UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
         AddHandler m_Process.OutputDataReceived, Sub(sender As Object, e As DataReceivedEventArgs)
-                                                       If e.Data IsNot Nothing AndAlso e.Data.StartsWith("Sent to ") Then m_strSentTo = e.Data
+                                                       If e.Data IsNot Nothing Then SyncLock ConsoleLines : ConsoleLines.Add(e.Data) : End SyncLock
                                                    End Sub
         m_Process.BeginOutputReadLine()
         Dim tEnd As DateTime = DateTime.Now.AddSeconds(20)
@@ -44,7 +55,14 @@ Public Class StandInServer
         Throw New TimeoutException("The recording server stand-in did not start.")
     End Sub
 
-    ''' <summary>A server entry for the stand-in, logged in as admin.</summary>
+    Public Sub Kill()
+        If m_Process IsNot Nothing AndAlso Not m_Process.HasExited Then
+            m_Process.Kill()
+            m_Process.WaitForExit()
+        End If
+    End Sub
+
+    ''' <summary>A server entry of its own for the stand-in, logged in as admin.</summary>
     Public Function NewLsi() As LocalServerItem
         Return New LocalServerItem With {.IPAddress = "127.0.0.1", .Port = Port, .Name = "Stand-in", .UserName = "admin", .Password = "admin"}
     End Function
@@ -55,16 +73,29 @@ Public Class StandInServer
     End Sub
 
     ''' <summary>
+    ''' Types the event line on the console, again while no event channel is open to take it,
+    ''' pumping the window messages meanwhile; False when none took it in the time.
+    ''' </summary>
+    Public Function SendEvent(ByVal strLine As String, Optional ByVal iSeconds As Integer = 30) As Boolean
+        Return WaitFor(Function()
+                           Dim iFrom As Integer = ConsoleLines.Count
+                           Dim strSentTo As String = Nothing
+                           Send(strLine)
+                           Return WaitFor(Function()
+                                              SyncLock ConsoleLines
+                                                  strSentTo = ConsoleLines.Skip(iFrom).FirstOrDefault(Function(s) s.StartsWith("Sent to "))
+                                              End SyncLock
+                                              Return strSentTo IsNot Nothing
+                                          End Function, 2) AndAlso Not strSentTo.StartsWith("Sent to 0 ")
+                       End Function, iSeconds)
+    End Function
+
+    ''' <summary>
     ''' Pumps the window messages until a client's event channel takes the events it sends (an
     ''' event that no client acts on).
     ''' </summary>
     Public Function WaitForEventChannel() As Boolean
-        Return WaitFor(Function()
-                           If m_strSentTo IsNot Nothing AndAlso Not m_strSentTo.StartsWith("Sent to 0 ") Then Return True
-                           m_strSentTo = Nothing
-                           Send("SomeEngineEvent")
-                           Return WaitFor(Function() m_strSentTo IsNot Nothing, 2) AndAlso Not m_strSentTo.StartsWith("Sent to 0 ")
-                       End Function)
+        Return SendEvent("SomeEngineEvent")
     End Function
 
     ''' <summary>Pumps the window messages until bDone is true or the time is out.</summary>
@@ -79,6 +110,6 @@ Public Class StandInServer
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If Not m_Process.HasExited Then m_Process.Kill()
+        Kill()
     End Sub
 End Class
