@@ -317,12 +317,15 @@ Partial Public Class MonitorStation
                     If tvNetwork.LabelEdit Then
                         ' Commits, rather than cancels, a label edit left open before switching to
                         ' the pressed node.
-                        m_tnCurrent.EndEdit(False)
+                        ' Mono may handle the pending mouse-up (NodeMouseClick moves m_tnCurrent)
+                        ' while the edit ends, so the edited node is kept first.
+                        Dim tnEdited As TreeNode = m_tnCurrent
+                        tnEdited.EndEdit(False)
                         tvNetwork.LabelEdit = False
                         ' The exact-type check means only plain VideoFileItem nodes send a rename
                         ' to their server.
-                        If m_tnCurrent.GetType() Is GetType(VideoFileItem) Then
-                            Dim vfi As VideoFileItem = DirectCast(m_tnCurrent, VideoFileItem)
+                        If tnEdited.GetType() Is GetType(VideoFileItem) Then
+                            Dim vfi As VideoFileItem = DirectCast(tnEdited, VideoFileItem)
                             CommandChannelCommands.RenameFile(vfi, vfi.Lsi)
                         End If
                     End If

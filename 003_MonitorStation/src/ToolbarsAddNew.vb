@@ -17,6 +17,7 @@ Public Class ToolbarsAddNew
         If tbNewButton.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Dim btnNew As CustomToolbarButton = tbNewButton.GetCustomButton
             CustomToolbarButton.AddButtonToConfigure(btnNew)
+            LoadAvailableList()
         End If
     End Sub
 

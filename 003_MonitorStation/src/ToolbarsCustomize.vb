@@ -63,6 +63,8 @@ Public Class ToolbarsCustomize
             ' The new toolbar is stored at once, so Cancel on this dialog does not undo it.
             CustomToolbar.AddNewToolbar(newToobar)
             LoadToolbarList()
+            ' Buttons made in that dialog are stored already; OK saves the button list from this grid.
+            LoadButtonList()
         End If
     End Sub
 
