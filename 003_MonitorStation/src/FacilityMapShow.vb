@@ -1390,7 +1390,7 @@ The_End:
         Return Nothing
     End Function
 
-    Private Function GetFacilityMapByID(ByVal mapId As Integer) As FaciltyMap
+    Friend Function GetFacilityMapByID(ByVal mapId As Integer) As FaciltyMap
         If mapId = 0 Then Return Nothing
         For Each lsi As LocalServerItem In m_aryLsi
             If lsi.FacilityMapArray IsNot Nothing Then

@@ -46,13 +46,7 @@ Public Class FailityMapShow_4Camera
             c.Dispose()
         Next
         m_tblCameras.Controls.Clear()
-        Dim fm As FaciltyMap = Nothing
-        For Each lsi As LocalServerItem In aryLsi
-            If lsi.FacilityMapArray Is Nothing Then Continue For
-            For Each fmLsi As FaciltyMap In lsi.FacilityMapArray
-                If fmLsi.FacilityMapID = m_fmShow.GetFacilityMapID Then fm = fmLsi
-            Next
-        Next
+        Dim fm As FaciltyMap = m_fmShow.GetFacilityMapByID(m_fmShow.GetFacilityMapID)
         If fm Is Nothing OrElse fm.FacilityMapItems Is Nothing Then Return
         For Each fmi As FacilityMapItem In fm.FacilityMapItems
             If m_tblCameras.Controls.Count = CAMERA_COUNT Then Exit For

@@ -9,9 +9,6 @@ Imports Elvivex.UI
 Public Class LayoutSetup
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>The grid of each standard layout, in the order of LayoutClass.GetConfigList.</summary>
-    Private Shared ReadOnly m_Grids As Integer() = {1, 2, 9, 201, 4, 13, 113, 7, 19, 25, 36}
-
     Private m_lsi As LocalServerItem
     Private m_aryLsi As ArrayList
     Private m_lc As LayoutClass
@@ -50,8 +47,7 @@ Public Class LayoutSetup
         Set(ByVal value As LayoutClass)
             m_lc = value
             txtName.Text = value.Name
-            Dim iGrid As Integer = Array.IndexOf(m_Grids, value.LayoutGrid)
-            If iGrid >= 0 Then cboGrid.SelectedIndex = iGrid
+            If value.LayoutType >= 0 Then cboGrid.SelectedIndex = value.LayoutType
             Dim aryPairs As New List(Of String)(value.Cameras.Split(","c))
             For i As Integer = 0 To clbCameras.Items.Count - 1
                 Dim entry As CameraEntry = CType(clbCameras.Items(i), CameraEntry)
@@ -78,7 +74,7 @@ Public Class LayoutSetup
             If m_lsi.Server IsNot Nothing Then m_lc.ServerID = m_lsi.Server.ServerID
         End If
         m_lc.Name = txtName.Text.Trim
-        m_lc.LayoutGrid = m_Grids(cboGrid.SelectedIndex)
+        m_lc.LayoutType = cboGrid.SelectedIndex
         Dim aryPairs As New List(Of String)
         For Each entry As CameraEntry In clbCameras.CheckedItems
             aryPairs.Add(entry.Pair)

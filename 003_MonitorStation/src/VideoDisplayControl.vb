@@ -57,13 +57,13 @@ Namespace Global.Elvivex.UI
         End Property
 
         Public Sub AddCamera(ByVal cl As CamLayout)
-            lstCameras.Items.Add(New CameraEntry(cl.c))
+            lstCameras.Items.Add(cl.c)
         End Sub
 
         Public Sub RemoveCamera(ByVal iCameraID As Integer)
-            For Each entry As CameraEntry In lstCameras.Items
-                If entry.Camera.CameraID = iCameraID Then
-                    lstCameras.Items.Remove(entry)
+            For Each cam As Camera In lstCameras.Items
+                If cam.CameraID = iCameraID Then
+                    lstCameras.Items.Remove(cam)
                     Return
                 End If
             Next
@@ -87,16 +87,5 @@ Namespace Global.Elvivex.UI
         Private Sub CommandButton_Click(ByVal sender As Object, ByVal e As EventArgs)
             RaiseEvent GenericDisplayEvent(CStr(CType(sender, Button).Tag), trkTime.Value, 0, String.Empty, String.Empty)
         End Sub
-
-        ''' <summary>A camera in the list, shown by its name.</summary>
-        Private Class CameraEntry
-            Public ReadOnly Camera As Camera
-            Public Sub New(ByVal cam As Camera)
-                Camera = cam
-            End Sub
-            Public Overrides Function ToString() As String
-                Return Camera.CameraName
-            End Function
-        End Class
     End Class
 End Namespace
