@@ -66,9 +66,9 @@ Public Class FullScreenHandler
         Dim frm As Form = GetForm()
         If frm Is Nothing OrElse Not m_bIsFullScreen Then Exit Sub
         Restore(frm)
-        ' The window's own WndProc gets the message, as from the window system.
-        Dim m As Message = Message.Create(frm.Handle, tbIDC_MAXIMIZE, IntPtr.Zero, IntPtr.Zero)
-        GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, New Object() {m})
+        ' The WndProc of the window handed to the handler gets the message, as from the window system.
+        Dim m As Message = Message.Create(m_hWnd, tbIDC_MAXIMIZE, IntPtr.Zero, IntPtr.Zero)
+        GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Control.FromHandle(m_hWnd), New Object() {m})
     End Sub
 
     Private Sub Restore(ByVal frm As Form)

@@ -103,7 +103,7 @@ Public MustInherit Class VideoCoreBase
                 Case ReturnImageFormat.JPEG
                     result = CompressorMJPEG.EncodeJpeg(p, w, h, 90)
                 Case ReturnImageFormat.BMP
-                    result = MakeDib(p, n, w, h, fmt = ReturnImageFormat.BMP)
+                    result = MakeBmp(p, n, w, h)
                 Case Else
                     result = New Byte(n - 1) {}
                     Marshal.Copy(p, result, 0, n)
@@ -121,16 +121,14 @@ Public MustInherit Class VideoCoreBase
         Return True
     End Function
 
-    ''' <summary>RGB24 rows behind a BITMAPINFOHEADER, and a BITMAPFILEHEADER before it for .bmp.</summary>
-    Private Shared Function MakeDib(ByVal p As IntPtr, ByVal n As Integer, ByVal w As Integer, ByVal h As Integer, ByVal withFileHeader As Boolean) As Byte()
+    ''' <summary>A whole .bmp: a BITMAPFILEHEADER, a BITMAPINFOHEADER and the RGB24 rows.</summary>
+    Private Shared Function MakeBmp(ByVal p As IntPtr, ByVal n As Integer, ByVal w As Integer, ByVal h As Integer) As Byte()
         Dim ms As New MemoryStream
         Dim bw As New BinaryWriter(ms)
-        If withFileHeader Then
-            bw.Write(CShort(&H4D42))
-            bw.Write(14 + 40 + n)
-            bw.Write(0)
-            bw.Write(14 + 40)
-        End If
+        bw.Write(CShort(&H4D42))
+        bw.Write(14 + 40 + n)
+        bw.Write(0)
+        bw.Write(14 + 40)
         bw.Write(40) : bw.Write(w) : bw.Write(h) : bw.Write(CShort(1)) : bw.Write(CShort(24))
         bw.Write(0) : bw.Write(n) : bw.Write(0) : bw.Write(0) : bw.Write(0) : bw.Write(0)
         Dim rows(n - 1) As Byte
