@@ -435,9 +435,6 @@ Public Class CommandChannelCommands
 
 #End Region
 
-    ''' <summary>
-    ''' Gets the ptz cycling based on the items in the db.  These items are live and not a log.
-    ''' </summary>
     ''' <summary>The edge storage jobs: list 0 holds the finished ones, lists 1 onward the running queues.</summary>
     Public Shared Function GetEdgeStorageTSItems(ByRef lsi As LocalServerItem) As List(Of List(Of EdgeStorage.ESTimeSpanItem))
         Dim mHeader As Byte() = VI.SetRequestHeaderObj(VITypes.ClientType.ClientType_WindowsClient, CommandCodes.EdgeStorage_GetTimeSpanItems, lsi.UserName, lsi.Password, lsi.UID, "")
@@ -446,6 +443,9 @@ Public Class CommandChannelCommands
         Return TryCast(VISerialization.DeserializeObject(bResponse, 0, bResponse.Length), List(Of List(Of EdgeStorage.ESTimeSpanItem)))
     End Function
 
+    ''' <summary>
+    ''' Gets the ptz cycling based on the items in the db.  These items are live and not a log.
+    ''' </summary>
     Public Shared Function GetPtzCycling(ByRef lsi As LocalServerItem) As List(Of PTZCycleItem)
         Dim mHeader As Byte() = VI.SetRequestHeaderObj(VITypes.ClientType.ClientType_WindowsClient, CommandCodes.PTZCycleItem_Get, lsi.UserName, lsi.Password, lsi.UID, "")
         Dim bResponse As Byte() = VI.GetRemoteRequest(lsi.IPAddress, mHeader, lsi.Port)

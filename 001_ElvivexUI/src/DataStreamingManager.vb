@@ -12,8 +12,7 @@ Public Class DataStreamingManager
     Public Shared MainLayoutSingleCameraMode As Boolean
 
     Private m_DefaultStreamingMode As VITypes.StreamingMode = CType(255, VITypes.StreamingMode)
-    Private ReadOnly m_Units As New Dictionary(Of VIUniversalLayout, List(Of DataStreamingUnit))
-    Private ReadOnly m_UnitOfServer As New Dictionary(Of ServerLayoutItem, DataStreamingUnit)
+    Private ReadOnly m_Units As New Dictionary(Of VIUniversalLayout, Dictionary(Of ServerLayoutItem, DataStreamingUnit))
     Private ReadOnly m_locker As New Object
 
     ''' <summary>The streaming mode asked of the server for layouts added from now on.</summary>
@@ -33,19 +32,16 @@ Public Class DataStreamingManager
     Public Sub AddRemoveUniveralLayout(ByVal oldLayout As VIUniversalLayout, ByVal newLayout As VIUniversalLayout)
         SyncLock m_locker
             If oldLayout IsNot Nothing AndAlso oldLayout IsNot newLayout Then
-                Dim units As List(Of DataStreamingUnit) = Nothing
+                Dim units As Dictionary(Of ServerLayoutItem, DataStreamingUnit) = Nothing
                 If m_Units.TryGetValue(oldLayout, units) Then
-                    For Each dsu As DataStreamingUnit In units
+                    For Each dsu As DataStreamingUnit In units.Values
                         dsu.Close()
                     Next
                     m_Units.Remove(oldLayout)
-                    For Each sli As ServerLayoutItem In oldLayout.ServerLayoutCollection.Values
-                        m_UnitOfServer.Remove(sli)
-                    Next
                 End If
             End If
             If newLayout IsNot Nothing AndAlso Not m_Units.ContainsKey(newLayout) Then
-                Dim units As New List(Of DataStreamingUnit)
+                Dim units As New Dictionary(Of ServerLayoutItem, DataStreamingUnit)
                 For Each sli As ServerLayoutItem In newLayout.ServerLayoutCollection.Values
                     If sli.CameraLayoutCollection.Count = 0 Then Continue For
                     Dim dsu As New DataStreamingUnit(sli.LSI)
@@ -54,8 +50,7 @@ Public Class DataStreamingManager
                         dsu.AddCameraLayoutItem(cli)
                     Next
                     dsu.Start()
-                    units.Add(dsu)
-                    m_UnitOfServer(sli) = dsu
+                    units(sli) = dsu
                 Next
                 m_Units.Add(newLayout, units)
             End If
@@ -73,14 +68,16 @@ Public Class DataStreamingManager
     Protected Function UnitOf(ByVal sli As ServerLayoutItem) As DataStreamingUnit
         SyncLock m_locker
             Dim dsu As DataStreamingUnit = Nothing
-            m_UnitOfServer.TryGetValue(sli, dsu)
-            Return dsu
+            For Each units As Dictionary(Of ServerLayoutItem, DataStreamingUnit) In m_Units.Values
+                If units.TryGetValue(sli, dsu) Then Return dsu
+            Next
+            Return Nothing
         End SyncLock
     End Function
 
     Private Function AllUnits() As List(Of DataStreamingUnit)
         SyncLock m_locker
-            Return m_Units.Values.SelectMany(Function(u) u).ToList()
+            Return m_Units.Values.SelectMany(Function(u) u.Values).ToList()
         End SyncLock
     End Function
 
@@ -102,7 +99,6 @@ Public Class DataStreamingManager
         Dim units As List(Of DataStreamingUnit) = AllUnits()
         SyncLock m_locker
             m_Units.Clear()
-            m_UnitOfServer.Clear()
         End SyncLock
         For Each dsu As DataStreamingUnit In units
             dsu.Close()

@@ -28,25 +28,14 @@ Public Class DoorProperties
         Next
         Controls.AddRange(New Control() {txtName, txtAddress, cboType, cboCamera, btnOK, btnCancel})
         cboType.Items.AddRange([Enum].GetNames(GetType(DoorItem.DoorItemType)))
-        cboCamera.Items.Add(New CameraChoice(Nothing))
+        cboCamera.Items.Add(New myCameraCombo With {.MyName = "(none)"})
         If lsi IsNot Nothing AndAlso lsi.Server IsNot Nothing Then
             For Each cam As Camera In lsi.Server.Cameras
-                cboCamera.Items.Add(New CameraChoice(cam))
+                cboCamera.Items.Add(New myCameraCombo With {.MyCamera = cam, .MyName = cam.CameraName})
             Next
         End If
         CancelButton = btnCancel
     End Sub
-
-    ''' <summary>A camera in the list; the first entry, without a camera, means none.</summary>
-    Private Class CameraChoice
-        Public ReadOnly Cam As Camera
-        Public Sub New(ByVal c As Camera)
-            Cam = c
-        End Sub
-        Public Overrides Function ToString() As String
-            Return If(Cam Is Nothing, "(none)", Cam.CameraName)
-        End Function
-    End Class
 
     ''' <summary>The door shown; setting it fills the boxes.</summary>
     Public Property DoorItem() As DoorItem
@@ -60,7 +49,7 @@ Public Class DoorProperties
             cboType.SelectedIndex = CInt(value.DoorType)
             cboCamera.SelectedIndex = 0
             For i As Integer = 1 To cboCamera.Items.Count - 1
-                If CType(cboCamera.Items(i), CameraChoice).Cam.CameraID = value.CameraID Then cboCamera.SelectedIndex = i
+                If CType(cboCamera.Items(i), myCameraCombo).MyCamera.CameraID = value.CameraID Then cboCamera.SelectedIndex = i
             Next
         End Set
     End Property
@@ -68,8 +57,8 @@ Public Class DoorProperties
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click
         m_Door.DoorName = txtName.Text
         m_Door.DoorType = CType(cboType.SelectedIndex, DoorItem.DoorItemType)
-        Dim cc As CameraChoice = CType(cboCamera.SelectedItem, CameraChoice)
-        m_Door.CameraID = If(cc.Cam Is Nothing, 0, cc.Cam.CameraID)
+        Dim cc As myCameraCombo = CType(cboCamera.SelectedItem, myCameraCombo)
+        m_Door.CameraID = If(cc.MyCamera Is Nothing, 0, cc.MyCamera.CameraID)
         CommandChannelCommands.UpdateDoorItem(m_Door, m_lsi)
         DialogResult = DialogResult.OK
     End Sub

@@ -77,7 +77,6 @@ Public Class ServerBrowser
         m_bInit = True
     End Sub
 
-    ''' <summary>Selects the node of the file now played, when the tree holds it.</summary>
     ''' <summary>
     ''' A camera opened with a double click shows its recording folders and files, read once.
     ''' </summary>
@@ -86,6 +85,7 @@ Public Class ServerBrowser
         If ci IsNot Nothing AndAlso ci.Nodes.Count = 0 Then ci.LoadDirectoryInfo(True)
     End Sub
 
+    ''' <summary>Selects the node of the file now played, when the tree holds it.</summary>
     Public Sub FileNameChanged(ByVal strFileName As String)
         Dim tn As TreeNode = FindFileNode(tvNetwork.Nodes, strFileName)
         If tn IsNot Nothing Then tvNetwork.SelectedNode = tn

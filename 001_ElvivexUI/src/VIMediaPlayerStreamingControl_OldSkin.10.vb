@@ -75,7 +75,8 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
             m_TotalAudioSamples = st.TotalAudioSamples
             m_TotalDurationMs = st.TotalDurationInMs
             m_MSBManager.UpdateMediaFileParams(m_TotalNumFrames, m_TotalAudioSamples)
-            nIndex += 26
+            ' The block ends with the count of delayed frames (Int16), as the synchronized player reads it.
+            nIndex += 28
         Else
             nIndex += 2
         End If

@@ -36,9 +36,88 @@ Partial Public Class iPlayerLocalControl
 #End Region
 
 #Region " MediaClipTrackBar class"
-    ''' <summary>The seek bar with a clip's start and stop marks: the streaming player's.</summary>
+    ''' <summary>The seek bar with a clip's start and stop marks, which run over this control's MIN_VALUE..MAX_VALUE (the streaming player's bar has its own).</summary>
     Public Class MediaClipTrackBar
-        Inherits VIMediaPlayerStreamingControl_OldSkin.MediaClipTrackBar
+        Inherits TrackBar
+
+        Dim m_iStartPosition As Integer
+        Dim m_iStopPosition As Integer
+        Dim m_AbsStartPosition As Integer
+        Dim m_AbsStopPosition As Integer
+        Dim m_StartFrameIndex As Integer
+        Dim m_StopFrameIndex As Integer
+        Dim m_NumTotalFrames As Integer
+
+        Property StartFrameIndex() As Integer
+            Get
+                Return m_StartFrameIndex
+            End Get
+            Set(ByVal Value As Integer)
+                m_StartFrameIndex = Value
+            End Set
+        End Property
+        Property StopFrameIndex() As Integer
+            Get
+                Return m_StopFrameIndex
+            End Get
+            Set(ByVal Value As Integer)
+                m_StopFrameIndex = Value
+            End Set
+        End Property
+        Property NumTotalFrames() As Integer
+            Get
+                Return m_NumTotalFrames
+            End Get
+            Set(ByVal Value As Integer)
+                m_StartFrameIndex = 0
+                If Value > 0 Then
+                    m_NumTotalFrames = Value
+                    m_StopFrameIndex = m_NumTotalFrames - 1
+                End If
+            End Set
+        End Property
+
+        Property StartPos() As Integer
+            Get
+                Return m_iStartPosition
+            End Get
+            Set(ByVal Value As Integer)
+                m_iStartPosition = Math.Max(MIN_VALUE, Math.Min(MAX_VALUE, Value))
+                m_AbsStartPosition = CInt(Me.Minimum + (Me.Maximum - Me.Minimum) * (m_iStartPosition - MIN_VALUE) / 240)
+                m_StartFrameIndex = CInt(Math.Max(0, Math.Min(m_NumTotalFrames - 1, (m_NumTotalFrames * (Value - MIN_VALUE) / 240))))
+            End Set
+        End Property
+
+        Property StopPos() As Integer
+            Get
+                Return m_iStopPosition
+            End Get
+            Set(ByVal Value As Integer)
+                m_iStopPosition = Math.Max(MIN_VALUE, Math.Min(MAX_VALUE, Value))
+                m_AbsStopPosition = CInt(Me.Minimum + (Me.Maximum - Me.Minimum) * (m_iStopPosition - MIN_VALUE) / 240)
+                m_StopFrameIndex = CInt(Math.Max(0, Math.Min(m_NumTotalFrames - 1, (m_NumTotalFrames * (Value - MIN_VALUE) / 240))))
+            End Set
+        End Property
+
+        Property AbsStartPos() As Integer
+            Get
+                Return m_AbsStartPosition
+            End Get
+            Set(ByVal Value As Integer)
+                m_AbsStartPosition = Math.Max(Me.Minimum, Math.Min(Me.Maximum, Value))
+                m_StartFrameIndex = CInt(Math.Max(0, Math.Min(m_NumTotalFrames - 1, (m_NumTotalFrames * (Value - Me.Minimum) / (Me.Maximum - Me.Minimum)))))
+            End Set
+        End Property
+
+        Property AbsStopPos() As Integer
+            Get
+                Return m_AbsStopPosition
+            End Get
+            Set(ByVal Value As Integer)
+                m_AbsStopPosition = Math.Max(Me.Minimum, Math.Min(Me.Maximum, Value))
+                m_StopFrameIndex = CInt(Math.Max(0, Math.Min(m_NumTotalFrames - 1, (m_NumTotalFrames * (Value - Me.Minimum) / (Me.Maximum - Me.Minimum)))))
+            End Set
+        End Property
     End Class
 #End Region
 
