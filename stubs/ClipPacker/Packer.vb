@@ -28,7 +28,7 @@ Public Module Packer
         Try
             Dim self As Byte() = File.ReadAllBytes(Reflection.Assembly.GetExecutingAssembly().Location)
             Dim n As Integer = self.Length
-            If n > TrailerLength AndAlso Encoding.ASCII.GetString(self, n - Mark.Length, Mark.Length) = "VIZIPSFX" Then Return RunPackage(self)
+            If n > TrailerLength AndAlso Encoding.ASCII.GetString(self, n - Mark.Length, Mark.Length) = Encoding.ASCII.GetString(Mark) Then Return RunPackage(self)
             Return Pack(self, args)
         Catch ex As Exception
             Console.Error.WriteLine(ex.Message)
@@ -62,7 +62,7 @@ Public Module Packer
         Dim zip As Byte() = File.ReadAllBytes(LocalPath(Setting(cfg, "ZipFile")))
         Dim strPassword As String = Setting(cfg, "Password")
         If strPassword.Length > 0 Then
-            zip = Crypt(zip, strPassword, CInt(Val(If(Setting(cfg, "KeyLength"), "128"))), True)
+            zip = Crypt(zip, strPassword, CInt(Val(Setting(cfg, "KeyLength"))), True)
             cfg.Element("SfxConfig").SetElementValue("Encryption", "1")
         End If
         cfg.SetElementValue("Password", Nothing)
@@ -91,7 +91,7 @@ Public Module Packer
         If Setting(cfg, "Encryption") = "1" Then
             Dim strPassword As String = Interaction.InputBox("Password", Setting(cfg, "PwTitle"))
             Try
-                zip = Crypt(zip, strPassword, CInt(Val(If(Setting(cfg, "KeyLength"), "128"))), False)
+                zip = Crypt(zip, strPassword, CInt(Val(Setting(cfg, "KeyLength"))), False)
             Catch ex As CryptographicException
                 MessageBox.Show("The password is wrong.", Setting(cfg, "PwTitle"))
                 Return 1

@@ -569,8 +569,11 @@ Public Class ServerData
                 Case CommandCodes.ContactInformtion_Set
                     SetContact(CType(req.Payload, ContactInformation))
                 Case CommandCodes.FileSystem_GetFileStorageSize
-                    If cmd.IntParameter1 = 1 Then Return 0L
-                    Return "0 MB"
+                    ' The bytes of the recorded files: of the camera whose folder StrParameter1
+                    ' names (IntParameter1 1), else "cameraID-bytes" for each camera.
+                    Dim cams As IEnumerable(Of Camera) = m_Server.Cameras.Cast(Of Camera)()
+                    If cmd.IntParameter1 = 1 Then Return StoredBytes(cams.FirstOrDefault(Function(c) String.Equals(DataFolder(c), cmd.StrParameter1, StringComparison.OrdinalIgnoreCase)))
+                    Return String.Join(",", cams.Select(Function(c) c.CameraID & "-" & StoredBytes(c)))
             End Select
         End SyncLock
         ' Other commands for the cameras (relays, tests) have no camera to reach here and send
@@ -608,6 +611,18 @@ Public Class ServerData
                                                    .IsReceivingVideo = True, .LastRecievedTime = DateTime.Now})
         Next
         Return hms
+    End Function
+
+    ''' <summary>The camera's folder of recorded files, as the client names it.</summary>
+    Private Function DataFolder(ByVal cam As Camera) As String
+        If Len(cam.RecordingLocalDataPath) > 0 Then Return cam.RecordingLocalDataPath
+        Return m_Server.LocalDataPath & "\" & cam.IPAddress & "-" & cam.CameraID
+    End Function
+
+    ''' <summary>The bytes that the camera's recorded files take (0 for no camera).</summary>
+    Private Function StoredBytes(ByVal cam As Camera) As Long
+        If cam Is Nothing Then Return 0L
+        Return RecordedFiles.Where(Function(f) f.CameraID = cam.CameraID).Sum(Function(f) VideoPicture.FileBytes(Me, f))
     End Function
 
     ''' <summary>The server answers on this port: its settings say so to the client.</summary>
@@ -725,11 +740,10 @@ Public Class ServerData
         For Each u As User In m_Users
             u.UID = 0
         Next
-        Dim strNow As String = DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)
         For Each strEvent As String In {"Stop", "Start"}
-            LogRow("StartStopHistory", "LogTime", strNow, "EventType", strEvent)
+            LogRow("StartStopHistory", "EventType", strEvent)
         Next
-        LogRow("SystemLog", "LogTime", strNow, "Component", "Server", "Description", "Service restarted")
+        LogRow("SystemLog", "Component", "Server", "Description", "Service restarted")
         Console.WriteLine("Service restarted")
     End Sub
 
@@ -741,14 +755,16 @@ Public Class ServerData
         Dim f As VideoPicture.RecordedFile = VideoPicture.FindFile(Me, fo.FileName)
         If f Is Nothing Then f = RecordedFiles.Find(Function(x) x.CameraID = fo.CameraID AndAlso x.Name.EndsWith("\" & fo.FileName.Replace("/"c, "\"c).Split("\"c).Last(), StringComparison.OrdinalIgnoreCase))
         Dim strResult As String = If(f Is Nothing, "Index not rebuilt, no such file: " & fo.FileName, "Index rebuilt: " & f.Name & ", " & f.Frames & " frames")
-        LogRow("SystemLog", "LogTime", DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture), "Component", "Media", "Description", strResult)
+        LogRow("SystemLog", "Component", "Media", "Description", strResult)
         Console.WriteLine(strResult)
     End Sub
 
+    ''' <summary>A row of the log table, logged now: its LogTime and the names and values given.</summary>
     Private Sub LogRow(ByVal strTable As String, ByVal ParamArray nameValues As String())
         If Not m_Tables.ContainsKey(strTable) Then m_Tables(strTable) = New DataTable(strTable)
         Dim dt As DataTable = m_Tables(strTable)
         Dim dr As DataRow = dt.NewRow()
+        nameValues = {"LogTime", DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)}.Concat(nameValues).ToArray()
         For i As Integer = 0 To nameValues.Length - 2 Step 2
             If Not dt.Columns.Contains(nameValues(i)) Then dt.Columns.Add(nameValues(i), GetType(String))
             dr(nameValues(i)) = nameValues(i + 1)
@@ -801,7 +817,7 @@ Public Class ServerData
                 Dim spans As List(Of DateTime()) = VideoPicture.MotionSpans(f)
                 For j As Integer = 0 To spans.Count - 1
                     If Not wanted(f.CameraID, spans(j)(0)) Then Continue For
-                    dt.Rows.Add(100000 + i * 1000 + j, cmd.IntParameter2, f.CameraID, spans(j)(0), f.Name, FrameOf(f, spans(j)(0)), FrameOf(f, spans(j)(1)),
+                    dt.Rows.Add(100000 + i * 1000 + j, cmd.IntParameter2, f.CameraID, spans(j)(0), f.Name, f.FrameAt(spans(j)(0)), f.FrameAt(spans(j)(1)),
                                 VideoPicture.MotionPercent(), String.Empty, String.Empty)
                 Next
             Next
@@ -810,8 +826,8 @@ Public Class ServerData
                 Dim dtAt As DateTime = DateTime.Parse(CStr(row("StartTime")), CultureInfo.InvariantCulture)
                 Dim iCam As Integer = CInt(row("CameraID"))
                 If CInt(row("LogType")) <> cmd.IntParameter2 OrElse Not wanted(iCam, dtAt) Then Continue For
-                Dim f As VideoPicture.RecordedFile = RecordedFiles.Find(Function(x) x.CameraID = iCam AndAlso x.Start <= dtAt AndAlso dtAt < x.Start.AddSeconds(x.Seconds))
-                dt.Rows.Add(CInt(row("LogID")), cmd.IntParameter2, iCam, dtAt, If(f Is Nothing, String.Empty, f.Name), If(f Is Nothing, 0, FrameOf(f, dtAt)),
+                Dim f As VideoPicture.RecordedFile = FileAt(iCam, dtAt)
+                dt.Rows.Add(CInt(row("LogID")), cmd.IntParameter2, iCam, dtAt, If(f Is Nothing, String.Empty, f.Name), If(f Is Nothing, 0, f.FrameAt(dtAt)),
                             If(f Is Nothing, 0, f.Frames - 1), 0.0, If(row.Table.Columns.Contains("UID_STR"), row("UID_STR"), String.Empty),
                             If(row.Table.Columns.Contains("ZoneIDs"), row("ZoneIDs"), String.Empty))
             Next
@@ -821,8 +837,9 @@ Public Class ServerData
         Return ds
     End Function
 
-    Private Shared Function FrameOf(ByVal f As VideoPicture.RecordedFile, ByVal dtAt As DateTime) As Integer
-        Return Math.Max(0, Math.Min(f.Frames - 1, CInt(Math.Floor((dtAt - f.Start).TotalMilliseconds * VideoPicture.FramesPerSecond / 1000))))
+    ''' <summary>The recorded file of the camera that holds the time; Nothing when none does.</summary>
+    Public Function FileAt(ByVal iCameraID As Integer, ByVal dtAt As DateTime) As VideoPicture.RecordedFile
+        Return RecordedFiles.Find(Function(x) x.CameraID = iCameraID AndAlso x.Start <= dtAt AndAlso dtAt < x.EndTime)
     End Function
 
     Private Function TableReply(ByVal strName As String) As DataSet
@@ -865,7 +882,7 @@ Public Class ServerData
             For Each f As VideoPicture.RecordedFile In RecordedFiles
                 If f.CameraID <> iCameraID Then Continue For
                 Dim dtFrom As DateTime = If(f.Start < dtDay, dtDay, f.Start)
-                Dim dtTo As DateTime = f.Start.AddSeconds(f.Seconds)
+                Dim dtTo As DateTime = f.EndTime
                 Dim dtEnd As DateTime = dtDay.AddDays(1)
                 If dtTo > dtEnd Then dtTo = dtEnd
                 For m As Integer = CInt(Math.Floor((dtFrom - dtDay).TotalMinutes)) To CInt(Math.Ceiling((dtTo - dtDay).TotalMinutes)) - 1
@@ -886,8 +903,8 @@ Public Class ServerData
         dt.Columns.Add("CameraID", GetType(Integer))
         dt.Columns.Add("StartFrame", GetType(Integer))
         dt.Columns.Add("EndFrame", GetType(Integer))
-        Dim f As VideoPicture.RecordedFile = RecordedFiles.Find(Function(x) x.CameraID = iCameraID AndAlso x.Start <= dtAt AndAlso dtAt < x.Start.AddSeconds(x.Seconds))
-        If f IsNot Nothing Then dt.Rows.Add(f.Name, iCameraID, CInt((dtAt - f.Start).TotalSeconds) * VideoPicture.FramesPerSecond, f.Frames - 1)
+        Dim f As VideoPicture.RecordedFile = FileAt(iCameraID, dtAt)
+        If f IsNot Nothing Then dt.Rows.Add(f.Name, iCameraID, f.FrameAt(dtAt), f.Frames - 1)
         Dim ds As New DataSet
         ds.Tables.Add(dt)
         Return ds

@@ -28,7 +28,7 @@ Public Module VideoPicture
     ' crossing and resting, counted from midnight.
     Private Const MarkSize As Integer = 24
     Private Const MarkTravelMs As Integer = (PictureWidth - MarkSize) * 25
-    Public Const MotionCycleMs As Integer = 12000
+    Private Const MotionCycleMs As Integer = 12000
 
     Public Class RecordedFile
         Public ReadOnly CameraID As Integer
@@ -50,10 +50,27 @@ Public Module VideoPicture
             End Get
         End Property
 
+        Public ReadOnly Property EndTime() As DateTime
+            Get
+                Return Start.AddSeconds(Seconds)
+            End Get
+        End Property
+
         Public Function FrameTime(ByVal iFrame As Integer) As DateTime
             Return Start.AddMilliseconds(1000.0 * iFrame / FramesPerSecond)
         End Function
+
+        ''' <summary>The frame that shows the time (the first or the last outside the file).</summary>
+        Public Function FrameAt(ByVal dtAt As DateTime) As Integer
+            Return Math.Max(0, Math.Min(Frames - 1, CInt(Math.Floor((dtAt - Start).TotalMilliseconds * FramesPerSecond / 1000))))
+        End Function
     End Class
+
+    ''' <summary>The name that the camera's pictures show: its name, else its ID.</summary>
+    Private Function CameraLabel(ByVal data As ServerData, ByVal iCameraID As Integer) As String
+        Dim cam As Camera = data.Cameras.GetCameraID(iCameraID)
+        Return If(cam Is Nothing, CStr(iCameraID), cam.CameraName)
+    End Function
 
     Public Function Jpeg(ByVal strCamera As String, ByVal time As DateTime) As Byte()
         Using bmp As New Bitmap(PictureWidth, PictureHeight), g As Graphics = Graphics.FromImage(bmp), ms As New MemoryStream
@@ -69,7 +86,7 @@ Public Module VideoPicture
     End Function
 
     ''' <summary>Where the mark is at the time: it crosses, then rests at the right.</summary>
-    Public Function MarkX(ByVal time As DateTime) As Integer
+    Private Function MarkX(ByVal time As DateTime) As Integer
         Dim ms As Long = CLng(Math.Floor(time.TimeOfDay.TotalMilliseconds)) Mod MotionCycleMs
         Return CInt(Math.Min(ms, MarkTravelMs) \ 25)
     End Function
@@ -88,7 +105,7 @@ Public Module VideoPicture
     ''' <summary>The spans of the file in which the mark travels: start and end of each.</summary>
     Public Function MotionSpans(ByVal f As RecordedFile) As List(Of DateTime())
         Dim spans As New List(Of DateTime())
-        Dim dtEnd As DateTime = f.Start.AddSeconds(f.Seconds)
+        Dim dtEnd As DateTime = f.EndTime
         Dim dtCycle As DateTime = f.Start.Date.AddMilliseconds(Math.Floor(f.Start.TimeOfDay.TotalMilliseconds / MotionCycleMs) * MotionCycleMs)
         While dtCycle < dtEnd
             Dim dtFrom As DateTime = If(dtCycle < f.Start, f.Start, dtCycle)
@@ -163,12 +180,17 @@ Public Module VideoPicture
     Public Function FileList(ByVal data As ServerData, ByVal iCameraID As Integer, ByVal dtFrom As DateTime, ByVal bDayOnly As Boolean) As List(Of VISPlayer.SP_VideoFile)
         Dim lst As New List(Of VISPlayer.SP_VideoFile)
         For Each f As RecordedFile In data.RecordedFiles
-            Dim dtEnd As DateTime = f.Start.AddSeconds(f.Seconds)
+            Dim dtEnd As DateTime = f.EndTime
             If f.CameraID = iCameraID AndAlso If(bDayOnly, f.Start.Date = dtFrom.Date, dtEnd > dtFrom) Then
                 lst.Add(New VISPlayer.SP_VideoFile With {.FileName = f.Name, .StartTime = f.Start, .EndTime = dtEnd})
             End If
         Next
         Return lst
+    End Function
+
+    ''' <summary>The bytes that the file's frames take: its first picture's JPEG for each.</summary>
+    Public Function FileBytes(ByVal data As ServerData, ByVal f As RecordedFile) As Long
+        Return CLng(f.Frames) * Jpeg(CameraLabel(data, f.CameraID), f.Start).Length
     End Function
 
     Public Function FindFile(ByVal data As ServerData, ByVal strName As String) As RecordedFile
@@ -221,8 +243,7 @@ Public Module VideoPicture
     Public Function FileBlock(ByVal data As ServerData, ByVal strName As String, ByVal iFirst As Integer, ByVal iLast As Integer) As ServerData.RawReply
         Dim f As RecordedFile = FindFile(data, strName)
         If f Is Nothing OrElse iFirst < 0 OrElse iFirst >= f.Frames Then Return Nothing
-        Dim cam As Camera = data.Cameras.GetCameraID(f.CameraID)
-        Dim strCamera As String = If(cam Is Nothing, CStr(f.CameraID), cam.CameraName)
+        Dim strCamera As String = CameraLabel(data, f.CameraID)
         ' A request backwards (iLast below iFirst) gets the frames before iFirst.
         Dim iFrom As Integer = If(iLast < iFirst, Math.Max(Math.Max(0, iLast), iFirst - BlockFrames + 1), iFirst)
         Dim iTo As Integer = If(iLast < iFirst, iFirst, Math.Min(Math.Min(iLast, f.Frames - 1), iFirst + BlockFrames - 1))
@@ -249,14 +270,14 @@ Public Module VideoPicture
     Public Function AviFile(ByVal data As ServerData, ByVal strName As String) As ServerData.RawReply
         Dim f As RecordedFile = FindFile(data, strName)
         If f Is Nothing Then Return Nothing
-        Dim cam As Camera = data.Cameras.GetCameraID(f.CameraID)
+        Dim strCamera As String = CameraLabel(data, f.CameraID)
         Dim strTemp As String = Path.GetTempFileName()
         Try
             Dim w As New GenWriter(strTemp, PictureWidth, PictureHeight, FramesPerSecond * 1000, 1000, MediaShare.FourCCValue.MJPG, 24,
                                    VITypes.FileFormat.AVIFORMAT, 0, 0)
             w.EnableTimeIndex = True
             For i As Integer = 0 To f.Frames - 1
-                Dim jpegData As Byte() = Jpeg(If(cam Is Nothing, CStr(f.CameraID), cam.CameraName), f.FrameTime(i))
+                Dim jpegData As Byte() = Jpeg(strCamera, f.FrameTime(i))
                 w.WriteOneFrameToAviFile(jpegData, jpegData.Length, f.FrameTime(i), True, 1000, FramesPerSecond * 1000, PictureWidth, PictureHeight, 0)
             Next
             w.Close()
@@ -324,7 +345,7 @@ Public Module VideoPicture
                 For Each kv As KeyValuePair(Of Integer, SyncCamera) In st.Cameras
                     Dim sc As SyncCamera = kv.Value
                     If sc.Position.Ticks = 0 OrElse ((st.Paused OrElse st.Speed = 0) AndAlso Not sc.KeyFrameOnly) Then Continue For
-                    ' The frames up to the play clock and the lead go out, a second's worth at most.
+                    ' The frames up to the play clock and the lead go out, five seconds' worth at most.
                     Dim dAllowed As Double = (DateTime.Now - sc.Origin).TotalMilliseconds * Math.Abs(st.Speed) + SyncLeadMs
                     For i As Integer = 1 To If(sc.KeyFrameOnly, 1, 5 * FramesPerSecond)
                         If Not sc.KeyFrameOnly AndAlso Math.Abs((sc.Position - sc.OriginPosition).TotalMilliseconds) > dAllowed Then Exit For
@@ -397,12 +418,12 @@ Public Module VideoPicture
     ''' </summary>
     Private Function NextPacket(ByVal data As ServerData, ByVal iCameraID As Integer, ByVal sc As SyncCamera, ByVal bForward As Boolean) As Byte()
         Dim dtAt As DateTime = sc.Position
-        Dim f As RecordedFile = data.RecordedFiles.Find(Function(x) x.CameraID = iCameraID AndAlso x.Start <= dtAt AndAlso dtAt < x.Start.AddSeconds(x.Seconds))
+        Dim f As RecordedFile = data.FileAt(iCameraID, dtAt)
         If f Is Nothing Then
             For Each x As RecordedFile In data.RecordedFiles
                 If x.CameraID <> iCameraID Then Continue For
                 If bForward AndAlso x.Start > dtAt AndAlso (f Is Nothing OrElse x.Start < f.Start) Then f = x
-                If Not bForward AndAlso x.Start.AddSeconds(x.Seconds) <= dtAt AndAlso (f Is Nothing OrElse x.Start > f.Start) Then f = x
+                If Not bForward AndAlso x.EndTime <= dtAt AndAlso (f Is Nothing OrElse x.Start > f.Start) Then f = x
             Next
             If f Is Nothing Then
                 sc.Position = Nothing
@@ -413,15 +434,14 @@ Public Module VideoPicture
             sc.OriginPosition = dtAt
             sc.Origin = DateTime.Now
         End If
-        Dim iFrame As Integer = Math.Min(f.Frames - 1, CInt(Math.Floor((dtAt - f.Start).TotalMilliseconds * FramesPerSecond / 1000)))
+        Dim iFrame As Integer = f.FrameAt(dtAt)
         Dim dtFrame As DateTime = f.FrameTime(iFrame)
         If sc.EndTime.Ticks > 0 AndAlso If(bForward, dtFrame > sc.EndTime, dtFrame < sc.EndTime) Then
             sc.Position = Nothing
             Return Nothing
         End If
         sc.Position = If(sc.KeyFrameOnly, Nothing, If(bForward, f.FrameTime(iFrame + 1), dtFrame.AddTicks(-1)))
-        Dim cam As Camera = data.Cameras.GetCameraID(iCameraID)
-        Dim jpegData As Byte() = Jpeg(If(cam Is Nothing, CStr(iCameraID), cam.CameraName), dtFrame)
+        Dim jpegData As Byte() = Jpeg(CameraLabel(data, iCameraID), dtFrame)
         Dim header As Byte() = VISerialization.SerializeToArray(New VISPlayer.SPHeader_Video With {.CameraID = iCameraID, .FrameIndex = iFrame, .FrameTime = dtFrame,
                                                                                                    .FrameWidth = PictureWidth, .FrameHeight = PictureHeight, .IsKey = True})
         Using ms As New MemoryStream, w As New BinaryWriter(ms)
