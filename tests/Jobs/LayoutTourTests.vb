@@ -9,14 +9,9 @@ Namespace Jobs
 <Collection("VIConfig")>
 Public Class LayoutTourTests
 
-    Private Shared Function Btn(ByVal f As Object, ByVal strName As String) As Button
-        Return CType(Member(f, strName), Button)
-    End Function
-
     ''' <summary>The grid's tiles: camera and where its cell is on the screen.</summary>
-    Private Shared Function Cells(ByVal st As Station) As Dictionary(Of Integer, Point)
-        Dim vul As VIUniversalLayout = GetType(MonitorStation.MainLayoutControl).GetField("m_CurrentVIUniversalLayout", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
-        Return vul.ServerLayoutCollection.Values.SelectMany(Function(sl) sl.CameraLayoutCollection).ToDictionary(Function(c) c.CameraID, Function(c) Station.TilePicture(c).PointToScreen(Point.Empty))
+    Private Shared Function Cells() As Dictionary(Of Integer, Point)
+        Return Station.GridTiles().ToDictionary(Function(c) c.CameraID, Function(c) Station.TilePicture(c).PointToScreen(Point.Empty))
     End Function
 
     ''' <summary>
@@ -30,19 +25,19 @@ Public Class LayoutTourTests
             MonitorStation.MonitorStation.m_mOptions.CycleTime = 1
             st.Click("mnuCycleLayouts")
             Dim cycle As MonitorStation.miniCycleLayout = st.Opened(Of MonitorStation.miniCycleLayout)()
-            Btn(cycle, "btnOne").PerformClick()
-            Station.Until(Function() Cells(st).Count = 1)
+            Member(Of Button)(cycle, "btnOne").PerformClick()
+            Station.Until(Function() Cells().Count = 1)
             st.Answer(Of MonitorStation.CustomLayoutCycle)(Sub(c)
                                                               Dim lv As ListBox = CType(Member(c, "lvCustom"), ListBox)
                                                               lv.SelectedIndex = lv.Items.Cast(Of Object).ToList.FindIndex(Function(i) i.ToString.EndsWith("\All Cameras"))
-                                                              Btn(c, "btnAddCustom").PerformClick()
-                                                              Btn(c, "btnOK").PerformClick()
+                                                              Member(Of Button)(c, "btnAddCustom").PerformClick()
+                                                              Member(Of Button)(c, "btnOK").PerformClick()
                                                           End Sub)
-            Btn(cycle, "btnLayout").PerformClick()
-            Btn(cycle, "btnStart").PerformClick()
-            Station.Until(Function() Cells(st).Count = 3)
-            Btn(cycle, "btnStart").PerformClick()
-            Dim shown As Dictionary(Of Integer, Point) = Cells(st)
+            Member(Of Button)(cycle, "btnLayout").PerformClick()
+            Member(Of Button)(cycle, "btnStart").PerformClick()
+            Station.Until(Function() Cells().Count = 3)
+            Member(Of Button)(cycle, "btnStart").PerformClick()
+            Dim shown As Dictionary(Of Integer, Point) = Cells()
             Assert.Equal({1, 2, 3}, shown.Keys.OrderBy(Function(i) i).ToArray)
             Assert.Equal(3, shown.Values.Distinct.Count)
         End Using

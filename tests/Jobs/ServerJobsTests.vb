@@ -9,10 +9,6 @@ Namespace Jobs
 <Collection("VIConfig")>
 Public Class ServerJobsTests
 
-    Private Shared Function Field(Of T As Control)(ByVal f As Object, ByVal strName As String) As T
-        Return CType(Member(f, strName), T)
-    End Function
-
     ''' <summary>
     ''' Servers > Add/Remove: a server needs an address, may stand in the list once, and OK puts an
     ''' added server into the tree and takes a removed one out of it.
@@ -24,24 +20,24 @@ Public Class ServerJobsTests
             st.Click("mnuServers_AddRemove")
             Dim dlg As MonitorStation.ServerSetupSingleForm = st.Opened(Of MonitorStation.ServerSetupSingleForm)()
             Dim tab As ServersOverviewTab = Application.OpenForms.OfType(Of ServersOverviewTab).Single
-            Dim lv As ListView = Field(Of ListView)(tab, "lvServers")
-            Dim btnAdd As Button = Field(Of Button)(tab, "btnAdd")
+            Dim lv As ListView = Member(Of ListView)(tab, "lvServers")
+            Dim btnAdd As Button = Member(Of Button)(tab, "btnAdd")
             Assert.Equal(1, lv.Items.Count)
 
             btnAdd.PerformClick()
-            Field(Of TextBox)(tab, "txtAddress").Text = "127.0.0.1"
-            Field(Of NumericUpDown)(tab, "numPort").Value = st.Port
+            Member(Of TextBox)(tab, "txtAddress").Text = "127.0.0.1"
+            Member(Of NumericUpDown)(tab, "numPort").Value = st.Server.Port
             btnAdd.PerformClick()
             Station.Pump(300)
             Assert.Equal(New String() {"Enter the server's IP address and port.", "This server is in the list already."}, st.Messages.ToArray)
 
-            Field(Of TextBox)(tab, "txtName").Text = "Second"
-            Field(Of TextBox)(tab, "txtAddress").Text = "127.0.0.2"
+            Member(Of TextBox)(tab, "txtName").Text = "Second"
+            Member(Of TextBox)(tab, "txtAddress").Text = "127.0.0.2"
             btnAdd.PerformClick()
             lv.Items(0).Selected = True
-            Field(Of Button)(tab, "btnRemove").PerformClick()
+            Member(Of Button)(tab, "btnRemove").PerformClick()
             Assert.Equal(New String() {"Second"}, lv.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray)
-            Field(Of Button)(dlg, "btnOK").PerformClick()
+            Member(Of Button)(dlg, "btnOK").PerformClick()
 
             Dim names As String() = tnServers.Nodes.Cast(Of TreeNode).Select(Function(tn) tn.Text).ToArray
             Assert.Equal(1, names.Length)
@@ -60,10 +56,10 @@ Public Class ServerJobsTests
             Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath, "status-" & Guid.NewGuid.ToString("N") & ".htm")
             st.Click("mnuServersStatus")
             Dim ss As MonitorStation.ServerStatusUIEx = st.Opened(Of MonitorStation.ServerStatusUIEx)()
-            Station.Until(Function() Field(Of ListView)(ss, "lvStatus").Items.Count = 3)
-            Assert.Equal(New String() {"Front Door", "Lobby Dome", "Parking Lot"}, Field(Of ListView)(ss, "lvStatus").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).OrderBy(Function(x) x).ToArray)
+            Station.Until(Function() Member(Of ListView)(ss, "lvStatus").Items.Count = 3)
+            Assert.Equal(New String() {"Front Door", "Lobby Dome", "Parking Lot"}, Member(Of ListView)(ss, "lvStatus").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).OrderBy(Function(x) x).ToArray)
             st.FileAnswer = strFile
-            Field(Of Button)(ss, "btnReport").PerformClick()
+            Member(Of Button)(ss, "btnReport").PerformClick()
             Dim strHtml As String = IO.File.ReadAllText(strFile)
             IO.File.Delete(strFile)
             Assert.StartsWith("<!DOCTYPE html>", strHtml)
@@ -71,13 +67,13 @@ Public Class ServerJobsTests
 
             st.Click("mnuLoadBalancing")
             Dim lb As LoadBalancing = st.Opened(Of LoadBalancing)()
-            Dim row As ListViewItem = Field(Of ListView)(lb, "lvServers").Items(0)
+            Dim row As ListViewItem = Member(Of ListView)(lb, "lvServers").Items(0)
             Assert.Equal({st.Lsi.Name, "3"}, {row.Text, row.SubItems(1).Text})
 
             st.Click("mnuStatusOfServers")
             Dim one As MonitorStation.ServerStatusUI = st.Opened(Of MonitorStation.ServerStatusUI)()
-            Assert.Equal(3, Field(Of DataGridView)(one, "dgCameras").Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
-            Assert.Equal("3", Field(Of TextBox)(one, "txtTotal").Text)
+            Assert.Equal(3, Member(Of DataGridView)(one, "dgCameras").Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+            Assert.Equal("3", Member(Of TextBox)(one, "txtTotal").Text)
         End Using
     End Sub
 
@@ -89,9 +85,9 @@ Public Class ServerJobsTests
     Public Sub ServerGroupHoldsItsServerAndALocalUserJoinsIt()
         Using st As New Station
             st.Answer(Of MonitorStation.GroupsAddNew)(Sub(g)
-                                                         Field(Of TextBox)(g, "txtGroupName").Text = "North"
-                                                         Field(Of CheckedListBox)(g, "clbServers").SetItemChecked(0, True)
-                                                         Field(Of Button)(g, "btnOK").PerformClick()
+                                                         Member(Of TextBox)(g, "txtGroupName").Text = "North"
+                                                         Member(Of CheckedListBox)(g, "clbServers").SetItemChecked(0, True)
+                                                         Member(Of Button)(g, "btnOK").PerformClick()
                                                      End Sub)
             st.Click("mnuAddGroup")
             Dim sgn As TreeNode = st.Tree.Nodes.Cast(Of TreeNode).Single(Function(tn) CStr(tn.Tag) = MonitorStation.ServersGroupNode.NODE_TAG)
@@ -105,14 +101,14 @@ Public Class ServerJobsTests
             Dim iBefore As Integer = MonitorStation.MonitorStation.m_mOptions.Users.Count
             For Each strName As String In {"Administrator", "guard"}
                 st.Answer(Of MonitorStation.NewMonitorUser)(Sub(u)
-                                                               Field(Of TextBox)(u, "txtUser").Text = strName
-                                                               Field(Of TextBox)(u, "txtPassword").Text = "pw"
-                                                               Field(Of CheckedListBox)(u, "clbGroups").SetItemChecked(0, True)
-                                                               Field(Of Button)(u, "btnOK").PerformClick()
+                                                               Member(Of TextBox)(u, "txtUser").Text = strName
+                                                               Member(Of TextBox)(u, "txtPassword").Text = "pw"
+                                                               Member(Of CheckedListBox)(u, "clbGroups").SetItemChecked(0, True)
+                                                               Member(Of Button)(u, "btnOK").PerformClick()
                                                            End Sub)
-                Field(Of Button)(users, "btnAdd").PerformClick()
+                Member(Of Button)(users, "btnAdd").PerformClick()
             Next
-            Dim rows = Field(Of DataGridView)(users, "dgUsers").Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList
+            Dim rows = Member(Of DataGridView)(users, "dgUsers").Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).ToList
             Assert.Equal({"guard", "North"}, {CStr(rows.Last.Cells(0).Value), CStr(rows.Last.Cells(1).Value)})
             Assert.Equal(iBefore + 1, rows.Count)
             Assert.Single(st.Messages)

@@ -61,7 +61,7 @@ Public Class SettingsJobsTests
             st.Click("mnuImportXml")
             Station.Until(Function() st.Messages.Count = 2)
             File.Delete(st.FileAnswer)
-            Assert.Equal(st.Port, LocalServerItem.GetLocalServerItems.Cast(Of LocalServerItem).Single.Port)
+            Assert.Equal(st.Server.Port, LocalServerItem.GetLocalServerItems.Cast(Of LocalServerItem).Single.Port)
             Assert.Equal("Night", MonitorStation.CustomToolbar.GetAllToolbars.Tables(0).Rows(0)("Name"))
         End Using
     End Sub

@@ -32,9 +32,9 @@ Public Class Station
         ServerNode = m_st.ServerNode
     End Sub
 
-    Public ReadOnly Property Port As Integer
+    Public ReadOnly Property Server As StandInServer
         Get
-            Return m_st.Server.Port
+            Return m_st.Server
         End Get
     End Property
 
@@ -88,16 +88,17 @@ Public Class Station
         Return f
     End Function
 
-    ''' <summary>Types an event on the stand-in's console, which sends it on the event channel.</summary>
-    ''' Typed again while no event channel has joined yet.
+    ''' <summary>
+    ''' Types an event on the stand-in's console, which sends it on the event channel; typed again
+    ''' while no event channel has joined yet.
+    ''' </summary>
     Public Sub SendEvent(ByVal strLine As String)
-        m_st.Server.SendEvent(strLine)
+        m_st.SendEvent(strLine)
     End Sub
 
     ''' <summary>Makes the node the one the tree's menus act on, as a click on it does.</summary>
     Public Sub SelectNode(ByVal tn As TreeNode)
-        GetType(MonitorStation.MonitorStation).GetField("m_tnCurrent", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(Form, tn)
-        Tree.SelectedNode = tn
+        m_st.SelectNode(tn)
     End Sub
 
     ''' <summary>The camera IDs of each cell of a live layout.</summary>
@@ -118,14 +119,19 @@ Public Class Station
         Pump(200)
     End Sub
 
+    ''' <summary>The tiles of the main grid's layout (none while it has none).</summary>
+    Public Shared Function GridTiles() As IEnumerable(Of CameraLayoutItem)
+        Dim vul As VIUniversalLayout = GetType(MonitorStation.MainLayoutControl).GetField("m_CurrentVIUniversalLayout", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
+        If vul Is Nothing Then Return Enumerable.Empty(Of CameraLayoutItem)
+        Return vul.ServerLayoutCollection.Values.SelectMany(Function(sl) sl.CameraLayoutCollection)
+    End Function
+
     ''' <summary>The main grid's tile of the camera, once a click on the server shows them.</summary>
     Public Function Tile(ByVal iCameraID As Integer) As CameraLayoutItem
         ClickNode(ServerNode)
-        Dim f As Reflection.FieldInfo = GetType(MonitorStation.MainLayoutControl).GetField("m_CurrentVIUniversalLayout", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)
         Dim cli As CameraLayoutItem = Nothing
         Until(Function()
-                  Dim vul As VIUniversalLayout = f.GetValue(Nothing)
-                  If vul IsNot Nothing Then cli = vul.ServerLayoutCollection.Values.SelectMany(Function(sl) sl.CameraLayoutCollection).FirstOrDefault(Function(c) c.CameraID = iCameraID)
+                  cli = GridTiles().FirstOrDefault(Function(c) c.CameraID = iCameraID)
                   Return cli IsNot Nothing
               End Function)
         Return cli

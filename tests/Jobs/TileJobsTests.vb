@@ -11,12 +11,6 @@ Namespace Jobs
 <Collection("VIConfig")>
 Public Class TileJobsTests
 
-    ''' <summary>The stand-in's own view of its camera, read through a new login.</summary>
-    Private Shared Function ServerCamera(ByVal st As Station, ByVal iCameraID As Integer) As Camera
-        Dim lsi As New LocalServerItem With {.IPAddress = "127.0.0.1", .Port = st.Port, .UserName = "admin", .Password = "admin"}
-        Return CommandChannelCommands.GetServerClass(lsi).Cameras.GetCameraID(iCameraID)
-    End Function
-
     ''' <summary>Save image writes the picture the tile shows as a JPEG file.</summary>
     <Fact>
     Public Sub SaveImageWritesTheTilesPicture()
@@ -52,7 +46,10 @@ Public Class TileJobsTests
             CType(Member(privacy, "numBottom"), NumericUpDown).Value = 60
             CType(Member(privacy, "btnAdd"), Button).PerformClick()
             CType(Member(setup, "btnApply"), Button).PerformClick()
-            Dim zone As MotionZone = ServerCamera(st, 1).MotionZones.Cast(Of MotionZone).Single(Function(z) z.ZoneType = VITypes.MotionZoneType.Privacy)
+            ' The stand-in's own view of the camera, through a new login; the update is sent without an answer.
+            Dim privacyZones = Function() CommandChannelCommands.GetServerClass(st.Server.NewLsi()).Cameras.GetCameraID(1).MotionZones.Cast(Of MotionZone).Where(Function(z) z.ZoneType = VITypes.MotionZoneType.Privacy).ToList
+            Station.Until(Function() privacyZones().Any)
+            Dim zone As MotionZone = privacyZones().Single
             Assert.Equal({10000, 20000, 50000, 60000}, {zone.X1, zone.Y1, zone.X2, zone.Y2})
         End Using
     End Sub

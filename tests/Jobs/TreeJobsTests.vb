@@ -41,16 +41,7 @@ Public Class TreeJobsTests
             Assert.Empty(Find(st, "Nowhere", "rdoAll"))
             Assert.EndsWith(" Nowhere", st.Messages.Single)
 
-            Dim iAll As Integer = 0
-            Dim count As Action(Of TreeNodeCollection) = Nothing
-            count = Sub(nodes)
-                        iAll += nodes.Count
-                        For Each tn As TreeNode In nodes
-                            count(tn.Nodes)
-                        Next
-                    End Sub
-            count(st.Tree.Nodes)
-            Assert.Equal(iAll, Find(st, "", "rdoAll", "btnCancel").Count)
+            Assert.Equal(StationWithStandIn.AllNodes(st.Tree.Nodes).Count, Find(st, "", "rdoAll", "btnCancel").Count)
             Assert.Empty(st.Errors)
             Assert.Superset(New HashSet(Of String) From {"Lobby Dome", "Parking Lot", "Ground Floor"}, Find(st, "lo", "rdoAll", "btnCancel").ToHashSet)
             ' The server's cameras, then those of its facility map.

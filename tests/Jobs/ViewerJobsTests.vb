@@ -24,7 +24,7 @@ Public Class ViewerJobsTests
             Station.Press(viewer, "btnClear")
             Assert.Empty(Station.Rows(Member(viewer, "dgvLog")))
 
-            viewer.InitializeServer(New LocalServerItem With {.IPAddress = "127.0.0.1", .Port = st.Port})
+            viewer.InitializeServer(New LocalServerItem With {.IPAddress = "127.0.0.1", .Port = st.Server.Port})
             Station.Until(Function() st.Messages.Count = 1)
             Assert.Equal(Station.Resource("ErrorServerNotConnected"), st.Messages.Single)
         End Using

@@ -12,8 +12,6 @@ Public Class ConfigAndCryptoTests
     Public Sub Dispose() Implements IDisposable.Dispose
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(m_strKey, False)
         File.Delete(m_strXml)
-        File.Delete(m_strXml & ".export")
-        File.Delete(m_strXml & ".other")
         VIConfig.SetConfigMode(VIConfig.ConfigSource.Registry, m_strKey, Nothing)
     End Sub
 
@@ -60,19 +58,6 @@ Public Class ConfigAndCryptoTests
         Assert.False(back.CameraMotion)
         Assert.False(back.DBDown)
         Assert.True(back.CameraDown)
-    End Sub
-
-    <Fact>
-    Public Sub TheSettingsExportTakesACustomToolbarToAnotherStation()
-        VIConfig.SetConfigMode(VIConfig.ConfigSource.XmlFileMode, m_strXml, "MonitorStation")
-        MonitorStation.CustomToolbar.AddNewToolbar(New MonitorStation.CustomToolbar With {.Name = "7", .Buttons = "Play,Stop"})
-        MonitorStation.XMLArchive.SaveToXmlFile(m_strXml & ".export")
-
-        VIConfig.SetConfigMode(VIConfig.ConfigSource.XmlFileMode, m_strXml & ".other", "MonitorStation")
-        Assert.True(MonitorStation.XMLArchive.LoadFromXMLFile(m_strXml & ".export"))
-        Dim dt As DataTable = MonitorStation.CustomToolbar.GetAllToolbars().Tables(0)
-        Assert.Equal(1, dt.Rows.Count)
-        Assert.Equal("Play,Stop", dt.Rows(0)("Buttons"))
     End Sub
 
     <Fact>

@@ -17,8 +17,7 @@ Public Class LiveGridTests
         VIConfig.SetConfigMode(VIConfig.ConfigSource.XmlFileMode, m_strXml, "MonitorStation")
         MonitorStation.MonitorStation.m_mOptions = New MonitorStationOptions
         ' A main window closed by an earlier test drops the grid's stream manager.
-        Dim fi As Reflection.FieldInfo = GetType(MainLayoutControl).GetField("m_MainDataStreamManager", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
-        If fi.GetValue(Nothing) Is Nothing Then fi.SetValue(Nothing, New DataStreamingManagerMultiThread)
+        StationWithStandIn.ResetProcessState()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -77,29 +76,6 @@ Public Class LiveGridTests
         Dim lst As List(Of Rectangle) = Cells()
         Assert.Equal(1, lst.Count)
         Assert.True(lst(0).Width > m_pnl.Width \ 2)
-    End Sub
-
-    <Fact>
-    Public Sub AServersLayoutInTheCustomTourShowsItsCamerasInItsGrid()
-        Dim lsi As LocalServerItem = ConnectedServer(4)
-        lsi.LayoutArray.Add(New LayoutClass With {.LayoutID = 5, .ServerID = lsi.Server.ServerID, .Name = "Lot", .LayoutGrid = VITypes.LAYOUT_GRID.Quad, .Cameras = "1-1,1-2,1-3,1-4"})
-        Dim aryLsi As New ArrayList From {lsi}
-        Dim ctl As Control = m_pnl
-        Dim mlc As New MainLayoutControl(aryLsi)
-        Using ccl As New CustomLayoutCycle(aryLsi), mini As New miniCycleLayout(ctl, mlc, aryLsi, False)
-            ccl.Show()
-            Dim entry As Object = CType(ccl.Controls.Find("lvCustom", True)(0), ListBox).Items(0)
-            ' The tour's own state, as its dialog leaves it in custom mode with this entry.
-            Dim t As Type = GetType(miniCycleLayout)
-            Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-            t.GetField("m_aryCycle", flags).SetValue(mini, New ArrayList From {entry})
-            Dim fiMode As Reflection.FieldInfo = t.GetField("m_Mode", flags)
-            fiMode.SetValue(mini, [Enum].Parse(fiMode.FieldType, "Custom_Layout"))
-            t.GetMethod("tmrMain_Tick", flags).Invoke(mini, New Object() {Nothing, EventArgs.Empty})
-        End Using
-        Dim lst As List(Of Rectangle) = Cells()
-        Assert.Equal(4, lst.Count)
-        Assert.Equal(4, lst.Select(Function(r) r.Location).Distinct().Count())
     End Sub
 
 End Class

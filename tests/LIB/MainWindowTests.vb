@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports Elvivex.LIB
 Imports Elvivex.UI
 Imports MonitorStation
@@ -18,15 +17,6 @@ Public Class MainWindowTests
 
     Private Function Find(Of T As Control)(ByVal strName As String) As T
         Return CType(m_frm.Controls.Find(strName, True)(0), T)
-    End Function
-
-    Private Function AllNodes(ByVal nodes As TreeNodeCollection) As IEnumerable(Of TreeNode)
-        Return nodes.Cast(Of TreeNode).SelectMany(Function(tn) {tn}.Concat(AllNodes(tn.Nodes)))
-    End Function
-
-    ' The main window's menu items are the designer's, not public.
-    Private Function MenuItem(ByVal strName As String) As ToolStripMenuItem
-        Return CType(m_frm.GetType().GetProperty(strName, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(m_frm, Nothing), ToolStripMenuItem)
     End Function
 
     <Fact>
@@ -63,10 +53,10 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub ViewCamerasOfAMapShowsEachOfItsCamerasInTheGrid()
-        Dim tnMap As FacilityMapNode = AllNodes(Find(Of TreeView)("tvNetwork").Nodes).OfType(Of FacilityMapNode).First()
+        Dim tnMap As FacilityMapNode = StationWithStandIn.AllNodes(m_st.Tree.Nodes).OfType(Of FacilityMapNode).First()
         Dim count As Integer = tnMap.FacilityMap.FacilityMapItems.Cast(Of FacilityMapItem).Count(Function(i) i.LinkType = VITypes.FacilityMapItemTypes.Camera)
-        m_frm.GetType().GetField("m_tnCurrent", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(m_frm, tnMap)
-        MenuItem("mnuFMViewCameras").PerformClick()
+        m_st.SelectNode(tnMap)
+        CType(Member(m_frm, "mnuFMViewCameras"), ToolStripMenuItem).PerformClick()
 
         Dim cells As List(Of Rectangle) = Find(Of Control)("pnlFront").Controls.Cast(Of Control).Where(Function(c) c.Name.StartsWith("lblDisplayCtrl_")).Select(Function(c) c.Bounds).ToList()
         Assert.Equal(2, count)

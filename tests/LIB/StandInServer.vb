@@ -27,15 +27,22 @@ Public Class StandInServer
         Return iPort
     End Function
 
-    ''' <summary>Starts the stand-in on its port (again after Kill) and waits until it takes connections.</summary>
-    Public Sub Start()
-        ' The stand-in is built beside the tests: stubs/ is found above the test's folder.
+    ''' <summary>
+    ''' The folder the stand-in is built in (with the solution): stubs/ is found above the test's
+    ''' folder.
+    ''' </summary>
+    Public Shared Function BuildFolder() As String
         Dim dir As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
         While dir IsNot Nothing AndAlso Not Directory.Exists(Path.Combine(dir.FullName, "stubs", "RecordingServer"))
             dir = dir.Parent
         End While
         If dir Is Nothing Then Throw New DirectoryNotFoundException("No stubs/RecordingServer above " & AppDomain.CurrentDomain.BaseDirectory)
-        Dim strExe As String = Path.Combine(dir.FullName, "stubs", "RecordingServer", "bin", "Debug", "net48", "RecordingServer.exe")
+        Return Path.Combine(dir.FullName, "stubs", "RecordingServer", "bin", "Debug", "net48")
+    End Function
+
+    ''' <summary>Starts the stand-in on its port (again after Kill) and waits until it takes connections.</summary>
+    Public Sub Start()
+        Dim strExe As String = Path.Combine(BuildFolder(), "RecordingServer.exe")
         If Not File.Exists(strExe) Then Throw New FileNotFoundException("The recording server stand-in is not built.", strExe)
         m_Process = Process.Start(New ProcessStartInfo("mono", """" & strExe & """ " & Port) With {.UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
         AddHandler m_Process.OutputDataReceived, Sub(sender As Object, e As DataReceivedEventArgs)

@@ -24,14 +24,6 @@ Public Class LiveTileTests
         End Using
     End Function
 
-    Private Shared Sub Pump(ByVal ms As Integer)
-        Dim until As DateTime = DateTime.Now.AddMilliseconds(ms)
-        While DateTime.Now < until
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-    End Sub
-
     <Fact>
     Public Sub ALayoutCellShowsTheJpegFramesOfTheStreamAndGoesBlackWhenTheyStop()
         Dim listener As New TcpListener(IPAddress.Loopback, 0)
@@ -67,16 +59,16 @@ Public Class LiveTileTests
         Dim manager As New DataStreamingManager
         manager.AddRemoveUniveralLayout(Nothing, layout)
         Try
-            Pump(3000)
+            Jobs.Station.Pump(3000)
             Dim shown As Color = ScreenPixel(tile.Window.Control)
             Assert.InRange(CInt(shown.R), 200, 255)
             Assert.InRange(CInt(shown.G) + shown.B, 0, 80)
             sending = False
-            Pump(500)
+            Jobs.Station.Pump(500)
             ' The last frame came more than the ten seconds ago that a one-cell layout waits.
             tile.LastSampleGetTime = DateTime.Now.AddSeconds(-11)
             manager.Blackout()
-            Pump(300)
+            Jobs.Station.Pump(300)
             Dim blank As Color = ScreenPixel(tile.Window.Control)
             Assert.Equal(0, CInt(blank.R) + blank.G + blank.B)
         Finally

@@ -15,6 +15,16 @@ Public Class MediaTests
         End Using
     End Function
 
+    ''' <summary>A 32 x 24 MJPEG recording of one frame a second, a frame of each colour.</summary>
+    Friend Shared Sub WriteRecording(ByVal strFile As String, ByVal colours As IEnumerable(Of Color))
+        Dim wr As New GenWriter(strFile, 32, 24, 1000, 1000, MediaShare.FourCCValue.MJPG, 24, VITypes.FileFormat.AVIFORMAT, VITypes.FileTypeFormat.AVIFILE_NORMAL, 0)
+        For Each c As Color In colours
+            Dim jpg() As Byte = TwoColourJpeg(32, 24, c, c)
+            wr.WriteOneFrameToAviFile(jpg, jpg.Length, Date.Now, True, 1000, 1000, 32, 24, 0)
+        Next
+        wr.Close()
+    End Sub
+
     Private Shared Function TempFile(ByVal ext As String) As String
         Return Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ext)
     End Function

@@ -15,12 +15,7 @@ Public Class LocalPlayerTests
     ''' <summary>A one-frame-a-second recording of the colours, cut to frames 1 to 5 as the export does.</summary>
     Private Shared Function ExportedClip(ByVal folder As String) As String
         Dim src As String = Path.Combine(folder, "rec.avi"), dst As String = Path.Combine(folder, "File.avi")
-        Dim wr As New GenWriter(src, 32, 24, 1000, 1000, MediaShare.FourCCValue.MJPG, 24, VITypes.FileFormat.AVIFORMAT, VITypes.FileTypeFormat.AVIFILE_NORMAL, 0)
-        For Each c As Color In Colours
-            Dim jpg() As Byte = MediaTests.TwoColourJpeg(32, 24, c, c)
-            wr.WriteOneFrameToAviFile(jpg, jpg.Length, Date.Now, True, 1000, 1000, 32, 24, 0)
-        Next
-        wr.Close()
+        MediaTests.WriteRecording(src, Colours)
         Dim gen As New AviClipGenerator(False, False)
         Assert.True(gen.GenerateClip(src, dst, VideoClipFormatType.AVIFILE_NORMAL, 1, 5, Nothing, True, True))
         File.Delete(src)

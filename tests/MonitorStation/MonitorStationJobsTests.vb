@@ -19,20 +19,20 @@ Public Class MonitorStationJobsTests
             Dim lsi As LocalServerItem = st.ServerNode.LSI
             Dim lblStatus As ToolStripItem = CType(Member(st.Station, "tsslblServerStatus"), ToolStripItem)
 
-            st.StopServer()
-            Assert.True(StationWithStandIn.WaitFor(Function() lsi.Status = LocalServerItem.ConnectionStatus.NOT_CONNECTED AndAlso st.ServerNode.Nodes.Count = 0), "The server never showed offline.")
-            Assert.True(StationWithStandIn.WaitFor(Function() lblStatus.Text.EndsWith("0"), 10), lblStatus.Text)
+            st.Server.Kill()
+            Assert.True(StandInServer.WaitFor(Function() lsi.Status = LocalServerItem.ConnectionStatus.NOT_CONNECTED AndAlso st.ServerNode.Nodes.Count = 0, 60), "The server never showed offline.")
+            Assert.True(StandInServer.WaitFor(Function() lblStatus.Text.EndsWith("0"), 10), lblStatus.Text)
 
-            st.StartServer()
-            Assert.True(StationWithStandIn.WaitFor(Function() lsi.Status = LocalServerItem.ConnectionStatus.CONNECTED AndAlso StationWithStandIn.CameraNodes(st.ServerNode).Count = 3, 90), "The server never reconnected.")
-            Assert.True(StationWithStandIn.WaitFor(Function() lblStatus.Text.EndsWith("1"), 10), lblStatus.Text)
+            st.Server.Start()
+            Assert.True(StandInServer.WaitFor(Function() lsi.Status = LocalServerItem.ConnectionStatus.CONNECTED AndAlso StationWithStandIn.CameraNodes(st.ServerNode).Count = 3, 90), "The server never reconnected.")
+            Assert.True(StandInServer.WaitFor(Function() lblStatus.Text.EndsWith("1"), 10), lblStatus.Text)
         End Using
     End Sub
 
     <Fact>
     Public Sub ApplyInTheSetupWindowSendsTheMotionSettingsOfTheShownCamera()
         Using st As New StationWithStandIn
-            Dim lsi As LocalServerItem = st.NewLsi()
+            Dim lsi As LocalServerItem = st.Server.NewLsi()
             CommandChannelCommands.GetServerClass(lsi)
             Using frm As New SetupContainer(New ArrayList From {lsi}, "admin", "admin", False)
                 frm.Show()
@@ -48,7 +48,7 @@ Public Class MonitorStationJobsTests
                 GetType(TrackBar).GetMethod("OnScroll", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(trk, New Object() {EventArgs.Empty})
                 CType(Member(frm, "btnApply"), Button).PerformClick()
             End Using
-            Dim camSaved As Camera = CommandChannelCommands.GetServerClass(st.NewLsi()).Cameras.GetCameraID(1)
+            Dim camSaved As Camera = CommandChannelCommands.GetServerClass(st.Server.NewLsi()).Cameras.GetCameraID(1)
             Assert.Equal(30, camSaved.MotionSensitivity)
         End Using
     End Sub
@@ -56,7 +56,7 @@ Public Class MonitorStationJobsTests
     <Fact>
     Public Sub LayoutPropertiesOfTheCustomTourMakesANewLayoutOnTheFirstServer()
         Using st As New StationWithStandIn
-            Dim lsi As LocalServerItem = st.NewLsi()
+            Dim lsi As LocalServerItem = st.Server.NewLsi()
             CommandChannelCommands.GetServerClass(lsi)
             lsi.InitializeLayouts()
             Using ccl As New CustomLayoutCycle(New ArrayList From {lsi})
@@ -76,7 +76,7 @@ Public Class MonitorStationJobsTests
                 Dim lvCustom As ListBox = CType(Member(ccl, "lvCustom"), ListBox)
                 Assert.Single(lvCustom.Items.Cast(Of Object), Function(o) o.ToString = "Test Recorder\Lot Pair")
             End Using
-            Dim lsiNext As LocalServerItem = st.NewLsi()
+            Dim lsiNext As LocalServerItem = st.Server.NewLsi()
             lsiNext.InitializeLayouts()
             Assert.Contains("Lot Pair", lsiNext.LayoutArray.Cast(Of LayoutClass).Select(Function(l) l.Name))
         End Using
@@ -87,8 +87,7 @@ Public Class MonitorStationJobsTests
         Using st As New StationWithStandIn
             st.StartStation()
             Dim tnCamera As CameraItem = StationWithStandIn.CameraNodes(st.ServerNode).First(Function(c) c.CameraID = 2)
-            ' The camera's context menu acts on the node last pressed in the tree.
-            GetType(MonitorStation.MonitorStation).GetField("m_tnCurrent", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(st.Station, tnCamera)
+            st.SelectNode(tnCamera)
             CType(Member(st.Station, "mnuCameraLiveWindow"), ToolStripMenuItem).PerformClick()
             Dim lw As LiveWindowEx = OpenForm(Of LiveWindowEx)()
             Assert.NotNull(lw)
@@ -132,7 +131,7 @@ Public Class MonitorStationJobsTests
             st.StartStation()
             Assert.Equal(0, EventsNode.LoadCurrentEvents().Tables(0).Rows.Count)
             st.SendEvent("UpdateAllViewers 0 3")
-            Assert.True(StationWithStandIn.WaitFor(Function() EventsNode.LoadCurrentEvents().Tables(0).Rows.Count = 1, 20), "No event reached the log.")
+            Assert.True(StandInServer.WaitFor(Function() EventsNode.LoadCurrentEvents().Tables(0).Rows.Count = 1, 20), "No event reached the log.")
             Assert.Equal("3", EventsNode.LoadCurrentEvents().Tables(0).Rows(0)("Server"))
         End Using
     End Sub

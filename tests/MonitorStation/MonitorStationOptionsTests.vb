@@ -41,13 +41,10 @@ Public Class MonitorStationOptionsTests
     End Sub
 
     <Fact>
-    Public Sub AnAutoLoginPasswordSetIsReadBackAndTheOptionsDialogShowsEveryOption()
+    Public Sub TheOptionsDialogShowsTheOptionsKept()
         Dim opts As New MonitorStationOptions
         opts.LayoutServerName = True
         opts.AutoLoginPass = "s3cret"
-        Assert.Equal("s3cret", opts.AutoLoginPass)
-
-        ' The options dialog the station opens on the options it keeps.
         Using frm As New MonitorOptions(opts, New ArrayList)
             frm.Show()
             Assert.Equal("s3cret", frm.Controls.Find("txtPassword", True)(0).Text)

@@ -20,8 +20,11 @@ Friend Class StationWithStandIn
     Public Sub New()
         VIConfig.VISetRegistryValue(REG_KEY, "UseXML", m_strXml)
         VIConfig.SetConfigMode(VIConfig.ConfigSource.XmlFileMode, m_strXml, "MonitorStation")
-        Dim opts As New MonitorStationOptions With {.AutoLoginUser = "admin", .AutoLoginPass = "admin", .EnableAutoLogin = True, .AutoUpgrade = False}
-        LocalServerItem.SaveLocalServerItems(New ArrayList From {NewLsi()})
+        ' The options save each value as it is set.
+        With New MonitorStationOptions
+            .AutoLoginUser = "admin" : .AutoLoginPass = "admin" : .EnableAutoLogin = True : .AutoUpgrade = False
+        End With
+        LocalServerItem.SaveLocalServerItems(New ArrayList From {Server.NewLsi()})
     End Sub
 
     ''' <summary>Closes the windows still open, the main window last, and stops the stand-in.</summary>
@@ -36,19 +39,6 @@ Friend Class StationWithStandIn
         VIConfig.VISetRegistryValue(REG_KEY, "UseXML", If(m_strOldXml, String.Empty))
         File.Delete(m_strXml)
     End Sub
-
-    Public Sub StartServer()
-        Server.Start()
-    End Sub
-
-    Public Sub StopServer()
-        Server.Kill()
-    End Sub
-
-    ''' <summary>A server entry of its own for the stand-in, as the station's server list keeps one.</summary>
-    Public Function NewLsi() As LocalServerItem
-        Return Server.NewLsi()
-    End Function
 
     ''' <summary>
     ''' A line on the stand-in's console: it sends the event it names to the event channels open
@@ -66,7 +56,7 @@ Friend Class StationWithStandIn
         ResetProcessState()
         Station = New MonitorStation.MonitorStation
         Station.Show()
-        Return WaitFor(Function() ServerNode() IsNot Nothing AndAlso ServerNode.LSI.Status = LocalServerItem.ConnectionStatus.CONNECTED AndAlso CameraNodes(ServerNode).Count = 3)
+        Return StandInServer.WaitFor(Function() ServerNode() IsNot Nothing AndAlso ServerNode.LSI.Status = LocalServerItem.ConnectionStatus.CONNECTED AndAlso CameraNodes(ServerNode).Count = 3, 60)
     End Function
 
     ''' <summary>Shows a new main window and waits until its server is connected with its cameras.</summary>
@@ -98,9 +88,15 @@ Friend Class StationWithStandIn
         t.GetField("m_bPaused", flags).SetValue(Nothing, False)
     End Sub
 
-    ''' <summary>Lets the window's timers run until the condition holds; False after the time.</summary>
-    Public Shared Function WaitFor(ByVal cond As Func(Of Boolean), Optional ByVal iSeconds As Integer = 60) As Boolean
-        Return StandInServer.WaitFor(cond, iSeconds)
+    ''' <summary>Makes the node the one the tree's menus act on, as a click on it does.</summary>
+    Public Sub SelectNode(ByVal tn As TreeNode)
+        GetType(MonitorStation.MonitorStation).GetField("m_tnCurrent", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(Station, tn)
+        Tree.SelectedNode = tn
+    End Sub
+
+    ''' <summary>The nodes and all the nodes under them.</summary>
+    Public Shared Function AllNodes(ByVal nodes As TreeNodeCollection) As IEnumerable(Of TreeNode)
+        Return nodes.Cast(Of TreeNode).SelectMany(Function(tn) {tn}.Concat(AllNodes(tn.Nodes)))
     End Function
 
     Public Function Tree() As TreeView

@@ -17,4 +17,8 @@ Friend Module FormMembers
         Throw New MissingMemberException(o.GetType().Name, strName)
     End Function
 
+    Public Function Member(Of T)(ByVal o As Object, ByVal strName As String) As T
+        Return CType(Member(o, strName), T)
+    End Function
+
 End Module

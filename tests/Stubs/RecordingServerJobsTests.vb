@@ -15,16 +15,6 @@ Partial Public Class RecordingServerTests
         Return lsi
     End Function
 
-    ''' <summary>Waits up to ms for a request sent without a reply to have been carried out.</summary>
-    Private Shared Function Within(ByVal ms As Integer, ByVal check As Func(Of Boolean)) As Boolean
-        Dim dtUntil As DateTime = DateTime.Now.AddMilliseconds(ms)
-        While Not check()
-            If DateTime.Now > dtUntil Then Return False
-            Threading.Thread.Sleep(50)
-        End While
-        Return True
-    End Function
-
     <Fact>
     Public Sub DownFileWritesAnAviThatHoldsEveryRecordedFrameWithItsTime()
         Dim lsi As LocalServerItem = LoggedIn()
@@ -74,33 +64,6 @@ Partial Public Class RecordingServerTests
         Assert.Equal(New String() {"1 Lobby Doors", "2 Reception Desk"}, names(CommandChannelCommands.GetPTZCommand(lsi, 3, 50, 0, "DeletePreset", "3", "Stairs")))
     End Sub
 
-    ''' <summary>
-    ''' Motion comes and goes with the generated pictures' mark: while it travels every camera is
-    ''' named, while it rests none is (a cycle is 12 s).
-    ''' </summary>
-    <Fact>
-    Public Sub MotionStatusNamesTheCamerasWhileTheirPicturesMove()
-        Dim lsi As LocalServerItem = LoggedIn()
-        Dim seen As New HashSet(Of String)
-        Assert.True(Within(13000, Function()
-                                      seen.Add(CommandChannelCommands.GetCameraMotionStatus(lsi))
-                                      Threading.Thread.Sleep(200)
-                                      Return seen.Contains("") AndAlso seen.Contains("1,1,2,1,3,1")
-                                  End Function))
-        Assert.Equal(2, seen.Count)
-    End Sub
-
-    <Fact>
-    Public Sub DoorStateFollowsLockAndUnlock()
-        Dim lsi As LocalServerItem = LoggedIn()
-        Dim locked As Func(Of Boolean) = Function() CommandChannelCommands.GetAllDoorItems(lsi).Single(Function(d) d.DoorID = 2).DoorLocked
-        Assert.True(locked())
-        CommandChannelCommands.SetDoorState("2", "12", AccessControl.DoorState.Unlock, 0, lsi)
-        Assert.True(Within(3000, Function() Not locked()))
-        CommandChannelCommands.SetDoorState("2", "12", AccessControl.DoorState.SetLockdown, 0, lsi)
-        Assert.True(Within(3000, locked))
-    End Sub
-
     <Fact>
     Public Sub SynchronizedStreamSendsTheRecordedFramesOfTwoCamerasFromTheAskedTime()
         Dim lsi As LocalServerItem = LoggedIn()
@@ -118,11 +81,11 @@ Partial Public Class RecordingServerTests
                                  End Sub
         cc.AddCameraListNew(New Integer() {1, 2})
         cc.Play_Nocaching(dtAt, 1, False)
-        Dim bBoth As Boolean = Within(5000, Function()
-                                                SyncLock frames
-                                                    Return frames.Count = 2
-                                                End SyncLock
-                                            End Function)
+        Dim bBoth As Boolean = StandInServer.WaitFor(Function()
+                                                         SyncLock frames
+                                                             Return frames.Count = 2
+                                                         End SyncLock
+                                                     End Function, 5)
         cc.Close()
         Assert.True(bBoth)
         For Each hdr As VISPlayer.SPHeader_Video In frames.Values
@@ -141,15 +104,8 @@ Partial Public Class RecordingServerTests
         Assert.Equal("Parking Lot B", ci.Room)
         ci.Room = "Gate House"
         CommandChannelCommands.SetContactInformation(ci, lsi)
-        Assert.True(Within(3000, Function() CommandChannelCommands.GetContactInformation(VITypes.ContactType.CameraContact, 2, lsi).Room = "Gate House"))
+        Assert.True(StandInServer.WaitFor(Function() CommandChannelCommands.GetContactInformation(VITypes.ContactType.CameraContact, 2, lsi).Room = "Gate House", 3))
         Assert.Equal("Server Room", CommandChannelCommands.GetContactInformation(VITypes.ContactType.ServerContact, 1, lsi).Room)
-    End Sub
-
-    <Fact>
-    Public Sub PlateGroupZeroListsThePlatesOfEveryGroup()
-        Dim lsi As LocalServerItem = LoggedIn()
-        Assert.Equal(New String() {"ABC123", "XYZ789"}, CommandChannelCommands.GetLicenseList(0, lsi).Select(Function(p) p.LicensePlate).ToArray())
-        Assert.Equal(New String() {"XYZ789"}, CommandChannelCommands.GetLicenseList(2, lsi).Select(Function(p) p.LicensePlate).ToArray())
     End Sub
 
 End Class

@@ -27,12 +27,7 @@ Public Class LocalFilePlayerTests
     ''' <summary>A recording of iFrames frames at one frame a second in the test folder.</summary>
     Private Function Recording(ByVal strName As String, ByVal iFrames As Integer) As String
         Dim strFile As String = Path.Combine(m_strFolder, strName)
-        Dim wr As New GenWriter(strFile, 32, 24, 1000, 1000, MediaShare.FourCCValue.MJPG, 24, VITypes.FileFormat.AVIFORMAT, VITypes.FileTypeFormat.AVIFILE_NORMAL, 0)
-        For i As Integer = 1 To iFrames
-            Dim jpg() As Byte = MediaTests.TwoColourJpeg(32, 24, Color.Red, Color.Blue)
-            wr.WriteOneFrameToAviFile(jpg, jpg.Length, Date.Now, True, 1000, 1000, 32, 24, 0)
-        Next
-        wr.Close()
+        MediaTests.WriteRecording(strFile, Enumerable.Repeat(Color.Red, iFrames))
         Return strFile
     End Function
 

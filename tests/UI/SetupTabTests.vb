@@ -65,6 +65,7 @@ Public Class SetupTabTests
             Assert.Equal("B12", sent.Room)
         End Using
     End Sub
+
     Private Shared Function Ctl(Of T As Control)(ByVal f As Control, ByVal strName As String) As T
         Return CType(f.Controls.Find(strName, True)(0), T)
     End Function
@@ -142,6 +143,7 @@ Public Class SetupTabTests
             Assert.Equal(VITypes.eImageTransformMethod.TRANS_NONE, sent.ImageTransform)
         End Using
     End Sub
+
     <Fact>
     Public Sub TheGeneralTabSendsANewCameraAsAnAddAndAKnownOneAsAnUpdate()
         Using srv As New FakeRecordingServer()
@@ -151,8 +153,8 @@ Public Class SetupTabTests
                 Dim iface As TabSetupInterface = tab
                 iface.LoadCamera(New Camera, lsi)
                 tab.NewCamera()
-                Ctl(Of TextBox)(tab, "txtCameraName").Text = "Loading bay"
-                Ctl(Of TextBox)(tab, "txtIPAddress").Text = " 127.0.0.1 "
+                Box(tab, "txtCameraName").Text = "Loading bay"
+                Box(tab, "txtIPAddress").Text = " 127.0.0.1 "
                 iface.SaveCameraInfo()
 
                 Dim added As Camera = CType(srv.Received(VITypes.CommandCodes.Camera_Add).Single().Payload, Camera)
@@ -166,8 +168,8 @@ Public Class SetupTabTests
                 Dim cam As New Camera With {.CameraID = 9, .CameraName = "Gate", .IPAddress = "127.0.0.1", .Active = True, .TypeKey = "generichttp"}
                 cam.IPCType = IPCTypeResourceClient.GetIPCType("", "generichttp")
                 iface.LoadCamera(cam, lsi)
-                Assert.Equal("Gate", Ctl(Of TextBox)(tab, "txtCameraName").Text)
-                Ctl(Of TextBox)(tab, "txtCameraName").Text = "Gate west"
+                Assert.Equal("Gate", Box(tab, "txtCameraName").Text)
+                Box(tab, "txtCameraName").Text = "Gate west"
                 iface.SaveCameraInfo()
                 tab.Destroy()
             End Using
