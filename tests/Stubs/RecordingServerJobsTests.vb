@@ -64,6 +64,22 @@ Partial Public Class RecordingServerTests
         Assert.Equal(New String() {"1 Lobby Doors", "2 Reception Desk"}, names(CommandChannelCommands.GetPTZCommand(lsi, 3, 50, 0, "DeletePreset", "3", "Stairs")))
     End Sub
 
+    ''' <summary>
+    ''' The motion tracker's poll: while the generated pictures' mark travels every camera is
+    ''' named, while it rests none is (a cycle is 12 s).
+    ''' </summary>
+    <Fact>
+    Public Sub MotionStatusNamesTheCamerasWhileTheirPicturesMove()
+        Dim lsi As LocalServerItem = LoggedIn()
+        Dim seen As New HashSet(Of String)
+        Assert.True(StandInServer.WaitFor(Function()
+                                              seen.Add(CommandChannelCommands.GetCameraMotionStatus(lsi))
+                                              Threading.Thread.Sleep(200)
+                                              Return seen.Contains("") AndAlso seen.Contains("1,1,2,1,3,1")
+                                          End Function, 13))
+        Assert.Equal(2, seen.Count)
+    End Sub
+
     <Fact>
     Public Sub SynchronizedStreamSendsTheRecordedFramesOfTwoCamerasFromTheAskedTime()
         Dim lsi As LocalServerItem = LoggedIn()
