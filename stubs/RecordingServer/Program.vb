@@ -3,7 +3,8 @@
 ' It listens on 127.0.0.1 only, reads requests in the command channel's wire format (Elvivex.LIB's
 ' VI.SetRequestHeaderObj / VISerialization) and answers them from RecordingServer.xml beside it;
 ' what Set, Update and Delete commands change is kept while it runs (see ServerData). It keeps the
-' event channel open and sends every event typed on its console; it streams generated JPEG
+' event channel open and sends every event typed on its console or sent by a client (a camera or
+' layout sent to users or groups goes only to their channels); it streams generated JPEG
 ' pictures as the cameras' live video and their recorded frames to the synchronized player. A
 ' console line that is no event is reported and skipped. Registration, activation and licence
 ' requests are refused.
@@ -22,7 +23,8 @@ Public Module Program
     Public Const DefaultPort As Integer = 4011
 
     Private m_Data As ServerData
-    Private ReadOnly m_EventSockets As New List(Of Socket)
+    ' The open event channels and the user each logged in as.
+    Private ReadOnly m_EventSockets As New Dictionary(Of Socket, String)
 
     Public Sub Main(ByVal args As String())
         Dim iPort As Integer = DefaultPort
@@ -86,7 +88,7 @@ Public Module Program
                 Case VITypes.CommandCodes.RealTimeEventsGet
                     If Not bLogin Then Exit Sub
                     SyncLock m_EventSockets
-                        m_EventSockets.Add(sock)
+                        m_EventSockets(sock) = req.UserName
                     End SyncLock
                     bKeep = True
                 Case VITypes.CommandCodes.RequestStream
@@ -141,14 +143,16 @@ Public Module Program
     End Function
 
     ''' <summary>
-    ''' Writes the event to every open event channel and drops those that are gone. Returns how
-    ''' many took it.
+    ''' Writes the event to every open event channel whose user it is for (see ServerData.Reaches)
+    ''' and drops those that are gone. Returns how many took it.
     ''' </summary>
     Public Function SendEvent(ByVal sei As Object) As Integer
         Dim frame As Byte() = VISerialization.SerializeToArray(sei)
         Dim iSent As Integer = 0
         SyncLock m_EventSockets
-            For Each sock As Socket In m_EventSockets.ToArray()
+            For Each kv As KeyValuePair(Of Socket, String) In m_EventSockets.ToArray()
+                Dim sock As Socket = kv.Key
+                If Not m_Data.Reaches(sei, kv.Value) Then Continue For
                 Try
                     sock.Send(frame)
                     iSent += 1

@@ -297,6 +297,22 @@ Public Class ServerData
         Return m_Users.Exists(Function(u) String.Equals(u.Name, strUser, StringComparison.OrdinalIgnoreCase) AndAlso u.Password = strPassword)
     End Function
 
+    ''' <summary>
+    ''' True when the event is for the user: a camera sent to users (iData1 1) or groups (2) and a
+    ''' layout sent to users (iData3 0) are for the users named in strData1 (joined by ", ") and
+    ''' the members of the groups named; every other event is for everyone.
+    ''' </summary>
+    Public Function Reaches(ByVal sei As Object, ByVal strUser As String) As Boolean
+        Dim e As ServerEventItem = TryCast(sei, ServerEventItem)
+        If e Is Nothing Then Return True
+        Dim names As String() = If(e.strData1, String.Empty).Split(New String() {", "}, StringSplitOptions.RemoveEmptyEntries)
+        Dim u As User = m_Users.Find(Function(x) String.Equals(x.Name, strUser, StringComparison.OrdinalIgnoreCase))
+        Dim named As Func(Of String, Boolean) = Function(n) names.Contains(n.Trim(), StringComparer.OrdinalIgnoreCase)
+        If e.GetEvent = ServerEventItem.EventType.USERS_CAMERA AndAlso e.iData1 = 2 Then Return u IsNot Nothing AndAlso u.Groups.Split(","c).Any(named)
+        If (e.GetEvent = ServerEventItem.EventType.USERS_CAMERA AndAlso e.iData1 = 1) OrElse (e.GetEvent = ServerEventItem.EventType.USERS_LAYOUT AndAlso e.iData3 = 0) Then Return named(strUser)
+        Return True
+    End Function
+
     Public ReadOnly Property Cameras() As Cameras
         Get
             Return m_Server.Cameras
@@ -442,13 +458,15 @@ Public Class ServerData
                 Case CommandCodes.ClientTasksReports_Delete
                     RemoveItem("ClientTaskReport", req.Payload)
                 Case CommandCodes.ClientTasks_GenerateGuardTourReport
-                    Return TableReply("GuardTour").Tables(0).Copy()
+                    Return GuardTourReport(cmd.IntParameter1, cmd.StrParameter1)
                 Case CommandCodes.Task_Get
                     Return ListReply("VITask")
                 Case CommandCodes.Task_Update
                     SaveItem("VITask", req.Payload)
                 Case CommandCodes.Task_Delete
                     RemoveItem("VITask", IdOf(m_Kinds("VITask"), req.Payload))
+                Case CommandCodes.Task_ButtonPressed, CommandCodes.Task_ButtonReleased
+                    TaskButton(cmd.IntParameter1, req.CommandCode = CommandCodes.Task_ButtonPressed)
 
                 Case CommandCodes.PlugIn_GetListOfAllPlugins
                     Return ListReply("VIPlugin.PlugInBase")
@@ -539,6 +557,8 @@ Public Class ServerData
 
                 Case CommandCodes.VideoFile_GetForDate, CommandCodes.FM_GETVIDEOSESSION
                     Return VideoPicture.FileList(Me, cmd.IntParameter1, New DateTime(CLng(cmd.StrParameter1)), req.CommandCode = CommandCodes.VideoFile_GetForDate)
+                Case CommandCodes.VOD_REQUESTFRAMEINDEX
+                    Return FrameRange(cmd.StrParameter1, cmd.StrParameter2, cmd.StrParameter3)
                 Case CommandCodes.FM_GETVIDEOSESSIONFRAMERATE_Batch
                     Return VideoPicture.FrameRates(Me, cmd.StrParameter1.Split(";"c))
                 Case CommandCodes.FM_GETVFILESTREAMINGINFO, CommandCodes.QueryFileMediaInfo, CommandCodes.QueryFileMediaInfoEx
@@ -708,6 +728,54 @@ Public Class ServerData
                 Return Nothing
         End Select
         Return New ArrayList(presets)
+    End Function
+
+    ''' <summary>
+    ''' The guard tours run on the day (the client's short date), of the tour asked for or of all
+    ''' (ID 0), from the reports the client saved as each tour ended: its ID, name, who ran it,
+    ''' when, and the notes.
+    ''' </summary>
+    Private Function GuardTourReport(ByVal iTaskID As Integer, ByVal strDay As String) As DataTable
+        Dim dt As New DataTable("GuardTour")
+        For Each col As String In {"ClientTaskID:I", "Name", "UserName", "TimeStarted:D", "TimeCompleted:D", "ReportText"}
+            Dim p As String() = col.Split(":"c)
+            dt.Columns.Add(p(0), If(p.Length = 1, GetType(String), If(p(1) = "I", GetType(Integer), GetType(DateTime))))
+        Next
+        Dim dtDay As DateTime
+        If Not DateTime.TryParse(strDay, dtDay) Then Return dt
+        For Each ctr As ClientTaskReport In m_Kinds("ClientTaskReport").Items
+            If ctr.TaskType <> ClientTask.ClientTaskTypes.GuardTour OrElse ctr.TimeStarted.Date <> dtDay.Date OrElse (iTaskID <> 0 AndAlso ctr.ClientTaskID <> iTaskID) Then Continue For
+            Dim ct As ClientTask = m_Kinds("ClientTask").Items.Cast(Of ClientTask)().FirstOrDefault(Function(x) x.ClientTaskID = ctr.ClientTaskID)
+            dt.Rows.Add(ctr.ClientTaskID, If(ct Is Nothing, String.Empty, ct.Name), ctr.UserName, ctr.TimeStarted, ctr.TimeCompleted, ctr.ReportText)
+        Next
+        Return dt
+    End Function
+
+    ''' <summary>
+    ''' A task button pressed or released starts or ends the enabled tasks that the button is a
+    ''' condition of, as printed. The client waits for no answer.
+    ''' </summary>
+    Private Sub TaskButton(ByVal iButtonID As Integer, ByVal bPressed As Boolean)
+        For Each t As VITask In m_Kinds("VITask").Items
+            Dim bc As Button_Condition = t.Conditions.OfType(Of Button_Condition)().FirstOrDefault(Function(c) c.ButtonID = iButtonID)
+            If bc Is Nothing OrElse Not t.Enabled Then Continue For
+            Console.WriteLine("Task " & t.TaskID & If(bPressed, " started", " ended") & " by task button " & bc.Name)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The frames of the recorded file that show the times (M/d/yyyy H:mm:ss) from and to, as two
+    ''' Int32; nothing when the server has no such file.
+    ''' </summary>
+    Private Function FrameRange(ByVal strName As String, ByVal strFrom As String, ByVal strTo As String) As RawReply
+        Dim f As VideoPicture.RecordedFile = VideoPicture.FindFile(Me, strName)
+        Dim dtFrom, dtTo As DateTime
+        If f Is Nothing OrElse Not DateTime.TryParseExact(strFrom, "M/d/yyyy H:mm:ss", CultureInfo.InvariantCulture, DateTimeStyles.None, dtFrom) OrElse
+           Not DateTime.TryParseExact(strTo, "M/d/yyyy H:mm:ss", CultureInfo.InvariantCulture, DateTimeStyles.None, dtTo) Then Return Nothing
+        Dim reply(7) As Byte
+        BitConverter.GetBytes(f.FrameAt(dtFrom)).CopyTo(reply, 0)
+        BitConverter.GetBytes(f.FrameAt(dtTo)).CopyTo(reply, 4)
+        Return New RawReply(reply)
     End Function
 
     ''' <summary>

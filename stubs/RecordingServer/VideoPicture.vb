@@ -29,6 +29,7 @@ Public Module VideoPicture
     Private Const MarkSize As Integer = 24
     Private Const MarkTravelMs As Integer = (PictureWidth - MarkSize) * 25
     Private Const MotionCycleMs As Integer = 12000
+    Private ReadOnly DrawLock As New Object
 
     Public Class RecordedFile
         Public ReadOnly CameraID As Integer
@@ -72,17 +73,23 @@ Public Module VideoPicture
         Return If(cam Is Nothing, CStr(iCameraID), cam.CameraName)
     End Function
 
+    ''' <summary>
+    ''' The picture of the camera at the time, as JPEG. The stream threads draw one picture at a
+    ''' time: GDI+ drawing at once on several threads breaks libgdiplus.
+    ''' </summary>
     Public Function Jpeg(ByVal strCamera As String, ByVal time As DateTime) As Byte()
-        Using bmp As New Bitmap(PictureWidth, PictureHeight), g As Graphics = Graphics.FromImage(bmp), ms As New MemoryStream
-            g.Clear(Color.DarkSlateGray)
-            g.FillEllipse(Brushes.Orange, MarkX(time), (PictureHeight - MarkSize) \ 2, MarkSize, MarkSize)
-            Using f As New Font(FontFamily.GenericSansSerif, 12)
-                g.DrawString(strCamera, f, Brushes.White, 8, 8)
-                g.DrawString(time.ToString("yyyy-MM-dd HH:mm:ss"), f, Brushes.White, 8, PictureHeight - 28)
+        SyncLock DrawLock
+            Using bmp As New Bitmap(PictureWidth, PictureHeight), g As Graphics = Graphics.FromImage(bmp), ms As New MemoryStream
+                g.Clear(Color.DarkSlateGray)
+                g.FillEllipse(Brushes.Orange, MarkX(time), (PictureHeight - MarkSize) \ 2, MarkSize, MarkSize)
+                Using f As New Font(FontFamily.GenericSansSerif, 12)
+                    g.DrawString(strCamera, f, Brushes.White, 8, 8)
+                    g.DrawString(time.ToString("yyyy-MM-dd HH:mm:ss"), f, Brushes.White, 8, PictureHeight - 28)
+                End Using
+                bmp.Save(ms, ImageFormat.Jpeg)
+                Return ms.ToArray()
             End Using
-            bmp.Save(ms, ImageFormat.Jpeg)
-            Return ms.ToArray()
-        End Using
+        End SyncLock
     End Function
 
     ''' <summary>Where the mark is at the time: it crosses, then rests at the right.</summary>

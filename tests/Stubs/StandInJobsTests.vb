@@ -1,0 +1,57 @@
+Imports Elvivex.LIB
+Imports Elvivex.UI
+
+''' <summary>
+''' Jobs of the main window that the recording server stand-in carries out: sending to users and
+''' the access entry's video.
+''' </summary>
+<Collection("VIConfig")>
+Public Class StandInJobsTests
+
+    ''' <summary>
+    ''' A camera sent to the operator does not reach the admin's window; a camera sent to the
+    ''' admin's group opens its live window there.
+    ''' </summary>
+    <Fact>
+    Public Sub ACameraSentToUsersOrGroupsReachesOnlyThem()
+        Using st As New Jobs.Station
+            Assert.True(st.Server.WaitForEventChannel())
+            For Each pair In {Tuple.Create("Front Door", "mnuSendCamera", "chkUsers", "operator"), Tuple.Create("Parking Lot", "mnuSendToGroup", "chkGroups", "Administrators")}
+                st.SelectNode(st.CameraNode(pair.Item1))
+                st.Click(pair.Item2)
+                Dim dlg As Form = Application.OpenForms.Cast(Of Form).Last(Function(f) f.GetType.Name.StartsWith("SendTo"))
+                CType(Member(dlg, "chkAll"), CheckBox).Checked = False
+                Dim names As CheckedListBox = CType(Member(dlg, pair.Item3), CheckedListBox)
+                names.SetItemChecked(names.Items.IndexOf(pair.Item4), True)
+                Jobs.Station.Press(dlg, "btnOk")
+            Next
+            Dim lw As LiveWindowEx = st.Opened(Of LiveWindowEx)()
+            Assert.NotNull(lw)
+            Assert.Equal(2, lw.CameraID)
+            Assert.Single(Application.OpenForms.OfType(Of LiveWindowEx))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' An access entry's video opens at the entry's time less the time before it and plays on.
+    ''' </summary>
+    <Fact>
+    Public Sub AnAccessEntryPlaysItsRecordingFromItsTime()
+        Using st As New Jobs.Station
+            st.Click("mnuAccessView")
+            Dim av As MonitorStation.AccessView = st.Opened(Of MonitorStation.AccessView)()
+            Dim dg As DataGridView = CType(Member(av, "dgHistory"), DataGridView)
+            Jobs.Station.Until(Function() Jobs.Station.Rows(dg).Count > 0)
+            Dim row As DataGridViewRow = Jobs.Station.Rows(dg).First(Function(r) CInt(r.Cells("clmVideoLogID").Value) = 1)
+            dg.ClearSelection()
+            row.Selected = True
+            av.GetType.GetMethod("dgHistory_CellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(av, New Object() {dg, New DataGridViewCellEventArgs(0, row.Index)})
+            st.Opened(Of MonitorStation.AccessControlEventVideo)()
+            Dim bar As Object = Application.OpenForms.OfType(Of MonitorStation.AccessControlEventVideo).Single.Controls.Find("MediaTrackBar", True)(0)
+            ' 08:02:10 less 15 s is frame 115 s * 5 of the file that starts at 08:00:00.
+            Assert.Equal(575L, CLng(bar.StartPos))
+            Assert.True(Jobs.Station.Until(Function() CLng(bar.Value) > 575, 10))
+        End Using
+    End Sub
+
+End Class
