@@ -29,25 +29,35 @@ Public Class TaskJobsTests
 
             grid.Rows(0).Selected = True
             Station.Press(launcher, "btnRunTours")
-            Assert.NotNull(st.Opened(Of GuardTourForm)())
+            Dim tour As GuardTourForm = st.Opened(Of GuardTourForm)()
             Assert.Single(st.Messages)
+            For Each strButton As String In {"btnNext", "btnFinish"}
+                CType(Member(tour, "txtNotes"), TextBox).Text = strButton & " seen"
+                Station.Press(tour, strButton)
+            Next
+            Station.Until(Function() st.Messages.Count = 2)
 
             st.Click("mnuGuardTourReport")
             Dim report As GuardTourReport = st.Opened(Of GuardTourReport)()
             Dim tours As ComboBox = CType(Member(report, "cboGuardTourName"), ComboBox)
             Assert.Equal({"All", "Evening Round"}, tours.Items.Cast(Of ClientTask).Select(Function(t) t.Name))
             Station.Press(report, "btnViewReport")
-            Assert.NotEmpty(CType(Member(report, "txtReport"), RichTextBox).Text)
+            Assert.Contains("Tour Name: Evening Round", CType(Member(report, "txtReport"), RichTextBox).Text)
+            Assert.Contains("Camera: Parking Lot" & vbLf & "Notes: btnFinish seen", CType(Member(report, "txtReport"), RichTextBox).Text)
         End Using
     End Sub
 
-    ''' <summary>The server's task buttons show under its task buttons node.</summary>
+    ''' <summary>
+    ''' The server's task buttons show under its task buttons node; a press starts the button's
+    ''' task on the server.
+    ''' </summary>
     <Fact>
-    Public Sub TaskButtonsOfTheServerShowInTheTree()
+    Public Sub TaskButtonsOfTheServerShowInTheTreeAndStartTheirTask()
         Using st As New Station
             Dim buttons As Func(Of IEnumerable(Of TreeNode)) = Function() st.ServerNode.Nodes.Cast(Of TreeNode).Where(Function(tn) CStr(tn.Tag) = "TASKBUTTONS_NODE").SelectMany(Function(tn) tn.Nodes.Cast(Of TreeNode))
             Station.Until(Function() buttons().Any)
-            Assert.NotEmpty(buttons().OfType(Of TaskButtonNode))
+            buttons().OfType(Of TaskButtonNode).First.PulseTaskButton()
+            Assert.True(Station.Until(Function() st.Server.ConsoleLines.Contains("Task 1 started by task button Open Gate")))
         End Using
     End Sub
 
