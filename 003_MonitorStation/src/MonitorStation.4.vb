@@ -210,9 +210,12 @@ Partial Public Class MonitorStation
 
         ' Any of the three side panels changing size re-fits the tree. ResizeTreeView is also
         ' called directly once the panel states are restored.
-        AddHandler ptzIntegrated.SizeChanged, AddressOf Me.ResizeTreeView
-        AddHandler wpcAudio.SizeChanged, AddressOf Me.ResizeTreeView
-        AddHandler tcSearchNode.SizeChanged, AddressOf Me.ResizeTreeView
+        AddHandler ptzIntegrated.SizeChanged, AddressOf Me.TreePanel_SizeChanged
+        AddHandler wpcAudio.SizeChanged, AddressOf Me.TreePanel_SizeChanged
+        AddHandler tcSearchNode.SizeChanged, AddressOf Me.TreePanel_SizeChanged
+        For Each ctl As Control In tscMainToolsStripContainer.TopToolStripPanel.Controls
+            AddTopToolbar(ctl)
+        Next
 
         AddHandler pnlFront.MouseWheel, AddressOf MainLayoutControl.MouseWheel
         AddHandler pnlMain.MouseWheel, AddressOf MainLayoutControl.MouseWheel

@@ -365,6 +365,7 @@ Partial Public Class MonitorStation
                     Next
 
                     tscMainToolsStripContainer.TopToolStripPanel.Controls.Add(ts)
+                    AddTopToolbar(ts)
 
                     ' mnuCustom_Click finds the strip through this Tag. When no strip comes back,
                     ' the Tag stays Nothing and that click only flips the check mark.

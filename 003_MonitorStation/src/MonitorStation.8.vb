@@ -421,6 +421,43 @@ Partial Public Class MonitorStation
     End Sub
 
     ''' <summary>
+    ''' Under Mono a Top set inside a panel's own SizeChanged does not hold, so the panels are
+    ''' stacked once the size change is done.
+    ''' </summary>
+    Private Sub TreePanel_SizeChanged(ByVal sender As Object, ByVal e As EventArgs)
+        BeginInvoke(New EventHandler(AddressOf Me.ResizeTreeView), sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' The strips of the top panel, in their order. Under Mono a hidden strip keeps its row, so the
+    ''' rows below it don't move up and the last falls out of the panel; the panel therefore holds
+    ''' only the visible strips, put back in this order whenever one is shown or hidden. Strips
+    ''' moved to another edge stay there.
+    ''' </summary>
+    Private m_aryTopToolbars As New List(Of Control)
+    Private m_bStackingToolbars As Boolean
+
+    Private Sub AddTopToolbar(ByVal ctl As Control)
+        m_aryTopToolbars.Add(ctl)
+        AddHandler ctl.VisibleChanged, AddressOf Me.StackTopToolbars
+    End Sub
+
+    Private Sub StackTopToolbars(ByVal sender As Object, ByVal e As EventArgs)
+        Dim tsp As ToolStripPanel = tscMainToolsStripContainer.TopToolStripPanel
+        If m_bStackingToolbars OrElse Not tsp.Visible Then Exit Sub
+        m_bStackingToolbars = True
+        tsp.SuspendLayout()
+        For Each ctl As Control In m_aryTopToolbars
+            If ctl.Parent Is tsp Then tsp.Controls.Remove(ctl)
+        Next
+        For Each ctl As Control In m_aryTopToolbars
+            If ctl.Parent Is Nothing AndAlso ctl.Visible Then tsp.Controls.Add(ctl)
+        Next
+        tsp.ResumeLayout()
+        m_bStackingToolbars = False
+    End Sub
+
+    ''' <summary>
     ''' Panels stack bottom-up: audio at the bottom, search above it, PTZ above that, and the tree
     ''' fills the rest. Before load all widths are set to 204. After load a height of 21 is recorded
     ''' as that panel being minimized.

@@ -122,6 +122,22 @@ Public Class MonitorStationJobsTests
             btn.PerformClick()
             Assert.NotNull(OpenForm(Of EventDisplay)())
             OpenForm(Of EventDisplay)().Close()
+
+            ' With the layouts toolbar hidden, the rows below it move up into the top panel.
+            Member(Of ToolStripMenuItem)(st.Station, "mnuToolbarLayouts").PerformClick()
+            Assert.True(StandInServer.WaitFor(Function() btn.Owner.Bottom <= tsc.TopToolStripPanel.Height AndAlso Member(Of ToolStrip)(st.Station, "tssWidescreen").Top < btn.Owner.Top, 5))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ThePanelsUnderTheTreeShowWholeWhenOneOpensOrCloses()
+        Using st As New StationWithStandIn
+            st.StartStation()
+            Dim ptz As Control = Member(st.Station, "ptzIntegrated"), search As SearchNode = Member(st.Station, "tcSearchNode"), audio As Control = Member(st.Station, "wpcAudio")
+            For i As Integer = 1 To 2
+                GetType(SearchNode).GetMethod("picMaxMin_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(search, {search, EventArgs.Empty})
+                Assert.True(StandInServer.WaitFor(Function() audio.Bottom = audio.Parent.Height AndAlso search.Bottom = audio.Top AndAlso ptz.Bottom = search.Top, 5), "Search panel click " & i)
+            Next
         End Using
     End Sub
 
