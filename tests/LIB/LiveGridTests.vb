@@ -78,4 +78,17 @@ Public Class LiveGridTests
         Assert.True(lst(0).Width > m_pnl.Width \ 2)
     End Sub
 
+    <Fact>
+    Public Sub ACameraOfPanoramaTypeOneOrThreeOpensItsLensUnwarpWindow()
+        Dim lsi As LocalServerItem = ConnectedServer(2)
+        Dim ctl As Control = m_pnl
+        Dim lenses As Type() = {GetType(ImmerVisionUnWarpWindow), GetType(Sentry360UnWarpWindow)}
+        For i As Integer = 0 To 1
+            Dim cam As Camera = lsi.Server.Cameras(i)
+            cam.CurPanoramaCameraType = CType(2 * i + 1, IPCType.PanoramaCameraType)
+            MainLayoutControl.ChangeLayoutToCamera(cam, lsi, ctl)
+            Assert.IsType(lenses(i), Jobs.Station.GridTiles().Single().GenericWarpWindow)
+        Next
+    End Sub
+
 End Class
