@@ -187,8 +187,8 @@ Public Module VITypes
 
     Public Enum StreamingMode
         [ClipPlayBack] = 0
+        [FavorCPU] = 0
         [FavorBandwidth] = 1
-        [FavorCPU] = 2
         [Fullrate] = 3
         [H264_Live_Multiple] = 4
         [H264_Live_Single] = 5

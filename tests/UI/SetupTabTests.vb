@@ -92,9 +92,15 @@ Public Class SetupTabTests
                 Ctl(Of RadioButton)(tab, "rdoFavorBandwidth").Checked = True
                 Ctl(Of NumericUpDown)(tab, "numTimeout").Value = 45
                 iface.SaveServerInfo()
+                ' Saved with favour CPU, the server's tab opens again with favour CPU.
+                Ctl(Of RadioButton)(tab, "rdoFavorCPU").Checked = True
+                iface.SaveServerInfo()
+            End Using
+            Using tab As New AdvancedServerTab(lsi)
+                Assert.True(Ctl(Of RadioButton)(tab, "rdoFavorCPU").Checked)
             End Using
 
-            Dim sent As Server = CType(srv.Received(VITypes.CommandCodes.Server_SetSettings).Single().Payload, Server)
+            Dim sent As Server = CType(srv.Received(VITypes.CommandCodes.Server_SetSettings).First().Payload, Server)
             Assert.Equal(3, sent.ServerID)
             Assert.True(sent.OneLoginPerUser)
             Assert.Equal(1000, sent.MotionLogHistory)
