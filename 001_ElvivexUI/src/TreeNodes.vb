@@ -116,7 +116,7 @@ Public Class FacilityMapsNode
         Me.New()
         If lsi.FacilityMapArray Is Nothing Then Return
         For Each fm As FaciltyMap In lsi.FacilityMapArray
-            Nodes.Add(New TreeNode(fm.Name) With {.Tag = "FACILITYMAP_NODE", .ImageIndex = 53, .SelectedImageIndex = 53})
+            Nodes.Add(New FacilityMapNode(fm, lsi, New ArrayList From {lsi}, False) With {.ImageIndex = 53, .SelectedImageIndex = 53})
         Next
     End Sub
 End Class

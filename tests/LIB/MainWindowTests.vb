@@ -51,9 +51,10 @@ Public Class MainWindowTests
         Assert.False(tsc.Visible)
     End Sub
 
-    <Fact>
-    Public Sub ViewCamerasOfAMapShowsEachOfItsCamerasInTheGrid()
-        Dim tnMap As FacilityMapNode = StationWithStandIn.AllNodes(m_st.Tree.Nodes).OfType(Of FacilityMapNode).First()
+    ' The map under the top facility map node, and the one under the server's facility maps node.
+    <Theory, InlineData(False), InlineData(True)>
+    Public Sub ViewCamerasOfAMapShowsEachOfItsCamerasInTheGrid(ByVal bServerMap As Boolean)
+        Dim tnMap As FacilityMapNode = StationWithStandIn.AllNodes(If(bServerMap, m_st.ServerNode.Nodes, m_st.Tree.Nodes)).OfType(Of FacilityMapNode).Last()
         Dim count As Integer = tnMap.FacilityMap.FacilityMapItems.Cast(Of FacilityMapItem).Count(Function(i) i.LinkType = VITypes.FacilityMapItemTypes.Camera)
         m_st.SelectNode(tnMap)
         CType(Member(m_frm, "mnuFMViewCameras"), ToolStripMenuItem).PerformClick()
