@@ -151,6 +151,7 @@ Partial Public Class iPlayerLocalControl
         CloseFile()
         m_CurFile = strFileName
         m_FileTobePlayed = strFileName
+        m_AviCore = New AviCore(strFileName)
         LoadFileNodes()
         ResetThumbNail()
         UpdateMainTitle()

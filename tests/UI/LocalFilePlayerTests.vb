@@ -54,7 +54,11 @@ Public Class LocalFilePlayerTests
         Item(menu.MenuItems, "Thumbnail").PerformClick()
         Dim strip As Control = p.Controls.Find("ThumbNailPanel", True)(0)
         Assert.True(strip.Visible)
-        Assert.Equal(6, strip.Controls.OfType(Of PictureBox)().Count())
+        Dim boxes As List(Of PictureBox) = strip.Controls.OfType(Of PictureBox)().ToList()
+        Assert.Equal(6, boxes.Count)
+        Assert.All(boxes, Sub(b) Assert.True(b.Width > 0 AndAlso strip.ClientRectangle.Contains(b.Bounds)))
+        ' While the file plays, the strip keeps thumbnails of the frames played.
+        Assert.True(StandInServer.WaitFor(Function() boxes(0).Image IsNot Nothing, 10))
     End Sub
 
     <Fact>
