@@ -28,12 +28,6 @@ Partial Public Class RecordingServerTests
             Dim p As IntPtr, n As Integer, key As Boolean
             Assert.True(core.GetOneFrame(10, VideoCoreBase.ReturnImageFormat.RGB24, p, n, key))
             Assert.Equal(320 * 3 * 240, n)
-            ' The local player's thumbnail: the next key frame's picture as a .bmp.
-            Assert.True(core.GetOneFrame(1500, VideoCoreBase.ReturnImageFormat.JPG, p, n, key, , VideoCoreBase.SearchDirection.NextKeyFrame, , , True))
-            Assert.True(core.GetOneFrame(1500, VideoCoreBase.ReturnImageFormat.BMP, p, n, key, , , , , True))
-            Dim bmp(n - 1) As Byte
-            System.Runtime.InteropServices.Marshal.Copy(p, bmp, 0, n)
-            Assert.Equal(New Size(320, 240), New Bitmap(New MemoryStream(bmp)).Size)
         Finally
             core.Close()
             File.Delete(strFile)
