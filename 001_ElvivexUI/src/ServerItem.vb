@@ -672,7 +672,8 @@ Public Class LocalServerItem
         Dim hltStatus As HealthMonitorStatus
         hltStatus = CommandChannelCommands.GetServerStatus(Me)
         If hltStatus Is Nothing Then
-            If m_csStatus = ConnectionStatus.NOT_CONNECTED Then
+            ' A refused login keeps its error until the server answers again.
+            If m_csStatus = ConnectionStatus.NOT_CONNECTED OrElse m_csStatus = ConnectionStatus.LOGIN_ERROR Then
                 Return
             End If
             m_csStatus = ConnectionStatus.NOT_CONNECTED

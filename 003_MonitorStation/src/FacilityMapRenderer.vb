@@ -3,7 +3,7 @@ Imports ElviVex.RES
 
 Public Class FacilityMapRenderer
 
-    Private Shared _doorSize As Size
+    Private Shared _doorSize As Size = ImageManagement.GetImage(ImageManagement.GeneralImageList.Door_closed).Size
 
     Public Shared Function GetDoorImage(ByVal imgType As ImageManagement.GeneralImageList) As Image
         Return New Bitmap(ImageManagement.GetImage(imgType), _doorSize)

@@ -10,6 +10,7 @@ Public Class FailityMapShow_4Camera
 
     Private Const CAMERA_COUNT As Integer = 4
     Private m_fmShow As FacilityMapShow
+    Private m_fm As FaciltyMap
     Private m_tblCameras As New TableLayoutPanel With {.Dock = DockStyle.Right, .Width = 480, .ColumnCount = 2, .RowCount = 2}
 
     Public Sub New(ByVal fm As FaciltyMap, ByVal lsi As LocalServerItem, ByVal ctl As Control, ByVal mlc As MainLayoutControl, ByVal aryLsi As ArrayList)
@@ -19,6 +20,7 @@ Public Class FailityMapShow_4Camera
             m_tblCameras.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 50))
             m_tblCameras.RowStyles.Add(New RowStyle(SizeType.Percent, 50))
         Next
+        m_fm = fm
         m_fmShow = New FacilityMapShow(fm, lsi, ctl, mlc, aryLsi)
         m_fmShow.Integrated = True
         m_fmShow.TopLevel = False
@@ -46,7 +48,7 @@ Public Class FailityMapShow_4Camera
             c.Dispose()
         Next
         m_tblCameras.Controls.Clear()
-        Dim fm As FaciltyMap = m_fmShow.GetFacilityMapByID(m_fmShow.GetFacilityMapID)
+        Dim fm As FaciltyMap = m_fm
         If fm Is Nothing OrElse fm.FacilityMapItems Is Nothing Then Return
         For Each fmi As FacilityMapItem In fm.FacilityMapItems
             If m_tblCameras.Controls.Count = CAMERA_COUNT Then Exit For

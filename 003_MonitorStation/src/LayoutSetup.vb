@@ -15,7 +15,7 @@ Public Class LayoutSetup
     Private txtName As New TextBox With {.Dock = DockStyle.Top}
     Private cboGrid As New ComboBox With {.Dock = DockStyle.Top, .DropDownStyle = ComboBoxStyle.DropDownList}
     Private clbCameras As New CheckedListBox With {.Dock = DockStyle.Fill, .CheckOnClick = True}
-    Private WithEvents btnOK As New Button With {.Text = "OK", .Dock = DockStyle.Right, .DialogResult = DialogResult.OK}
+    Private WithEvents btnOK As New Button With {.Text = "OK", .Dock = DockStyle.Right}
     Private btnCancel As New Button With {.Text = "Cancel", .Dock = DockStyle.Right, .DialogResult = DialogResult.Cancel}
 
     Public Sub New(ByVal lsi As LocalServerItem, ByVal aryLsi As ArrayList)
@@ -60,12 +60,10 @@ Public Class LayoutSetup
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click
         If txtName.Text.Trim.Length = 0 Then
             txtName.Focus()
-            DialogResult = DialogResult.None
             Return
         End If
         If clbCameras.CheckedItems.Count > CameraLimit() Then
             MessageBox.Show(My.Resources.ErrorCameraLimit, Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            DialogResult = DialogResult.None
             Return
         End If
         Dim bNew As Boolean = m_lc Is Nothing
@@ -84,6 +82,7 @@ Public Class LayoutSetup
         If bNew Then
             m_lc.LayoutID = CommandChannelCommands.SetServerLayout(m_lc, m_lsi)
         End If
+        DialogResult = DialogResult.OK
     End Sub
 
     ''' <summary>The number of cameras the chosen grid shows, read from its name.</summary>

@@ -35,8 +35,17 @@ Namespace Global.Elvivex.UI
             Set(ByVal value As Elvivex.LIB.LayoutClass)
                 InitLayoutClass = value
                 ClassInit = value IsNot Nothing
+                LayoutID = If(value Is Nothing, 0, value.LayoutID)
             End Set
         End Property
+
+        ''' <summary>A window given only its layout's ID, as one restored at the start, opens as that layout of its server.</summary>
+        Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+            If InitialLayout Is Nothing AndAlso LayoutID <> 0 AndAlso Lsi IsNot Nothing Then
+                InitialLayout = Lsi.LayoutArray.Cast(Of Elvivex.LIB.LayoutClass).FirstOrDefault(Function(lc) lc.LayoutID = LayoutID)
+            End If
+            MyBase.OnLoad(e)
+        End Sub
 
         ''' <summary>Builds the view again, so cameras added or removed on the server show.</summary>
         Public Sub RefreshDisplay()

@@ -91,6 +91,7 @@ Public Class ServersGroupNode
 
     Public Sub LoadGroupInformationFromArray(ByRef aryLsi As ArrayList)
         Me.Nodes.Clear()
+        m_aryLsi.Clear()
         For Each lsi As LocalServerItem In aryLsi
             AddServer(lsi)
         Next

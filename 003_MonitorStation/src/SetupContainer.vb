@@ -235,8 +235,14 @@ Public Class SetupContainer
         btnApply.Enabled = False
     End Sub
 
+    ''' <summary>
+    ''' The tabs are shown anew from what was sent, so a tab's changes are sent once.
+    ''' </summary>
     Private Sub btnApply_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnApply.Click
         SaveTabs()
+        Dim iPage As Integer = tabSetup.SelectedIndex
+        tvSetup_AfterSelect(tvSetup, New TreeViewEventArgs(tvSetup.SelectedNode))
+        tabSetup.SelectedIndex = iPage
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click

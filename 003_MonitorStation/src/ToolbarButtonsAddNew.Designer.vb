@@ -99,7 +99,6 @@ Partial Class ToolbarButtonsAddNew
         'btnOk
         '
         resources.ApplyResources(Me.btnOk, "btnOk")
-        Me.btnOk.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btnOk.Name = "btnOk"
         Me.btnOk.UseVisualStyleBackColor = True
         '

@@ -112,13 +112,10 @@ Public Class ToolbarButtonsAddNew
             '-- check to see if the name is available
             If Not CustomToolbarButton.IsNameAvailable(txtName.Text) Then
                 MessageBox.Show(My.Resources.ErrorDuplicateName, My.Resources.OEMManagement.MonitorStation(), MessageBoxButtons.OK, MessageBoxIcon.Error)
-                ' btnOk's DialogResult is OK, so resetting it to None keeps the dialog open after
-                ' the error message.
-                Me.DialogResult = Windows.Forms.DialogResult.None
                 Exit Sub
             End If
         End If
-        Me.Close()
+        Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
