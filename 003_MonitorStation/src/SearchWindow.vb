@@ -270,7 +270,10 @@ Public Class SearchWindow
             ' The tree selection changes only when the results list returns OK. Cancelling leaves
             ' the current selection as it was.
             If frmResults.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                m_tvTree.SelectedNode = frmResults.GetSelectedNode
+                Dim tnPicked As TreeNode = frmResults.GetSelectedNode
+                ' A "Loading..." row goes once its camera expands, so the camera is picked for it.
+                If tnPicked.Text = "Loading..." Then tnPicked = tnPicked.Parent
+                m_tvTree.SelectedNode = tnPicked
                 m_tvTree.Focus()
             End If
         End If

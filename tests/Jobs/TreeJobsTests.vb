@@ -47,6 +47,7 @@ Public Class TreeJobsTests
             ' The server's cameras, then those of its facility map.
             Assert.Equal({"Front Door", "Parking Lot", "Lobby Dome", "Front Door", "Parking Lot"}, Find(st, "127.0.0.1", "rdoCameraIP"))
             Assert.Same(st.CameraNode("Front Door"), st.Tree.SelectedNode)
+            Assert.Contains("Loading...", Find(st, "Loading", "rdoAll"))
             Assert.Empty(st.Errors)
         End Using
     End Sub
