@@ -11,7 +11,7 @@ Public Class FailityMapShow_4Camera
     Private Const CAMERA_COUNT As Integer = 4
     Private m_fmShow As FacilityMapShow
     Private m_fm As FaciltyMap
-    Private m_tblCameras As New TableLayoutPanel With {.Dock = DockStyle.Right, .Width = 480, .ColumnCount = 2, .RowCount = 2}
+    Private m_tblCameras As New TableLayoutPanel With {.Dock = DockStyle.Fill, .ColumnCount = 2, .RowCount = 2}
 
     Public Sub New(ByVal fm As FaciltyMap, ByVal lsi As LocalServerItem, ByVal ctl As Control, ByVal mlc As MainLayoutControl, ByVal aryLsi As ArrayList)
         Text = fm.Name
@@ -22,12 +22,12 @@ Public Class FailityMapShow_4Camera
         Next
         m_fm = fm
         m_fmShow = New FacilityMapShow(fm, lsi, ctl, mlc, aryLsi)
-        m_fmShow.Integrated = True
+        ' Not integrated, the map part takes the width of its map and of its zoom panel beside it.
         m_fmShow.TopLevel = False
         m_fmShow.FormBorderStyle = FormBorderStyle.None
-        m_fmShow.Dock = DockStyle.Fill
-        Controls.Add(m_fmShow)
+        m_fmShow.Dock = DockStyle.Left
         Controls.Add(m_tblCameras)
+        Controls.Add(m_fmShow)
         AryLsi = aryLsi
         m_fmShow.Show()
     End Sub
