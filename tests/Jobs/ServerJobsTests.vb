@@ -95,6 +95,10 @@ Public Class ServerJobsTests
             Assert.Equal(1, sgn.Nodes.Count)
             Assert.Contains("North", MonitorStation.ServersGroupNode.GetServersGroups().Cast(Of String))
             Assert.True(New MonitorStation.ServersGroupNode("North").IsServerInList(st.Lsi.Name))
+            st.Answer(Of MonitorStation.GroupsAddNew)(Sub(g) Member(Of Button)(g, "btnOK").PerformClick())
+            st.SelectNode(sgn)
+            st.Click("mnuGroupProperties")
+            Assert.Single(CStr(VIConfig.VIGetConfigureValue("GroupInfoNorth")).Split(";"c))
 
             st.Click("mnuUsers")
             Dim users As MonitorStation.MonitorUsers = st.Opened(Of MonitorStation.MonitorUsers)()

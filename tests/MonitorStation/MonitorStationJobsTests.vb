@@ -92,6 +92,8 @@ Public Class MonitorStationJobsTests
             Dim lw As LiveWindowEx = OpenForm(Of LiveWindowEx)()
             Assert.NotNull(lw)
             lw.Location = New Point(310, 220)
+            st.SelectNode(st.ServerNode.Nodes.Cast(Of TreeNode).First(Function(tn) CStr(tn.Tag) = LayoutsTreeNode.NODE_TAG).Nodes(0))
+            CType(Member(st.Station, "mnuLayoutLiveWindow"), ToolStripMenuItem).PerformClick()
             st.CloseStation()
             Assert.Null(OpenForm(Of LiveWindowEx)())
 
@@ -101,6 +103,7 @@ Public Class MonitorStationJobsTests
             Assert.Equal(New Point(310, 220), lw.Location)
             Assert.Equal(2, lw.CameraID)
             Assert.Equal("127.0.0.1", lw.Lsi.IPAddress)
+            Assert.Equal("All Cameras", Application.OpenForms.OfType(Of LiveWindowEx).Last.InitialLayout.Name)
         End Using
     End Sub
 

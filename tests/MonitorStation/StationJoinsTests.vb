@@ -11,9 +11,8 @@ Public Class StationJoinsTests
     <Fact>
     Public Sub ARefusedLoginKeepsItsLoginErrorInTheTree()
         Using st As New StationWithStandIn
-            Dim lsiWrong As LocalServerItem = st.Server.NewLsi()
-            lsiWrong.Password = "wrong"
-            LocalServerItem.SaveLocalServerItems(New ArrayList From {lsiWrong})
+            ' The station signs in to its servers as its user.
+            Dim opts As New MonitorStationOptions With {.AutoLoginPass = "wrong"}
             StationWithStandIn.ResetProcessState()
             st.Station = New MonitorStation.MonitorStation
             st.Station.Show()
