@@ -39,7 +39,10 @@ Namespace Global.Elvivex.UI
             End Set
         End Property
 
-        ''' <summary>A window given only its layout's ID, as one restored at the start, opens as that layout of its server.</summary>
+        ''' <summary>
+        ''' A window given only its layout's ID, as one restored at the start, opens as that layout
+        ''' of its server.
+        ''' </summary>
         Protected Overrides Sub OnLoad(ByVal e As EventArgs)
             If InitialLayout Is Nothing AndAlso LayoutID <> 0 AndAlso Lsi IsNot Nothing Then
                 InitialLayout = Lsi.LayoutArray.Cast(Of Elvivex.LIB.LayoutClass).FirstOrDefault(Function(lc) lc.LayoutID = LayoutID)

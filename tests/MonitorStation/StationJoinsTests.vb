@@ -12,7 +12,7 @@ Public Class StationJoinsTests
     Public Sub ARefusedLoginKeepsItsLoginErrorInTheTree()
         Using st As New StationWithStandIn
             ' The station signs in to its servers as its user.
-            Dim opts As New MonitorStationOptions With {.AutoLoginPass = "wrong"}
+            With New MonitorStationOptions : .AutoLoginPass = "wrong" : End With
             StationWithStandIn.ResetProcessState()
             st.Station = New MonitorStation.MonitorStation
             st.Station.Show()
