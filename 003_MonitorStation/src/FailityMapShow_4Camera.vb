@@ -10,7 +10,8 @@ Public Class FailityMapShow_4Camera
 
     Private Const CAMERA_COUNT As Integer = 4
     Private m_fmShow As FacilityMapShow
-    Private m_tblCameras As New TableLayoutPanel With {.Dock = DockStyle.Right, .Width = 480, .ColumnCount = 2, .RowCount = 2}
+    Private m_fm As FaciltyMap
+    Private m_tblCameras As New TableLayoutPanel With {.Dock = DockStyle.Fill, .ColumnCount = 2, .RowCount = 2}
 
     Public Sub New(ByVal fm As FaciltyMap, ByVal lsi As LocalServerItem, ByVal ctl As Control, ByVal mlc As MainLayoutControl, ByVal aryLsi As ArrayList)
         Text = fm.Name
@@ -19,13 +20,14 @@ Public Class FailityMapShow_4Camera
             m_tblCameras.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 50))
             m_tblCameras.RowStyles.Add(New RowStyle(SizeType.Percent, 50))
         Next
+        m_fm = fm
         m_fmShow = New FacilityMapShow(fm, lsi, ctl, mlc, aryLsi)
-        m_fmShow.Integrated = True
+        ' Not integrated, the map part takes the width of its map and of its zoom panel beside it.
         m_fmShow.TopLevel = False
         m_fmShow.FormBorderStyle = FormBorderStyle.None
-        m_fmShow.Dock = DockStyle.Fill
-        Controls.Add(m_fmShow)
+        m_fmShow.Dock = DockStyle.Left
         Controls.Add(m_tblCameras)
+        Controls.Add(m_fmShow)
         AryLsi = aryLsi
         m_fmShow.Show()
     End Sub
@@ -46,7 +48,7 @@ Public Class FailityMapShow_4Camera
             c.Dispose()
         Next
         m_tblCameras.Controls.Clear()
-        Dim fm As FaciltyMap = m_fmShow.GetFacilityMapByID(m_fmShow.GetFacilityMapID)
+        Dim fm As FaciltyMap = m_fm
         If fm Is Nothing OrElse fm.FacilityMapItems Is Nothing Then Return
         For Each fmi As FacilityMapItem In fm.FacilityMapItems
             If m_tblCameras.Controls.Count = CAMERA_COUNT Then Exit For
