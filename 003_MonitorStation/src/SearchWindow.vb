@@ -272,7 +272,7 @@ Public Class SearchWindow
             If frmResults.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Dim tnPicked As TreeNode = frmResults.GetSelectedNode
                 ' A "Loading..." row goes once its camera expands, so the camera is picked for it.
-                If tnPicked.Text = "Loading..." Then tnPicked = tnPicked.Parent
+                If tnPicked.Text = CameraItem.LOADING_TEXT Then tnPicked = tnPicked.Parent
                 m_tvTree.SelectedNode = tnPicked
                 m_tvTree.Focus()
             End If
