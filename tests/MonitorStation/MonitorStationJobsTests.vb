@@ -48,8 +48,8 @@ Public Class MonitorStationJobsTests
                 GetType(TrackBar).GetMethod("OnScroll", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(trk, New Object() {EventArgs.Empty})
                 CType(Member(frm, "btnApply"), Button).PerformClick()
             End Using
-            Dim camSaved As Camera = CommandChannelCommands.GetServerClass(st.Server.NewLsi()).Cameras.GetCameraID(1)
-            Assert.Equal(30, camSaved.MotionSensitivity)
+            ' The camera update gets no answer, so the stand-in may not have kept it yet.
+            Assert.True(StandInServer.WaitFor(Function() CommandChannelCommands.GetServerClass(st.Server.NewLsi()).Cameras.GetCameraID(1).MotionSensitivity = 30, 10))
         End Using
     End Sub
 
