@@ -28,7 +28,6 @@ Public Class FailityMapShow_4Camera
         m_fmShow.Dock = DockStyle.Left
         Controls.Add(m_tblCameras)
         Controls.Add(m_fmShow)
-        AryLsi = aryLsi
         m_fmShow.Show()
     End Sub
 
