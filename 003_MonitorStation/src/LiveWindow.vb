@@ -184,7 +184,7 @@ Public Class LiveWindow
         If m_lsi Is Nothing Then Exit Sub
         If m_lsi.Server Is Nothing Then Exit Sub
         If m_lcInit Is Nothing Then Exit Sub
-        Me.Text = My.Resources.LiveWindow & " - " & m_lsi.Server.ServerName & m_lcInit.Name
+        Me.Text = My.Resources.LiveWindow & " - " & m_lsi.Server.ServerName & " - " & m_lcInit.Name
 
         Dim lbl As New Label
         lbl.Left = m_lblLive.Left
