@@ -136,7 +136,7 @@ Public Class FacilityMapShow
 
 
     Private m_doorAlarmCounter As Integer
-    Private m_doorSize As Size = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Door_closed).Size
+    Private m_doorSize As Size
 
     Private m_doorList As Dictionary(Of Integer, DoorItem)
 

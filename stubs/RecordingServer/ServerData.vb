@@ -737,10 +737,10 @@ Public Class ServerData
     ''' </summary>
     Private Function GuardTourReport(ByVal iTaskID As Integer, ByVal strDay As String) As DataTable
         Dim dt As New DataTable("GuardTour")
-        For Each col As String In {"ClientTaskID:I", "Name", "UserName", "TimeStarted:D", "TimeCompleted:D", "ReportText"}
-            Dim p As String() = col.Split(":"c)
-            dt.Columns.Add(p(0), If(p.Length = 1, GetType(String), If(p(1) = "I", GetType(Integer), GetType(DateTime))))
-        Next
+        dt.Columns.Add("ClientTaskID", GetType(Integer))
+        dt.Columns.Add("Name") : dt.Columns.Add("UserName")
+        dt.Columns.Add("TimeStarted", GetType(DateTime)) : dt.Columns.Add("TimeCompleted", GetType(DateTime))
+        dt.Columns.Add("ReportText")
         Dim dtDay As DateTime
         If Not DateTime.TryParse(strDay, dtDay) Then Return dt
         For Each ctr As ClientTaskReport In m_Kinds("ClientTaskReport").Items
