@@ -2,8 +2,8 @@ Imports Elvivex.LIB
 Imports Elvivex.UI
 
 ''' <summary>
-''' Jobs of the main window that the recording server stand-in carries out: sending to users and
-''' the access entry's video.
+''' Jobs of the main window that the recording server stand-in carries out: sending to users, the
+''' access entry's video, guard tour reports, alarms and the registration record.
 ''' </summary>
 <Collection("VIConfig")>
 Public Class StandInJobsTests
@@ -51,6 +51,33 @@ Public Class StandInJobsTests
             ' 08:02:10 less 15 s is frame 115 s * 5 of the file that starts at 08:00:00.
             Assert.Equal(575L, CLng(bar.StartPos))
             Assert.True(Jobs.Station.Until(Function() CLng(bar.Value) > 575, 10))
+        End Using
+    End Sub
+
+    ''' <summary>Two runs of the same guard tour are both in the guard tour report.</summary>
+    <Fact>
+    Public Sub EachRunOfAGuardTourIsInTheReport()
+        Using st As New Jobs.Station
+            For Each strNote As String In {"first run", "second run"}
+                st.Click("mnuRunGuardTour")
+                Dim launcher As GuardTourLauncher = st.Opened(Of GuardTourLauncher)()
+                Dim grid As DataGridView = CType(Member(launcher, "gridGuardTours"), DataGridView)
+                Jobs.Station.Until(Function() grid.Rows.Count > 0)
+                grid.Rows(0).Selected = True
+                Jobs.Station.Press(launcher, "btnRunTours")
+                Dim tour As GuardTourForm = st.Opened(Of GuardTourForm)()
+                For Each strButton As String In {"btnNext", "btnFinish"}
+                    CType(Member(tour, "txtNotes"), TextBox).Text = strNote
+                    Jobs.Station.Press(tour, strButton)
+                Next
+                Jobs.Station.Until(Function() Not tour.Visible)
+            Next
+            st.Click("mnuGuardTourReport")
+            Dim report As GuardTourReport = st.Opened(Of GuardTourReport)()
+            Jobs.Station.Press(report, "btnViewReport")
+            Dim strReport As String = CType(Member(report, "txtReport"), RichTextBox).Text
+            Assert.Contains("Notes: first run", strReport)
+            Assert.Contains("Notes: second run", strReport)
         End Using
     End Sub
 
