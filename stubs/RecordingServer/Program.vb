@@ -143,10 +143,11 @@ Public Module Program
     End Function
 
     ''' <summary>
-    ''' Writes the event to every open event channel whose user it is for (see ServerData.Reaches)
-    ''' and drops those that are gone. Returns how many took it.
+    ''' Numbers the event and writes it to every open event channel whose user it is for (see
+    ''' ServerData.Reaches), and drops those that are gone. Returns how many took it.
     ''' </summary>
     Public Function SendEvent(ByVal sei As Object) As Integer
+        m_Data.NumberEvent(sei)
         Dim frame As Byte() = VISerialization.SerializeToArray(sei)
         Dim iSent As Integer = 0
         SyncLock m_EventSockets

@@ -51,6 +51,7 @@ Public Class ServerData
     Private m_UserSetup As UserSetup
     Private m_AccessControl As AccessControlOptions
     Private ReadOnly m_ForcedSince As New Dictionary(Of Integer, DateTime)
+    Private m_iLastEventID As Integer
 
     Public ReadOnly RecordedFiles As New List(Of VideoPicture.RecordedFile)
 
@@ -313,6 +314,22 @@ Public Class ServerData
         If (e.GetEvent = ServerEventItem.EventType.USERS_CAMERA AndAlso e.iData1 = 1) OrElse (e.GetEvent = ServerEventItem.EventType.USERS_LAYOUT AndAlso e.iData3 = 0) Then Return named(strUser)
         Return True
     End Function
+
+    ''' <summary>
+    ''' Gives the event the server's next number, after every event it has sent and every alarm
+    ''' it keeps, as the server numbers each event it sends.
+    ''' </summary>
+    Public Sub NumberEvent(ByVal sei As Object)
+        Dim e As ServerEventItem = TryCast(sei, ServerEventItem)
+        If e Is Nothing Then Exit Sub
+        SyncLock m_Lock
+            For Each item As ServerEventItem In m_Kinds("ServerEventItem").Items
+                m_iLastEventID = Math.Max(m_iLastEventID, item.EventID)
+            Next
+            m_iLastEventID += 1
+            e.EventID = m_iLastEventID
+        End SyncLock
+    End Sub
 
     Public ReadOnly Property Cameras() As Cameras
         Get

@@ -81,4 +81,18 @@ Public Class StandInJobsTests
         End Using
     End Sub
 
+    ''' <summary>Alarms launched for two cameras are both listed in the alarm window.</summary>
+    <Fact>
+    Public Sub AlarmsLaunchedForTwoCamerasAreBothListed()
+        Using st As New Jobs.Station
+            st.SendEvent("LaunchAlarmWindow 0 1 0 Front Door|Door forced")
+            Dim aw As MonitorStation.AlarmWindowShow = st.Opened(Of MonitorStation.AlarmWindowShow)()
+            st.SendEvent("LaunchAlarmWindow 0 2 0 Parking Lot|Gate open")
+            Dim listed = Function() Jobs.Station.Rows(Member(aw, "dgAlarms")).Select(Function(r) CStr(r.Cells("clmAlarm").Value)).ToList
+            Jobs.Station.Until(Function() listed().Contains("Gate open"))
+            Assert.Contains("Door forced", listed())
+            Assert.Contains("Gate open", listed())
+        End Using
+    End Sub
+
 End Class
