@@ -6,8 +6,8 @@
 ' event channel open and sends every event typed on its console or sent by a client (a camera or
 ' layout sent to users or groups goes only to their channels); it streams generated JPEG
 ' pictures as the cameras' live video and their recorded frames to the synchronized player. A
-' console line that is no event is reported and skipped. Registration, activation and licence
-' requests are refused.
+' console line that is no event is reported and skipped. Its registration record is that of an
+' unregistered server; registration changes, activation and licence requests are refused.
 '
 '   RecordingServer.exe [port] [data file]        the port is 4011 unless given
 '

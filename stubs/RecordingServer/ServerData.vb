@@ -3,7 +3,8 @@
 ' an Elvivex.LIB class and its attributes set that class's members; a child element sets the member
 ' of its name (a list member takes the child's own elements) or, failing that, is handed to the
 ' parent's Add<name> (so a Camera inside the Server goes to Server.AddCamera). A ContactInformation
-' goes to its camera (CameraID) or to the server. <User>, <Config>, <RecordedFile> and <Table>
+' goes to its camera (CameraID) or to the server; a WSRegistration.Customer is the customer of the
+' server's registration. <User>, <Config>, <RecordedFile> and <Table>
 ' (rows of a log or report that the client reads as a DataSet; the VideoLog table holds the access
 ' entries and other logged events of the video log, motion comes from the pictures) are the
 ' stand-in's own.
@@ -52,6 +53,9 @@ Public Class ServerData
     Private m_AccessControl As AccessControlOptions
     Private ReadOnly m_ForcedSince As New Dictionary(Of Integer, DateTime)
     Private m_iLastEventID As Integer
+    ' The server's registration: the customer details of the data file, no serial number, not
+    ' activated.
+    Private ReadOnly m_Registration As New RegActInformation
 
     Public ReadOnly RecordedFiles As New List(Of VideoPicture.RecordedFile)
 
@@ -95,6 +99,8 @@ Public Class ServerData
                         data.m_AccessControl = CType(data.Build(el), AccessControlOptions)
                     Case "ContactInformation"
                         data.SetContact(CType(data.Build(el), ContactInformation))
+                    Case "WSRegistration.Customer"
+                        data.m_Registration.Customer = CType(data.Build(el), WSRegistration.Customer)
                     Case Else
                         Dim item As Object = data.Build(el)
                         If TypeOf item Is FaciltyMap AndAlso CType(item, FaciltyMap).MapImage Is Nothing Then CType(item, FaciltyMap).MapImage = VideoPicture.MapPicture(CType(item, FaciltyMap).Name)
@@ -355,7 +361,9 @@ Public Class ServerData
                     Return Status()
                 Case CommandCodes.Server_SetSettings
                     m_Server = CType(req.Payload, Server)
-                Case CommandCodes.Registration_Get, CommandCodes.Registration_Set, CommandCodes.SerialNumber_Get
+                Case CommandCodes.Registration_Get
+                    Return m_Registration
+                Case CommandCodes.Registration_Set, CommandCodes.SerialNumber_Get
                     ' Registration, activation and licences are refused: nothing comes back.
                     Return Nothing
 

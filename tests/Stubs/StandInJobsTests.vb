@@ -95,4 +95,29 @@ Public Class StandInJobsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The server's registration dialog (server properties, Advanced, Reg) shows the server's
+    ''' customer and its OK sends the details.
+    ''' </summary>
+    <Fact>
+    Public Sub RegistrationDialogShowsTheCustomerAndItsOkSends()
+        Using st As New Jobs.Station
+            Dim strName As String = Nothing
+            st.Answer(Of RemoteRegistration)(Sub(r)
+                                                  strName = CType(Member(Member(r, "sReg"), "txtName"), TextBox).Text
+                                                  CType(Member(r, "btnOK"), Button).PerformClick()
+                                              End Sub)
+            st.Answer(Of MonitorStation.ServerPropertiesConnected)(Sub(p)
+                                                                       Dim tabs As TabControl = CType(Member(p, "tabMain"), TabControl)
+                                                                       tabs.SelectedTab = tabs.TabPages.Cast(Of TabPage).First(Function(tp) TypeOf tp.Controls(0) Is AdvancedServerTab)
+                                                                       CType(Member(tabs.SelectedTab.Controls(0), "btnReg"), Button).PerformClick()
+                                                                   End Sub)
+            st.SelectNode(st.ServerNode)
+            st.Click("PropertiesToolStripMenuItem")
+            Jobs.Station.Until(Function() strName IsNot Nothing)
+            Assert.Empty(st.Errors)
+            Assert.Equal("Dana Whitfield", strName)
+        End Using
+    End Sub
+
 End Class
