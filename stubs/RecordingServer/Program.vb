@@ -6,8 +6,8 @@
 ' event channel open and sends every event typed on its console or sent by a client (a camera or
 ' layout sent to users or groups goes only to their channels); it streams generated JPEG
 ' pictures as the cameras' live video and their recorded frames to the synchronized player. A
-' console line that is no event is reported and skipped. Registration, activation and licence
-' requests are refused.
+' console line that is no event is reported and skipped. Its registration record is that of an
+' unregistered server; registration changes, activation and licence requests are refused.
 '
 '   RecordingServer.exe [port] [data file]        the port is 4011 unless given
 '
@@ -143,10 +143,11 @@ Public Module Program
     End Function
 
     ''' <summary>
-    ''' Writes the event to every open event channel whose user it is for (see ServerData.Reaches)
-    ''' and drops those that are gone. Returns how many took it.
+    ''' Numbers the event and writes it to every open event channel whose user it is for (see
+    ''' ServerData.Reaches), and drops those that are gone. Returns how many took it.
     ''' </summary>
     Public Function SendEvent(ByVal sei As Object) As Integer
+        m_Data.NumberEvent(sei)
         Dim frame As Byte() = VISerialization.SerializeToArray(sei)
         Dim iSent As Integer = 0
         SyncLock m_EventSockets
