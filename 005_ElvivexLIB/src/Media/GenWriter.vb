@@ -266,7 +266,7 @@ Public Class AviClipGenerator
                 End If
                 NumFrmsWritten += 1
                 CurrentProgress = CInt(100L * (i - first + 1) \ (last - first + 1))
-                RaiseEvent CurrentProgressChanged(Me, EventArgs.Empty)
+                RaiseEvent CurrentProgressChanged(Me, New VIEventArgsInteger(CurrentProgress))
             Next
             Return True
         Catch ex As Exception
