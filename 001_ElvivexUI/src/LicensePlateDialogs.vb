@@ -42,6 +42,7 @@ Public Class LicensePlateAdd
         txtPlate.ReadOnly = True
         btnOK.Visible = False
         btnCancel.Text = "Close"
+        AddHandler btnCancel.Click, Sub() Close()
     End Sub
 End Class
 
