@@ -168,6 +168,8 @@ Public Partial Class ClientTaskOverviewTab
           dgc.Visible = False
       End Select
     Next
+    ' The fill widths are shared again among the columns left visible.
+    gridTasks.PerformLayout()
 
     ' The menu is only set on rows, so right-clicking outside a row shows no menu.
     For Each dgvr As DataGridViewRow In gridTasks.Rows
