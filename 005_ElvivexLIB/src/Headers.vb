@@ -17,7 +17,7 @@ End Class
 ''' </summary>
 <Serializable()> _
 Public Class CommonCMDHeader
-    Public Property IntParameter1 As Integer
+    Public Property intParameter1 As Integer
     Public Property IntParameter2 As Integer
     Public Property IntParameter3 As Integer
     Public Property StrParameter1 As String = String.Empty

@@ -47,6 +47,17 @@ Public Class TaskJobsTests
         End Using
     End Sub
 
+    ''' <summary>The setup's guard tour tab lists each tour with its times and schedule type.</summary>
+    <Fact>
+    Public Sub TheGuardTourTabShowsEachToursScheduleType()
+        Using st As New Station, tab As New ClientTaskOverviewTab(New ArrayList({st.Lsi}))
+            tab.Show()
+            Dim grid As DataGridView = CType(Member(tab, "gridTasks"), DataGridView)
+            Station.Until(Function() grid.Rows.Count > 0)
+            Assert.Equal({"Name", "Start Time", "End Time", "Schedule Type"}, grid.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).Select(Function(c) c.HeaderText))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' The server's task buttons show under its task buttons node; a press starts the button's
     ''' task on the server.
