@@ -53,6 +53,17 @@ Public Class MonitorStationOptionsTests
     End Sub
 
     <Fact>
+    Public Sub TheOptionsDialogSavesTheSettingsAfterThePlayerSize()
+        Dim opts As New MonitorStationOptions
+        Using frm As New MonitorOptions(opts, New ArrayList)
+            frm.Show()
+            CType(frm.Controls.Find("numEventCount", True)(0), NumericUpDown).Value = 75
+            CType(frm.Controls.Find("btnApply", True)(0), Button).PerformClick()
+        End Using
+        Assert.Equal(75, opts.EventItems)
+    End Sub
+
+    <Fact>
     Public Sub TheSecurityLevelSavedIsTheOneTheSettingsExportCarries()
         Dim opts As New MonitorStationOptions
         opts.BypassSecurity = False
