@@ -9,7 +9,7 @@ Namespace Global.Elvivex.UI
         Inherits Global.MonitorStation.SetupTabForm
 
         Private cboStreaming As ComboBox = AddField("Streaming mode", New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList})
-        Private numTimeout As NumericUpDown = AddField("Client streaming timeout (s)", NewNumber(3600))
+        Private numTimeout As NumericUpDown = AddField("Client streaming timeout (min)", NewNumber(100))
         Private chkOneLogin As CheckBox = AddField("One login per user", New CheckBox)
 
         Public Sub New()

@@ -86,6 +86,32 @@ Public Class SettingsJobsTests
         End Using
     End Sub
 
+    ''' <summary>Admin > Setup, which shows the tabs of the stand-in's server.</summary>
+    Private Shared Function OpenSetup(ByVal st As Station) As MonitorStation.SetupContainer
+        st.Click("SetupToolStripMenuItem")
+        Return st.Opened(Of MonitorStation.SetupContainer)()
+    End Function
+
+    ''' <summary>Selects the setup window's tab of this type, as a click on it does.</summary>
+    Private Shared Function SetupTab(ByVal setup As MonitorStation.SetupContainer, ByVal t As Type) As Object
+        Dim tabs As TabControl = CType(Member(setup, "tabSetup"), TabControl)
+        tabs.SelectedTab = tabs.TabPages.Cast(Of TabPage).First(Function(p) p.Tag.GetType Is t)
+        Station.Pump(200)
+        Return tabs.SelectedTab.Tag
+    End Function
+
+    ''' <summary>The longest clients timeout that the Clients tab takes shows on the Advanced tab.</summary>
+    <Fact>
+    Public Sub TheClientsTimeoutAppliedShowsOnTheAdvancedTab()
+        Using st As New Station
+            Dim setup As MonitorStation.SetupContainer = OpenSetup(st)
+            Dim num As NumericUpDown = Member(SetupTab(setup, GetType(ServerClientTab)), "numTimeout")
+            num.Value = num.Maximum
+            Station.Press(setup, "btnApply")
+            Assert.Equal(num.Maximum, Member(Of NumericUpDown)(SetupTab(setup, GetType(AdvancedServerTab)), "numTimeout").Value)
+        End Using
+    End Sub
+
 End Class
 
 End Namespace
