@@ -11,7 +11,8 @@ Public Class AccessConfiguration
     Private m_lstDoors As List(Of DoorItem)
     Private m_btnApply As Button
     ''' <summary>
-    ''' Set by SomethingChanged and reported through IsTabChanged.
+    ''' Set by SomethingChanged, cleared by a save that passed the checks, and reported through
+    ''' IsTabChanged.
     ''' </summary>
     Private m_bChanged As Boolean = False
     Private m_bLoaded As Boolean
@@ -707,6 +708,7 @@ Public Class AccessConfiguration
 
             ' Save Access Control setting (i.e. Enable and all Server information)
             CommandChannelCommands.SetAccessControlInfo(m_AccessCtrlOptions, m_lsi)
+            m_bChanged = False
         End If
     End Function
 

@@ -20,12 +20,14 @@ Public Class AdvancedServerTab
     End Sub
 
     ''' <summary>
-    ''' Returns False on both paths. When Server is Nothing, nothing is saved.
+    ''' Returns False on both paths. When Server is Nothing, nothing is saved and the tab stays
+    ''' changed.
     ''' </summary>
     Public Function SaveServerInfo() As Boolean Implements UI.ServerSetupInterface.SaveServerInfo
         If m_lsi.Server IsNot Nothing Then
             GetServerChanges(m_lsi.Server)
             CommandChannelCommands.SaveServerToSystem(m_lsi.Server, m_lsi)
+            m_bChanged = False
             Return False
         End If
     End Function

@@ -214,10 +214,12 @@ Public Class SetupContainer
     ''' <summary>
     ''' Saves every changed tab of the shown item. A tab never opened holds no edit: its form has not
     ''' loaded (a form's Load reads its values and clears the flag that filling the fields set).
-    ''' Camera tabs copy their changes into the camera they share, which is then sent once.
+    ''' Camera tabs copy their changes into the camera they share, which is then sent once. False
+    ''' when a server tab refused to save (it still holds its changes).
     ''' </summary>
-    Private Sub SaveTabs()
+    Private Function SaveTabs() As Boolean
         Dim bCameraSaved As Boolean = False
+        Dim bSaved As Boolean = True
         For Each tp As TabPage In tabSetup.TabPages
             If tp.Controls.Count > 0 AndAlso Not tp.Controls(0).Created Then Continue For
             If TypeOf tp.Tag Is TabSetupInterface Then
@@ -229,17 +231,20 @@ Public Class SetupContainer
             ElseIf TypeOf tp.Tag Is ServerSetupInterface Then
                 Dim dTab As ServerSetupInterface = CType(tp.Tag, ServerSetupInterface)
                 If dTab.IsTabChanged Then dTab.SaveServerInfo()
+                If dTab.IsTabChanged Then bSaved = False
             End If
         Next
         If bCameraSaved Then CommandChannelCommands.SaveCameraToSystem(m_camShown, m_lsiShown)
         btnApply.Enabled = False
-    End Sub
+        Return bSaved
+    End Function
 
     ''' <summary>
-    ''' The tabs are shown anew from what was sent, so a tab's changes are sent once.
+    ''' The tabs are shown anew from what was sent, so a tab's changes are sent once. When a tab
+    ''' refused to save, the tabs stay as they are, with what was typed.
     ''' </summary>
     Private Sub btnApply_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnApply.Click
-        SaveTabs()
+        If Not SaveTabs() Then Return
         Dim iPage As Integer = tabSetup.SelectedIndex
         tvSetup_AfterSelect(tvSetup, New TreeViewEventArgs(tvSetup.SelectedNode))
         tabSetup.SelectedIndex = iPage

@@ -112,6 +112,20 @@ Public Class SettingsJobsTests
         End Using
     End Sub
 
+    ''' <summary>The access configuration that its check refuses stays on screen as typed.</summary>
+    <Fact>
+    Public Sub ARefusedTabKeepsWhatWasTyped()
+        Using st As New Station
+            Dim setup As MonitorStation.SetupContainer = OpenSetup(st)
+            Dim access As Object = SetupTab(setup, GetType(AccessConfiguration))
+            Member(Of Control)(access, "txtServer").Text = ""
+            Member(Of Control)(access, "txtPassword").Text = "door"
+            Station.Press(setup, "btnApply")
+            Assert.Single(st.Messages)
+            Assert.Equal("door", Member(Of Control)(SetupTab(setup, GetType(AccessConfiguration)), "txtPassword").Text)
+        End Using
+    End Sub
+
 End Class
 
 End Namespace
