@@ -214,13 +214,15 @@ Public Class SetupContainer
     ''' <summary>
     ''' Saves every changed tab of the shown item. A tab never opened holds no edit: its form has not
     ''' loaded (a form's Load reads its values and clears the flag that filling the fields set).
-    ''' Camera tabs copy their changes into the camera they share, which is then sent once. False
-    ''' when a server tab refused to save (it still holds its changes).
+    ''' Camera tabs copy their changes into the camera they share, which is then sent once. The
+    ''' setup forms of this program write only the fields edited on them, so they are saved after
+    ''' the tabs that write back every field they show. False when a server tab refused to save
+    ''' (it still holds its changes).
     ''' </summary>
     Private Function SaveTabs() As Boolean
         Dim bCameraSaved As Boolean = False
         Dim bSaved As Boolean = True
-        For Each tp As TabPage In tabSetup.TabPages
+        For Each tp As TabPage In tabSetup.TabPages.Cast(Of TabPage).OrderBy(Function(p) TypeOf p.Tag Is SetupTabForm)
             If tp.Controls.Count > 0 AndAlso Not tp.Controls(0).Created Then Continue For
             If TypeOf tp.Tag Is TabSetupInterface Then
                 Dim dTab As TabSetupInterface = CType(tp.Tag, TabSetupInterface)

@@ -14,6 +14,8 @@ Public MustInherit Class SetupTabForm
     Protected m_btnApply As Button
     Protected m_bChanged As Boolean = False
     Protected m_bLoading As Boolean = False
+    ''' <summary>The server with the fields as this page showed them.</summary>
+    Protected m_svrShown As Server
     Protected m_tblFields As New TableLayoutPanel With {.Dock = DockStyle.Top, .AutoSize = True, .ColumnCount = 2, .Padding = New Padding(8)}
 
     Protected Sub New()
@@ -88,14 +90,26 @@ Public MustInherit Class SetupTabForm
         ShowServer()
         m_bLoading = False
         m_bChanged = False
+        m_svrShown = CopyOf(servIn)
+        GetServerChanges(m_svrShown)
     End Sub
 
+    Private Shared Function CopyOf(ByVal svr As Server) As Server
+        Return CType(GetType(Object).GetMethod("MemberwiseClone", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic).Invoke(svr, Nothing), Server)
+    End Function
+
     ''' <summary>
-    ''' Returns False when there is no server to save to or the server refused it.
+    ''' Writes only the fields edited on this page, so a field that another page of the server
+    ''' changed keeps that change. Returns False when there is no server to save to or the server
+    ''' refused it.
     ''' </summary>
     Public Overridable Function SaveServerInfo() As Boolean Implements ServerSetupInterface.SaveServerInfo
         If m_server Is Nothing Then Return False
-        GetServerChanges(m_server)
+        Dim svrEdited As Server = CopyOf(m_svrShown)
+        GetServerChanges(svrEdited)
+        For Each p As System.Reflection.PropertyInfo In GetType(Server).GetProperties()
+            If p.CanWrite AndAlso Not Equals(p.GetValue(svrEdited, Nothing), p.GetValue(m_svrShown, Nothing)) Then p.SetValue(m_server, p.GetValue(svrEdited, Nothing), Nothing)
+        Next
         m_bChanged = False
         Return CommandChannelCommands.SaveServerToSystem(m_server, m_lsi)
     End Function

@@ -126,6 +126,22 @@ Public Class SettingsJobsTests
         End Using
     End Sub
 
+    ''' <summary>Changes on two server tabs both stand after one Apply.</summary>
+    <Fact>
+    Public Sub ChangesOfTwoServerTabsStandAfterOneApply()
+        Using st As New Station
+            Dim setup As MonitorStation.SetupContainer = OpenSetup(st)
+            Member(Of NumericUpDown)(SetupTab(setup, GetType(ServerConfiguration)), "numReserved").Value = 400
+            Member(Of CheckBox)(SetupTab(setup, GetType(AdvancedServerTab)), "chkMotionLog").Checked = False
+            Station.Press(setup, "btnApply")
+            ' The settings are sent without an answer, so the stand-in may not have kept them yet.
+            Assert.True(Station.Until(Function()
+                                          Dim svr As Server = CommandChannelCommands.GetServerClass(st.Server.NewLsi())
+                                          Return svr.ReservedDiskSpace = 400 AndAlso Not svr.MotionLogSwitch
+                                      End Function))
+        End Using
+    End Sub
+
 End Class
 
 End Namespace
