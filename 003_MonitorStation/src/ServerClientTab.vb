@@ -13,7 +13,8 @@ Namespace Global.Elvivex.UI
         Private chkOneLogin As CheckBox = AddField("One login per user", New CheckBox)
 
         Public Sub New()
-            cboStreaming.Items.AddRange([Enum].GetNames(GetType(VITypes.StreamingMode)))
+            ' The modes of the Advanced tab: favour CPU (0) and favour bandwidth (any other).
+            cboStreaming.Items.AddRange(New String() {"Favor CPU", "Favor bandwidth"})
         End Sub
 
         Public Overrides Function GetName() As String
@@ -21,14 +22,14 @@ Namespace Global.Elvivex.UI
         End Function
 
         Protected Overrides Sub ShowServer()
-            cboStreaming.SelectedItem = [Enum].GetName(GetType(VITypes.StreamingMode), m_server.StreamingMode)
+            cboStreaming.SelectedIndex = If(m_server.StreamingMode = 0, 0, 1)
             SetNumber(numTimeout, m_server.ClientStreamingTimeout)
             chkOneLogin.Checked = m_server.OneLoginPerUser
         End Sub
 
         Public Overrides Sub GetServerChanges(ByRef svr As Server)
-            If cboStreaming.SelectedItem IsNot Nothing Then
-                svr.StreamingMode = [Enum].Parse(GetType(VITypes.StreamingMode), cboStreaming.SelectedItem)
+            If cboStreaming.SelectedIndex >= 0 Then
+                svr.StreamingMode = If(cboStreaming.SelectedIndex = 0, VITypes.StreamingMode.FavorCPU, VITypes.StreamingMode.FavorBandwidth)
             End If
             svr.ClientStreamingTimeout = numTimeout.Value
             svr.OneLoginPerUser = chkOneLogin.Checked

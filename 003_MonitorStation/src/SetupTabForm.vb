@@ -52,6 +52,7 @@ Public MustInherit Class SetupTabForm
         If TypeOf ctl Is CheckBox Then AddHandler CType(CObj(ctl), CheckBox).CheckedChanged, AddressOf FieldChanged
         If TypeOf ctl Is NumericUpDown Then AddHandler CType(CObj(ctl), NumericUpDown).ValueChanged, AddressOf FieldChanged
         If TypeOf ctl Is CheckedListBox Then AddHandler CType(CObj(ctl), CheckedListBox).ItemCheck, AddressOf FieldChanged
+        If TypeOf ctl Is ComboBox Then AddHandler CType(CObj(ctl), ComboBox).SelectedIndexChanged, AddressOf FieldChanged
         Return ctl
     End Function
 

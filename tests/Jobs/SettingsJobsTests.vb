@@ -142,6 +142,19 @@ Public Class SettingsJobsTests
         End Using
     End Sub
 
+    ''' <summary>The Clients tab names the streaming modes in words, and a pick is applied.</summary>
+    <Fact>
+    Public Sub TheClientsTabsStreamingModeIsPickedInWords()
+        Using st As New Station
+            Dim setup As MonitorStation.SetupContainer = OpenSetup(st)
+            Dim cbo As ComboBox = Member(SetupTab(setup, GetType(ServerClientTab)), "cboStreaming")
+            Assert.Equal("Favor CPU", cbo.Text)
+            cbo.SelectedItem = "Favor bandwidth"
+            Station.Press(setup, "btnApply")
+            Assert.True(Station.Until(Function() CommandChannelCommands.GetServerClass(st.Server.NewLsi()).StreamingMode = VITypes.StreamingMode.FavorBandwidth))
+        End Using
+    End Sub
+
 End Class
 
 End Namespace
