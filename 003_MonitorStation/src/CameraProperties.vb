@@ -163,7 +163,7 @@ Public Class CameraProperties
         SaveCurrentTab()
     End Sub
 
-    Private Sub tabMain_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tabMain.SelectedIndexChanged
+    Private Sub tabMain_Deselecting(ByVal sender As System.Object, ByVal e As TabControlCancelEventArgs) Handles tabMain.Deselecting
         If (m_bLoaded = False) Then Return
         Dim tpTab As TabPage
         Dim dr As DialogResult
@@ -173,7 +173,7 @@ Public Class CameraProperties
             dr = MessageBox.Show(My.Resources.Resources.ChangesMade & vbCrLf & My.Resources.Resources.SaveNow, My.Resources.OEMManagement.MonitorStation, MessageBoxButtons.YesNoCancel)
             If (dr = DialogResult.Cancel) Then Return
             If (dr = DialogResult.Yes) Then
-                tpTab = tabMain.SelectedTab
+                tpTab = e.TabPage
                 Select Case tpTab.Tag.ToString
                     Case "ServerSetupInterface"
                         DirectCast(tpTab.Controls(0), Elvivex.UI.ServerSetupInterface).SaveServerInfo()

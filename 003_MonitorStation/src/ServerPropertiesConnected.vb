@@ -203,7 +203,7 @@ Public Class ServerPropertiesConnected
 
     End Sub
 
-    Private Sub tabMain_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabMain.SelectedIndexChanged
+    Private Sub tabMain_Deselecting(ByVal sender As Object, ByVal e As TabControlCancelEventArgs) Handles tabMain.Deselecting
 
         ' Adding the first page changes the selection during load; no prompt is wanted then.
         If m_bLoaded = False Then Exit Sub
@@ -213,7 +213,7 @@ Public Class ServerPropertiesConnected
             ' Cancel keeps Apply enabled but does not undo the tab change.
             If dr = Windows.Forms.DialogResult.Cancel Then Exit Sub
             If dr = Windows.Forms.DialogResult.Yes Then
-                Dim tp As TabPage = Me.tabMain.SelectedTab
+                Dim tp As TabPage = e.TabPage
                 Dim sSetupType As String = tp.Tag.ToString
                 If sSetupType = "ServerSetupInterface" Then
                     Dim con As Elvivex.UI.ServerSetupInterface = tp.Controls.Item(0)

@@ -124,6 +124,49 @@ Public Class SetupTabTests
         End Using
     End Sub
 
+    ''' <summary>Selects the first page, answering Yes to "Changes made. Save now?".</summary>
+    Private Shared Sub LeaveForTheFirstPageSavingNow(ByVal tabs As TabControl)
+        Dim tmr As New Timer With {.Interval = 100, .Enabled = True}
+        AddHandler tmr.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType.Name = "MessageBoxForm").ToList.ForEach(Sub(f) f.DialogResult = DialogResult.Yes)
+        tabs.SelectedIndex = 0
+        tmr.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub TheServerPropertiesSaveThePageLeftWhenTheUserSaysSaveNow()
+        Using srv As New FakeRecordingServer()
+            Dim lsi As LocalServerItem = srv.NewLsi()
+            lsi.Server = NewServer()
+            Using dlg As New MonitorStation.ServerPropertiesConnected(lsi)
+                dlg.Show()
+                Dim tabs As TabControl = Ctl(Of TabControl)(dlg, "tabMain")
+                tabs.SelectedTab = tabs.TabPages.Cast(Of TabPage).First(Function(p) TypeOf p.Controls(0) Is ServerClientTab)
+                CType(Member(tabs.SelectedTab.Controls(0), "numTimeout"), NumericUpDown).Value = 45
+                LeaveForTheFirstPageSavingNow(tabs)
+            End Using
+            Assert.Equal(45, CType(srv.Received(VITypes.CommandCodes.Server_SetSettings).Single().Payload, Server).ClientStreamingTimeout)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheCameraPropertiesSaveThePageLeftWhenTheUserSaysSaveNow()
+        Using srv As New FakeRecordingServer()
+            Dim lsi As LocalServerItem = srv.NewLsi()
+            lsi.Server = NewServer()
+            Dim cam As New Camera With {.CameraID = 12, .CameraName = "Dock door", .IPAddress = "127.0.0.1", .TypeKey = "generichttp"}
+            cam.IPCType = IPCTypeResourceClient.GetIPCType("", "generichttp")
+            Using dlg As New MonitorStation.CameraProperties(cam, lsi)
+                dlg.Show()
+                Dim tabs As TabControl = Ctl(Of TabControl)(dlg, "tabMain")
+                tabs.SelectedTab = tabs.TabPages.Cast(Of TabPage).First(Function(p) TypeOf p.Controls(0) Is ContactSettingsTab)
+                Box(tabs.SelectedTab, "txtRoom").Text = "B12"
+                LeaveForTheFirstPageSavingNow(tabs)
+                CType(Member(dlg, "btnCancel"), Button).PerformClick()
+            End Using
+            Assert.Equal("B12", CType(srv.Received(VITypes.CommandCodes.ContactInformtion_Set).Single().Payload, ContactInformation).Room)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TheVideoTabOffersTheCamerasTransformsAndSavesTheChosenOne()
         Using srv As New FakeRecordingServer()
