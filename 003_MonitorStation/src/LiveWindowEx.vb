@@ -41,11 +41,21 @@ Namespace Global.Elvivex.UI
 
         ''' <summary>
         ''' A window given only its layout's ID, as one restored at the start, opens as that layout
-        ''' of its server.
+        ''' of its server. Its server's layouts may not be loaded yet then, so the layout is read
+        ''' from the server; a layout not found leaves the ID as it is.
         ''' </summary>
         Protected Overrides Sub OnLoad(ByVal e As EventArgs)
             If InitialLayout Is Nothing AndAlso LayoutID <> 0 AndAlso Lsi IsNot Nothing Then
-                InitialLayout = Lsi.LayoutArray.Cast(Of Elvivex.LIB.LayoutClass).FirstOrDefault(Function(lc) lc.LayoutID = LayoutID)
+                Dim lcFound As Elvivex.LIB.LayoutClass = Lsi.LayoutArray.Cast(Of Elvivex.LIB.LayoutClass).FirstOrDefault(Function(lc) lc.LayoutID = LayoutID)
+                Dim ds As DataSet = If(lcFound Is Nothing, CommandChannelCommands.GetServerLayouts(Lsi), Nothing)
+                If ds IsNot Nothing Then
+                    For Each dr As DataRow In ds.Tables(0).Rows
+                        Dim lc As New Elvivex.LIB.LayoutClass
+                        Elvivex.LIB.LayoutClass.assignValue(lc, dr)
+                        If lc.LayoutID = LayoutID Then lcFound = lc
+                    Next
+                End If
+                If lcFound IsNot Nothing Then InitialLayout = lcFound
             End If
             MyBase.OnLoad(e)
         End Sub

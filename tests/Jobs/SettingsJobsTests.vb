@@ -155,6 +155,23 @@ Public Class SettingsJobsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A layout window restored at the start, before its server's layouts are loaded, opens as its
+    ''' layout.
+    ''' </summary>
+    <Fact>
+    Public Sub ALayoutWindowRestoredBeforeTheLayoutsAreLoadedOpensAsItsLayout()
+        Using st As New Station
+            Dim lsi As LocalServerItem = st.Server.NewLsi()
+            CommandChannelCommands.GetServerClass(lsi)
+            Using lw As New LiveWindowEx(New ArrayList From {lsi}) With {.Lsi = lsi, .LayoutID = 2}
+                lw.Show()
+                Assert.Equal(2, lw.LayoutID)
+                Assert.EndsWith(" - Entrance", lw.Text)
+            End Using
+        End Using
+    End Sub
+
 End Class
 
 End Namespace
