@@ -86,6 +86,92 @@ Public Class SettingsJobsTests
         End Using
     End Sub
 
+    ''' <summary>Admin > Setup, which shows the tabs of the stand-in's server.</summary>
+    Private Shared Function OpenSetup(ByVal st As Station) As MonitorStation.SetupContainer
+        st.Click("SetupToolStripMenuItem")
+        Return st.Opened(Of MonitorStation.SetupContainer)()
+    End Function
+
+    ''' <summary>Selects the setup window's tab of this type, as a click on it does.</summary>
+    Private Shared Function SetupTab(ByVal setup As MonitorStation.SetupContainer, ByVal t As Type) As Object
+        Dim tabs As TabControl = CType(Member(setup, "tabSetup"), TabControl)
+        tabs.SelectedTab = tabs.TabPages.Cast(Of TabPage).First(Function(p) p.Tag.GetType Is t)
+        Station.Pump(200)
+        Return tabs.SelectedTab.Tag
+    End Function
+
+    ''' <summary>The longest clients timeout that the Clients tab takes shows on the Advanced tab.</summary>
+    <Fact>
+    Public Sub TheClientsTimeoutAppliedShowsOnTheAdvancedTab()
+        Using st As New Station
+            Dim setup As MonitorStation.SetupContainer = OpenSetup(st)
+            Dim num As NumericUpDown = Member(SetupTab(setup, GetType(ServerClientTab)), "numTimeout")
+            num.Value = num.Maximum
+            Station.Press(setup, "btnApply")
+            Assert.Equal(num.Maximum, Member(Of NumericUpDown)(SetupTab(setup, GetType(AdvancedServerTab)), "numTimeout").Value)
+        End Using
+    End Sub
+
+    ''' <summary>The access configuration that its check refuses stays on screen as typed.</summary>
+    <Fact>
+    Public Sub ARefusedTabKeepsWhatWasTyped()
+        Using st As New Station
+            Dim setup As MonitorStation.SetupContainer = OpenSetup(st)
+            Dim access As Object = SetupTab(setup, GetType(AccessConfiguration))
+            Member(Of Control)(access, "txtServer").Text = ""
+            Member(Of Control)(access, "txtPassword").Text = "door"
+            Station.Press(setup, "btnApply")
+            Assert.Single(st.Messages)
+            Assert.Equal("door", Member(Of Control)(SetupTab(setup, GetType(AccessConfiguration)), "txtPassword").Text)
+        End Using
+    End Sub
+
+    ''' <summary>Changes on two server tabs both stand after one Apply.</summary>
+    <Fact>
+    Public Sub ChangesOfTwoServerTabsStandAfterOneApply()
+        Using st As New Station
+            Dim setup As MonitorStation.SetupContainer = OpenSetup(st)
+            Member(Of NumericUpDown)(SetupTab(setup, GetType(ServerConfiguration)), "numReserved").Value = 400
+            Member(Of CheckBox)(SetupTab(setup, GetType(AdvancedServerTab)), "chkMotionLog").Checked = False
+            Station.Press(setup, "btnApply")
+            ' The settings are sent without an answer, so the stand-in may not have kept them yet.
+            Assert.True(Station.Until(Function()
+                                          Dim svr As Server = CommandChannelCommands.GetServerClass(st.Server.NewLsi())
+                                          Return svr.ReservedDiskSpace = 400 AndAlso Not svr.MotionLogSwitch
+                                      End Function))
+        End Using
+    End Sub
+
+    ''' <summary>The Clients tab names the streaming modes in words, and a pick is applied.</summary>
+    <Fact>
+    Public Sub TheClientsTabsStreamingModeIsPickedInWords()
+        Using st As New Station
+            Dim setup As MonitorStation.SetupContainer = OpenSetup(st)
+            Dim cbo As ComboBox = Member(SetupTab(setup, GetType(ServerClientTab)), "cboStreaming")
+            Assert.Equal("Favor CPU", cbo.Text)
+            cbo.SelectedItem = "Favor bandwidth"
+            Station.Press(setup, "btnApply")
+            Assert.True(Station.Until(Function() CommandChannelCommands.GetServerClass(st.Server.NewLsi()).StreamingMode = VITypes.StreamingMode.FavorBandwidth))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A layout window restored at the start, before its server's layouts are loaded, opens as its
+    ''' layout.
+    ''' </summary>
+    <Fact>
+    Public Sub ALayoutWindowRestoredBeforeTheLayoutsAreLoadedOpensAsItsLayout()
+        Using st As New Station
+            Dim lsi As LocalServerItem = st.Server.NewLsi()
+            CommandChannelCommands.GetServerClass(lsi)
+            Using lw As New LiveWindowEx(New ArrayList From {lsi}) With {.Lsi = lsi, .LayoutID = 2}
+                lw.Show()
+                Assert.Equal(2, lw.LayoutID)
+                Assert.EndsWith(" - Entrance", lw.Text)
+            End Using
+        End Using
+    End Sub
+
 End Class
 
 End Namespace
