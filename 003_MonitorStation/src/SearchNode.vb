@@ -140,7 +140,10 @@ Public Class SearchNode
 
                 ' The tree selection changes only when the dialog returns OK.
                 If sr.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                    m_tvTree.SelectedNode = sr.GetSelectedNode()
+                    Dim tnPicked As TreeNode = sr.GetSelectedNode()
+                    ' A "Loading..." row goes once its camera expands, so the camera is picked for it.
+                    If tnPicked.Text = CameraItem.LOADING_TEXT Then tnPicked = tnPicked.Parent
+                    m_tvTree.SelectedNode = tnPicked
                     m_tvTree.Focus()
                 End If
             End If

@@ -52,6 +52,20 @@ Public Class TreeJobsTests
         End Using
     End Sub
 
+    ''' <summary>The search panel under the tree picks a listed "Loading..." row as its camera.</summary>
+    <Fact>
+    Public Sub TheSearchPanelPicksALoadingRowAsItsCamera()
+        Using st As New Station
+            Dim search As Object = Member(st.Form, "tcSearchNode")
+            st.Answer(Of MonitorStation.SearchResults)(Sub(r) CType(Member(r, "btnOk"), Button).PerformClick())
+            CType(Member(search, "rdoAll"), RadioButton).Checked = True
+            Member(search, "txtSearch").Text = "Loading"
+            CType(Member(search, "btnSearch"), Button).PerformClick()
+            Assert.IsAssignableFrom(Of CameraItem)(st.Tree.SelectedNode)
+            Assert.Empty(st.Errors)
+        End Using
+    End Sub
+
     ''' <summary>
     ''' Live window of a camera shows that camera; of a server, all its cameras; of a layout, the
     ''' layout's cameras.
