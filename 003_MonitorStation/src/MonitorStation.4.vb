@@ -208,8 +208,9 @@ Partial Public Class MonitorStation
         End Select
 
 
-        ' Any of the three side panels changing size re-fits the tree. ResizeTreeView is also
-        ' called directly once the panel states are restored.
+        ' Any of the three side panels or the panel holding them changing size re-fits the tree.
+        ' ResizeTreeView is also called directly once the panel states are restored.
+        AddHandler pnlTreeView.SizeChanged, AddressOf Me.TreePanel_SizeChanged
         AddHandler ptzIntegrated.SizeChanged, AddressOf Me.TreePanel_SizeChanged
         AddHandler wpcAudio.SizeChanged, AddressOf Me.TreePanel_SizeChanged
         AddHandler tcSearchNode.SizeChanged, AddressOf Me.TreePanel_SizeChanged
