@@ -153,6 +153,9 @@ Partial Public Class MonitorStation
             Me.m_mOptions.CurrentUserName = My.Resources.Resources.MonitorStation_Administrator
             strLoginPassword = ""
         End If
+        ' Under Mono the strip sizes the box to the text it held at its first layout, before the
+        ' user was known, so the box is kept at least as wide as its layout sets it.
+        Me.tsTxtCurrentUser.TextBox.MinimumSize = New Size(100, 0)
 
         'Loads treeview images
         Me.tvNetwork.ImageList = ImageManagement.GetNewMainImgList()
