@@ -15,17 +15,20 @@ Public Class FailityMapShow_4Camera
 
     Public Sub New(ByVal fm As FaciltyMap, ByVal lsi As LocalServerItem, ByVal ctl As Control, ByVal mlc As MainLayoutControl, ByVal aryLsi As ArrayList)
         Text = fm.Name
-        Size = New Size(1100, 700)
+        Size = New Size(1100, 820)
         For i As Integer = 0 To 1
             m_tblCameras.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 50))
             m_tblCameras.RowStyles.Add(New RowStyle(SizeType.Percent, 50))
         Next
         m_fm = fm
         m_fmShow = New FacilityMapShow(fm, lsi, ctl, mlc, aryLsi)
-        ' Not integrated, the map part takes the width of its map and of its zoom panel beside it.
+        ' Integrated, the map part keeps the height given here and scrolls its map, and across the
+        ' whole width its zoom panel stays beside the map; the four cameras share the rest.
+        m_fmShow.Integrated = True
+        m_fmShow.Height = 240
         m_fmShow.TopLevel = False
         m_fmShow.FormBorderStyle = FormBorderStyle.None
-        m_fmShow.Dock = DockStyle.Left
+        m_fmShow.Dock = DockStyle.Top
         Controls.Add(m_tblCameras)
         Controls.Add(m_fmShow)
         m_fmShow.Show()
