@@ -153,6 +153,9 @@ Partial Public Class MonitorStation
             Me.m_mOptions.CurrentUserName = My.Resources.Resources.MonitorStation_Administrator
             strLoginPassword = ""
         End If
+        ' Under Mono the strip sizes the box to the text it held at its first layout, before the
+        ' user was known, so the box is kept at least as wide as its layout sets it.
+        Me.tsTxtCurrentUser.TextBox.MinimumSize = New Size(100, 0)
 
         'Loads treeview images
         Me.tvNetwork.ImageList = ImageManagement.GetNewMainImgList()
@@ -208,8 +211,9 @@ Partial Public Class MonitorStation
         End Select
 
 
-        ' Any of the three side panels changing size re-fits the tree. ResizeTreeView is also
-        ' called directly once the panel states are restored.
+        ' Any of the three side panels or the panel holding them changing size re-fits the tree.
+        ' ResizeTreeView is also called directly once the panel states are restored.
+        AddHandler pnlTreeView.SizeChanged, AddressOf Me.TreePanel_SizeChanged
         AddHandler ptzIntegrated.SizeChanged, AddressOf Me.TreePanel_SizeChanged
         AddHandler wpcAudio.SizeChanged, AddressOf Me.TreePanel_SizeChanged
         AddHandler tcSearchNode.SizeChanged, AddressOf Me.TreePanel_SizeChanged
