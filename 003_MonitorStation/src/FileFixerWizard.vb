@@ -14,7 +14,7 @@ Public Class FileFixerWizard
     Private WithEvents btnFix As New Button With {.Text = "Fix", .AutoSize = True}
 
     Public Sub New()
-        Text = My.Resources.File
+        Text = "Media fixer"
         Icon = My.Resources.OEMManagement.viewer()
         ClientSize = New Size(420, 150)
         FormBorderStyle = FormBorderStyle.FixedDialog
