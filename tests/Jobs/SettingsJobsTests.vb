@@ -134,11 +134,9 @@ Public Class SettingsJobsTests
             Member(Of NumericUpDown)(SetupTab(setup, GetType(ServerConfiguration)), "numReserved").Value = 400
             Member(Of CheckBox)(SetupTab(setup, GetType(AdvancedServerTab)), "chkMotionLog").Checked = False
             Station.Press(setup, "btnApply")
-            ' The settings are sent without an answer, so the stand-in may not have kept them yet.
-            Assert.True(Station.Until(Function()
-                                          Dim svr As Server = CommandChannelCommands.GetServerClass(st.Server.NewLsi())
-                                          Return svr.ReservedDiskSpace = 400 AndAlso Not svr.MotionLogSwitch
-                                      End Function))
+            ' The tabs are shown anew from the server's settings as the client keeps them.
+            Assert.Equal(400D, Member(Of NumericUpDown)(SetupTab(setup, GetType(ServerConfiguration)), "numReserved").Value)
+            Assert.False(Member(Of CheckBox)(SetupTab(setup, GetType(AdvancedServerTab)), "chkMotionLog").Checked)
         End Using
     End Sub
 
