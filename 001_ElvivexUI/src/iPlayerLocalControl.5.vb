@@ -83,8 +83,8 @@ Partial Public Class iPlayerLocalControl
             End Get
             Set(ByVal Value As Integer)
                 m_iStartPosition = Math.Max(MIN_VALUE, Math.Min(MAX_VALUE, Value))
-                m_AbsStartPosition = CInt(Me.Minimum + (Me.Maximum - Me.Minimum) * (m_iStartPosition - MIN_VALUE) / 240)
-                m_StartFrameIndex = CInt(Math.Max(0, Math.Min(m_NumTotalFrames - 1, (m_NumTotalFrames * (Value - MIN_VALUE) / 240))))
+                m_AbsStartPosition = CInt(Me.Minimum + (Me.Maximum - Me.Minimum) * (m_iStartPosition - MIN_VALUE) / (MAX_VALUE - MIN_VALUE))
+                m_StartFrameIndex = CInt(Math.Max(0, Math.Min(m_NumTotalFrames - 1, (m_NumTotalFrames * (Value - MIN_VALUE) / (MAX_VALUE - MIN_VALUE)))))
             End Set
         End Property
 
@@ -94,8 +94,8 @@ Partial Public Class iPlayerLocalControl
             End Get
             Set(ByVal Value As Integer)
                 m_iStopPosition = Math.Max(MIN_VALUE, Math.Min(MAX_VALUE, Value))
-                m_AbsStopPosition = CInt(Me.Minimum + (Me.Maximum - Me.Minimum) * (m_iStopPosition - MIN_VALUE) / 240)
-                m_StopFrameIndex = CInt(Math.Max(0, Math.Min(m_NumTotalFrames - 1, (m_NumTotalFrames * (Value - MIN_VALUE) / 240))))
+                m_AbsStopPosition = CInt(Me.Minimum + (Me.Maximum - Me.Minimum) * (m_iStopPosition - MIN_VALUE) / (MAX_VALUE - MIN_VALUE))
+                m_StopFrameIndex = CInt(Math.Max(0, Math.Min(m_NumTotalFrames - 1, (m_NumTotalFrames * (Value - MIN_VALUE) / (MAX_VALUE - MIN_VALUE)))))
             End Set
         End Property
 

@@ -45,4 +45,27 @@ Public Class PlayerSeekBarTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub PlaybackStopsWhereTheStopMarkIsDragged()
+        Dim strClip As String = WriteClip()
+        Try
+            Using frm As New Form, player As New iPlayerLocalControl
+                frm.Controls.Add(player)
+                frm.Show()
+                Assert.True(player.OpenMediaFile(strClip, -1, -1))
+                Dim arrow As Control = player.Controls.Find("picStopArrow", True)(0)
+                Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+                Dim e As New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)
+                GetType(Control).GetMethod("OnMouseDown", flags).Invoke(arrow, {e})
+                Cursor.Position = player.Controls.Find("controlPanel", True)(0).PointToScreen(New Point(240, 5))
+                GetType(Control).GetMethod("OnMouseMove", flags).Invoke(arrow, {e})
+                ' The bar moves to the mark, and playback stops there, not further on.
+                Dim tbSeek As Object = Member(player, "tbSeek")
+                Assert.InRange(CInt(tbSeek.AbsStopPos), CInt(tbSeek.Value) - 20, CInt(tbSeek.Value) + 20)
+            End Using
+        Finally
+            File.Delete(strClip)
+        End Try
+    End Sub
+
 End Class
