@@ -19,8 +19,8 @@ Public Class MotionEventControl
     Private Const BUTTON_OFFSET As Integer = 29 'amount that buttons that need to be offset by through simple/advanced toggle
     Private Const DataGrid_Adv = 229
     Private Const DataGrid_Bas = 81
-    Private Const CBOTYPES_WIDTH_MOTION = 74
-    Private Const CBOTYPES_WIDTH_NO_MOTION = 8
+    Private Const CBOTYPES_WIDTH_MOTION = 241
+    Private Const CBOTYPES_WIDTH_NO_MOTION = 175
 
 
     Private Enum MotionMode
@@ -472,7 +472,7 @@ Public Class MotionEventControl
             lblPercent.Visible = True
             numMotion.Visible = True
             ' The type box narrows more when the motion threshold controls share its row. Example:
-            ' a control width of 200 gives 126 px here and 192 px otherwise.
+            ' a control width of 400 gives 159 px here and 225 px otherwise.
             cboTypes.Width = Me.Width - CBOTYPES_WIDTH_MOTION
             pnlLPR.Visible = False
             pnlEvents.Visible = True

@@ -22,7 +22,7 @@ Public Class ServerBrowser
 
     Public Sub New(ByRef aryLsi As ArrayList)
         m_aryLsi = aryLsi
-        pnlTitle.SetBounds(0, 0, 200, MIN_SIZE)
+        pnlTitle.SetBounds(0, 0, 400, MIN_SIZE)
         pnlTitle.Dock = DockStyle.Top
         pnlTitle.BackColor = Color.FromArgb(194, 224, 255)
         pnlTitle.BackgroundImage = ImageManagement.GetImage(ImageManagement.enumImageList.VideoPlayerDarkRect)
@@ -40,7 +40,7 @@ Public Class ServerBrowser
         tvNetwork.HideSelection = False
         Controls.Add(tvNetwork)
         Controls.Add(pnlTitle)
-        Size = New Size(200, MIN_SIZE)
+        Size = New Size(400, MIN_SIZE)
     End Sub
 
     ''' <summary>Opens the panel when it is collapsed, loading the servers the first time.</summary>
