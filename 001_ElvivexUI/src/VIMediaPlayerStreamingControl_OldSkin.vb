@@ -106,7 +106,7 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
     Const MinWidth As Integer = 320
     Const MinHeight As Integer = 240
     '(number of multiply of QCIF, add additional 2 freedom size combination)
-    Private m_WebPlayerDimension As Integer(,) = {{MinWidth, MinHeight}, {2 * MinWidth, 2 * MinHeight}, {3 * MinWidth, 3 * MinHeight}, {4 * MinWidth, 4 * MinHeight}, {MaxWidth, MaxHeight}}
+    Private m_WebPlayerDimension As Integer(,) = {{MinWidth, MinHeight}, {2 * MinWidth, 2 * MinHeight}, {800, 600}, {4 * MinWidth, 4 * MinHeight}, {MaxWidth, MaxHeight}}
     Private m_CurrentDimension As Integer
 
     Private m_offsetX As Integer
