@@ -73,26 +73,14 @@ Public Class LocalPlayerTests
     Public Sub ThePlayersClipDialogSavesACutOfTheFile()
         Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
-        ' The dialog reports the saved clip in a message box, which is closed here.
-        Dim closer As New Timer With {.Interval = 200}
         Try
             Using clip As New GeneralMediaClip(ExportedClip(folder), 1, 3, True, False, Nothing, Nothing, Nothing, Nothing, IPCType.PanoramaCameraType.Center, Nothing, Nothing)
-                AddHandler closer.Tick, Sub()
-                                            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                                If f IsNot clip Then f.Close()
-                                            Next
-                                        End Sub
-                clip.Show()
-                clip.Controls.Find("txtFileName", True)(0).Text = "cut.avi"
-                clip.Controls.Find("txtFolderName", True)(0).Text = folder
-                closer.Start()
-                CType(clip.Controls.Find("btnOK", True)(0), Button).PerformClick()
+                Global.Tests.UI.StreamingClipTests.SaveToFile(clip, folder, "cut.avi")
             End Using
             Dim cut As New AviCore(Path.Combine(folder, "cut.avi"))
             Assert.Equal(3, cut.SrcTotalFrames)
             cut.Close()
         Finally
-            closer.Dispose()
             Directory.Delete(folder, True)
         End Try
     End Sub

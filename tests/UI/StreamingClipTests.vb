@@ -10,6 +10,25 @@ Namespace UI
 ''' </summary>
 Public Class StreamingClipTests
 
+    ''' <summary>
+    ''' Saves the dialog's clip as the named file with OK; the message box that reports the saved
+    ''' clip is closed.
+    ''' </summary>
+    Public Shared Sub SaveToFile(ByVal clip As GeneralMediaClip, ByVal folder As String, ByVal strFile As String)
+        Using closer As New Timer With {.Interval = 200}
+            AddHandler closer.Tick, Sub()
+                                        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                            If f IsNot clip Then f.Close()
+                                        Next
+                                    End Sub
+            clip.Show()
+            clip.Controls.Find("txtFileName", True)(0).Text = strFile
+            clip.Controls.Find("txtFolderName", True)(0).Text = folder
+            closer.Start()
+            CType(clip.Controls.Find("btnOK", True)(0), Button).PerformClick()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub AClipsFramesAreStampedFromTheRecordingsStartTime()
         Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
@@ -27,22 +46,11 @@ Public Class StreamingClipTests
         index.AddRange(BitConverter.GetBytes(1000))
         index.AddRange(BitConverter.GetBytes(2000))
 
-        ' The dialog reports the saved clip in a message box, which is closed here.
-        Dim closer As New Timer With {.Interval = 200}
         Try
             Using srv As New FakeRecordingServer(),
                   clip As New GeneralMediaClip("rec.avi", 0, 2, True, True, srv.NewLsi(), trace, msb, index.ToArray(), IPCType.PanoramaCameraType.None, Nothing, Nothing)
-                AddHandler closer.Tick, Sub()
-                                            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                                If f IsNot clip Then f.Close()
-                                            Next
-                                        End Sub
                 clip.SetToSimplifiedMode(False, False)
-                clip.Show()
-                clip.Controls.Find("txtFileName", True)(0).Text = "clip.avi"
-                clip.Controls.Find("txtFolderName", True)(0).Text = folder
-                closer.Start()
-                CType(clip.Controls.Find("btnOK", True)(0), Button).PerformClick()
+                SaveToFile(clip, folder, "clip.avi")
             End Using
 
             Dim written As New AviCore(Path.Combine(folder, "clip.avi"))
@@ -50,7 +58,6 @@ Public Class StreamingClipTests
             Assert.Equal(tStart.AddSeconds(2), written.FrameCaptureTime(2))
             written.Close()
         Finally
-            closer.Dispose()
             Directory.Delete(folder, True)
         End Try
     End Sub
