@@ -60,11 +60,11 @@ Public Class ServerData
     Public ReadOnly RecordedFiles As New List(Of VideoPicture.RecordedFile)
 
     ' The lists the client reads and changes: class, ID member and, unless the reply is a
-    ' List(Of class), ArrayList or DataSet. A guard tour report has no ID member of its own, so
-    ' each one saved is kept.
+    ' List(Of class), ArrayList or DataSet. "-" names no ID member: a guard tour report has none of
+    ' its own, so each one saved is kept.
     Private Shared ReadOnly KindTable As String() = {
         "DoorItem DoorID", "LayoutClass LayoutID DataSet", "LayoutGroup LayoutGroupID", "FaciltyMap FacilityMapID ArrayList",
-        "ClientTask ClientTaskID", "ClientTaskQueue QueueID", "ClientTaskReport ReportID", "VIPlugin.PlugInBase PlugInID",
+        "ClientTask ClientTaskID", "ClientTaskQueue QueueID", "ClientTaskReport -", "VIPlugin.PlugInBase PlugInID",
         "PTZCycleItem CameraID ArrayList", "LicensePlateGroupItem PlateGroupID ArrayList", "LicensePlateItem LicenseID ArrayList",
         "ServerEventItem EventID", "VITask TaskID", "LiveView LiveViewID", "VideoWallItem Name", "PTZPriority CameraID",
         "NetworkDecoder DecoderID", "LocationServerItem LocationID", "ServerConnectionInformation ServerName"}
