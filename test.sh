@@ -1,5 +1,9 @@
 #!/usr/bin/env bash
 # Builds the solution and runs the tests under Mono with a virtual display.
+# Mono's GDI+ (libgdiplus) is not safe for threads that draw at once, as the video threads do
+# beside the window's painting, and it can end the runtime natively; Mono's crash report can
+# then hang. A run is therefore stopped after 20 minutes, and a run that ends without the
+# runner's summary is made once more. A test that fails is not run again.
 set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build Elvivex.sln -nologo -v q
@@ -7,10 +11,15 @@ runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.conso
 export MONO_IOMAP=all
 log=$(mktemp)
 set +e
-xvfb-run -a mono "$runner" tests/bin/Debug/net48/Tests.dll -parallel none | tee "$log"
-rc=${PIPESTATUS[0]}
+for attempt in 1 2; do
+  timeout -k 30 1200 xvfb-run -a mono "$runner" tests/bin/Debug/net48/Tests.dll -parallel none | tee "$log"
+  rc=${PIPESTATUS[0]}
+  summary=$(grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*' "$log" | tail -1)
+  [ -n "$summary" ] && break
+  echo "tests: run $attempt ended without a summary (exit $rc)"
+done
 set -e
-summary=$(grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*' "$log" | tail -1)
+[ -n "$summary" ] || exit 1
 read -r total errors failed skipped <<<"$(echo "$summary" | tr -dc '0-9 ' | xargs)"
 echo "tests: $((total - errors - failed - skipped)) passed, $((errors + failed)) failed, $skipped skipped"
 exit "$rc"
