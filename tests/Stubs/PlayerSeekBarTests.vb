@@ -23,22 +23,15 @@ Public Class PlayerSeekBarTests
         Return strFile
     End Function
 
-    <Fact>
-    Public Sub ScrollingSeeksTheFileInProportion()
+    ''' <summary>Opens a written clip in the local player on a shown form, and runs the check on it.</summary>
+    Private Shared Sub WithOpenClip(ByVal check As Action(Of iPlayerLocalControl))
         Dim strClip As String = WriteClip()
         Try
             Using frm As New Form, player As New iPlayerLocalControl
                 frm.Controls.Add(player)
                 frm.Show()
                 Assert.True(player.OpenMediaFile(strClip, -1, -1))
-                Dim tbSeek As Object = Member(player, "tbSeek")
-                tbSeek.Value = tbSeek.Minimum + (tbSeek.Maximum - tbSeek.Minimum) \ 4
-                player.tbSeek_Scroll(tbSeek, EventArgs.Empty)
-                Dim lCur As Long, lStop As Long
-                CType(Member(player, "m_MediaSeek"), DShowNET.IMediaSeeking).GetPositions(lCur, lStop)
-                Dim lExpected As Long = lStop * CLng(tbSeek.Value) \ CLng(tbSeek.Maximum)
-                Assert.Equal(100000000L, lStop)
-                Assert.InRange(lCur, lExpected - 100000L, lExpected + 100000L)
+                check(player)
             End Using
         Finally
             File.Delete(strClip)
@@ -46,26 +39,32 @@ Public Class PlayerSeekBarTests
     End Sub
 
     <Fact>
+    Public Sub ScrollingSeeksTheFileInProportion()
+        WithOpenClip(Sub(player)
+            Dim tbSeek As Object = Member(player, "tbSeek")
+            tbSeek.Value = tbSeek.Minimum + (tbSeek.Maximum - tbSeek.Minimum) \ 4
+            player.tbSeek_Scroll(tbSeek, EventArgs.Empty)
+            Dim lCur As Long, lStop As Long
+            CType(Member(player, "m_MediaSeek"), DShowNET.IMediaSeeking).GetPositions(lCur, lStop)
+            Dim lExpected As Long = lStop * CLng(tbSeek.Value) \ CLng(tbSeek.Maximum)
+            Assert.Equal(100000000L, lStop)
+            Assert.InRange(lCur, lExpected - 100000L, lExpected + 100000L)
+        End Sub)
+    End Sub
+
+    <Fact>
     Public Sub PlaybackStopsWhereTheStopMarkIsDragged()
-        Dim strClip As String = WriteClip()
-        Try
-            Using frm As New Form, player As New iPlayerLocalControl
-                frm.Controls.Add(player)
-                frm.Show()
-                Assert.True(player.OpenMediaFile(strClip, -1, -1))
-                Dim arrow As Control = player.Controls.Find("picStopArrow", True)(0)
-                Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
-                Dim e As New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)
-                GetType(Control).GetMethod("OnMouseDown", flags).Invoke(arrow, {e})
-                Cursor.Position = player.Controls.Find("controlPanel", True)(0).PointToScreen(New Point(240, 5))
-                GetType(Control).GetMethod("OnMouseMove", flags).Invoke(arrow, {e})
-                ' The bar moves to the mark, and playback stops there, not further on.
-                Dim tbSeek As Object = Member(player, "tbSeek")
-                Assert.InRange(CInt(tbSeek.AbsStopPos), CInt(tbSeek.Value) - 20, CInt(tbSeek.Value) + 20)
-            End Using
-        Finally
-            File.Delete(strClip)
-        End Try
+        WithOpenClip(Sub(player)
+            Dim arrow As Control = player.Controls.Find("picStopArrow", True)(0)
+            Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+            Dim e As New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)
+            GetType(Control).GetMethod("OnMouseDown", flags).Invoke(arrow, {e})
+            Cursor.Position = player.Controls.Find("controlPanel", True)(0).PointToScreen(New Point(240, 5))
+            GetType(Control).GetMethod("OnMouseMove", flags).Invoke(arrow, {e})
+            ' The bar moves to the mark, and playback stops there, not further on.
+            Dim tbSeek As Object = Member(player, "tbSeek")
+            Assert.InRange(CInt(tbSeek.AbsStopPos), CInt(tbSeek.Value) - 20, CInt(tbSeek.Value) + 20)
+        End Sub)
     End Sub
 
 End Class
