@@ -111,6 +111,8 @@ Public Class ServerData
             End Try
         Next
         If data.m_UserSetup Is Nothing Then data.m_UserSetup = data.UsersSetup()
+        ' The service starts now: its start goes into the start/stop history.
+        data.LogRow("StartStopHistory", "Component", "Initialization")
         Return data
     End Function
 
@@ -834,8 +836,8 @@ Public Class ServerData
         For Each u As User In m_Users
             u.UID = 0
         Next
-        For Each strEvent As String In {"Stop", "Start"}
-            LogRow("StartStopHistory", "EventType", strEvent)
+        For Each strComponent As String In {"Shutdown", "Initialization"}
+            LogRow("StartStopHistory", "Component", strComponent)
         Next
         LogRow("SystemLog", "Component", "Server", "Description", "Service restarted")
         Console.WriteLine("Service restarted")

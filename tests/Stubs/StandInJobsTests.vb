@@ -120,4 +120,22 @@ Public Class StandInJobsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Servers' status, Availability: the server is up since the stand-in started, and a restart
+    ''' (server menu) is a stop and a start, not a failure.
+    ''' </summary>
+    <Fact>
+    Public Sub AvailabilityCountsTheServerUpSinceItStartedThroughARestart()
+        Using st As New Jobs.Station
+            st.SelectNode(st.ServerNode)
+            st.Click("mnuRestart")
+            st.Click("mnuServersStatus")
+            Dim ss As MonitorStation.ServerStatusUIEx = st.Opened(Of MonitorStation.ServerStatusUIEx)()
+            Member(Of TabControl)(ss, "tabMain").SelectedTab = Member(Of TabPage)(ss, "tabAvailability")
+            Jobs.Station.Press(ss, "btnLoadLicense")
+            Dim row As ListViewItem = Member(Of ListView)(ss, "lvAvailability").Items(0)
+            Assert.Equal({"Test Recorder", "0 d 0 h", "6 d 23 h", "0"}, {row.Text, Left(row.SubItems(2).Text, 7), Left(row.SubItems(3).Text, 8), row.SubItems(4).Text})
+        End Using
+    End Sub
+
 End Class
