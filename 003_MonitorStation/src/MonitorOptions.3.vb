@@ -149,6 +149,7 @@ Partial Public Class MonitorOptions
             m_opts.TaskAudioFile = Me.txtTaskSoundFile.Text
             m_opts.MotionAudioFile = Me.txtMotionSoundFile.Text
             m_opts.LPRAudioFile = Me.txtLprSoundFile.Text
+            m_opts.AWAudioFile = Me.txtAWSoundFile.Text
             m_opts.EventItems = CInt(Me.numEventCount.Value)
 
             ' The machine type is kept as the combo index, so the item order defines its meaning.

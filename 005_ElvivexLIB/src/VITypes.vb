@@ -255,10 +255,10 @@ Public Module VITypes
         [AudioFile] = 3
         [AudioFiles] = 3
         [Beep] = 1
-        [BeepOnlyOnce] = 2
+        [BeepOnlyOnce] = 1
         [CustomAudio] = 3
         [NoAudio] = 0
-        [PlayContinously] = 4
+        [PlayContinously] = 3
         [SystemDefaultBeepAudio] = 1
     End Enum
 

@@ -62,6 +62,31 @@ Public Class EventJobsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' With a sound file chosen for the alarm window (Options > Audio), an alarm window the server
+    ''' launches plays that file.
+    ''' </summary>
+    <Fact>
+    Public Sub AlarmWindowPlaysTheSoundFileChosenInTheOptions()
+        Using st As New Station
+            Dim strWav As String = IO.Path.Combine(IO.Path.GetTempPath, "alarm-" & Guid.NewGuid.ToString("N") & ".wav")
+            IO.File.WriteAllBytes(strWav, New Byte(43) {})
+            Dim bPlayed As Boolean = False
+            Using fsw As New IO.FileSystemWatcher(IO.Path.GetTempPath, IO.Path.GetFileName(strWav)) With {.NotifyFilter = IO.NotifyFilters.LastAccess}
+                AddHandler fsw.Changed, Sub() bPlayed = True
+                fsw.EnableRaisingEvents = True
+                st.Click("mnuOptions")
+                Dim opts As MonitorStation.MonitorOptions = st.Opened(Of MonitorStation.MonitorOptions)()
+                Member(Of RadioButton)(opts, "rdoAWSoundFile").Checked = True
+                Member(Of TextBox)(opts, "txtAWSoundFile").Text = strWav
+                Station.Press(opts, "btnOK")
+                st.SendEvent("LaunchAlarmWindow 0 1 0 Front Door|Door forced")
+                Assert.True(Station.Until(Function() bPlayed))
+            End Using
+            IO.File.Delete(strWav)
+        End Using
+    End Sub
+
 End Class
 
 End Namespace
