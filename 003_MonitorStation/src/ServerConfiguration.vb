@@ -12,7 +12,7 @@ Namespace Global.Elvivex.UI
         Private txtAddress As TextBox = AddField("IP address", New TextBox With {.ReadOnly = True})
         Private numCommandPort As NumericUpDown = AddField("Command port", NewNumber(65535))
         Private txtDataPath As TextBox = AddField("Data path", New TextBox)
-        Private numReserved As NumericUpDown = AddField("Reserved disk space (MB)", NewNumber(Integer.MaxValue))
+        Private numReserved As NumericUpDown = AddField("Reserved disk space (MB)", New NumericUpDown With {.Minimum = 5, .Maximum = 3000})
         Private numFileSize As NumericUpDown = AddField("Recording file size (MB)", NewNumber(Integer.MaxValue))
 
         Public Overrides Function GetName() As String

@@ -217,7 +217,7 @@ Public Class SetupContainer
     ''' Camera tabs copy their changes into the camera they share, which is then sent once. The
     ''' setup forms of this program write only the fields edited on them, so they are saved after
     ''' the tabs that write back every field they show. False when a server tab refused to save
-    ''' (it still holds its changes).
+    ''' (it still holds its changes, and Apply stays enabled). The camera's node takes its new name.
     ''' </summary>
     Private Function SaveTabs() As Boolean
         Dim bCameraSaved As Boolean = False
@@ -237,7 +237,10 @@ Public Class SetupContainer
             End If
         Next
         If bCameraSaved Then CommandChannelCommands.SaveCameraToSystem(m_camShown, m_lsiShown)
-        btnApply.Enabled = False
+        For Each tn As TreeNode In tvSetup.Nodes.Cast(Of TreeNode).SelectMany(Function(s) s.Nodes.Cast(Of TreeNode))
+            If tn.Tag Is m_camShown Then tn.Text = m_camShown.CameraName
+        Next
+        btnApply.Enabled = Not bSaved
         Return bSaved
     End Function
 
@@ -253,7 +256,7 @@ Public Class SetupContainer
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click
-        If btnApply.Enabled Then SaveTabs()
+        If btnApply.Enabled AndAlso Not SaveTabs() Then Return
         Close()
     End Sub
 

@@ -101,11 +101,13 @@ Public MustInherit Class SetupTabForm
 
     ''' <summary>
     ''' Writes only the fields edited on this page, so a field that another page of the server
-    ''' changed keeps that change. Returns False when there is no server to save to or the server
-    ''' refused it.
+    ''' changed keeps that change. The fields go into the server the client keeps now, which a
+    ''' refresh may have replaced since the page was loaded. Returns False when there is no server
+    ''' to save to or the server refused it.
     ''' </summary>
     Public Overridable Function SaveServerInfo() As Boolean Implements ServerSetupInterface.SaveServerInfo
-        If m_server Is Nothing Then Return False
+        If m_lsi Is Nothing OrElse m_lsi.Server Is Nothing Then Return False
+        m_server = m_lsi.Server
         Dim svrEdited As Server = CopyOf(m_svrShown)
         GetServerChanges(svrEdited)
         For Each p As System.Reflection.PropertyInfo In GetType(Server).GetProperties()

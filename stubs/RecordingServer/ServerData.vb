@@ -360,6 +360,8 @@ Public Class ServerData
                 Case CommandCodes.Server_GetStatus
                     Return Status()
                 Case CommandCodes.Server_SetSettings
+                    ' The cameras change through the camera commands: the settings keep those here.
+                    CType(req.Payload, Server).Cameras = m_Server.Cameras
                     m_Server = CType(req.Payload, Server)
                 Case CommandCodes.Registration_Get
                     Return m_Registration

@@ -112,7 +112,10 @@ Public Class SettingsJobsTests
         End Using
     End Sub
 
-    ''' <summary>The access configuration that its check refuses stays on screen as typed.</summary>
+    ''' <summary>
+    ''' The access configuration that its check refuses stays on screen as typed, after Apply and
+    ''' after OK, which is refused again.
+    ''' </summary>
     <Fact>
     Public Sub ARefusedTabKeepsWhatWasTyped()
         Using st As New Station
@@ -123,6 +126,9 @@ Public Class SettingsJobsTests
             Station.Press(setup, "btnApply")
             Assert.Single(st.Messages)
             Assert.Equal("door", Member(Of Control)(SetupTab(setup, GetType(AccessConfiguration)), "txtPassword").Text)
+            Station.Press(setup, "btnOK")
+            Assert.Equal(2, st.Messages.Count)
+            Assert.True(setup.Visible)
         End Using
     End Sub
 
@@ -137,6 +143,65 @@ Public Class SettingsJobsTests
             ' The tabs are shown anew from the server's settings as the client keeps them.
             Assert.Equal(400D, Member(Of NumericUpDown)(SetupTab(setup, GetType(ServerConfiguration)), "numReserved").Value)
             Assert.False(Member(Of CheckBox)(SetupTab(setup, GetType(AdvancedServerTab)), "chkMotionLog").Checked)
+        End Using
+    End Sub
+
+    ''' <summary>The stand-in's server settings as the client reads them anew.</summary>
+    Private Shared Function Stored(ByVal st As Station) As Server
+        Return CommandChannelCommands.GetServerClass(st.Server.NewLsi())
+    End Function
+
+    ''' <summary>
+    ''' Changes on two server tabs both stand after one Apply when the client's own refresh of its
+    ''' servers came while the window was open.
+    ''' </summary>
+    <Fact>
+    Public Sub ChangesOfTwoServerTabsStandAfterTheClientsRefresh()
+        Using st As New Station
+            Dim setup As MonitorStation.SetupContainer = OpenSetup(st)
+            MonitorStation.MainTreeControl.UpdateLsiServerClasses(New ArrayList From {st.Lsi})
+            Member(Of NumericUpDown)(SetupTab(setup, GetType(AdvancedServerTab)), "numSystemLog").Value = 52
+            Member(Of NumericUpDown)(SetupTab(setup, GetType(ServerConfiguration)), "numReserved").Value = 700
+            Station.Press(setup, "btnApply")
+            Assert.True(Station.Until(Function() Stored(st).ReservedDiskSpace = 700))
+            Assert.Equal(52, Stored(st).SystemLogHistory)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A camera renamed and applied shows its new name in the setup window's tree and keeps it when
+    ''' a server tab is applied after the client's refresh.
+    ''' </summary>
+    <Fact>
+    Public Sub ACameraRenamedKeepsItsNameInTheTreeAndThroughAServerApply()
+        Using st As New Station
+            Dim setup As MonitorStation.SetupContainer = OpenSetup(st)
+            MonitorStation.MainTreeControl.UpdateLsiServerClasses(New ArrayList From {st.Lsi})
+            Dim tv As TreeView = Member(setup, "tvSetup")
+            tv.SelectedNode = tv.Nodes(0).Nodes(0)
+            Member(Of Control)(SetupTab(setup, GetType(GeneralTab)), "txtCameraName").Text = "Front Door West"
+            Station.Press(setup, "btnApply")
+            Assert.Equal("Front Door West", tv.Nodes(0).Nodes(0).Text)
+            tv.SelectedNode = tv.Nodes(0)
+            Member(Of CheckBox)(SetupTab(setup, GetType(AdvancedServerTab)), "chkMotionLog").Checked = False
+            Station.Press(setup, "btnApply")
+            Assert.True(Station.Until(Function() Not Stored(st).MotionLogSwitch))
+            Assert.Equal("Front Door West", Stored(st).Cameras.GetCameraID(1).CameraName)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The reserved disk space typed on the Setup configuration tab keeps to the Advanced tab's
+    ''' range.
+    ''' </summary>
+    <Fact>
+    Public Sub TheReservedSpaceTypedKeepsToTheAdvancedTabsRange()
+        Using st As New Station
+            Dim setup As MonitorStation.SetupContainer = OpenSetup(st)
+            Member(Of NumericUpDown)(SetupTab(setup, GetType(ServerConfiguration)), "numReserved").Text = "5000"
+            Station.Press(setup, "btnApply")
+            Dim num As NumericUpDown = Member(SetupTab(setup, GetType(AdvancedServerTab)), "numDiskSpace")
+            Assert.True(Station.Until(Function() Stored(st).ReservedDiskSpace = num.Maximum))
         End Using
     End Sub
 
