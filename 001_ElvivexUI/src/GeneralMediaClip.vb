@@ -775,10 +775,14 @@ Public Class GeneralMediaClip
         End If
     End Sub
     ''' <summary>
-    ''' Mirrors the generator's percentage; once the clip has succeeded and finished the bar shows
-    ''' 100.
+    ''' Mirrors the generator's percentage on the bar's own thread; once the clip has succeeded and
+    ''' finished the bar shows 100.
     ''' </summary>
     Private Sub AviClipGeneratorProgress(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m_AviClipGenerator.CurrentProgressChanged
+        If m_ProgressBar.InvokeRequired Then
+            m_ProgressBar.BeginInvoke(New EventHandler(AddressOf AviClipGeneratorProgress), sender, e)
+            Exit Sub
+        End If
         m_ProgressBar.Value = DirectCast(e, VIEventArgsInteger).m_value
         m_ProgressBar.Refresh()
         If m_isClipSucceeded AndAlso m_isClipFinished Then
@@ -1210,11 +1214,10 @@ Public Class GeneralMediaClip
                     End If
 
                     m_isClipSucceeded = True
-                    m_ProgressBar.Value = 100
+                    AviClipGeneratorProgress(Me, New VIEventArgsInteger(100))
                     If chkWatermark.Checked Then
                         VI.BurnAVICheckSum(ClipFileName)
                     End If
-                    m_ProgressBar.Refresh()
                     m_ClipLength = m_AviClipGenerator.NumFrmsWritten
                 Catch ex As Exception
                     Throw New Exception("Failed to Export Video File " & m_DstFileName)

@@ -75,7 +75,14 @@ Public Class LocalPlayerTests
         Directory.CreateDirectory(folder)
         Try
             Using clip As New GeneralMediaClip(ExportedClip(folder), 1, 3, True, False, Nothing, Nothing, Nothing, Nothing, IPCType.PanoramaCameraType.Center, Nothing, Nothing)
+                ' The export runs on a thread of its own; the progress bar is drawn on the dialog's
+                ' thread alone, as libgdiplus is not safe for two threads that draw at once.
+                Dim bar As ProgressBar = CType(clip.Controls.Find("m_ProgressBar", True)(0), ProgressBar)
+                Dim dialogThread As Threading.Thread = Threading.Thread.CurrentThread, bDrawnElsewhere As Boolean
+                AddHandler bar.Invalidated, Sub() bDrawnElsewhere = bDrawnElsewhere OrElse Threading.Thread.CurrentThread IsNot dialogThread
                 Global.Tests.UI.StreamingClipTests.SaveToFile(clip, folder, "cut.avi")
+                Assert.False(bDrawnElsewhere)
+                Assert.Equal(100, bar.Value)
             End Using
             Dim cut As New AviCore(Path.Combine(folder, "cut.avi"))
             Assert.Equal(3, cut.SrcTotalFrames)
