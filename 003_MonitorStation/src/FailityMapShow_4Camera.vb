@@ -23,9 +23,12 @@ Public Class FailityMapShow_4Camera
         m_fm = fm
         m_fmShow = New FacilityMapShow(fm, lsi, ctl, mlc, aryLsi)
         ' Integrated, the map part keeps the height given here and scrolls its map, and across the
-        ' whole width its zoom panel stays beside the map; the four cameras share the rest.
+        ' whole width its zoom panel stays beside the map; the four cameras share the rest. The map
+        ' window's load makes its map panel as high as the map, so after it the panel is fitted to
+        ' the strip as the window's resize fits it.
         m_fmShow.Integrated = True
         m_fmShow.Height = 240
+        AddHandler m_fmShow.Load, Sub() m_fmShow.pnlPicture.Height = m_fmShow.Height - 64
         m_fmShow.TopLevel = False
         m_fmShow.FormBorderStyle = FormBorderStyle.None
         m_fmShow.Dock = DockStyle.Top
