@@ -52,6 +52,8 @@ Namespace Global.Elvivex.UI
             Dim ds As DataSet = CommandChannelCommands.GetSystemLog(lsi)
             Cursor = Cursors.Default
             If ds IsNot Nothing AndAlso ds.Tables.Count > 0 Then dgvLog.DataSource = ds.Tables(0)
+            If dgvLog.Columns.Contains("LogTime") Then dgvLog.Columns("LogTime").HeaderText = "Time"
+            dgvLog.AutoResizeColumns()
         End Sub
 
         Private Sub cboServers_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboServers.SelectedIndexChanged
