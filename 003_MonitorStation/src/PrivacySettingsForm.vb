@@ -17,7 +17,7 @@ Namespace Global.Elvivex.UI
         Private m_btnApply As Button
         Private m_bChanged As Boolean = False
 
-        Private WithEvents lstZones As New ListBox With {.Dock = DockStyle.Fill}
+        Private WithEvents lstZones As New ListBox With {.Dock = DockStyle.Fill, .FormattingEnabled = True}
         Private numLeft As New NumericUpDown With {.Maximum = 100}
         Private numTop As New NumericUpDown With {.Maximum = 100}
         Private numRight As New NumericUpDown With {.Maximum = 100, .Value = 100}
@@ -75,6 +75,12 @@ Namespace Global.Elvivex.UI
 
         Private Sub AddZone(ByVal iLeft As Integer, ByVal iTop As Integer, ByVal iRight As Integer, ByVal iBottom As Integer)
             lstZones.Items.Add(New Rectangle(iLeft, iTop, iRight - iLeft, iBottom - iTop))
+        End Sub
+
+        ''' <summary>Each zone reads as the four edges typed for it, in percent.</summary>
+        Private Sub lstZones_Format(ByVal sender As Object, ByVal e As ListControlConvertEventArgs) Handles lstZones.Format
+            Dim r As Rectangle = CType(e.ListItem, Rectangle)
+            e.Value = String.Format("Left {0}%, Top {1}%, Right {2}%, Bottom {3}%", r.Left, r.Top, r.Right, r.Bottom)
         End Sub
 
         ''' <summary>Replaces the camera's privacy zones by the listed ones; other zones stay.</summary>
