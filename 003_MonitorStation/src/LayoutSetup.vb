@@ -26,7 +26,7 @@ Public Class LayoutSetup
         Size = New Size(420, 480)
         Dim pnlButtons As New Panel With {.Dock = DockStyle.Bottom, .Height = 30}
         pnlButtons.Controls.AddRange(New Control() {btnOK, btnCancel})
-        Controls.AddRange(New Control() {clbCameras, cboGrid, txtName, pnlButtons})
+        Controls.AddRange(New Control() {clbCameras, cboGrid, New Label With {.Text = "Grid", .Dock = DockStyle.Top}, txtName, New Label With {.Text = "Name", .Dock = DockStyle.Top}, pnlButtons})
         AcceptButton = btnOK
         CancelButton = btnCancel
         cboGrid.Items.AddRange(LayoutClass.GetConfigList(False))
