@@ -13,6 +13,8 @@ Namespace Global.Elvivex.UI
 
         ''' <summary>The port a recording server listens on unless set otherwise.</summary>
         Private Const DEFAULT_PORT As Integer = 4011
+        ''' <summary>The words for each connection status, in the order of its values.</summary>
+        Private Shared ReadOnly STATUS_TEXTS As String() = {"Not initialized", "Not connected", "Connected", "Not activated", "Login error", "License exceeded", "Paused", "Connected (friendly registration)"}
 
         Private m_tv As TreeView
         Private m_aryLsi As ArrayList
@@ -58,7 +60,7 @@ Namespace Global.Elvivex.UI
         Private Sub FillList()
             lvServers.Items.Clear()
             For Each lsi As LocalServerItem In m_lstShown
-                lvServers.Items.Add(New ListViewItem(New String() {lsi.Name, lsi.IPAddress, CStr(lsi.Port), lsi.UserName, lsi.Status.ToString}))
+                lvServers.Items.Add(New ListViewItem(New String() {lsi.Name, lsi.IPAddress, CStr(lsi.Port), lsi.UserName, STATUS_TEXTS(lsi.Status)}))
             Next
         End Sub
 
