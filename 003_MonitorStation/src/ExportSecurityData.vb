@@ -16,7 +16,7 @@ Public Class ExportSecurityData
 
     Public Sub New(ByVal aryLsi As ArrayList)
         m_aryLsi = aryLsi
-        Text = My.Resources.Users
+        Text = "Export security data"
         Icon = My.Resources.OEMManagement.viewer()
         Size = New Size(360, 320)
         Controls.Add(clbServers)
@@ -51,6 +51,6 @@ Public Class ExportSecurityData
                 Next
             Next
         End Using
-        MessageBox.Show(My.Resources.XmlFileSaved, Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+        MessageBox.Show("The file was saved.", Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
     End Sub
 End Class
