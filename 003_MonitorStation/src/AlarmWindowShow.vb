@@ -239,7 +239,12 @@ Public Class AlarmWindowShow
     Private Sub AddNewAlarmEvent(ByVal aei As AlarmEventItem)
 
         ' Values follow the grid column order ID, Time, Alarm. Rows are matched back to alarms
-        ' through the hidden ID column.
+        ' through the hidden ID column. The server's alarms come from m_tInitialize; they are added
+        ' on the window's thread, beside the alarm that opened it.
+        If dgAlarms.InvokeRequired Then
+            dgAlarms.Invoke(New Action(Of AlarmEventItem)(AddressOf AddNewAlarmEvent), aei)
+            Exit Sub
+        End If
         dgAlarms.Rows.Add(New String() {aei.ID, aei.TimeOccured.ToShortTimeString, aei.EventItem.strData2})
         SyncLock m_aryEvents
             m_aryEvents.Add(aei)
