@@ -13,7 +13,7 @@ Namespace Global.Elvivex.UI
         Private numCommandPort As NumericUpDown = AddField("Command port", NewNumber(65535))
         Private txtDataPath As TextBox = AddField("Data path", New TextBox)
         Private numReserved As NumericUpDown = AddField("Reserved disk space (MB)", New NumericUpDown With {.Minimum = 5, .Maximum = 3000})
-        Private numFileSize As NumericUpDown = AddField("Recording file size (MB)", NewNumber(Integer.MaxValue))
+        Private numFileSize As NumericUpDown = AddField("Recording file size (MB)", NewNumber(1000))
 
         Public Overrides Function GetName() As String
             Return Global.MonitorStation.My.Resources.SetupConfiguration
