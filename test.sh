@@ -2,13 +2,14 @@
 # Builds the solution and runs the tests under Mono with a virtual display.
 # Mono's GDI+ (libgdiplus) is not safe for threads that draw at once, as the video threads do
 # beside the window's painting, and it can end the runtime natively; Mono's crash report can
-# then hang. A run is therefore stopped after 20 minutes, and a run that ends without the
-# runner's summary is made once more. A test that fails is not run again.
+# then hang in the debugger it starts, so that is turned off. A run is also stopped after 20
+# minutes, and a run that ends without the runner's summary is made once more. A test that
+# fails is not run again.
 set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build Elvivex.sln -nologo -v q
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
-export MONO_IOMAP=all
+export MONO_IOMAP=all MONO_DEBUG=no-gdb-backtrace
 log=$(mktemp)
 set +e
 for attempt in 1 2; do

@@ -31,18 +31,33 @@ Public MustInherit Class VIDisplay
         If image Is Nothing OrElse hwnd = IntPtr.Zero OrElse dw <= 0 OrElse dh <= 0 Then Return False
         Dim bmp As Bitmap = ToBitmap(image, imageSize, imgW, imgH, fcc, bFlip)
         If bmp Is Nothing Then Return False
+        If sw <= 0 OrElse sh <= 0 Then
+            sx = 0 : sy = 0 : sw = bmp.Width : sh = bmp.Height
+        End If
+        Dim src As New RectangleF(CSng(sx + m_ZoomX1 * sw), CSng(sy + m_ZoomY1 * sh), CSng((m_ZoomX2 - m_ZoomX1) * sw), CSng((m_ZoomY2 - m_ZoomY1) * sh))
+        Dim paint As Func(Of Boolean) = Function() DrawOnWindow(bmp, hwnd, New RectangleF(dx, dy, dw, dh), src, imgW, imgH)
+        Dim ctl As Control = Control.FromHandle(hwnd)
+        If ctl Is Nothing OrElse Not ctl.InvokeRequired Then Return paint()
+        ' GDI+ here can't draw from two threads at once, and the window's own thread may destroy it
+        ' while a stream thread draws; so the picture is drawn on the window's thread. The stream
+        ' thread waits for it a moment, never so long that a window which waits on it would hang.
         Try
-            If sw <= 0 OrElse sh <= 0 Then
-                sx = 0 : sy = 0 : sw = bmp.Width : sh = bmp.Height
-            End If
-            Dim src As New RectangleF(CSng(sx + m_ZoomX1 * sw), CSng(sy + m_ZoomY1 * sh), CSng((m_ZoomX2 - m_ZoomX1) * sw), CSng((m_ZoomY2 - m_ZoomY1) * sh))
+            Dim ar As IAsyncResult = ctl.BeginInvoke(paint)
+            Return Not ar.AsyncWaitHandle.WaitOne(500) OrElse CBool(ctl.EndInvoke(ar))
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
+    Private Function DrawOnWindow(ByVal bmp As Bitmap, ByVal hwnd As IntPtr, ByVal dest As RectangleF, ByVal src As RectangleF, ByVal imgW As Integer, ByVal imgH As Integer) As Boolean
+        Try
             Using g As Graphics = GraphicsOf(hwnd)
                 If g Is Nothing Then Return False
                 g.InterpolationMode = Drawing2D.InterpolationMode.Bilinear
-                g.DrawImage(bmp, New RectangleF(dx, dy, dw, dh), src, GraphicsUnit.Pixel)
+                g.DrawImage(bmp, dest, src, GraphicsUnit.Pixel)
                 If Not m_HighLight.IsEmpty Then
                     Using p As New Pen(Color.Yellow, 2)
-                        g.DrawRectangle(p, CSng(dx + m_HighLight.X * dw), CSng(dy + m_HighLight.Y * dh), CSng(m_HighLight.Width * dw), CSng(m_HighLight.Height * dh))
+                        g.DrawRectangle(p, dest.X + m_HighLight.X * dest.Width, dest.Y + m_HighLight.Y * dest.Height, m_HighLight.Width * dest.Width, m_HighLight.Height * dest.Height)
                     End Using
                 End If
             End Using
@@ -61,6 +76,11 @@ Public MustInherit Class VIDisplay
     Public Overridable Sub Blackout(ByVal hwnd As IntPtr, ByVal w As Integer, ByVal h As Integer)
         If hwnd = IntPtr.Zero OrElse w <= 0 OrElse h <= 0 Then Exit Sub
         Try
+            Dim ctl As Control = Control.FromHandle(hwnd)
+            If ctl IsNot Nothing AndAlso ctl.InvokeRequired Then
+                ctl.BeginInvoke(New Action(Of IntPtr, Integer, Integer)(AddressOf Blackout), hwnd, w, h)
+                Exit Sub
+            End If
             Using g As Graphics = GraphicsOf(hwnd)
                 If g IsNot Nothing Then g.FillRectangle(Brushes.Black, 0, 0, w, h)
             End Using
