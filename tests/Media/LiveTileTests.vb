@@ -78,4 +78,34 @@ Public Class LiveTileTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Three stream threads go on drawing into a window while the window's own thread closes it:
+    ''' their picture reaches the window, and the program goes on after each close.
+    ''' </summary>
+    <Fact>
+    Public Sub AWindowClosedWhileItsStreamDrawsLeavesTheProgramRunning()
+        Dim jpg() As Byte = MediaTests.TwoColourJpeg(64, 48, Color.Red, Color.Red)
+        For i As Integer = 1 To 50
+            Dim form As New Form With {.StartPosition = FormStartPosition.Manual, .Location = Point.Empty, .Size = New Size(200, 150)}
+            Dim pnl As New Panel With {.Dock = DockStyle.Fill}
+            form.Controls.Add(pnl)
+            form.Show()
+            Dim h As IntPtr = pnl.Handle, bStop As Boolean = False
+            Dim stream As Threading.ThreadStart = Sub()
+                                                      Dim disp As New VIDisplayDrawDib
+                                                      While Not bStop
+                                                          disp.Draw(jpg, jpg.Length, h, 0, 0, 200, 150, 0, 0, 0, 0, 64, 48, MediaShare.FourCCValue.MJPG, 24, False)
+                                                      End While
+                                                  End Sub
+            Dim ts As New List(Of Threading.Thread) From {New Threading.Thread(stream), New Threading.Thread(stream), New Threading.Thread(stream)}
+            ts.ForEach(Sub(t) t.Start())
+            Assert.True(StandInServer.WaitFor(Function() ScreenPixel(pnl).R > 200, 5))
+            form.Close()
+            Dim tEnd As DateTime = DateTime.Now.AddMilliseconds(100)
+            StandInServer.WaitFor(Function() DateTime.Now > tEnd, 1)
+            bStop = True
+            ts.ForEach(Sub(t) t.Join())
+        Next
+    End Sub
+
 End Class
