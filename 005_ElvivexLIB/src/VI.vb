@@ -62,19 +62,12 @@ Partial Public NotInheritable Class VI
     End Function
 
     ''' <summary>
-    ''' Sends the request without waiting for a reply. True when it was sent.
+    ''' Sends the request and waits until the server has handled it and closed the connection, so
+    ''' that requests sent one after another are handled in that order by a server that serves
+    ''' each connection on its own thread. Any reply is dropped. True when it was sent and taken.
     ''' </summary>
     Public Shared Function SendRemoteRequest(ByVal strIP As String, ByVal aryRequest As Byte(), ByVal iPort As Integer) As Boolean
-        Dim sock As Socket = Connect(strIP, iPort)
-        If sock Is Nothing Then Return False
-        Try
-            sock.Send(aryRequest)
-            Return True
-        Catch ex As SocketException
-            Return False
-        Finally
-            CloseSocket(sock)
-        End Try
+        Return RemoteRequest(strIP, aryRequest, iPort, Stream.Null)
     End Function
 
     Private Shared Function RemoteRequest(ByVal strIP As String, ByVal aryRequest As Byte(), ByVal iPort As Integer, ByVal target As Stream) As Boolean

@@ -56,6 +56,41 @@ Public Class CommandChannelTests
         Assert.Equal("Test", received.Payload)
     End Sub
 
+    ''' <summary>
+    ''' Settings saved one after the other are handled in that order by a server that serves each
+    ''' connection on its own thread, though the first takes it longer.
+    ''' </summary>
+    <Fact>
+    Public Sub SettingsSavedOneAfterTheOtherAreHandledInThatOrder()
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim handled As New List(Of String)
+        Dim server As New Thread(Sub()
+                                     For i As Integer = 0 To 1
+                                         Dim client As TcpClient = listener.AcceptTcpClient()
+                                         Dim iDelay As Integer = If(i = 0, 500, 0)
+                                         Dim worker As New Thread(Sub()
+                                                                      Using c As TcpClient = client, ms As New IO.MemoryStream
+                                                                          c.GetStream.CopyTo(ms)
+                                                                          Thread.Sleep(iDelay)
+                                                                          Dim req As ClientRequestHeader = CType(VISerialization.DeserializeObject(ms.ToArray, 0, CInt(ms.Length)), ClientRequestHeader)
+                                                                          SyncLock handled
+                                                                              handled.Add(CType(req.Payload, Server).ServerName)
+                                                                          End SyncLock
+                                                                      End Using
+                                                                  End Sub)
+                                         worker.Start()
+                                     Next
+                                 End Sub)
+        server.Start()
+        Dim lsi As LocalServerItem = LoopbackServer(CType(listener.LocalEndpoint, IPEndPoint).Port)
+        CommandChannelCommands.SaveServerToSystem(New Server With {.ServerName = "first"}, lsi)
+        CommandChannelCommands.SaveServerToSystem(New Server With {.ServerName = "second"}, lsi)
+        StandInServer.WaitFor(Function() handled.Count = 2, 5)
+        listener.Stop()
+        Assert.Equal({"first", "second"}, handled)
+    End Sub
+
     <Fact>
     Public Sub AnEventIsReadOnlyOnceItsFrameIsWhole()
         ' EventChannel appends chunks and retries until the event deserializes.
