@@ -40,6 +40,8 @@ Namespace Global.Elvivex.UI
                     lvServers.Items.Add(New ListViewItem(New String() {lsi.Name, CStr(hlt.Cameras.Count), CStr(hlt.MaxCameras), strLoad, CStr(hlt.CPUUsage), hlt.MemoryUsage & " / " & hlt.GetTotalMemoryInMB & " MB"}))
                 End If
             Next
+            ' Each column fits its header and its values.
+            lvServers.AutoResizeColumns(ColumnHeaderAutoResizeStyle.HeaderSize)
         End Sub
 
         Private Sub btnRefresh_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRefresh.Click

@@ -12,7 +12,7 @@ Namespace Global.Elvivex.UI
         Private WithEvents cboServers As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Width = 240}
         Private WithEvents btnRefresh As New Button With {.Text = "Refresh", .AutoSize = True}
         Private WithEvents btnClear As New Button With {.Text = "Clear", .AutoSize = True}
-        Private dgvLog As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells}
+        Private WithEvents dgvLog As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells}
 
         Public Sub New(ByVal aryLsi As ArrayList)
             m_aryLsi = aryLsi
@@ -52,6 +52,10 @@ Namespace Global.Elvivex.UI
             Dim ds As DataSet = CommandChannelCommands.GetSystemLog(lsi)
             Cursor = Cursors.Default
             If ds IsNot Nothing AndAlso ds.Tables.Count > 0 Then dgvLog.DataSource = ds.Tables(0)
+        End Sub
+
+        ''' <summary>The columns are made from the data once the grid is shown, however the window is opened.</summary>
+        Private Sub dgvLog_DataBindingComplete(ByVal sender As Object, ByVal e As DataGridViewBindingCompleteEventArgs) Handles dgvLog.DataBindingComplete
             If dgvLog.Columns.Contains("LogTime") Then dgvLog.Columns("LogTime").HeaderText = "Time"
             dgvLog.AutoResizeColumns()
         End Sub
