@@ -10,6 +10,7 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build Elvivex.sln -nologo -v q
+export ALSA_CONFIG_PATH="$PWD/stubs/Sound/asound.conf"
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 export MONO_IOMAP=all MONO_DEBUG=no-gdb-backtrace
 log=$(mktemp)
