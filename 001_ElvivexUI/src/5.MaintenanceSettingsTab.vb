@@ -198,6 +198,7 @@ Public Class MaintenanceSettingsTab
 
         LoadContactInfoFromUI()
         SetContactInformation(m_ContactInfo, m_lsi)
+        m_bChanged = False
         Return False
     End Function
 

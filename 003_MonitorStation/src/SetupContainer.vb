@@ -216,15 +216,17 @@ Public Class SetupContainer
     ''' loaded (a form's Load reads its values and clears the flag that filling the fields set).
     ''' Camera tabs copy their changes into the camera they share, which is then sent once. The
     ''' setup forms of this program write only the fields edited on them, so they are saved after
-    ''' the tabs that write back every field they show. False when a server tab refused to save
-    ''' (it still holds its changes, and Apply stays enabled). The camera's node takes its new name.
+    ''' the tabs that write back every field they show. A tab that serves servers and cameras alike
+    ''' (Maintenance) saves through its one method and sends no camera, so it is a server tab.
+    ''' False when a server tab refused to save (it still holds its changes, and Apply stays
+    ''' enabled). The camera's node takes its new name.
     ''' </summary>
     Private Function SaveTabs() As Boolean
         Dim bCameraSaved As Boolean = False
         Dim bSaved As Boolean = True
         For Each tp As TabPage In tabSetup.TabPages.Cast(Of TabPage).OrderBy(Function(p) TypeOf p.Tag Is SetupTabForm)
             If tp.Controls.Count > 0 AndAlso Not tp.Controls(0).Created Then Continue For
-            If TypeOf tp.Tag Is TabSetupInterface Then
+            If TypeOf tp.Tag Is TabSetupInterface AndAlso Not TypeOf tp.Tag Is ServerSetupInterface Then
                 Dim dTab As TabSetupInterface = CType(tp.Tag, TabSetupInterface)
                 If dTab.IsTabChanged Then
                     dTab.SaveCameraInfo()

@@ -132,6 +132,24 @@ Public Class SettingsJobsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The contact typed on a server's Maintenance tab is stored on Apply, which then is off as
+    ''' after any Apply taken.
+    ''' </summary>
+    <Fact>
+    Public Sub AServersMaintenanceContactIsStoredOnApply()
+        Using st As New Station
+            Dim setup As MonitorStation.SetupContainer = OpenSetup(st)
+            ' The tabs shown anew after an Apply have the Maintenance tab.
+            Member(Of CheckBox)(SetupTab(setup, GetType(AdvancedServerTab)), "chkMotionLog").Checked = False
+            Station.Press(setup, "btnApply")
+            Member(Of Control)(SetupTab(setup, GetType(MaintenanceSettingsTab)), "txtRoom").Text = "Server Room 2"
+            Station.Press(setup, "btnApply")
+            Assert.False(Member(Of Button)(setup, "btnApply").Enabled)
+            Assert.Equal("Server Room 2", Stored(st).ContactInfo.Room)
+        End Using
+    End Sub
+
     ''' <summary>Changes on two server tabs both stand after one Apply.</summary>
     <Fact>
     Public Sub ChangesOfTwoServerTabsStandAfterOneApply()
