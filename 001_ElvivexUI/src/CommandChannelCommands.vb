@@ -107,6 +107,10 @@ Public Class CommandChannelCommands
         Else
             cma.AutoUpdate()
         End If
+        ' The server the client holds now, if any (a refresh may have replaced it), takes the camera
+        ' as saved; its own camera stays where it is, so a loop over its cameras that saves them
+        ' goes on.
+        If lsi.Server IsNot Nothing AndAlso lsi.Server.Cameras.GetCameraID(cma.CameraID) IsNot cma Then lsi.Server.AddCamera(cma)
 
         lsi.NeedsUpdate = True
         Return bServerADD

@@ -188,7 +188,8 @@ Public Class SettingsJobsTests
 
     ''' <summary>
     ''' A camera renamed and applied shows its new name in the setup window's tree and keeps it when
-    ''' a server tab is applied after the client's refresh.
+    ''' server tabs, its Camera tab too, are applied after the client's refresh, and in the setup
+    ''' window opened again.
     ''' </summary>
     <Fact>
     Public Sub ACameraRenamedKeepsItsNameInTheTreeAndThroughAServerApply()
@@ -202,9 +203,12 @@ Public Class SettingsJobsTests
             Assert.Equal("Front Door West", tv.Nodes(0).Nodes(0).Text)
             tv.SelectedNode = tv.Nodes(0)
             Member(Of CheckBox)(SetupTab(setup, GetType(AdvancedServerTab)), "chkMotionLog").Checked = False
+            Member(Of CheckedListBox)(SetupTab(setup, GetType(CameraInitialization)), "clbCameras").SetItemChecked(0, False)
             Station.Press(setup, "btnApply")
             Assert.True(Station.Until(Function() Not Stored(st).MotionLogSwitch))
             Assert.Equal("Front Door West", Stored(st).Cameras.GetCameraID(1).CameraName)
+            setup.Close()
+            Assert.Equal("Front Door West", Member(Of TreeView)(OpenSetup(st), "tvSetup").Nodes(0).Nodes(0).Text)
         End Using
     End Sub
 
