@@ -218,8 +218,9 @@ Public Class SetupContainer
     ''' setup forms of this program write only the fields edited on them, so they are saved after
     ''' the tabs that write back every field they show. A tab that serves servers and cameras alike
     ''' (Maintenance) saves through its one method and sends no camera, so it is a server tab.
-    ''' False when a server tab refused to save (it still holds its changes, and Apply stays
-    ''' enabled). The camera's node takes its new name.
+    ''' False when a server tab refused to save, as the setup configuration with an empty data path
+    ''' is refused (it still holds its changes, and Apply stays enabled). The camera's node takes
+    ''' its new name.
     ''' </summary>
     Private Function SaveTabs() As Boolean
         Dim bCameraSaved As Boolean = False
@@ -234,7 +235,11 @@ Public Class SetupContainer
                 End If
             ElseIf TypeOf tp.Tag Is ServerSetupInterface Then
                 Dim dTab As ServerSetupInterface = CType(tp.Tag, ServerSetupInterface)
-                If dTab.IsTabChanged Then dTab.SaveServerInfo()
+                If dTab.IsTabChanged AndAlso TypeOf dTab Is ServerConfiguration AndAlso CType(dTab, ServerConfiguration).DataPath.Length < 1 Then
+                    MessageBox.Show(My.Resources.ErrorNoDataPath, My.Resources.OEMManagement.MonitorStation(), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                ElseIf dTab.IsTabChanged Then
+                    dTab.SaveServerInfo()
+                End If
                 If dTab.IsTabChanged Then bSaved = False
             End If
         Next

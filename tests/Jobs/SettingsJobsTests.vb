@@ -113,8 +113,8 @@ Public Class SettingsJobsTests
     End Sub
 
     ''' <summary>
-    ''' The access configuration that its check refuses stays on screen as typed, after Apply and
-    ''' after OK, which is refused again.
+    ''' The access configuration that its check refuses, and the Setup configuration with an empty
+    ''' data path, stay on screen as typed, after Apply and after OK, which is refused again.
     ''' </summary>
     <Fact>
     Public Sub ARefusedTabKeepsWhatWasTyped()
@@ -123,12 +123,15 @@ Public Class SettingsJobsTests
             Dim access As Object = SetupTab(setup, GetType(AccessConfiguration))
             Member(Of Control)(access, "txtServer").Text = ""
             Member(Of Control)(access, "txtPassword").Text = "door"
+            Member(Of Control)(SetupTab(setup, GetType(ServerConfiguration)), "txtDataPath").Text = ""
             Station.Press(setup, "btnApply")
-            Assert.Single(st.Messages)
+            Assert.Equal(2, st.Messages.Count)
+            Assert.Contains(Station.Resource("ErrorNoDataPath"), st.Messages)
             Assert.Equal("door", Member(Of Control)(SetupTab(setup, GetType(AccessConfiguration)), "txtPassword").Text)
             Station.Press(setup, "btnOK")
-            Assert.Equal(2, st.Messages.Count)
+            Assert.Equal(4, st.Messages.Count)
             Assert.True(setup.Visible)
+            Assert.NotEmpty(Stored(st).LocalDataPath)
         End Using
     End Sub
 
