@@ -6,8 +6,8 @@
 '    command code, user, password, UID and the payload object of the command.
 '  - The server answers a request with the frame of its reply object, or with no bytes, and
 '    then closes the connection (VI.GetRemoteRequest reads until the connection closes).
-'    VI.SendRemoteRequest closes its side right after the request and waits for that close,
-'    dropping any reply.
+'    VI.SendRemoteRequest closes its side right after the request, then waits for the server
+'    to close, dropping any reply.
 '    The server knows a request is whole from its length.
 '  - Commands whose reply is data (GetFile_Type1, AccessControl_GetCustomerPhoto,
 '    Video_GetTimeStamp's 192-byte minute map, media) get the bare bytes, not a frame.
