@@ -132,6 +132,7 @@ Public Class SetupContainer
     ''' </summary>
     Private Sub ShowServerTabs(ByVal lsi As LocalServerItem)
         ClearTabs()
+        m_camShown = Nothing
         Dim ss As Server = lsi.Server
         Dim tabs As New List(Of ServerSetupInterface)
         If ss Is Nothing Then
@@ -217,20 +218,20 @@ Public Class SetupContainer
     ''' Camera tabs copy their changes into the camera they share, which is then sent once. The
     ''' setup forms of this program write only the fields edited on them, so they are saved after
     ''' the tabs that write back every field they show. A tab that serves servers and cameras alike
-    ''' (Maintenance) saves through its one method and sends no camera, so it is a server tab.
-    ''' False when a server tab refused to save, as the setup configuration with an empty data path
-    ''' is refused (it still holds its changes, and Apply stays enabled). The camera's node takes
-    ''' its new name.
+    ''' (the contact tabs) sends only the contact; on a camera's node it gives it to the camera too,
+    ''' which is then sent with it, and on a server's node it is a server tab. False when a server
+    ''' tab refused to save, as the setup configuration with an empty data path is refused (it
+    ''' still holds its changes, and Apply stays enabled). The camera's node takes its new name.
     ''' </summary>
     Private Function SaveTabs() As Boolean
         Dim bCameraSaved As Boolean = False
         Dim bSaved As Boolean = True
         For Each tp As TabPage In tabSetup.TabPages.Cast(Of TabPage).OrderBy(Function(p) TypeOf p.Tag Is SetupTabForm)
             If tp.Controls.Count > 0 AndAlso Not tp.Controls(0).Created Then Continue For
-            If TypeOf tp.Tag Is TabSetupInterface AndAlso Not TypeOf tp.Tag Is ServerSetupInterface Then
+            If m_camShown IsNot Nothing AndAlso TypeOf tp.Tag Is TabSetupInterface Then
                 Dim dTab As TabSetupInterface = CType(tp.Tag, TabSetupInterface)
                 If dTab.IsTabChanged Then
-                    dTab.SaveCameraInfo()
+                    If TypeOf dTab Is ServerSetupInterface Then dTab.GetCameraChanges(m_camShown) Else dTab.SaveCameraInfo()
                     bCameraSaved = True
                 End If
             ElseIf TypeOf tp.Tag Is ServerSetupInterface Then

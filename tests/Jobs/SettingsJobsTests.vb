@@ -190,9 +190,9 @@ Public Class SettingsJobsTests
     End Sub
 
     ''' <summary>
-    ''' A camera renamed and applied shows its new name in the setup window's tree and keeps it when
-    ''' server tabs, its Camera tab too, are applied after the client's refresh, and in the setup
-    ''' window opened again.
+    ''' A camera renamed and applied shows its new name in the setup window's tree and keeps it, as
+    ''' another camera keeps the contact applied on its Maintenance tab, when server tabs, its Camera
+    ''' tab too, are applied after the client's refresh, and in the setup window opened again.
     ''' </summary>
     <Fact>
     Public Sub ACameraRenamedKeepsItsNameInTheTreeAndThroughAServerApply()
@@ -204,12 +204,18 @@ Public Class SettingsJobsTests
             Member(Of Control)(SetupTab(setup, GetType(GeneralTab)), "txtCameraName").Text = "Front Door West"
             Station.Press(setup, "btnApply")
             Assert.Equal("Front Door West", tv.Nodes(0).Nodes(0).Text)
+            tv.SelectedNode = tv.Nodes(0).Nodes(1)
+            Member(Of Control)(SetupTab(setup, GetType(MaintenanceSettingsTab)), "txtRoom").Text = "Lot Booth 2"
+            Station.Press(setup, "btnApply")
             tv.SelectedNode = tv.Nodes(0)
             Member(Of CheckBox)(SetupTab(setup, GetType(AdvancedServerTab)), "chkMotionLog").Checked = False
-            Member(Of CheckedListBox)(SetupTab(setup, GetType(CameraInitialization)), "clbCameras").SetItemChecked(0, False)
+            Dim clb As CheckedListBox = Member(SetupTab(setup, GetType(CameraInitialization)), "clbCameras")
+            clb.SetItemChecked(0, False)
+            clb.SetItemChecked(1, False)
             Station.Press(setup, "btnApply")
             Assert.True(Station.Until(Function() Not Stored(st).MotionLogSwitch))
             Assert.Equal("Front Door West", Stored(st).Cameras.GetCameraID(1).CameraName)
+            Assert.Equal("Lot Booth 2", Stored(st).Cameras.GetCameraID(2).ContactInfo.Room)
             setup.Close()
             Assert.Equal("Front Door West", Member(Of TreeView)(OpenSetup(st), "tvSetup").Nodes(0).Nodes(0).Text)
         End Using
