@@ -190,13 +190,15 @@ Public Class MaintenanceSettingsTab
     End Sub
 
     ''' <summary>
-    ''' Saves the current camera information to the database
+    ''' Saves the current camera information to the database. A server's contact also goes into
+    ''' the server the client holds now, which a later save of the server sends whole.
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function SaveCameraInfo() As Boolean Implements TabSetupInterface.SaveCameraInfo, ServerSetupInterface.SaveServerInfo
 
         LoadContactInfoFromUI()
+        If m_iServerID > 0 AndAlso m_lsi.Server IsNot Nothing Then m_lsi.Server.ContactInfo = m_ContactInfo
         SetContactInformation(m_ContactInfo, m_lsi)
         m_bChanged = False
         Return False

@@ -174,7 +174,8 @@ Public Class SettingsJobsTests
 
     ''' <summary>
     ''' Changes on two server tabs both stand after one Apply when the client's own refresh of its
-    ''' servers came while the window was open.
+    ''' servers came while the window was open, as a contact applied on the Maintenance tab after a
+    ''' refresh stands through another tab's Apply.
     ''' </summary>
     <Fact>
     Public Sub ChangesOfTwoServerTabsStandAfterTheClientsRefresh()
@@ -186,6 +187,15 @@ Public Class SettingsJobsTests
             Station.Press(setup, "btnApply")
             Assert.True(Station.Until(Function() Stored(st).ReservedDiskSpace = 700))
             Assert.Equal(52, Stored(st).SystemLogHistory)
+            ' The tabs shown anew have the Maintenance tab, and the next refresh comes.
+            MonitorStation.MainTreeControl.UpdateLsiServerClasses(New ArrayList From {st.Lsi})
+            Member(Of Control)(SetupTab(setup, GetType(MaintenanceSettingsTab)), "txtRoom").Text = "Server Room 9"
+            Station.Press(setup, "btnApply")
+            Assert.Equal("Server Room 9", Member(Of Control)(SetupTab(setup, GetType(MaintenanceSettingsTab)), "txtRoom").Text)
+            Member(Of NumericUpDown)(SetupTab(setup, GetType(AdvancedServerTab)), "numSystemLog").Value = 45
+            Station.Press(setup, "btnApply")
+            Assert.True(Station.Until(Function() Stored(st).SystemLogHistory = 45))
+            Assert.Equal("Server Room 9", Stored(st).ContactInfo.Room)
         End Using
     End Sub
 
