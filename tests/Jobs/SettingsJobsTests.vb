@@ -135,24 +135,6 @@ Public Class SettingsJobsTests
         End Using
     End Sub
 
-    ''' <summary>
-    ''' The contact typed on a server's Maintenance tab is stored on Apply, which then is off as
-    ''' after any Apply taken.
-    ''' </summary>
-    <Fact>
-    Public Sub AServersMaintenanceContactIsStoredOnApply()
-        Using st As New Station
-            Dim setup As MonitorStation.SetupContainer = OpenSetup(st)
-            ' The tabs shown anew after an Apply have the Maintenance tab.
-            Member(Of CheckBox)(SetupTab(setup, GetType(AdvancedServerTab)), "chkMotionLog").Checked = False
-            Station.Press(setup, "btnApply")
-            Member(Of Control)(SetupTab(setup, GetType(MaintenanceSettingsTab)), "txtRoom").Text = "Server Room 2"
-            Station.Press(setup, "btnApply")
-            Assert.False(Member(Of Button)(setup, "btnApply").Enabled)
-            Assert.Equal("Server Room 2", Stored(st).ContactInfo.Room)
-        End Using
-    End Sub
-
     ''' <summary>Changes on two server tabs both stand after one Apply.</summary>
     <Fact>
     Public Sub ChangesOfTwoServerTabsStandAfterOneApply()
@@ -175,7 +157,7 @@ Public Class SettingsJobsTests
     ''' <summary>
     ''' Changes on two server tabs both stand after one Apply when the client's own refresh of its
     ''' servers came while the window was open, as a contact applied on the Maintenance tab after a
-    ''' refresh stands through another tab's Apply.
+    ''' refresh, whose Apply then is off, stands through another tab's Apply.
     ''' </summary>
     <Fact>
     Public Sub ChangesOfTwoServerTabsStandAfterTheClientsRefresh()
@@ -187,10 +169,14 @@ Public Class SettingsJobsTests
             Station.Press(setup, "btnApply")
             Assert.True(Station.Until(Function() Stored(st).ReservedDiskSpace = 700))
             Assert.Equal(52, Stored(st).SystemLogHistory)
-            ' The tabs shown anew have the Maintenance tab, and the next refresh comes.
+            ' A camera is shown, then the server's tabs with the Maintenance tab, and the next refresh comes.
+            Dim tv As TreeView = Member(setup, "tvSetup")
+            tv.SelectedNode = tv.Nodes(0).Nodes(0)
+            tv.SelectedNode = tv.Nodes(0)
             MonitorStation.MainTreeControl.UpdateLsiServerClasses(New ArrayList From {st.Lsi})
             Member(Of Control)(SetupTab(setup, GetType(MaintenanceSettingsTab)), "txtRoom").Text = "Server Room 9"
             Station.Press(setup, "btnApply")
+            Assert.False(Member(Of Button)(setup, "btnApply").Enabled)
             Assert.Equal("Server Room 9", Member(Of Control)(SetupTab(setup, GetType(MaintenanceSettingsTab)), "txtRoom").Text)
             Member(Of NumericUpDown)(SetupTab(setup, GetType(AdvancedServerTab)), "numSystemLog").Value = 45
             Station.Press(setup, "btnApply")
