@@ -71,8 +71,10 @@ Public Class MaintenanceSettingsTab
 
         End If
 
-        ' This runs before the camera type fields below, so the building and city boxes end up
-        ' showing the type description and brand.
+        m_iContactID = m_ContactInfo.ContactID
+
+        ' This runs before the camera type fields below, which fill the building and city boxes
+        ' only where the stored contact left them empty.
         LoadUIFromContactInfo()
 
         m_iCameraID = camIn.CameraID
@@ -80,8 +82,12 @@ Public Class MaintenanceSettingsTab
 
         txtCameraName.Text = camIn.CameraName
         txtIPAddress.Text = camIn.IPAddress
-        txtBuilding.Text = camIn.IPCType.Description
-        txtCity.Text = camIn.IPCType.Brand
+        If txtBuilding.Text.Length < 1 Then
+            txtBuilding.Text = camIn.IPCType.Description
+        End If
+        If txtCity.Text.Length < 1 Then
+            txtCity.Text = camIn.IPCType.Brand
+        End If
 
 
         ' m_bLoaded is set after the boxes are filled, so the first load does not enable Apply.
@@ -138,24 +144,28 @@ Public Class MaintenanceSettingsTab
         End If
         If m_iCameraID > 0 Then
             ' The server is queried only when the ID differs from the last one fetched. The same
-            ' field holds camera and server IDs.
+            ' field holds camera IDs and negated server IDs.
             If m_iLastLoaded <> m_iCameraID Then
                 m_ContactInfo = GetContactInformation(ContactType.CameraContact, m_iCameraID, m_lsi)
-                If m_ContactInfo Is Nothing = False Then
-                    m_iContactID = m_ContactInfo.ContactID
+                If m_ContactInfo Is Nothing Then
+                    m_ContactInfo = New ContactInformation
+                    m_ContactInfo.CameraID = m_iCameraID
                 End If
+                m_iContactID = m_ContactInfo.ContactID
 
                 LoadUIFromContactInfo()
                 m_iLastLoaded = m_iCameraID
             End If
         ElseIf m_iServerID > 0 Then
-            If m_iLastLoaded <> m_iServerID Then
+            If m_iLastLoaded <> -m_iServerID Then
                 m_ContactInfo = GetContactInformation(ContactType.ServerContact, m_iServerID, m_lsi)
-                If m_ContactInfo Is Nothing = False Then
-                    m_iContactID = m_ContactInfo.ContactID
+                If m_ContactInfo Is Nothing Then
+                    m_ContactInfo = New ContactInformation
+                    m_ContactInfo.ServerID = m_iServerID
                 End If
+                m_iContactID = m_ContactInfo.ContactID
                 LoadUIFromContactInfo()
-                m_iLastLoaded = m_iServerID
+                m_iLastLoaded = -m_iServerID
             End If
 
         End If
@@ -172,6 +182,7 @@ Public Class MaintenanceSettingsTab
             m_ContactInfo = New ContactInformation
             m_ContactInfo.ServerID = iServerID
         End If
+        m_iContactID = m_ContactInfo.ContactID
         LoadUIFromContactInfo()
 
         m_iServerID = iServerID
@@ -300,15 +311,10 @@ Public Class MaintenanceSettingsTab
     ''' </summary>
     Private Sub LoadUIFromContactInfo()
 
-        ' Building and City are copied only when longer than one character. An empty or
-        ' one-character value leaves what the box already shows, such as the camera type text.
-        If m_ContactInfo.Building.Length > 1 Then
-            txtBuilding.Text = m_ContactInfo.Building
-        End If
+        ' Building and City are always copied, so an empty value clears what the box showed.
+        txtBuilding.Text = m_ContactInfo.Building
 
-        If m_ContactInfo.City.Length > 1 Then
-            txtCity.Text = m_ContactInfo.City
-        End If
+        txtCity.Text = m_ContactInfo.City
 
 
         txtCountry.Text = m_ContactInfo.Country
@@ -355,6 +361,7 @@ Public Class MaintenanceSettingsTab
         txtSecondaryPhone.ReadOnly = True
 
         txtState.ReadOnly = True
+        txtNewService.ReadOnly = True
 
     End Sub
 
