@@ -17,7 +17,7 @@ Public Class AboutDialog
 
         txtVersion.Text = Application.ProductVersion
 
-        txtProduct.Text = CStr(IIf(m_strAppName.Length > 0, m_strAppName, Application.ProductName))
+        txtProduct.Text = CStr(IIf(m_strAppName.Length > 0, m_strAppName, m_ProductName))
 
         txtProductID.Text = Application.CurrentCulture.DisplayName
 
@@ -69,9 +69,10 @@ Public Class AboutDialog
         If matchBackgroundColor Then
             ' The top-left pixel is read from a bitmap copy; img must be set when
             ' matchBackgroundColor is True.
-            Dim b As New Bitmap(img)
-            Dim c As Color = b.GetPixel(0, 0)
-            Me.PictureBox1.BackColor = c
+            Using b As New Bitmap(img)
+                Dim c As Color = b.GetPixel(0, 0)
+                Me.PictureBox1.BackColor = c
+            End Using
         End If
     End Sub
     Public Sub SetImage(ByVal img As Image)
