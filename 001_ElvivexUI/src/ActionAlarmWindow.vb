@@ -52,6 +52,7 @@ Public Class ActionAlarmWindow
         End If
 
         txtMessage.Text = m_MsgInst_Action.Message
+        nudInterval.Value = CDec(m_MsgInst_Action.WaitInterval)
     End Sub
 
     Private Sub LoadUserList()
@@ -120,6 +121,12 @@ Public Class ActionAlarmWindow
         Next
         ' With no cameras nothing is selected.
         If cboCamera.Items.Count > 0 Then cboCamera.SelectedIndex = 0
+        For i As Integer = 0 To cboCamera.Items.Count - 1
+            If DirectCast(cboCamera.Items(i), myCameraCombo).MyCamera.CameraID = m_MsgInst_Action.CameraID Then
+                cboCamera.SelectedIndex = i
+                Exit For
+            End If
+        Next
     End Sub
 
     Private Sub rdoGroup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdoGroup.Click
@@ -136,10 +143,12 @@ Public Class ActionAlarmWindow
 
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
         m_MsgInst_Action.Name = txtName.Text
-        m_MsgInst_Action.CameraID = DirectCast(cboCamera.SelectedItem, myCameraCombo).MyCamera.CameraID
+        If cboCamera.SelectedItem IsNot Nothing Then
+            m_MsgInst_Action.CameraID = DirectCast(cboCamera.SelectedItem, myCameraCombo).MyCamera.CameraID
+        End If
         m_MsgInst_Action.WaitInterval = nudInterval.Value
         ' List indexes 0, 1 and 2 are stored as unit codes 2, 3 and 4. Any other index, including
-        ' -1 when nothing is chosen, stores 2.
+        ' -1 when nothing is chosen, keeps the stored unit (2 for a new action).
         Select Case cboUnit.SelectedIndex
             Case 0
                 m_MsgInst_Action.WaitIntervalUnit = 2
@@ -147,8 +156,6 @@ Public Class ActionAlarmWindow
                 m_MsgInst_Action.WaitIntervalUnit = 3
             Case 2
                 m_MsgInst_Action.WaitIntervalUnit = 4
-            Case Else
-                m_MsgInst_Action.WaitIntervalUnit = 2
         End Select
 
         If rdoAll.Checked = True Then
