@@ -23,7 +23,9 @@ Public Class AddServerPlugin
             m_plugIn.PlugInType = VIPlugin.PluginType.PlateReader
             m_plugIn.PluginDriveType = VIPlugin.PluginDriveType.BACKGROUND_PROCESS
 
-            m_plugIn.CameraID = CType(cboCamera.SelectedItem, Camera).CameraID
+            If cboCamera.SelectedItem Is Nothing = False Then
+                m_plugIn.CameraID = CType(cboCamera.SelectedItem, Camera).CameraID
+            End If
             m_plugIn.ServerID = m_lsi.Server.ServerID
             m_plugIn.PlugInID = m_plugIn.PlugInID
 
@@ -129,7 +131,7 @@ Public Class AddServerPlugin
         ' AryLsi must be set before the form loads. Otherwise the loop throws, Load swallows the
         ' error, and the combo stays empty.
         For Each lsi As LocalServerItem In m_aryLsi
-            If lsi.Server Is Nothing = False AndAlso lsi.Server.Version > "5.5.21" AndAlso lsi.Server.LPRCount > 0 Then
+            If lsi.Server Is Nothing = False AndAlso lsi.Server.CheckMinVersion(5, 5, 21, 1) AndAlso lsi.Server.LPRCount > 0 Then
 
                 For Each camera As Camera In lsi.Server.Cameras
                     cboCamera.Items.Add(camera)
@@ -245,6 +247,7 @@ Public Class AddServerPlugin
         If e.Button <> Windows.Forms.MouseButtons.Left Then
             Return
         End If
+        If m_cli Is Nothing Then Return
         m_X2 = e.X
         m_Y2 = e.Y
 
