@@ -169,6 +169,7 @@ Public Class CachingManager
         If m_PlayStatus = PlayStatus.UNKNOWN Then
             m_CurPlaySpeed = lPlaySpeed
         Else
+            m_CurPlaySpeed = lPlaySpeed
             If m_PlayStatus = PlayStatus.NORMAL Then
                 If lPlaySpeed < 0 OrElse lPlaySpeed > m_PlaySpeedThreshold Then
                     NormalPlayMode_To_KeyFrameOnlyMode(cTime)
@@ -179,7 +180,6 @@ Public Class CachingManager
                     KeyFrameOnlyMode_To_NormalPlayMode(cTime)
                 End If
             End If
-            m_CurPlaySpeed = lPlaySpeed
         End If
         SetPlaySpeed(lPlaySpeed)
     End Sub
@@ -219,7 +219,7 @@ Public Class CachingManager
             ' it sets.
             If 0 < cTime.Ticks Then
                 SendPauseRequest()
-                SetPlaySpeed(lPlaySpeed)
+                SetPlaySpeed(m_CurPlaySpeed)
                 SetCurrentTime(cTime)
                 GetServerRequests(cTime)
                 CleanCacheDataList()
@@ -235,7 +235,7 @@ Public Class CachingManager
             m_PlayStatus = PlayStatus.NORMAL
             m_bPause = False
         Else
-            SetPlaySpeed(lPlaySpeed)
+            SetPlaySpeed(m_CurPlaySpeed)
             NormalPlayMode_To_KeyFrameOnlyMode(cTime)
         End If
     End Sub
@@ -542,7 +542,7 @@ Public Class CachingManager
             Return Nothing
         End If
         Dim lCamCacher As ServerCacher = Nothing
-        If m_ServerCacherCollection.Count > 0 AndAlso m_ServerCacherCollection.ContainsKey(ServerID) Then
+        If Not (m_ServerCacherCollection Is Nothing) AndAlso m_ServerCacherCollection.Count > 0 AndAlso m_ServerCacherCollection.ContainsKey(ServerID) Then
             lCamCacher = m_ServerCacherCollection(ServerID)
         End If
         Return lCamCacher
@@ -699,6 +699,7 @@ Public Class CachingManager
             Dim lcrc As List(Of VISPlayer.SPCommandRequest_Camera) = Nothing
             While Not m_bStopThread
                 If Not m_bPause AndAlso Not m_bLoadingTimeChange Then
+                    SyncLock m_ServerCacherCollection
                     For Each lCamCacher In m_ServerCacherCollection.Values
                         SPReq = Nothing
                         lcrc = Nothing
@@ -715,6 +716,7 @@ Public Class CachingManager
                             End If
                         End If
                     Next
+                    End SyncLock
                 End If
                 VI.ShallowSleep(m_CamerasRequestGap, Not m_bStopThread, 100)
             End While
@@ -760,10 +762,12 @@ Public Class CachingManager
                     If m_bSetKeyFrameStart Then
                         lKeyFramestartTime = cTime
                         tmpTime = cTime
+                        SyncLock m_ServerCacherCollection
                         For Each lCamCacher In m_ServerCacherCollection.Values
                             lCamCacher.DetermineStartTime(tmpTime)
                             If (tmpTime < lKeyFramestartTime) Then lKeyFramestartTime = tmpTime
                         Next
+                        End SyncLock
                         If (lKeyFramestartTime < cTime) Then
                             cTime = lKeyFramestartTime
                         End If
@@ -781,6 +785,7 @@ Public Class CachingManager
                     ' Cameras added during playback are repositioned to the loading time here. The
                     ' list is cleared even if repositioning threw partway.
                     If Not (m_NewAddedCamerasList Is Nothing) AndAlso (m_NewAddedCamerasList.Count > 0) Then
+                        SyncLock m_NewAddedCamerasList
                         Try
                             For Each scu As CameraTraceUnit In m_NewAddedCamerasList
                                 lCamCacher = LocateServerCacher(scu.ServerID)
@@ -792,6 +797,7 @@ Public Class CachingManager
 
                         End Try
                         m_NewAddedCamerasList.Clear()
+                        End SyncLock
                     End If
 
                     ' Each pass asks every cacher for one frame while the list is below capacity.
@@ -804,6 +810,7 @@ Public Class CachingManager
                         Dim FailInFrameLoadingTimeDifference As Double = Int32.MaxValue
 
                         Dim lcrc As List(Of VISPlayer.SPCommandRequest_Camera) = Nothing
+                        SyncLock m_ServerCacherCollection
 
                         For Each lCamCacher In m_ServerCacherCollection.Values
 
@@ -828,6 +835,7 @@ Public Class CachingManager
                                 RaiseEvent OnNewCommand(lCamCacher.ServerID, SPReq)
                             End If
                         Next
+                        End SyncLock
                         If m_bSetKeyFrameStart Then
                             If 0 < tmpLoadingTime.Ticks AndAlso Not Me.m_bLoadingTimeChange Then
                                 m_CurDisplayTime = tmpLoadingTime
@@ -905,6 +913,7 @@ Public Class CachingManager
                 End If
                 ' Removals requested by RemoveOneCamera are applied here, outside the pause check,
                 ' so they also complete while paused.
+                SyncLock m_bCacheLock
                 If Not (m_CamerasToBeRemovedList Is Nothing) Then
                     If m_CamerasToBeRemovedList.Count > 0 Then
                         For Each scu As CameraTraceUnit In m_CamerasToBeRemovedList
@@ -916,6 +925,7 @@ Public Class CachingManager
                         m_CamerasToBeRemovedList.Clear()
                     End If
                 End If
+                End SyncLock
 
                 ' The 5 ms sleep comes once every N passes, where N is the number of decoders, or
                 ' on every pass when there are none. For example, with 4 decoders the loop sleeps
@@ -1348,6 +1358,7 @@ Public Class CachingManager
             Dim CamCacher As ServerCacher = Nothing
             Dim SPReq As VISPlayer.SPCommandRequest = Nothing
 
+            SyncLock m_ServerCacherCollection
             For Each CamCacher In m_ServerCacherCollection.Values
                 SPReq = Nothing
                 If Not (CamCacher Is Nothing) Then
@@ -1358,6 +1369,7 @@ Public Class CachingManager
                     RaiseEvent OnNewCommand(CamCacher.ServerID, SPReq)
                 End If
             Next
+            End SyncLock
         End If
     End Sub
 #Region "Determin New ChaseRequest timestamp"
@@ -1371,6 +1383,7 @@ Public Class CachingManager
         Dim t As DateTime
         Dim FramCapTime As DateTime
         Dim CamCacher As ServerCacher = Nothing
+        SyncLock m_ServerCacherCollection
         For Each CamCacher In m_ServerCacherCollection.Values
             FramCapTime = cTime
             If Not (CamCacher Is Nothing) AndAlso CamCacher.DetermineNextAvailableFrameTime(FramCapTime, cPlaySpeed) Then
@@ -1383,6 +1396,7 @@ Public Class CachingManager
                 End If
             End If
         Next
+        End SyncLock
         If (0 < t.Ticks) Then
             cTime = t
             bRet = True
@@ -1573,6 +1587,7 @@ Public Class CachingManager
             m_SnapShotPtr = Marshal.AllocCoTaskMem(m_SSLen)
         End If
         If (IntPtr.Zero = m_SnapShotPtr) Then Return bRet
+        SyncLock m_dLock
         For Each lDecoder In m_DecoderCollection.Values
             Dim DispImage = Nothing
             lDS = Nothing
@@ -1610,6 +1625,7 @@ Public Class CachingManager
 
             End Try
         Next
+        End SyncLock
         If (bRet) Then
             lSnapShotAddr = m_SnapShotPtr
             lSnapShotLen = m_SSLen
