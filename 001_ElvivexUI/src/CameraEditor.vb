@@ -29,7 +29,6 @@ Public Class CameraEditor
         Me.cboServer.Items.Insert(0, New [LIB].Server() With {.ServerID = 0, .ServerName = "All"})
         Me.cboServer.ValueMember = "ServerID"
         Me.cboServer.DisplayMember = "ServerName"
-        Me.cboServer.SelectedIndex = 0
 
         With Me.gridCameras.Columns
             .Add(New DataGridViewTextBoxColumn() With {.Name = "colServerID", .HeaderText = "Server ID", .DataPropertyName = "ServerID", .ReadOnly = True})
@@ -41,6 +40,7 @@ Public Class CameraEditor
             .Add(New DataGridViewComboBoxColumn() With {.Name = "colManufacturer", .HeaderText = "Manufacturer"})
             .Add(New DataGridViewComboBoxColumn() With {.Name = "colModel", .HeaderText = "Model"})
         End With
+        Me.cboServer.SelectedIndex = 0
 
     End Sub
 
