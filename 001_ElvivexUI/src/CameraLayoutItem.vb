@@ -919,7 +919,7 @@ Public Class CameraLayoutItem
                     m_UnWarpWindow.Left += CInt((w - m_UnWarpWindow.Width) / 2)
                 Else
                     Dim h As Integer = m_UnWarpWindow.Height
-                    m_UnWarpWindow.Height = CInt(ctl.Width * (1 / r))
+                    m_UnWarpWindow.Height = CInt(m_UnWarpWindow.Width * (1 / r))
                     m_UnWarpWindow.Top += CInt((h - m_UnWarpWindow.Height) / 2)
                 End If
 
@@ -2040,6 +2040,7 @@ Public Class CameraLayoutItem
 
                         If (m_WindowOverview Is Nothing = False) Then
                             lblImage.Controls.Remove(m_WindowOverview)
+                            m_WindowOverview.Dispose()
                             m_WindowOverview = Nothing
                         End If
                     End If
@@ -2114,6 +2115,7 @@ Public Class CameraLayoutItem
                 If (m_WindowOverview.X1 = 0) And (m_WindowOverview.X2 = 100) And (m_WindowOverview.Y1 = 0) And (m_WindowOverview.Y2 = 100) Then
                     ' no zoom
                     lblImage.Controls.Remove(m_WindowOverview)
+                    m_WindowOverview.Dispose()
                     m_WindowOverview = Nothing
 
                 Else
