@@ -217,13 +217,13 @@ Public Class CameraSettingsAdvanced
                 Next
                 Dim bFound As Boolean = False
                 For Each myFormat In cboCaptureFormat2.Items
-                    If myFormat.iType = m_cCamera.CameraVideoStreamingMode Then
+                    If myFormat.iType = m_cCamera.CaptureFormat2 Then
                         cboCaptureFormat2.SelectedItem = myFormat
                         bFound = True
                         Exit For
                     End If
                 Next
-                ' The first format is chosen when none matches the camera's streaming mode.
+                ' The first format is chosen when none matches the camera's second-stream format.
                 If cboCaptureFormat2.SelectedIndex < 0 Then
                     If cboCaptureFormat2.Items.Count > 0 Then
                         cboCaptureFormat2.SelectedIndex = 0
