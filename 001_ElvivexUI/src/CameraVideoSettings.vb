@@ -42,7 +42,7 @@ Public Class CameraVideoSettings
         ' being set, but the rotation list below is still built.
         Try
             If m_cCamera.IPCType.IsSetHue Then
-                scrollHue.Value = m_cCamera.VideoSettings.Hue
+                scrollHue.Value = ClampToRange(m_cCamera.VideoSettings.Hue, scrollHue.Minimum, scrollHue.Maximum)
                 txtHue.Text = scrollHue.Value.ToString
                 scrollHue.Enabled = True
                 txtHue.Enabled = True
@@ -53,7 +53,7 @@ Public Class CameraVideoSettings
                 lblHue.Enabled = False
             End If
             If m_cCamera.IPCType.IsSetContrast Then
-                scrollContrast.Value = m_cCamera.VideoSettings.Contrast
+                scrollContrast.Value = ClampToRange(m_cCamera.VideoSettings.Contrast, scrollContrast.Minimum, scrollContrast.Maximum)
                 scrollContrast.Enabled = True
                 txtContrast.Text = scrollContrast.Value.ToString
                 txtContrast.Enabled = True
@@ -64,7 +64,7 @@ Public Class CameraVideoSettings
                 lblContrast.Enabled = False
             End If
             If m_cCamera.IPCType.IsSetSharpness Then
-                scrollSharpness.Value = m_cCamera.VideoSettings.Sharpness
+                scrollSharpness.Value = ClampToRange(m_cCamera.VideoSettings.Sharpness, scrollSharpness.Minimum, scrollSharpness.Maximum)
                 scrollSharpness.Enabled = True
                 txtSharpness.Text = scrollSharpness.Value.ToString
                 txtSharpness.Enabled = True
@@ -75,7 +75,7 @@ Public Class CameraVideoSettings
                 lblSharpness.Enabled = False
             End If
             If m_cCamera.IPCType.IsSetBrightness Then
-                scrollBrightness.Value = m_cCamera.VideoSettings.Brightness
+                scrollBrightness.Value = ClampToRange(m_cCamera.VideoSettings.Brightness, scrollBrightness.Minimum, scrollBrightness.Maximum)
                 scrollBrightness.Enabled = True
                 txtBrightness.Text = scrollBrightness.Value.ToString
                 txtBrightness.Enabled = True
@@ -86,7 +86,7 @@ Public Class CameraVideoSettings
                 lblBrightness.Enabled = False
             End If
             If m_cCamera.IPCType.IsSetSaturation Then
-                scrollSaturation.Value = m_cCamera.VideoSettings.Saturation
+                scrollSaturation.Value = ClampToRange(m_cCamera.VideoSettings.Saturation, scrollSaturation.Minimum, scrollSaturation.Maximum)
                 scrollSaturation.Enabled = True
                 txtSaturation.Text = scrollSaturation.Value.ToString
                 txtSaturation.Enabled = True
@@ -97,7 +97,7 @@ Public Class CameraVideoSettings
                 lblSaturation.Enabled = False
             End If
             If m_cCamera.IPCType.IsSetRGBRed Then
-                scrollRed.Value = m_cCamera.VideoSettings.Red
+                scrollRed.Value = ClampToRange(m_cCamera.VideoSettings.Red, scrollRed.Minimum, scrollRed.Maximum)
                 scrollRed.Enabled = True
                 txtRed.Text = scrollRed.Value.ToString
                 txtRed.Enabled = True
@@ -108,7 +108,7 @@ Public Class CameraVideoSettings
                 lblRed.Enabled = False
             End If
             If m_cCamera.IPCType.IsSetRGBGreen Then
-                scrollGreen.Value = m_cCamera.VideoSettings.Green
+                scrollGreen.Value = ClampToRange(m_cCamera.VideoSettings.Green, scrollGreen.Minimum, scrollGreen.Maximum)
                 scrollGreen.Enabled = True
                 txtGreen.Text = scrollGreen.Value.ToString
                 txtGreen.Enabled = True
@@ -119,7 +119,7 @@ Public Class CameraVideoSettings
                 lblGreen.Enabled = False
             End If
             If m_cCamera.IPCType.IsSetRGBBlue Then
-                scrollBlue.Value = m_cCamera.VideoSettings.Blue
+                scrollBlue.Value = ClampToRange(m_cCamera.VideoSettings.Blue, scrollBlue.Minimum, scrollBlue.Maximum)
                 scrollBlue.Enabled = True
                 txtBlue.Text = scrollBlue.Value.ToString
                 txtBlue.Enabled = True
@@ -291,6 +291,10 @@ Public Class CameraVideoSettings
         If Not m_btnApply Is Nothing Then m_btnApply.Enabled = True
         m_bChanged = True
     End Sub
+
+    Private Function ClampToRange(ByVal iValue As Integer, ByVal iMin As Integer, ByVal iMax As Integer) As Integer
+        Return Math.Max(iMin, Math.Min(iMax, iValue))
+    End Function
 
     ''' <summary>
     ''' A rotation change is saved to the system at once rather than waiting for Apply, and it does
