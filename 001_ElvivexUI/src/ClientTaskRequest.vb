@@ -79,6 +79,7 @@ Public Class ClientTaskRequest
     Private Sub btnSnooze_Click(sender As System.Object, e As System.EventArgs) Handles btnSnooze.Click
         Dim ctq As ClientTaskQueue
         'Snooze Selected Items
+        If cboSnoozeInterval.SelectedItem Is Nothing Then Exit Sub
         Dim t As Integer = CType(cboSnoozeInterval.SelectedItem, SnoozeCombo).SnoozeInterval
         ' With no rows selected nothing is sent, yet the grid is still refreshed.
         For Each r As DataGridViewRow In gridTasks.SelectedRows
