@@ -161,6 +161,7 @@ Public Class CommandChannelCommands
                     Else
                         cma.CameraID = 0
                         cma.ServerID = 0
+                        bErrorOccured = True
                         bReturn = False
                     End If
                 End If
@@ -171,7 +172,7 @@ Public Class CommandChannelCommands
             Else
                 cma.ServerID = lsi.Server.ServerID
                 bReturn = cma.AutoUpdate
-                If bReturn AndAlso Not lsi.Server.Cameras.GetCameraID(cma.CameraID) Is Nothing Then
+                If bReturn AndAlso lsi.Server.Cameras.GetCameraID(cma.CameraID) Is Nothing Then
                     lsi.Server.AddCamera(cma)
                 End If
             End If
