@@ -176,7 +176,7 @@ Public Class ConditionLicensePlateRecognition
             For Each g As Setup_Group In groups
                 clstUsers.Items.Add(g.GroupName.Trim())
                 If userlist IsNot Nothing Then
-                    If userlist.IndexOf("," & g.GroupName & ",") >= 0 Then
+                    If userlist.IndexOf("," & g.GroupName.Trim() & ",") >= 0 Then
                         Dim ind As Integer = clstUsers.Items.Count - 1
                         clstUsers.SetItemChecked(ind, True)
                     End If
@@ -195,7 +195,7 @@ Public Class ConditionLicensePlateRecognition
             For Each user As Setup_User In uals
                 clstUsers.Items.Add(user.UserName.Trim())
                 If userlist IsNot Nothing Then
-                    If userlist.IndexOf("," & user.UserName & ",") >= 0 Then
+                    If userlist.IndexOf("," & user.UserName.Trim() & ",") >= 0 Then
                         Dim ind As Integer = clstUsers.Items.Count - 1
                         clstUsers.SetItemChecked(ind, True)
                     End If
