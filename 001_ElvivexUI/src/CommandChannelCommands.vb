@@ -1818,10 +1818,11 @@ Public Class CommandChannelCommands
         End If
         Return lstTmp
     End Function
-    Public Shared Sub SetLocationServerItems(ByVal lstItems As List(Of LocationServerItem), ByRef lsi As LocalServerItem)
+    ''' <summary>False when the profiles did not reach the server.</summary>
+    Public Shared Function SetLocationServerItems(ByVal lstItems As List(Of LocationServerItem), ByRef lsi As LocalServerItem) As Boolean
         Dim mHeader As Byte() = VI.SetRequestHeaderObj(VITypes.ClientType.ClientType_WindowsClient, CommandCodes.LocationServerItems_Set, lsi.UserName, lsi.Password, lsi.UID, lstItems)
-        Dim bResponse As Byte() = VI.GetRemoteRequest(lsi.IPAddress, mHeader, lsi.Port)
-    End Sub
+        Return VI.SendRemoteRequest(lsi.IPAddress, mHeader, lsi.Port)
+    End Function
 #End Region
 
 
