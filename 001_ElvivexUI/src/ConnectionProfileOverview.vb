@@ -13,6 +13,7 @@ Public Class ConnectionProfileOverview
     Dim m_lsi As LocalServerItem
     Dim m_bChanged As Boolean = False
     Dim m_bLoaded As Boolean = False
+    Dim m_strSelectAfterLoad As String = Nothing
     ''' <summary>
     ''' One LocationServerItem per profile and server pair. Entries of the same profile share
     ''' LocationID and LocationName.
@@ -101,7 +102,7 @@ Public Class ConnectionProfileOverview
         tvProfiles.Nodes.Clear()
         For Each lsi As LocalServerItem In m_aryLsi
             If (Not lsi.Server Is Nothing) Then
-                If (lsi.Server.Version >= "5.5") Then
+                If (lsi.Server.CheckMinVersion(5, 5, 0, 0)) Then
                     Dim tn As TreeNode = New ConnectionProfileServerNode(lsi)
                     tvProfiles.Nodes.Add(tn)
                 End If
@@ -138,6 +139,7 @@ Public Class ConnectionProfileOverview
             ' A server node selects no profile, so only adding one makes sense.
             btnRename.Enabled = False
             btnRemove.Enabled = False
+            SetServerButtons(False)
         End If
     End Sub
 
@@ -208,12 +210,8 @@ Public Class ConnectionProfileOverview
             End If
             SaveCurrent()
 
+            m_strSelectAfterLoad = m_CurrentLocation.LocationName
             LoadServerList()
-            For Each tn As TreeNode In tvProfiles.Nodes
-                If tn.Text = m_CurrentLocation.LocationName Then
-                    tvProfiles.SelectedNode = tn
-                End If
-            Next
         End If
 
 
@@ -229,6 +227,17 @@ Public Class ConnectionProfileOverview
         Next
         Return Nothing
     End Function
+    Private Sub SelectProfileNode(ByVal strName As String)
+        Dim cpsn As ConnectionProfileServerNode = GetSelectedServerNode()
+        If (cpsn Is Nothing) Then
+            Return
+        End If
+        For Each tn As TreeNode In cpsn.Nodes
+            If TypeOf (tn.Tag) Is Integer AndAlso tn.Text = strName Then
+                tvProfiles.SelectedNode = tn
+            End If
+        Next
+    End Sub
     Private Sub SetProfileButtons(ByVal bEnabled As Boolean)
         btnAddProfile.Enabled = bEnabled
         btnRemove.Enabled = bEnabled
@@ -390,16 +399,18 @@ Public Class ConnectionProfileOverview
 
     End Sub
     ''' <summary>
-    ''' Any exception from the host call is caught and dropped. Finally restores the cursor in every
-    ''' case.
+    ''' A save that does not reach the host, and any exception from the host call, is shown to the
+    ''' user. Finally restores the cursor in every case.
     ''' </summary>
     Private Sub SaveCurrent()
         Try
             Me.Cursor = Cursors.WaitCursor
 
-            CommandChannelCommands.SetLocationServerItems(m_lstTemp, m_lsi)
+            If Not CommandChannelCommands.SetLocationServerItems(m_lstTemp, m_lsi) Then
+                MessageBox.Show(My.Resources.ErrorServerNotConnected, My.Resources.OEMManagement.MonitorStation(), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, My.Resources.OEMManagement.MonitorStation(), MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -425,6 +436,10 @@ Public Class ConnectionProfileOverview
         Next
         If bValid = False Then
             tmrGeneral.Stop()
+            If (Not m_strSelectAfterLoad Is Nothing) Then
+                SelectProfileNode(m_strSelectAfterLoad)
+                m_strSelectAfterLoad = Nothing
+            End If
         End If
     End Sub
 End Class
