@@ -499,10 +499,10 @@ Public Class DataStreamingUnit
                     End If
                     tlc.GetNormalizedROI(dNorX, dNorY, dNorW, dNorH)
 
-                    ' The ROI decode is used only when both offsets are positive. A region
-                    ' starting at the left or top edge falls back to a full-frame decode. The ROI
+                    ' The ROI decode is used whenever a region is set, including one starting at
+                    ' the left or top edge. Without a region, the full frame is decoded. The ROI
                     ' decode fills lWinRect, which playback drawing uses later.
-                    If dNorX > 0 AndAlso dNorY > 0 Then
+                    If dNorW > 0.0 AndAlso dNorH > 0.0 Then
                         found = JP2000Decoder.DecodingOneFrm_ROI(tmpArray, tmpArray.Length, dNorX, dNorY, dNorW, dNorH, ppImageData, bHasKeyFrame, ImgSize, OutWidth, OutHeight, lWinRect.X, lWinRect.Y, lWinRect.Width, lWinRect.Height)
                     Else
                         found = JP2000Decoder.DecodingOneFrm(tmpArray, tmpArray.Length, ppImageData, bHasKeyFrame, ImgSize, OutWidth, OutHeight, False, dstQuality)
@@ -791,6 +791,9 @@ Public Class DataStreamingUnit
             End If
         Catch ex As Exception
             CurrentImageInJpg = Nothing
+        Finally
+            If Not bitmaptmp Is Nothing Then bitmaptmp.Dispose()
+            If TypeOf (CurImage) Is Byte() AndAlso Not pImageData = IntPtr.Zero Then Marshal.FreeCoTaskMem(pImageData)
         End Try
 
     End Sub
@@ -889,6 +892,8 @@ Public Class DataStreamingUnit
                     Dim tmp1 As Single = Convert.ToSingle(tmpInt1 - 10 + tmpInt3 / 2)
                     Dim tmp2 As Single = Convert.ToSingle(tmpInt2 - 6 + tmpInt4 / 2)
                     If Not gr Is Nothing Then gr.DrawRectangle(myPen, lRectangle)
+                    myPen.Dispose()
+                    myBrush.Dispose()
                     Dim motionPercentage As Integer = mz.PercentValue
                     ' The outline is always drawn, but the fill and labels need a non-negative
                     ' percentage and a nonzero width.
@@ -904,22 +909,28 @@ Public Class DataStreamingUnit
                         c = Color.FromArgb(tmpalpha, 128, 160, 255)
                         If Not gr Is Nothing Then
                             If bPrivacyZone = False Then
-                                gr.FillRectangle(New SolidBrush(c), lRectangle)
-                                gr.DrawString(motionPercentage & "%", theFont, New SolidBrush(Color.FromArgb(85, 87, 93)), tmp1, tmp2)
-                                tmp1 = tmpInt1 + 2
-                                tmp2 = tmpInt2 + 2
-                                gr.DrawString(mz.Name, theFont, New SolidBrush(Color.FromArgb(85, 87, 93)), tmp1, tmp2)
+                                Using fillBrush As New SolidBrush(c), textBrush As New SolidBrush(Color.FromArgb(85, 87, 93))
+                                    gr.FillRectangle(fillBrush, lRectangle)
+                                    gr.DrawString(motionPercentage & "%", theFont, textBrush, tmp1, tmp2)
+                                    tmp1 = tmpInt1 + 2
+                                    tmp2 = tmpInt2 + 2
+                                    gr.DrawString(mz.Name, theFont, textBrush, tmp1, tmp2)
+                                End Using
                             Else
                                 ' Privacy zones are filled opaque black.
                                 c = Color.FromArgb(255, 0, 0, 0)
-                                gr.FillRectangle(New SolidBrush(c), lRectangle)
+                                Using fillBrush As New SolidBrush(c)
+                                    gr.FillRectangle(fillBrush, lRectangle)
+                                End Using
                             End If
                         End If
                     End If
                 Else '//bDraw
+                    myBrush.Dispose()
                     Continue For
                 End If
             Next '//for
+            theFont.Dispose()
         End If
 
         If Not gr Is Nothing Then
@@ -1165,7 +1176,7 @@ Public Class DataStreamingUnit
                             For k = m_VIDisplayDirect3DCollection.Count - 1 To 0 Step -1
                                 VIDispDx3d = CType(m_VIDisplayDirect3DCollection(k), VIDisplayDX3D)
                                 If Not VIDispDx3d Is Nothing AndAlso VIDispDx3d.CurCtrlHandle = DispHandle AndAlso Width > 0 Then
-                                    If VIDispDx3d.CurFrameWidth <> Height OrElse VIDispDx3d.CurFrameHeight <> Width Then
+                                    If VIDispDx3d.CurFrameWidth <> Width OrElse VIDispDx3d.CurFrameHeight <> Height Then
                                         VIDispDx3d.Close()
                                         VIDispDx3d = Nothing
                                         m_VIDisplayDirect3DCollection.RemoveAt(k)
