@@ -231,11 +231,11 @@ Public Class DoorImport
 
         Try
             Me.Cursor = Cursors.WaitCursor
-            ' If the fetch fails, m_AvailableDoors keeps its earlier list (empty on first load),
-            ' so the cleared grid is refilled from that list.
+            ' If the fetch fails, the error is shown and the cleared grid is left empty.
             m_AvailableDoors = CommandChannelCommands.GetAvailableDoors(m_AccessCtrlOptions, m_lsi)
         Catch ex As Exception
-
+            MessageBox.Show("Could not load available doors: " & ex.Message)
+            Return
         Finally
             Me.Cursor = Cursors.Default
         End Try
