@@ -109,7 +109,7 @@ Public Class FacilityMapOverview
             Dim map As FaciltyMap = Nothing
             Me.Cursor = Cursors.WaitCursor
             If dgFaciltyMaps.SelectedRows.Count < 1 Then
-                btnRename.Enabled = False
+                btnModify.Enabled = False
                 Exit Sub
             Else
                 row = dgFaciltyMaps.SelectedRows(0)
@@ -124,6 +124,8 @@ Public Class FacilityMapOverview
                 map = CommandChannelCommands.GetFacilityMap(intMapID, m_lsi)
             Catch eR As Exception
                 'Throws an error did not load
+                MessageBox.Show(eR.Message, My.Resources.OEMManagement.MonitorStation(), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
             Finally
                 Me.Cursor = Cursors.Default
             End Try
@@ -133,6 +135,9 @@ Public Class FacilityMapOverview
                 LoadDataGrid()
             End If
         Catch eR As Exception
+            MessageBox.Show(eR.Message, My.Resources.OEMManagement.MonitorStation(), MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            Me.Cursor = Cursors.Default
         End Try
         Me.Cursor = Cursors.Default
     End Sub
@@ -157,10 +162,11 @@ Public Class FacilityMapOverview
                 oMaps = CommandChannelCommands.GetAllFacilityMaps(m_lsi)
             Catch eR As Exception
                 'wasn't able to get the list
+                MessageBox.Show(eR.Message, My.Resources.OEMManagement.MonitorStation(), MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally
                 Me.Cursor = Cursors.Default
             End Try
-            If oMaps Is Nothing Then Exit Sub
+            If oMaps Is Nothing Then oMaps = New ArrayList()
             For Each map As FaciltyMap In oMaps
                 ' Order must match the designer columns: name, server, default, map ID.
                 Dim row() As Object = {map.Name, m_lsi.Name, map.IsDefault, map.FacilityMapID}
@@ -191,6 +197,7 @@ Public Class FacilityMapOverview
             map = CommandChannelCommands.GetFacilityMap(CInt(Val(row.Cells("clmMapID").Value)), m_lsi)
         Catch eR As Exception
             'error getting the map
+            MessageBox.Show(eR.Message, My.Resources.OEMManagement.MonitorStation(), MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -204,6 +211,7 @@ Public Class FacilityMapOverview
                 LoadDataGrid()
             Catch ex As Exception
                 Me.Cursor = Cursors.Default
+                MessageBox.Show(ex.Message, My.Resources.OEMManagement.MonitorStation(), MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If
     End Sub
@@ -221,7 +229,7 @@ Public Class FacilityMapOverview
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         Dim row As DataGridViewRow
         If dgFaciltyMaps.SelectedRows.Count < 1 Then
-            btnRename.Enabled = False
+            btnDelete.Enabled = False
             Exit Sub
         Else
             row = dgFaciltyMaps.SelectedRows(0)
