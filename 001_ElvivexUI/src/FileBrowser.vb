@@ -92,7 +92,7 @@ Public Class FileBrowser
     Private Sub picBrowse_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles picBrowse.Click
 
         'display a folder dialog
-        Dim dlg As New FolderBrowserDialog
+        Using dlg As New FolderBrowserDialog
         dlg.Description = My.Resources.VideoPlayer_Browse_Description
         dlg.ShowNewFolderButton = True
 
@@ -116,6 +116,7 @@ Public Class FileBrowser
             CType(treenode, LocalFolderTreeViewItem).ClickFolder()
             Me.tvNetwork.Nodes.Add(treenode)
         End If
+        End Using
 
     End Sub
 
