@@ -521,7 +521,7 @@ Public Class GenUnWarpWindow
             SyncLock m_CurFrameLock
                 ' With down sampling, m_CurImagePtr is set to the address the down sampler hands
                 ' back instead of to a buffer allocated here. That is why the release code frees
-                ' it only when m_DSRatio is 0.
+                ' it only when no down sampler is in use.
                 If m_DS.GetThumbNailImage(CurImage, CurImageSize, m_Width, m_Height, CurImageAddr, OutImageSize, OutWidth, OutHeight) Then
                     If CurImageAddr <> IntPtr.Zero AndAlso OutImageSize > 0 Then
                         ' The down sampler may report a different size than was asked for. The
@@ -927,7 +927,7 @@ Public Class GenUnWarpWindow
         ' m_CurImagePtr is freed only when no down sampling was in use. Otherwise it holds the
         ' down sampler's address. This check has to come before m_DSRatio is reset to 0 further
         ' down, or that address would be freed here.
-        If 0 = m_DSRatio AndAlso m_CurImagePtr <> IntPtr.Zero Then
+        If (0 = m_DSRatio OrElse m_DS Is Nothing) AndAlso m_CurImagePtr <> IntPtr.Zero Then
             Try
                 Marshal.FreeCoTaskMem(m_CurImagePtr)
             Catch ex As Exception
@@ -1117,7 +1117,7 @@ Public Class GenUnWarpWindow
                     End If
                 Case 2
                     If m_DisplayMode = DisplayViewType.QuadView Then
-                        m_pnlSelected.Location = New Point(w + L, 0)
+                        m_pnlSelected.Location = New Point(SpanX + L, 0)
                     Else
                         m_pnlSelected.Location = New Point(SpanX + w + L, 0)
                     End If
