@@ -272,7 +272,7 @@ Public Class GeneralCSyncAVPlayer
         m_DstAudioWaveFormat.nBlockAlign = CShort(m_DstAudioWaveFormat.wBitsPerSample / 8 * m_DstAudioWaveFormat.nChannels)
         m_DstAudioWaveFormat.wFormatTag = [LIB].MediaShare.WAVE_FORMAT_PCM
         'setup audio average bytes per second
-        m_DstAudioWaveFormat.nAvgBytesPerSec = CShort(m_DstAudioWaveFormat.nBlockAlign * m_DstAudioWaveFormat.nChannels) * m_DstAudioWaveFormat.nSamplesPerSec
+        m_DstAudioWaveFormat.nAvgBytesPerSec = CShort(m_DstAudioWaveFormat.nBlockAlign) * m_DstAudioWaveFormat.nSamplesPerSec
         m_AudioPosition = m_AudioStartPos
         m_CurAudioSampleIndex = 0
         m_bStartAudioPlaying = False
@@ -332,6 +332,7 @@ Public Class GeneralCSyncAVPlayer
                             ' The 10 ms timeout throws when the lock is busy, and the outer Catch
                             ' then skips this pass. The release sits in the inner Finally, so it
                             ' runs only after a successful acquire.
+                            ImageDataRetrieved = False
                             m_VideoRWLock.AcquireWriterLock(10)
                             Try
                                 ImageDataRetrieved = RetrieveVideoSample( _
@@ -762,7 +763,7 @@ Public Class GeneralCSyncAVPlayer
                 If (Rtn <> 0) Then
                     Exit Sub
                 End If
-                If (bufControl And DSBSTATUS_PLAYING) Then
+                If (bufControl And DSBSTATUS_PLAYING) = 0 Then
                     Rtn = GenPlay(m_hDSound, 0, DSBPLAY_LOOPING)
                 End If
                 Rtn = GenSetVolume(m_hDSound, VolumeMax)
@@ -1067,6 +1068,8 @@ Public Class GeneralCSyncAVPlayer
 
             End If
         Catch ex As Exception
+        Finally
+            lab.Dispose()
         End Try
 
         Return ret1
