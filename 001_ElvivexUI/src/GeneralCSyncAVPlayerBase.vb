@@ -88,7 +88,7 @@ Partial Public Class GeneralCSyncAVPlayerBase
             ' Buffered MJPG frames were decoded with the previous region. Zeroing the count makes
             ' them unreadable and lets the loader refill with frames for the new one. Other codecs
             ' keep their buffered frames.
-            Me.m_numActiveVideoSamples = 0
+            DiscardBufferedVideoSamples()
         End If
     End Sub
     Public Sub ResetNormalizedROI()
@@ -99,17 +99,26 @@ Partial Public Class GeneralCSyncAVPlayerBase
         'reset VIdeoSampleList
         If (Not m_st Is Nothing AndAlso m_st.VideoFourCC = MediaShare.FOURCC_MJPG) Then
             ' With all four values at zero, the loader decodes whole MJPG frames.
-            Me.m_numActiveVideoSamples = 0
+            DiscardBufferedVideoSamples()
         End If
+    End Sub
+
+    Private Sub DiscardBufferedVideoSamples()
+        m_VideoRWLock.AcquireWriterLock(Timeout.Infinite)
+        Try
+            m_VideoSampleListReadIndex = m_VideoSampleListWriteIndex
+            Me.m_numActiveVideoSamples = 0
+        Finally
+            m_VideoRWLock.ReleaseWriterLock()
+        End Try
     End Sub
 
     Public Sub ForceDrawdib(ByVal DispHandle As IntPtr, ByVal Disp As VIDisplay)
         If IntPtr.Zero = DispHandle OrElse Disp Is Nothing Then
             Return
         End If
-        ' m_CurDisplay must already be set, because SyncLock on Nothing throws
-        ' ArgumentNullException.
-        SyncLock m_CurDisplay
+        ' The display and its handle are swapped together under the display lock.
+        SyncLock m_DisplayLock
             m_CurDisplay = Disp
             m_CurDispHandle = DispHandle
         End SyncLock
@@ -119,7 +128,7 @@ Partial Public Class GeneralCSyncAVPlayerBase
         If IntPtr.Zero = DispHandle OrElse Disp Is Nothing Then
             Return
         End If
-        SyncLock m_CurDisplay
+        SyncLock m_DisplayLock
             m_CurDisplay = Disp
             m_CurDispHandle = DispHandle
         End SyncLock
@@ -158,7 +167,7 @@ Partial Public Class GeneralCSyncAVPlayerBase
         ' thread.
         Try
             If m_DstImageDataLen > 0 Then
-                SyncLock m_CurDisplay
+                SyncLock m_DisplayLock
                     If m_DstImageDataAddr <> IntPtr.Zero Then
                         ' In unwarp mode the frame goes to EventRefreshUnWarpImage handlers
                         ' instead of being drawn, and no watermark is burned in.
@@ -223,6 +232,7 @@ Partial Public Class GeneralCSyncAVPlayerBase
     ' Display Related
     Protected m_bDisplay As Boolean = False
     Protected m_CurDisplay As VIDisplay
+    Private ReadOnly m_DisplayLock As New Object
     Protected m_CurDispHandle As IntPtr
     Protected m_DisplayDrawdib As VIDisplayDrawDib
     Protected m_DstImageDataAddr As IntPtr = IntPtr.Zero
@@ -278,6 +288,7 @@ Partial Public Class GeneralCSyncAVPlayerBase
 
     Protected m_CurDispImageBufCapa As Integer
     Protected m_CurDispImageBufPtr As IntPtr = IntPtr.Zero
+    Private m_CurDispImageDataLen As Integer
 
     ' ~ Streaming
     Protected m_SBM As MediaFileStreamingDownLoadManager
@@ -453,9 +464,9 @@ Partial Public Class GeneralCSyncAVPlayerBase
                 ' PCM audio is counted in relative units of one fifth of a second. Example: 441000
                 ' samples at 44100 Hz give 441000 * 5 / 44100 = 50 units.
                 m_SrcTotalNumRelativeNumAudioSamples = m_SrcTotalNumAudioSamples * 5.0 / m_SrcAudioWaveFormat.nSamplesPerSec
-                ' Byte size of one relative unit as computed here. Example: 8000 Hz, 1 channel and
-                ' nBlockAlign 2 give 8000 * 1 * 2 / 5 = 3200 bytes.
-                m_RelativeAudioSampleUnitSize = CInt(m_SrcAudioWaveFormat.nSamplesPerSec * m_SrcAudioWaveFormat.nChannels * m_SrcAudioWaveFormat.nBlockAlign / 5)
+                ' Byte size of one relative unit as computed here. Example: 8000 Hz and
+                ' nBlockAlign 2 give 8000 * 2 / 5 = 3200 bytes.
+                m_RelativeAudioSampleUnitSize = CInt(m_SrcAudioWaveFormat.nSamplesPerSec * m_SrcAudioWaveFormat.nBlockAlign / 5)
             End If
         End If
 
@@ -625,6 +636,7 @@ Partial Public Class GeneralCSyncAVPlayerBase
                                                                 dw = m_VDec.ScaleDecWidth
                                                                 dh = m_VDec.ScaleDecHeight
                                                             End If
+                                                            dROI = New Drawing.Rectangle(0, 0, dw, dh)
                                                         End If
                                                     Else
                                                         bHasCorrectFrame = m_VDec.DecodingOneFrm(Vff.MyDataObject, Vff.MyDataLen, Dst, bIsKey, dstLen, dw, dh, False, [LIB].MediaShare.ScalableQuality.MQ1) 'for decoder smooth playback control
@@ -742,7 +754,7 @@ Partial Public Class GeneralCSyncAVPlayerBase
                                 bRes = False
                                 If Me.m_SrcAudioWaveFormat.wFormatTag = MediaShare.WAVE_FORMAT_MP3 Then
                                     bRes = m_ADecMp3.DecodingSamples(AudioSeg, AudioSegLen, DecodedSamples, DecodedSamplesLen, False)
-                                Else
+                                ElseIf m_ADecWma IsNot Nothing Then
                                     Dim pcmWF As MediaShare.WAVEFORMATEX
                                     bRes = m_ADecWma.DecOneSample(m_CurAudioLoadingSampleIndex, AudioSeg, AudioSegLen, m_SrcAudioWaveFormat, DecodedSamples, DecodedSamplesLen, pcmWF)
                                 End If
@@ -784,8 +796,8 @@ Partial Public Class GeneralCSyncAVPlayerBase
                 End If
 l_bottom:
             Catch ex As Exception
-                ' Any exception reaching this handler ends the loading thread.
-                Exit Sub
+                ' After an exception reaching this handler, the loader waits and tries again.
+                Thread.Sleep(100)
             End Try
         Loop
 
@@ -914,7 +926,7 @@ l_bottom:
     End Sub
 
     ''' <summary>
-    ''' SnapShotBuf must hold at least m_FrameSize bytes, since exactly that many are copied from
+    ''' SnapShotBuf must hold at least m_FrameSize bytes, since up to that many are copied from
     ''' the current display buffer. A 30 ms lock timeout returns False. CurDispFrameIndex is set
     ''' either way.
     ''' </summary>
@@ -927,8 +939,9 @@ l_bottom:
             Try
                 m_VideoRWLock.AcquireWriterLock(30)
                 Try
-                    VI.CopyMemory(SnapShotBuf, m_CurDispImageBufPtr, m_FrameSize)
-                    ImageSize = m_FrameSize
+                    Dim copyLen As Integer = Math.Min(m_FrameSize, m_CurDispImageDataLen)
+                    VI.CopyMemory(SnapShotBuf, m_CurDispImageBufPtr, copyLen)
+                    ImageSize = copyLen
                     bRes = True
                 Catch ex As Exception
 
@@ -1072,6 +1085,9 @@ l_bottom:
     ''' </summary>
     Protected Sub InitBufferPool(ByVal w As Integer, ByVal h As Integer, ByVal bpp As Short, ByVal numAveBytesPerSec As Integer)
         ResetBufferPoolStatus()
+        If m_CurDispImageBufPtr <> IntPtr.Zero Then
+            Runtime.InteropServices.Marshal.FreeCoTaskMem(m_CurDispImageBufPtr)
+        End If
         m_CurDispImageBufCapa = 0
         m_CurDispImageBufPtr = IntPtr.Zero
 
@@ -1261,6 +1277,7 @@ l_bottom:
                         Return False
                     End If
                     VI.CopyMemory(m_CurDispImageBufPtr, Vsp.FramePtr, Vsp.ActCurFrameSize)
+                    m_CurDispImageDataLen = Vsp.ActCurFrameSize
 
                     VideoDataAddr = m_CurDispImageBufPtr
                     bIsKey = Vsp.bIsKey
