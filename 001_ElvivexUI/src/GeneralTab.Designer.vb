@@ -371,7 +371,7 @@ Partial Class GeneralTab
         'numRtsp
         '
         resources.ApplyResources(Me.numRtsp, "numRtsp")
-        Me.numRtsp.Maximum = New Decimal(New Integer() {65536, 0, 0, 0})
+        Me.numRtsp.Maximum = New Decimal(New Integer() {65535, 0, 0, 0})
         Me.numRtsp.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.numRtsp.Name = "numRtsp"
         Me.numRtsp.Value = New Decimal(New Integer() {554, 0, 0, 0})
@@ -429,7 +429,7 @@ Partial Class GeneralTab
         'numHttp
         '
         resources.ApplyResources(Me.numHttp, "numHttp")
-        Me.numHttp.Maximum = New Decimal(New Integer() {65536, 0, 0, 0})
+        Me.numHttp.Maximum = New Decimal(New Integer() {65535, 0, 0, 0})
         Me.numHttp.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.numHttp.Name = "numHttp"
         Me.numHttp.Value = New Decimal(New Integer() {80, 0, 0, 0})
