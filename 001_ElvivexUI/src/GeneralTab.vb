@@ -590,7 +590,7 @@ Partial Public Class GeneralTab
         SetGeneralInfo()
     End Sub
     Private Sub UpdateLink()
-        llWebAccess.Text = "http:\\" & txtIPAddress.Text & ":" & CType(numHttp.Value.ToString, String)
+        llWebAccess.Text = "http://" & txtIPAddress.Text & ":" & CType(numHttp.Value.ToString, String)
     End Sub
 
     Private Sub llWebAccess_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llWebAccess.LinkClicked
@@ -647,7 +647,7 @@ Partial Public Class GeneralTab
             .FTPPort = Convert.ToInt32(numFTP.Value)
             .RTSPPort = Convert.ToInt32(numRtsp.Value)
             .RTPPort = Convert.ToInt32(numRtp.Value)
-            .Active = True
+            .Active = chkEnableCamera.Checked
             .URLPattern = txtUrl.Text
             'need to ensure that should be disabled
             If chkDisablePtz.Checked Then
