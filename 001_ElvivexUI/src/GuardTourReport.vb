@@ -1,4 +1,5 @@
 Imports Elvivex.LIB
+Imports System.Collections.Generic
 
 Public Class GuardTourReport
 
@@ -6,6 +7,8 @@ Public Class GuardTourReport
     Private m_guardTourList As DataTable
     Private m_sb As Text.StringBuilder
     Private m_aryLsi As ArrayList
+    Private m_rowLsi As New Dictionary(Of DataRow, LocalServerItem)
+    Private m_taskLsi As New Dictionary(Of ClientTask, LocalServerItem)
     Public Sub New(ByVal lsi As LocalServerItem)
         InitializeComponent()
         m_lsi = lsi
@@ -48,6 +51,7 @@ Public Class GuardTourReport
                 For Each guardTour In lsi.ClientTasks
                     If guardTour.TaskType = ClientTask.ClientTaskTypes.GuardTour Then
                         cboGuardTourName.Items.Add(guardTour)
+                        m_taskLsi(guardTour) = lsi
                     End If
                 Next
             End If
@@ -62,7 +66,8 @@ Public Class GuardTourReport
     Private Sub LoadData()
         ' Any exception leaves txtReport as it was. The Finally block always restores the cursor.
         Try
-            Dim selectedLsi As Boolean = False
+            m_sb = Nothing
+            m_rowLsi.Clear()
             Me.Cursor = Cursors.WaitCursor
             If cboGuardTourName.SelectedIndex < 0 Then
                 txtReport.Text = "No Guard Tours found."
@@ -83,6 +88,9 @@ Public Class GuardTourReport
                                 ' later servers are copied field by field, since a DataRow cannot
                                 ' be added to a table it does not belong to.
                                 m_guardTourList = dt
+                                For Each dtRow As DataRow In dt.Rows
+                                    m_rowLsi(dtRow) = lsi
+                                Next
                             Else
 
                                 ' Only these six columns are carried over from later servers.
@@ -95,6 +103,7 @@ Public Class GuardTourReport
                                     row("ClientTaskID") = myrow("ClientTaskID")
                                     row("ReportText") = myrow("ReportText")
                                     m_guardTourList.Rows.Add(row)
+                                    m_rowLsi(row) = lsi
                                 Next
 
                             End If
@@ -102,25 +111,14 @@ Public Class GuardTourReport
                     End If
                 Next
             Else
-                For Each lsi As LocalServerItem In m_aryLsi
-
-                    If lsi.ClientTasks IsNot Nothing Then
-
-                        For Each guardTour As ClientTask In lsi.ClientTasks
-                            ' Matching is by ClientTaskID only, and the first server holding that
-                            ' ID wins. If none matches, m_lsi keeps its earlier value.
-                            If guardTour.ClientTaskID = CType(cboGuardTourName.SelectedItem, ClientTask).ClientTaskID Then
-                                m_lsi = lsi
-                                selectedLsi = True
-                                Exit For
-                            End If
-                        Next
-                    End If
-                    If selectedLsi = True Then
-                        Exit For
-                    End If
-                Next
+                ' The report is asked of the server that listed the selected tour.
+                m_lsi = m_taskLsi(CType(cboGuardTourName.SelectedItem, ClientTask))
                 m_guardTourList = CommandChannelCommands.GetGuardTourReport(CType(cboGuardTourName.SelectedItem, ClientTask).ClientTaskID, CDate(dtTourDate.Value.ToShortDateString), m_lsi)
+                If m_guardTourList IsNot Nothing Then
+                    For Each dtRow As DataRow In m_guardTourList.Rows
+                        m_rowLsi(dtRow) = m_lsi
+                    Next
+                End If
             End If
             If m_guardTourList Is Nothing OrElse m_guardTourList.Rows.Count = 0 Then
                 txtReport.Text = "No Guard Tours found."
@@ -153,27 +151,9 @@ Public Class GuardTourReport
                     Dim cameraNote As String = arySubItem(1)
                     Dim serverName As String = ""
                     Dim cameraName As String = ""
-                    ' In "All" mode the rows come from several servers, so each row finds its own
-                    ' server again by ClientTaskID before camera names are looked up.
-                    Dim clientTaskID As Integer = CInt(row("ClientTaskID"))
-                    ' Reset so the search starts fresh for every entry.
-                    selectedLsi = False
-                    For Each lsi As LocalServerItem In m_aryLsi
-
-                        If lsi.ClientTasks IsNot Nothing Then
-
-                            For Each guardTour As ClientTask In lsi.ClientTasks
-                                If guardTour.ClientTaskID = clientTaskID Then
-                                    m_lsi = lsi
-                                    selectedLsi = True
-                                    Exit For
-                                End If
-                            Next
-                        End If
-                        If selectedLsi = True Then
-                            Exit For
-                        End If
-                    Next
+                    ' In "All" mode the rows come from several servers, so each row uses the server
+                    ' it was fetched from (m_rowLsi) before camera names are looked up.
+                    m_lsi = m_rowLsi(row)
                     serverName = m_lsi.Server.ServerName
                     cameraName = m_lsi.Server.Cameras.GetCameraID(CInt(cameraID)).CameraName
                     m_sb.AppendLine("Server: " & serverName)
@@ -187,6 +167,8 @@ Public Class GuardTourReport
             m_sb.Append("="c, 50)
             txtReport.Text = m_sb.ToString
         Catch ex As Exception
+            m_sb = Nothing
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         Finally
             Me.Cursor = Cursors.Default
@@ -200,8 +182,8 @@ Public Class GuardTourReport
     End Sub
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        ' m_sb holds the last built report. Changing the tour or date clears the text box but not
-        ' m_sb, so Save still writes that earlier report.
+        ' m_sb holds the last built report. Changing the tour or date clears the text box and
+        ' m_sb, so Save writes nothing until the report is viewed again.
         If m_sb Is Nothing Then Exit Sub
         Using dlg As New SaveFileDialog
             dlg.Filter = "Text File (*.txt)|*.txt"
@@ -217,9 +199,11 @@ Public Class GuardTourReport
 
     Private Sub cboGuardTourName_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboGuardTourName.SelectedIndexChanged
         txtReport.Clear()
+        m_sb = Nothing
     End Sub
 
     Private Sub dtTourDate_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dtTourDate.ValueChanged
         txtReport.Clear()
+        m_sb = Nothing
     End Sub
 End Class
