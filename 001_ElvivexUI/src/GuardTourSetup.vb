@@ -219,11 +219,13 @@ Public Class GuardTourSetup
             'Update
             CommandChannelCommands.UpdateClientTask(guardTour, m_lsi)
 
-            ' Any exception while building or sending the task sets Cancel instead. The form
-            ' closes either way, with no message shown.
+            ' Any exception while building or sending the task shows its message and keeps the
+            ' form open so the edits are not lost.
             Me.DialogResult = Windows.Forms.DialogResult.OK
         Catch ex As Exception
-            Me.DialogResult = Windows.Forms.DialogResult.Cancel
+            MessageBox.Show("Unable to save the guard tour: " & ex.Message)
+            Me.DialogResult = Windows.Forms.DialogResult.None
+            Exit Sub
         End Try
         
         Me.Close()
