@@ -148,7 +148,7 @@ Public Class ImmerVisionUnWarpWindow
         ' were.
         If bRet Then
             CurImageAddr = pImageAddr
-            CurImageSize = m_CurImageSize
+            CurImageSize = m_OutFrameSize
             Width = m_OutWidth
             Height = m_OutHeight
         End If
@@ -238,7 +238,7 @@ Public Class ImmerVisionUnWarpWindow
             tilt = o2
             zoom = o3
             OutImageAddr = pImageAddr
-            OutImageSize = m_CurImageSize
+            OutImageSize = m_OutFrameSize
             OutWidth = m_OutWidth
             OutHeight = m_OutHeight
         End If
