@@ -94,6 +94,7 @@ Public Class LPRTab
     Private Sub btnUpdate_Click(sender As System.Object, e As System.EventArgs) Handles btnUpdate.Click
         If m_CurrentPlugin Is Nothing Then Exit Sub
         ' A camera must be selected here.
+        If cboCameras.SelectedItem Is Nothing Then Exit Sub
         m_CurrentPlugin.CameraID = CType(cboCameras.SelectedItem, Camera).CameraID
         m_CurrentPlugin._LPRInterval = Convert.ToInt32(numInterval.Value)
         m_CurrentPlugin.PlugInName = txtPluginName.Text
