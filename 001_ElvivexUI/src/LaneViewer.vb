@@ -85,7 +85,13 @@ Public Class LaneViewer
         ' becomes 50 ticks.
         m_iBlackoutTime = LaneConfig.BlackOutTime() * 10
 
+        Call ClearAllLayouts()
+        Dim aryOldControls(pnlViewer.Controls.Count - 1) As Control
+        pnlViewer.Controls.CopyTo(aryOldControls, 0)
         pnlViewer.Controls.Clear()
+        For Each ctrlOld As Control In aryOldControls
+            ctrlOld.Dispose()
+        Next
 
         For iCount As Integer = 1 To m_iLanes
 
@@ -552,6 +558,7 @@ Public Class LaneViewer
             Call SetLive()
 
         End If
+        objConfig.Dispose()
         tmrHandleEvents.Start()
     End Sub
 
@@ -598,6 +605,7 @@ Public Class LaneViewer
         Private m_hshUserHistory As Hashtable
         Private m_hshLanePosition As Hashtable
         Private m_iMaxCount As Integer = 20
+        Public RemovedStrUserID As String
 
         Public Sub New(ByRef myParent As LaneViewer)
             m_hshUserHistory = New Hashtable
@@ -643,8 +651,12 @@ Public Class LaneViewer
             ' MaxCount 10 the 11th event removes item 0.
             If (lstEvents.Count > m_iMaxCount) Then
                 iCustID_ToRemoveUserPhoto = lstEvents.Item(0).UserID
+                RemovedStrUserID = lstEvents.Item(0).strUserID
 
                 lstEvents.RemoveAt(0)
+                If Not m_hshLanePosition(iLane) Is Nothing Then
+                    m_hshLanePosition(iLane) = Math.Max(0, CType(m_hshLanePosition(iLane), Integer) - 1)
+                End If
 
                 For Each ue In lstEvents
                     If ue.UserID = iCustID_ToRemoveUserPhoto Then
@@ -881,7 +893,7 @@ Public Class LaneViewer
                         img = m_auc.GetUser(iStrUID, GetUserString(sei.strData2))    'strUserID data2 (ID)
 
                         If Not iClearPic < 0 Then
-                            m_auc.RemoveUser(iClearPic, GetUserString(sei.strData2))  'strUserID data2 (ID)
+                            m_auc.RemoveUser(iClearPic, m_uHistory.RemovedStrUserID)  'strUserID of the removed event
                         End If
 
                         ' History is recorded even while the lane is paused, but the display only
