@@ -177,9 +177,14 @@ Public Class MotionActualSize
         ' actual size.
         picImage.Width = imgNew.Width
         picImage.Height = imgNew.Height
+        Dim imgOld As Image = picImage.BackgroundImage
         picImage.BackgroundImage = imgNew
+        If Not imgOld Is Nothing Then imgOld.Dispose()
 
         gtx.Dispose()
+        selectPen.Dispose()
+        defaultPen.Dispose()
+        fontText.Dispose()
     End Sub
 
     Private Sub MotionActualSize_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -284,15 +289,17 @@ Public Class MotionActualSize
                     m_aryMotionZones.Add(m_mzCurrent)
 
                 End If
-                ' X1 and Y1 are anchored at the press point, and X2 and Y2 follow the current
-                ' mouse position.
-                Dim ix As Integer = ConvertPixelsToPercent(e.X - m_iCurrentX)
-                m_mzCurrent.X1 = ConvertPixelsToPercent(m_iCurrentX)
+                ' The press point and the current mouse position are opposite corners. X1 and Y1
+                ' take the smaller of each pair, and X2 and Y2 the larger.
+                Dim ix As Integer = ConvertPixelsToPercent(Math.Abs(e.X - m_iCurrentX))
+                m_mzCurrent.X1 = ConvertPixelsToPercent(Math.Min(m_iCurrentX, e.X))
                 m_mzCurrent.X2 = m_mzCurrent.X1 + ix
+                m_mzCurrent.Width = ix
 
-                m_mzCurrent.Y1 = ConvertPixelsHeightToPercent(m_iCurrentY)
-                Dim iY As Integer = ConvertPixelsHeightToPercent(e.Y - m_iCurrentY)
+                m_mzCurrent.Y1 = ConvertPixelsHeightToPercent(Math.Min(m_iCurrentY, e.Y))
+                Dim iY As Integer = ConvertPixelsHeightToPercent(Math.Abs(e.Y - m_iCurrentY))
                 m_mzCurrent.Y2 = m_mzCurrent.Y1 + iY
+                m_mzCurrent.Height = iY
             End If
             DrawImage()
         Else
@@ -435,16 +442,19 @@ Public Class MotionActualSize
     End Sub
 
     Private Sub dgMotionZones_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgMotionZones.CellValueChanged
-        ' Edits are applied to m_mzCurrent, the zone chosen by the last cell click. The value is
+        ' Edits are applied to m_mzCurrent, the zone of the edited row. The value is
         ' read from the first selected cell.
         If m_bUpdateDataGrid Then Return
         'Update the current MotionZone associated with this DataGrid Row
         If dgMotionZones.SelectedCells.Count < 1 Then Return
+        If m_aryMotionZones Is Nothing OrElse e.RowIndex < 0 OrElse e.RowIndex >= m_aryMotionZones.Count Then Return
+        m_mzCurrent = CType(m_aryMotionZones(e.RowIndex), MotionZone)
 
         If e.ColumnIndex = 0 Then
             m_mzCurrent.Name = dgMotionZones.SelectedCells(0).Value.ToString
         Else
-            Dim value As Integer = CInt(dgMotionZones.SelectedCells(0).Value)
+            Dim value As Integer
+            If Not Integer.TryParse(Convert.ToString(dgMotionZones.SelectedCells(0).Value), value) Then value = -1
             Select Case e.ColumnIndex
                 Case 1
                     'X1 value
@@ -455,6 +465,7 @@ Public Class MotionActualSize
                         dgMotionZones.SelectedCells(0).Value = ConvertToXImageValue(m_mzCurrent.X1)
                     Else
                         m_mzCurrent.X1 = ConvertPixelsToPercent(CInt(dgMotionZones.SelectedCells(0).Value))
+                        m_mzCurrent.X2 = m_mzCurrent.X1 + m_mzCurrent.Width
                     End If
                 Case 2
                     'Y1 Value
@@ -463,6 +474,7 @@ Public Class MotionActualSize
                         dgMotionZones.SelectedCells(0).Value = ConvertToYImageValue(m_mzCurrent.Y1)
                     Else
                         m_mzCurrent.Y1 = ConvertPixelsHeightToPercent(CInt(dgMotionZones.SelectedCells(0).Value))
+                        m_mzCurrent.Y2 = m_mzCurrent.Y1 + m_mzCurrent.Height
                     End If
                 Case 3
                     'Width Value
@@ -471,6 +483,7 @@ Public Class MotionActualSize
                         dgMotionZones.SelectedCells(0).Value = ConvertToXImageValue(m_mzCurrent.Width)
                     Else
                         m_mzCurrent.Width = ConvertPixelsToPercent(CInt(dgMotionZones.SelectedCells(0).Value))
+                        m_mzCurrent.X2 = m_mzCurrent.X1 + m_mzCurrent.Width
                     End If
                 Case 4
                     'Height Value
@@ -479,6 +492,7 @@ Public Class MotionActualSize
                         dgMotionZones.SelectedCells(0).Value = ConvertToYImageValue(m_mzCurrent.Height)
                     Else
                         m_mzCurrent.Height = ConvertPixelsHeightToPercent(CInt(dgMotionZones.SelectedCells(0).Value))
+                        m_mzCurrent.Y2 = m_mzCurrent.Y1 + m_mzCurrent.Height
                     End If
                 Case 5
                     'Triggered
@@ -571,12 +585,13 @@ Public Class MotionActualSize
                 ' closes to show its result.
                 mzProp = New MotionZoneProperties(mz)
                 For Each mzTmp As MotionZone In m_aryMotionZones
-                    If mzTmp.Name <> currentZoneID Then
+                    If Not mzTmp Is mz Then
                         badNames.Add(mzTmp.Name)
                     End If
                 Next
                 mzProp.BadNames = badNames
                 mzProp.ShowDialog()
+                mzProp.Dispose()
                 UpdateDataGrid()
                 DrawImage()
                 Return
