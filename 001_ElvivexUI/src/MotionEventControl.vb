@@ -134,8 +134,8 @@ Public Class MotionEventControl
         Dim i As Integer = 0
         dgEvents.Rows.Clear()
         dgLPR.Rows.Clear()
-        ' Any exception while filtering or formatting ends the load without a message. Rows added
-        ' before it stay in the grid.
+        ' Any exception while filtering or formatting ends the load. The grids are then cleared
+        ' and show the error text in a placeholder row.
         Try
             If m_dsMotion Is Nothing Then Return
             If m_dsMotion.Tables(0) Is Nothing Then Return
@@ -209,8 +209,11 @@ Public Class MotionEventControl
                 End If
             End If
         Catch ex As Exception
-
-
+            dgEvents.Rows.Clear()
+            dgLPR.Rows.Clear()
+            sRow = New String() {"", ex.Message}
+            dgEvents.Rows.Add(sRow)
+            dgLPR.Rows.Add(sRow)
         End Try
 
     End Sub
@@ -301,6 +304,7 @@ Public Class MotionEventControl
     Private Sub btnBasic_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBasic.Click
         'show the camera combo box and hide the clstCameras checklist box
         m_Mode = MotionMode.Basic
+        cboTypes.SelectedIndex = 0
 
         pnlEvents.Top = DataGrid_Bas
         pnlEvents.Height = Me.Height - DataGrid_Bas
@@ -357,8 +361,8 @@ Public Class MotionEventControl
 
             'get the camera events and load the UI
             m_dsMotion = CommandChannelCommands.GetVideoLogInformation(0, 1, m_lsi, "", "", 0)
-            LoadUI()
             LoadCameraList()
+            LoadUI()
         End If
     End Sub
 
