@@ -342,7 +342,7 @@ Public Class MotionSettingsTab : Inherits Form : Implements TabSetupInterface
                 Else
                     rdoUseCameraSettings.Checked = False
 
-                    If (m_cCamera.SetDefaultMotionWindow = False And m_cCamera.MotionZones.Count = 0) Then
+                    If (m_cCamera.SetDefaultMotionWindow = False) Then
                         rdoCsMotionZones.Checked = True
                         rdoCsEntireImage.Checked = False
                     Else
@@ -533,6 +533,10 @@ Public Class MotionSettingsTab : Inherits Form : Implements TabSetupInterface
     ''' BadNames passed to the properties dialog keep them unique.
     ''' </summary>
     Private Sub lstMotionSettings_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstZones.SelectedIndexChanged, lstMotionSettings.SelectedIndexChanged
+        If sender Is lstZones AndAlso lstMotionSettings.SelectedIndex <> lstZones.SelectedIndex Then
+            lstMotionSettings.SelectedIndex = lstZones.SelectedIndex
+            Exit Sub
+        End If
         If lstMotionSettings.SelectedIndex >= 0 Then
             btnDelete.Enabled = True
             btnProperties.Enabled = True
@@ -700,8 +704,10 @@ Public Class MotionSettingsTab : Inherits Form : Implements TabSetupInterface
                 If rdoUseCameraSettings.Checked Then
                     .UseCameraMotionSettingsUntouched = True
                 ElseIf rdoCsEntireImage.Checked Then
+                    .UseCameraMotionSettingsUntouched = False
                     .SetDefaultMotionWindow = True
                 Else
+                    .UseCameraMotionSettingsUntouched = False
                     .SetDefaultMotionWindow = False
                 End If
             Else
@@ -942,6 +948,8 @@ Public Class MotionSettingsTab : Inherits Form : Implements TabSetupInterface
                             mzz.Y1 = 1000
                             mzz.X2 = 99000
                             mzz.Y2 = 99000
+                            mzz.Width = Math.Abs(mzz.X1 - mzz.X2)
+                            mzz.Height = Math.Abs(mzz.Y1 - mzz.Y2)
                             mzz.PercentValue = 10
                             mzz.Triggered = 10
                             mzz.ZoneType = VITypes.MotionZoneType.Polygon
@@ -963,7 +971,9 @@ Public Class MotionSettingsTab : Inherits Form : Implements TabSetupInterface
 
     Private Sub rdoServerSide_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdoServerSide.CheckedChanged
         SetToApply()
-        ChangeMotionSettingsControls(True)
+        If rdoServerSide.Checked = True Then
+            ChangeMotionSettingsControls(True)
+        End If
 
     End Sub
 
@@ -977,13 +987,16 @@ Public Class MotionSettingsTab : Inherits Form : Implements TabSetupInterface
 
     Private Sub btnFullSize_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFullSize.Click
         Dim MDdialog As MotionActualSize = New MotionActualSize()
+        Dim MS As System.IO.MemoryStream = Nothing
+        Dim bmp As Bitmap = Nothing
 
         Try
             ' The current frame is decoded from its encoded bytes. Any failure, such as no frame
             ' yet, is caught and the dialog is not shown.
             Dim b As Byte() = m_cli.CurrentImage
-            Dim MS As New System.IO.MemoryStream(b)
-            MDdialog.OriginalImage = New Bitmap(MS)
+            MS = New System.IO.MemoryStream(b)
+            bmp = New Bitmap(MS)
+            MDdialog.OriginalImage = bmp
             MDdialog.MotionZones = m_cCamera.MotionZones
             MDdialog.MaximumZones = m_cCamera.IPCType.MaxMotionWindow
             MDdialog.CameraID = m_cCamera.CameraID
@@ -997,6 +1010,14 @@ Public Class MotionSettingsTab : Inherits Form : Implements TabSetupInterface
 
         Catch ex As Exception
             Dim t As Exception = ex
+        Finally
+            MDdialog.Dispose()
+            If Not bmp Is Nothing Then
+                bmp.Dispose()
+            End If
+            If Not MS Is Nothing Then
+                MS.Dispose()
+            End If
         End Try
     End Sub
 
