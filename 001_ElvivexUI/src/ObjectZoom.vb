@@ -575,9 +575,9 @@ Public Class ObjectZoom
                         ' rectangle is 641x481. The end is kept inside the last pixel of the
                         ' frame.
                         Dim startX As Int32 = CInt(m_CurSrcRect.X + m_ZoomFactorX * m_CurSrcRect.Width)
-                        Dim startY As Int32 = CInt(m_CurSrcRect.Y + m_ZoomFactorY * m_CurSrcRect.Height)
+                        Dim startY As Int32 = CInt(m_CurSrcRect.Y + Math.Min(m_ZoomFactorY, m_ZoomFactorY2) * m_CurSrcRect.Height)
                         Dim endX As Int32 = CInt(Math.Min(m_ImageWidth - 1, m_CurSrcRect.X + m_ZoomFactorX2 * m_CurSrcRect.Width))
-                        Dim endY As Int32 = CInt(Math.Min(m_ImageHeight - 1, m_CurSrcRect.Y + m_ZoomFactorY2 * m_CurSrcRect.Height))
+                        Dim endY As Int32 = CInt(Math.Min(m_ImageHeight - 1, m_CurSrcRect.Y + Math.Max(m_ZoomFactorY, m_ZoomFactorY2) * m_CurSrcRect.Height))
                         m_CurSrcRect.X = Math.Max(0, startX)
                         m_CurSrcRect.Y = Math.Max(0, startY)
                         m_CurSrcRect.Width = endX - startX + 1
@@ -674,6 +674,9 @@ Public Class ObjectZoom
         If dlgPrint.ShowDialog() = Windows.Forms.DialogResult.OK Then
             printDoc.Print()
         End If
+        bmp.Dispose()
+        printDoc.Dispose()
+        dlgPrint.Dispose()
 
     End Sub
     ''' <summary>
