@@ -169,6 +169,10 @@ Public Class PTZOperations
 
     Private Sub btnRight_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRight.MouseLeave
         btnRight.Image = RES.ImageManagement.GetImage(RES.ImageManagement.ButtonImageIndex.PanRight)
+
+        If m_bContinuousCamera = True Then
+            MouseUpOnButton(sender, e)
+        End If
     End Sub
 
     Private Sub btnUp_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnUp.MouseDown
@@ -274,6 +278,9 @@ Public Class PTZOperations
     Private Sub btnOpen_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpen.MouseLeave
         btnOpen.Image = RES.ImageManagement.GetImage(RES.ImageManagement.ButtonImageIndex.Shutter_Open)
 
+        If m_bContinuousCamera = True Then
+            MouseUpOnButton(sender, e)
+        End If
     End Sub
 
     Private Sub btnClose_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnClose.MouseDown
@@ -403,11 +410,11 @@ Public Class PTZOperations
 
         'Now check if the camera is a continuous movement.
         For Each c As Camera In m_lsi.Server.Cameras
-            ' Continuous cameras return here because MouseDownOnButton and MouseUpOnButton already
-            ' sent their start and stop. A camera ID that is not in the server's list falls
-            ' through and the command is still sent.
+            ' Continuous cameras return here, except for Home, because MouseDownOnButton and
+            ' MouseUpOnButton already sent their start and stop. A camera ID that is not in the
+            ' server's list falls through and the command is still sent.
             If c.CameraID = m_iCameraID Then
-                If c.IPCType.IsPTZContinuousMove Then
+                If c.IPCType.IsPTZContinuousMove AndAlso Not sender Is btnStop Then
                     Exit Sub
                 End If
             End If
@@ -530,6 +537,7 @@ Public Class PTZOperations
             cboCamera.SelectedIndex = 0
             btnLiveWindow.Enabled = True
         Else
+            m_iCameraID = 0
             btnLiveWindow.Enabled = False
         End If
     End Sub
@@ -684,21 +692,29 @@ Public Class PTZOperations
 
             ' Copies into m_aryCycleList instead of sharing the camera's collection, so the timer
             ' compares against a list that only this form fills.
-            If Not m_cPreset.CameraServerPresetCollection Is Nothing Then
+            SyncLock m_aryCycleList
                 m_aryCycleList.Clear()
-                Dim presetItm As IPCPreset
-                For Each presetItm In m_cPreset.CameraServerPresetCollection
-                    m_aryCycleList.Add(presetItm)
-                Next
-            End If
+                If Not m_cPreset.CameraServerPresetCollection Is Nothing Then
+                    Dim presetItm As IPCPreset
+                    For Each presetItm In m_cPreset.CameraServerPresetCollection
+                        m_aryCycleList.Add(presetItm)
+                    Next
+                End If
+            End SyncLock
         Catch ex As Exception
 
         Finally
             ' The forced-refresh flag is cleared even after a failure, so the next camera change
             ' uses the cache again.
             m_bNeedRefreshPresets = False
-            btnRefreshPresets.Enabled = m_cPreset.IPCType.isPreset
+            If Me.IsHandleCreated Then
+                Me.BeginInvoke(New Action(Of Boolean)(AddressOf EnableRefreshPresets), m_cPreset.IPCType.isPreset)
+            End If
         End Try
+    End Sub
+
+    Private Sub EnableRefreshPresets(ByVal bEnable As Boolean)
+        btnRefreshPresets.Enabled = bEnable
     End Sub
     <System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1031")> _
     Private Sub btnStartCycle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStartCycle.Click
@@ -734,6 +750,7 @@ Public Class PTZOperations
                 Else
                     Dim i As Integer = 0
                     Dim preset As IPCPreset
+                    SyncLock m_aryCycleList
                     For Each preset In m_aryCycleList
                         i += 1
                         If i = m_aryCycleList.Count Then
@@ -742,6 +759,7 @@ Public Class PTZOperations
                             strArgument1 &= preset.PresetID.ToString & "|"
                         End If
                     Next
+                    End SyncLock
 
                 End If
             End If
@@ -833,10 +851,10 @@ Public Class PTZOperations
                 Exit Sub
             End If
             ' Cameras with preallocated presets overwrite an existing slot, so a listed preset
-            ' with an ID above zero must be selected. A missing selection ends in the Catch below.
+            ' with an ID above zero must be selected. A missing selection gets the reminder below.
             If c.IPCType.IsPreAllocatedPreset Then
                 Dim preset As IPCPreset = CType(lstPresets.SelectedItem, IPCPreset)
-                If preset.PresetID > 0 Then
+                If preset IsNot Nothing AndAlso preset.PresetID > 0 Then
                     If System.Windows.Forms.MessageBox.Show(My.Resources.PTZ_PresetAddWarning & " " & preset.PresetName & "?", My.Resources.PTZ_PresetOperationTitle, MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
                         AddPreset(c, preset)
                     End If
@@ -845,7 +863,7 @@ Public Class PTZOperations
                 End If
             Else
                 Dim sPresetName As String
-                Dim fAddPreset As New PTZAddPreset()
+                Using fAddPreset As New PTZAddPreset()
                 If fAddPreset.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
                     sPresetName = fAddPreset.txtLabel.Text
@@ -859,9 +877,11 @@ Public Class PTZOperations
 
                     End If
                 End If
+                End Using
             End If
 
         Catch ex As Exception
+            System.Windows.Forms.MessageBox.Show(ex.Message, My.Resources.PTZ_PresetOperationTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -880,6 +900,7 @@ Public Class PTZOperations
         End If
 
         ' Refilling m_aryCycleList makes the timer redraw lstPresets with the new entry.
+        SyncLock m_aryCycleList
         If Not c.CameraServerPresetCollection Is Nothing Then
             m_aryCycleList.Clear()
             Dim presetItm As IPCPreset
@@ -887,6 +908,7 @@ Public Class PTZOperations
                 m_aryCycleList.Add(presetItm)
             Next
         End If
+        End SyncLock
     End Sub
 
     <System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1031")> _
@@ -912,6 +934,7 @@ Public Class PTZOperations
                 System.Windows.Forms.MessageBox.Show(My.Resources.PTZ_PresetSelectReminder, My.Resources.IPServer, MessageBoxButtons.OK)
             End If
         Catch ex As Exception
+            System.Windows.Forms.MessageBox.Show(ex.Message, My.Resources.IPServer, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -924,6 +947,11 @@ Public Class PTZOperations
             For Each item As myComboBox In cboServer.Items
                 If item.strName = m_lsi.Name Then
                     cboServer.SelectedItem = item
+                    For Each cb As Camera In cboCamera.Items
+                        If cb.CameraID = iCameraID Then
+                            cboCamera.SelectedItem = cb
+                        End If
+                    Next
                 End If
             Next
         End If
@@ -955,6 +983,7 @@ Public Class PTZOperations
                 End If
             End If
 
+            SyncLock m_aryCycleList
             If Not c.CameraServerPresetCollection Is Nothing Then
                 m_aryCycleList.Clear()
                 Dim presetItm As IPCPreset
@@ -962,6 +991,7 @@ Public Class PTZOperations
                     m_aryCycleList.Add(presetItm)
                 Next
             End If
+            End SyncLock
         End If
 
     End Sub
@@ -973,6 +1003,7 @@ Public Class PTZOperations
     ''' </summary>
     Private Sub tmrPresetList_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrPresetList.Tick
         Try
+            SyncLock m_aryCycleList
 
             Dim bRepopulate As Boolean = False
             ' The list is rebuilt only when the count differs or an item is missing. Rebuilding
@@ -993,6 +1024,7 @@ Public Class PTZOperations
                     lstPresets.Items.Add(p)
                 Next
             End If
+            End SyncLock
 
             ' The timer path changes the cycle buttons only when no presets are known. It then
             ' disables both.
