@@ -183,7 +183,7 @@ Public Class Panogenics360UnWarpWindow
 
         If (bRetVal) Then
             CurImageAddr = outImageAddr
-            CurImageSize = m_CurImageSize
+            CurImageSize = m_OutFrameSize
 
             Width = m_OutWidth
             Height = m_OutHeight
