@@ -39,11 +39,11 @@ Public Class PlayerControls
         If Me.Height = MIN_SIZE Then
             Me.Height = REG_SIZE
             m_tt.SetToolTip(picMaxMin, My.Resources.Minimize)
-            Me.picMaxMin.Image = RES.ImageManagement.GetImage(143)
+            Me.picMaxMin.Image = RES.ImageManagement.GetImage(137)
         Else
             Me.Height = MIN_SIZE
             m_tt.SetToolTip(picMaxMin, My.Resources.Maximize)
-            Me.picMaxMin.Image = RES.ImageManagement.GetImage(137)
+            Me.picMaxMin.Image = RES.ImageManagement.GetImage(143)
         End If
         ' Saved after the change, so SetToLastSize returns to the state picked here.
         m_iLastSize = Me.Height
