@@ -85,9 +85,12 @@ Public Class RemoteRegistration
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         ' btnOK has DialogResult OK, so the form closes after this handler. The edited fields
-        ' are written into the server's own Customer object before it is sent.
-        SaveCustomerInfo(m_lsi.RegInformation.Customer)
-        CommandChannelCommands.SetServerRegistration(m_lsi.RegInformation, m_lsi)
+        ' are written into the server's own Customer object before it is sent. Without
+        ' registration information there is nothing to write into or send.
+        If m_lsi.RegInformation IsNot Nothing Then
+            SaveCustomerInfo(m_lsi.RegInformation.Customer)
+            CommandChannelCommands.SetServerRegistration(m_lsi.RegInformation, m_lsi)
+        End If
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
