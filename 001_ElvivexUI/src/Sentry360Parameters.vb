@@ -24,14 +24,16 @@ Public Class Sentry360Parameters
             If value Is Nothing Then
                 Return
             End If
-            ' The shared counter gives every image its own file name across all instances. A
-            ' Bitmap loaded from a file keeps that file locked while it lives, so reusing one name
-            ' could make the next save fail.
+            ' The shared counter gives every image its own file name across all instances. The
+            ' picture is copied out of the file, which is then deleted.
             Dim strTemp As String = Application.LocalUserAppDataPath + "\Sentry" + m_iTempIndex.ToString + ".jpg"
             m_iTempIndex += 1
 
             [LIB].VI.SaveToJPEG(value, strTemp)
-            m_img = New System.Drawing.Bitmap(strTemp)
+            Using bmpFile As New System.Drawing.Bitmap(strTemp)
+                m_img = New System.Drawing.Bitmap(bmpFile)
+            End Using
+            System.IO.File.Delete(strTemp)
             ' Sizing and the default circle use m_iWidth and m_iHeight, not the image's own size.
             ' ImageWidth and ImageHeight must be set before this property, and a width of 0 makes
             ' the scale ratio infinite.
@@ -179,7 +181,7 @@ Public Class Sentry360Parameters
 
         ' The normalized values exist only once InputImage has been set. Without it, this step
         ' sets the center and radius to 0.
-        UpdateOriginalValues()
+        If m_img Is Nothing Then UpdateOriginalValues()
         DrawCircle()
         UpdateParameters()
 
@@ -366,7 +368,7 @@ Public Class Sentry360Parameters
     End Sub
 
     Private Sub picImage_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles picImage.Paint
-        DrawCircleOnly()
+        e.Graphics.DrawEllipse(Pens.White, New Rectangle(m_iNormalizedX - m_iNormalizedR, m_iNormalizedY - m_iNormalizedR, 2 * m_iNormalizedR, 2 * m_iNormalizedR))
     End Sub
 
     Private Sub tmrInit_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrInit.Tick
