@@ -302,7 +302,7 @@ Public Class Sentry360Parser
 
     Public Function SetPanTilt(ByVal pan As Double, ByVal tilt As Double) As Boolean
         If False = m_bInit Then Return False
-        Dim result As Integer = 0
+        Dim result As Integer = 1
         Dim IsSuccess As Boolean = False
         Try
             result = ParserSetPanTilt(m_pHandle, pan, tilt)
@@ -326,11 +326,14 @@ Public Class Sentry360Parser
                 Catch ex As Exception
                     m_pHandle = IntPtr.Zero
                 End Try
+                m_pHandle = IntPtr.Zero
             End If
+            m_bInit = False
             Try
                 m_Rotate.Close()
             Catch ex As Exception
             End Try
+            m_Rotate = Nothing
         End If
     End Sub
 End Class
