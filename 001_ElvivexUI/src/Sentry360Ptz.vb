@@ -217,10 +217,10 @@ Public Class Sentry360Ptz
         ' whole number rather than truncating.
         iX = Math.Cos(dAngle) * (iRadius + 10)
         iY = Math.Sin(dAngle) * (iRadius + 10)
-        ' And binds tighter than Or, so the sign of X is flipped only when the current X is below
-        ' 500.
+        ' And binds tighter than Or, so the signs of X and Y are flipped only when the current X is
+        ' below 500.
         If 500 > m_iWarpX Or m_iWarpX > 500 And m_iWarpX < 500 Then iX = -iX
-        If 500 > m_iWarpY Or m_iWarpY > 500 And m_iWarpY < 500 Then iY = -iY
+        If 500 > m_iWarpX Or m_iWarpX > 500 And m_iWarpX < 500 Then iY = -iY
 
         ' The offset must be raised before the fields are updated, because it is measured from the
         ' old position.
@@ -240,10 +240,10 @@ Public Class Sentry360Ptz
         dAngle = dAngle - 0.1
         iX = Math.Cos(dAngle) * (iRadius)
         iY = Math.Sin(dAngle) * (iRadius)
-        ' And binds tighter than Or, so the sign is flipped only when the current value is below
-        ' 480.
-        If 480 > m_iWarpX Or m_iWarpX > 520 And m_iWarpX < 500 Then iX = -iX
-        If 480 > m_iWarpY Or m_iWarpY > 520 And m_iWarpY < 500 Then iY = -iY
+        ' And binds tighter than Or, so the signs are flipped only when the current X is below
+        ' 500.
+        If 500 > m_iWarpX Or m_iWarpX > 500 And m_iWarpX < 500 Then iX = -iX
+        If 500 > m_iWarpX Or m_iWarpX > 500 And m_iWarpX < 500 Then iY = -iY
 
         RaiseEvent MoveWarpedPosition(iX + 500 - m_iWarpX, iY + 500 - m_iWarpY)
         m_iWarpX = iX + 500
@@ -260,8 +260,8 @@ Public Class Sentry360Ptz
         dAngle = dAngle + 0.1
         iX = Math.Cos(dAngle) * (iRadius)
         iY = Math.Sin(dAngle) * (iRadius)
-        If 480 > m_iWarpX Or m_iWarpX > 520 And m_iWarpX < 500 Then iX = -iX
-        If 480 > m_iWarpY Or m_iWarpY > 520 And m_iWarpY < 500 Then iY = -iY
+        If 500 > m_iWarpX Or m_iWarpX > 500 And m_iWarpX < 500 Then iX = -iX
+        If 500 > m_iWarpX Or m_iWarpX > 500 And m_iWarpX < 500 Then iY = -iY
 
         RaiseEvent MoveWarpedPosition(iX + 500 - m_iWarpX, iY + 500 - m_iWarpY)
         m_iWarpX = iX + 500
@@ -285,7 +285,7 @@ Public Class Sentry360Ptz
         iX = Math.Cos(dAngle) * iRadius
         iY = Math.Sin(dAngle) * iRadius
         If 500 > m_iWarpX Or m_iWarpX > 500 And m_iWarpX < 500 Then iX = -iX
-        If 500 > m_iWarpY Or m_iWarpY > 500 And m_iWarpY < 500 Then iY = -iY
+        If 500 > m_iWarpX Or m_iWarpX > 500 And m_iWarpX < 500 Then iY = -iY
 
         RaiseEvent MoveWarpedPosition(iX + 500 - m_iWarpX, iY + 500 - m_iWarpY)
         m_iWarpX = iX + 500
@@ -327,10 +327,14 @@ Public Class Sentry360Ptz
         Return Math.Sqrt(iX * iX + iY * iY)
     End Function
     Private Function GetAngle() As Double
-        ' When X is at the centre, 0 is returned whatever Y is, so the division never has a zero
-        ' divisor.
+        ' When X is at the centre, the angle is taken straight up or down from Y, so the division
+        ' never has a zero divisor.
         If m_iWarpX <> 500 Then
-            Return Math.Tanh(CDbl(m_iWarpY - 500) / CDbl(m_iWarpX - 500))
+            Return Math.Atan(CDbl(m_iWarpY - 500) / CDbl(m_iWarpX - 500))
+        ElseIf m_iWarpY > 500 Then
+            Return Math.PI / 2
+        ElseIf m_iWarpY < 500 Then
+            Return -Math.PI / 2
         End If
         Return 0
     End Function
@@ -347,6 +351,7 @@ Public Class Sentry360Ptz
             ' Saves at once, so a cancelled or closed form loses nothing already added.
             Save()
         End If
+        box.Dispose()
 
     End Sub
     Private Sub Save()
