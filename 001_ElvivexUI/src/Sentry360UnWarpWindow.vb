@@ -368,7 +368,7 @@ Public Class Sentry360UnWarpWindow
                 End If
                 ' The control is rebuilt with the new geometry and the current zoom factor before
                 ' InitWindow resets the view positions.
-                m_SentryCtrl = New VISentry360Ctrl(m_CenterX, m_CenterY, m_Radius, m_zoomfactor, m_CameraOrientation)
+                m_SentryCtrl = New VISentry360Ctrl(m_CenterX, m_CenterY, m_Radius, m_zoomfactor, CInt(m_CamPosition))
 
                 ' Cleared so InitWindow does not return early.
                 m_bGenUnwarpInit = False
@@ -411,7 +411,7 @@ Public Class Sentry360UnWarpWindow
         ' Outputs are written only on success; on failure the caller's values are left as passed.
         If (True = bSucceed) Then
             CurImageAddr = tarImageAddr
-            CurImageSize = m_CurImageSize
+            CurImageSize = m_OutFrameSize
             Width = m_OutWidth
             Height = m_OutHeight
         End If
@@ -1076,23 +1076,25 @@ Public Class Sentry360UnWarpWindow
         Dim nImage As Long
         nAddLineS = m_Width * 3
         nAddLineT = m_CropWidth * 3
-        ' Start address of the crop's top-left pixel, computed as Long so the address arithmetic
-        ' does not overflow Integer.
-        nImage = (CType(m_CurImagePtr, Long) + ((m_CropSP_Y * m_Width + m_CropSP_X) * 3))
-        nImageTarget = (CType(m_CroppedImagePtr, Long))
-        Dim i As Integer = 0
+        SyncLock m_CurFrameLock
+            ' Start address of the crop's top-left pixel, computed as Long so the address arithmetic
+            ' does not overflow Integer.
+            nImage = (CType(m_CurImagePtr, Long) + ((m_CropSP_Y * m_Width + m_CropSP_X) * 3))
+            nImageTarget = (CType(m_CroppedImagePtr, Long))
+            Dim i As Integer = 0
 
-        Try
-            While (i < m_CropHeight)
-                VI.CopyMemory(New IntPtr(nImageTarget), New IntPtr(nImage), nAddLineT)
-                nImage = nImage + nAddLineS
-                nImageTarget = nImageTarget + nAddLineT
-                i = i + 1
-            End While
-            bSucceed = True
-        Catch ex As Exception
+            Try
+                While (i < m_CropHeight)
+                    VI.CopyMemory(New IntPtr(nImageTarget), New IntPtr(nImage), nAddLineT)
+                    nImage = nImage + nAddLineS
+                    nImageTarget = nImageTarget + nAddLineT
+                    i = i + 1
+                End While
+                bSucceed = True
+            Catch ex As Exception
 
-        End Try
+            End Try
+        End SyncLock
         Return bSucceed
     End Function
 
