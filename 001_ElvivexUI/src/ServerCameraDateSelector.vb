@@ -270,7 +270,7 @@ Public Class ServerCameraDateSelector
     End Sub
 
     Private Sub btnDownFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDownFile.Click
-        Dim sfd As New SaveFileDialog
+        Using sfd As New SaveFileDialog
         Me.Cursor = Cursors.WaitCursor
         If Me.cboCamera.SelectedIndex < 0 Then
             Me.Cursor = Cursors.Default
@@ -308,6 +308,7 @@ Public Class ServerCameraDateSelector
                 End If
             End If
         End If
+        End Using
     End Sub
     ''' <summary>
     ''' MouseMove on pnlTitle sets hover again when a child's MouseLeave has cleared it while the
