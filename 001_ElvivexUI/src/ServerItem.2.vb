@@ -304,7 +304,7 @@ Public Class ServerItem
                     End If
                 Next
                 If Not (Me.Server Is Nothing) Then
-                    bBDP = Me.Server.UseBackupDB
+                    bBDP = bBDP OrElse Me.Server.UseBackupDB
                 End If
                 ' The image check avoids reporting a change that is already shown.
                 If bBDP Then
@@ -377,15 +377,15 @@ Public Class ServerItem
 
 
         End Select
-        ' Only the time of day is compared. Example: a last signal at 09:00 (540 min) with now at
-        ' 09:15 (555 min) gives 540 < 545, so the camera is marked down.
+        ' The full date and time are compared. Example: a last signal at 09:00 with now at
+        ' 09:15 is older than 09:05, so the camera is marked down.
         If LSI.NeedsUpdateCameras Then
             Dim hs As HealthCamera
             For Each hs In LSI.HealthStatus.Cameras
                 For Each tnCI In Nodes
                     If tnCI.Tag Is "IPCameraItem" Then
                         If (DirectCast(tnCI, CameraItem).CameraID = hs.ID) Then
-                            If hs.LastRecievedTime.TimeOfDay.TotalMinutes < Now.TimeOfDay.TotalMinutes - 10 Then
+                            If hs.LastRecievedTime < Now.AddMinutes(-10) Then
                                 DirectCast(tnCI, CameraItem).SetCameraStatus(False)
                             Else
                                 DirectCast(tnCI, CameraItem).SetCameraStatus(True)
