@@ -94,6 +94,7 @@ Public Class SyncPlayerClipCameraControl
     Private m_cInx As Byte()                           '当前文件的索引信息
     Private m_FileListIndex As Integer                 '当前下载的文件是文件列表中的第几个文件；
     Private m_LastLoadFrameIndex As Integer            '最后加载的图像号
+    Private m_bFileInfoPending As Boolean = False
     Private m_LastLoadTime As Date                     '当前加载时间；    
     Private m_DownSampler As DownSampler               '下采样控件                       
     Private m_DstWidth As Integer                      '目标图像宽度
@@ -401,10 +402,10 @@ Public Class SyncPlayerClipCameraControl
                                                              Me.m_cVideoFile.VideoFcc, MediaShare.FourCCValue.YUY2, 24, Me.m_FileListIndex)
 
                         Try
-                            ' If the lock is not granted within 50 ms, AcquireWriterLock throws
-                            ' and the outer Catch drops this frame. The inner Finally is never
+                            ' AcquireWriterLock waits until the lock is granted. If it throws,
+                            ' the outer Catch drops this frame. The inner Finally is never
                             ' entered, so no release is attempted.
-                            Me.m_Locker.AcquireWriterLock(50)
+                            Me.m_Locker.AcquireWriterLock(Timeout.Infinite)
                             Try
                                 Me.m_VideoFrameQueue.Enqueue(cVideoFrameUnit)
                             Catch ex As Exception
@@ -507,7 +508,9 @@ Public Class SyncPlayerClipCameraControl
                     ' The list moves to the next file only after that file's last frame has been
                     ' loaded. On the last file, the indexer below throws and the Catch returns
                     ' without loading.
-                    If Me.m_FileListIndex < Me.m_VideoFileList.Count AndAlso Me.m_LastLoadFrameIndex >= Me.m_cVideoFile.TotalFrames - 1 Then
+                    If Me.m_bFileInfoPending Then
+                        bNeedReqFileInfo = True
+                    ElseIf Me.m_FileListIndex < Me.m_VideoFileList.Count AndAlso Me.m_LastLoadFrameIndex >= Me.m_cVideoFile.TotalFrames - 1 Then
                         Me.m_FileListIndex += 1
                         Me.m_cVideoFile = Me.m_VideoFileList(Me.m_FileListIndex)
                         If Me.m_cVideoFile Is Nothing Then
@@ -531,6 +534,7 @@ Public Class SyncPlayerClipCameraControl
             If bNeedReqFileInfo Then
 
                 Dim i As Integer
+                Me.m_bFileInfoPending = True
                 Try
                     cmdHeader.StrParameter1 = Me.m_cVideoFile.FileName
                     cmdHeader.IntParameter1 = Me.m_CamID
@@ -546,6 +550,7 @@ Public Class SyncPlayerClipCameraControl
                     If Not Get43UpServerFileStreamingInfo(aReturn, Me.m_cVideoFile, Me.m_cInx) Then
                         Return
                     End If
+                    Me.m_bFileInfoPending = False
 
 
                     ' This reset makes each new file start from frame 0 unless the start-time
@@ -822,7 +827,7 @@ Public Class SyncPlayerClipCameraControl
 
             Catch ex As Exception
             Finally
-                Me.m_Locker.ReleaseReaderLock()
+                If Me.m_Locker.IsReaderLockHeld Then Me.m_Locker.ReleaseReaderLock()
             End Try
         End If
 
