@@ -168,7 +168,7 @@ Public Class SyncPlayerClipGenerator
         Dim logoH As Integer
         Dim camID As Integer
         Dim i As Integer
-        Dim logoFont As Font
+        Dim logoFont As Font = Nothing
         Dim logoFontSize As Integer
         Dim logoX As Integer
         Dim logoY As Integer
@@ -222,10 +222,13 @@ Public Class SyncPlayerClipGenerator
                 Finally
                     If Not logobmp Is Nothing Then logobmp.Dispose()
                     If Not drawTarget Is Nothing Then drawTarget.Dispose()
+                    If Not logoFont Is Nothing Then logoFont.Dispose()
                 End Try
             End If
 
         Next i
+        WhiteBrush.Dispose()
+        GrayBrush.Dispose()
     End Sub
 
     Private Function BurnTimeStamp_RGB24(ByVal ImageDataAddr As IntPtr, ByVal sLogobmp As Bitmap, ByVal ImageWidth As Integer) As Boolean
@@ -521,9 +524,11 @@ Public Class SyncPlayerClipGenerator
 
     Public Sub Close()
         ' Threads are stopped before the buffer is freed because the clip thread writes into
-        ' m_AllImagesBuf. m_bGo is not cleared here, so each thread gets at most 100 ms to end on
+        ' m_AllImagesBuf. m_bGo is cleared here, and each thread gets at most 100 ms to end on
         ' its own before Abort.
+        m_bGo = False
         ReleaseThreads()
+        CloseWriter()
         CleanBuffers()
         CleanCtrls()
 
@@ -599,7 +604,10 @@ Public Class SyncPlayerClipGenerator
     End Sub
 
     Private Function GetNextEarliestTime(ByRef rEarliestTime As DateTime, ByRef bAllReachClipEnd As Boolean) As Boolean
-        If m_ClipCamCtrlList Is Nothing OrElse m_ClipCamCtrlList.Count = 0 Then Return False
+        If m_ClipCamCtrlList Is Nothing OrElse m_ClipCamCtrlList.Count = 0 Then
+            bAllReachClipEnd = True
+            Return False
+        End If
 
         Dim bGot As Boolean = False
         Dim LastEarliestTime As DateTime = Nothing
