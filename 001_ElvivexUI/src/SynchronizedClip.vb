@@ -119,10 +119,12 @@ Public Class SynchronizedClip
         Dim dtEndTime As DateTime
         If chkMultiDay.Checked Then
             ' The end day is taken from dtDayEnd only in multi-day mode; otherwise it is the start
-            ' day.
+            ' day. There an end time before the start time moves on by the days that the end picker
+            ' lies past the start picker, as when a late start's default end falls after midnight.
             dtEndTime = New DateTime(dtDayEnd.Value.Year, dtDayEnd.Value.Month, dtDayEnd.Value.Day, Me.dtEndTime.Value.Hour, Me.dtEndTime.Value.Minute, Me.dtEndTime.Value.Second)
         Else
             dtEndTime = New DateTime(dtDay.Value.Year, dtDay.Value.Month, dtDay.Value.Day, Me.dtEndTime.Value.Hour, Me.dtEndTime.Value.Minute, Me.dtEndTime.Value.Second)
+            If dtEndTime < dtStartTime Then dtEndTime = dtEndTime.AddDays((Me.dtEndTime.Value.Date - Me.dtStartTime.Value.Date).Days)
         End If
 
         Dim opFilename As String = Me.txtFolderName.Text & "\" & Me.txtFile.Text
