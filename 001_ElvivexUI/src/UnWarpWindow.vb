@@ -14,6 +14,8 @@ Public Class UnWarpWindow
     Private m_CurImageSize As Integer
     Private m_Fourcc As MediaShare.FourCCValue
 
+    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
+
     ' True means we are using directshow
     ' False means we are using drawdib to render images.
     Public Sub New(Optional ByVal bUseDirectShow As Boolean = False)
@@ -157,9 +159,16 @@ Public Class UnWarpWindow
         Me.StartPosition = FormStartPosition.WindowsDefaultBounds
         Dim mark As Short = 1
         Try
-            Dim bmp As Bitmap = New Bitmap(RES.ImageManagement.GetImage(126))
-            Dim windowIcon As Icon = Icon.FromHandle(bmp.GetHicon)
-            Me.Icon = windowIcon
+            Using bmp As Bitmap = New Bitmap(RES.ImageManagement.GetImage(126))
+                Dim hIcon As IntPtr = bmp.GetHicon
+                Try
+                    Using windowIcon As Icon = Icon.FromHandle(hIcon)
+                        Me.Icon = CType(windowIcon.Clone(), Icon)
+                    End Using
+                Finally
+                    DestroyIcon(hIcon)
+                End Try
+            End Using
         Catch ex As Exception
 
         End Try
