@@ -337,6 +337,8 @@ Public Class VIActi360360Ctrl
                 res = GetPanoramaView(m_pHandle, pInImageData, InImageSize, InWidth, InHeight, InVideoFcc, InBpp, delta, pOutImage, OutImageSize, OutWidth, OutHeight, OutVideoFcc, OutBpp)
             ElseIf pInImage <> IntPtr.Zero Then
                 res = GetPanoramaView(m_pHandle, pInImage, InImageSize, InWidth, InHeight, InVideoFcc, InBpp, delta, pOutImage, OutImageSize, OutWidth, OutHeight, OutVideoFcc, OutBpp)
+            Else
+                res = -1
             End If
             ' Only the native return code is checked. The output pointer, size and dimensions are
             ' passed on as the native call set them.
@@ -413,6 +415,7 @@ Public Class VIActi360360Ctrl
             Catch ex As Exception
             Finally
                 m_pHandle = IntPtr.Zero
+                m_bInit = False
             End Try
         End If
 
