@@ -271,7 +271,7 @@ Public Class VIActi360UnWarpWindow
 
         If bStatus Then
             CurImageAddr = InImagePtr
-            CurImageSize = m_CurImageSize
+            CurImageSize = m_OutFrameSize
             Width = m_OutWidth
             Height = m_OutHeight
         End If
