@@ -407,7 +407,7 @@ Public Class VIImmerVisionCtrl
 			pInBuf = InImage
 		End If
 
-		Dim ret As Integer = 0
+		Dim ret As Integer = -1
 		Dim pOutBuf As IntPtr = IntPtr.Zero
 		Dim OutVideoFCC As MediaShare.FourCCValue = MediaShare.FourCCValue.UNKNOWN 'out   should be RGB
 		Dim succ As Boolean = False
@@ -469,7 +469,7 @@ Public Class VIImmerVisionCtrl
 			pInBuf = InImage
 		End If
 
-		Dim ret As Integer = 0
+		Dim ret As Integer = -1
 		Dim pOutBuf As IntPtr = IntPtr.Zero
 		Dim OutVideoFCC As MediaShare.FourCCValue = MediaShare.FourCCValue.UNKNOWN 'out   should be RGB
 		If Not m_bInit Then
@@ -515,7 +515,7 @@ Public Class VIImmerVisionCtrl
 			pInBuf = InImage
 		End If
 
-		Dim ret As Integer = 0
+		Dim ret As Integer = -1
 		Dim pOutBuf As IntPtr = IntPtr.Zero
 		Dim OutVideoFCC As MediaShare.FourCCValue = MediaShare.FourCCValue.UNKNOWN 'out   should be RGB
 		' These receive the library's Single values before they are widened for the caller.
@@ -651,6 +651,7 @@ Public Class VIImmerVisionCtrl
 				' Clearing the handle in Finally keeps a second Close from releasing it again,
 				' even when ReleaseIV throws.
 				m_pHandle = IntPtr.Zero
+				m_bInit = False
 			End Try
 		End If
 	End Sub
