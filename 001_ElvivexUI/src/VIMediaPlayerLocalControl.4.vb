@@ -636,7 +636,7 @@ Partial Public Class VIMediaPlayerLocalControl
         End Try
     End Function
     Private Sub mnuOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim ofd As New OpenFileDialog()
+        Using ofd As New OpenFileDialog()
         ofd.Title = "Open Media File..."
         ofd.Filter = m_FileFilters
 
@@ -648,6 +648,7 @@ Partial Public Class VIMediaPlayerLocalControl
         ' CloseFile runs first, so the previous player, core and device context are released
         ' before the new file opens.
         OpenMediaFile(ofd.FileName, 0, 0, False)
+        End Using
     End Sub
 
 
@@ -849,9 +850,15 @@ Partial Public Class VIMediaPlayerLocalControl
                 Return
             End If
 
-            ' The folder is rescanned only when it changes, so the list and index keep their
-            ' previous values for the same folder.
-            If m_CurPath = m_PrevPath Then Return
+            ' The folder is rescanned only when it changes, so the list keeps its previous
+            ' values for the same folder and only the index is looked up again.
+            If m_CurPath = m_PrevPath Then
+                m_CurFileNodeIndex = -1
+                For i As Integer = 0 To m_FileNodesArray.Count - 1
+                    If CType(m_FileNodesArray(i), System.IO.FileInfo).FullName = m_CurFile Then m_CurFileNodeIndex = i
+                Next
+                Return
+            End If
 
             Dim currentDirectory As New System.IO.DirectoryInfo(m_CurPath)
             Dim iFileCount As Integer = -1
