@@ -177,11 +177,13 @@ Partial Public Class VIMediaPlayerLocalControl
                             myunit.Width = m_VICore.ScaleDecWidth
                             myunit.height = m_VICore.ScaleDecHeight
                         End If
-                        myunit.ThumbNailImage = New Bitmap(stream) ' Set the ThumbNail
+                        Using tmpBitmap As New Bitmap(stream)
+                            myunit.ThumbNailImage = New Bitmap(tmpBitmap) ' Set the ThumbNail
+                        End Using
                         ' FrameIndex is the frame to seek to ndicator Offset + index
                         myunit.FrameIndex = Math.Max(m_VICore.NumDelayedFrames, (pDataTemp - m_VICore.NumDelayedFrames)) ' Since the thumbnail is get by seek, not by sequntially
                         ' ThumbNailIndex becomes the picture box Name in RefreshThumbNails, and
-                        ' OnSelectThumbNailPicBox parses it back to index m_ThumbNailArrayList.
+                        ' OnSelectThumbNailPicBox parses it back to find the entry in m_ThumbNailArrayList.
                         myunit.ThumbNailIndex = index
                         Me.m_ThumbNailArrayList.Add(myunit)
                     Catch ex As Exception
@@ -365,8 +367,12 @@ done:
                 i = CType(SelectedPicBoxName, Integer)
             End If
 
-            If i >= m_ThumbNailArrayList.Count OrElse i < 0 Then Exit Sub
-            mythumb = CType(m_ThumbNailArrayList.Item(i), ThumbNailUnit)
+            Dim pos As Integer = -1
+            For k As Integer = 0 To m_ThumbNailArrayList.Count - 1
+                If CType(m_ThumbNailArrayList.Item(k), ThumbNailUnit).ThumbNailIndex = i Then pos = k
+            Next
+            If pos < 0 Then Exit Sub
+            mythumb = CType(m_ThumbNailArrayList.Item(pos), ThumbNailUnit)
 
             m_GenLPlayer.PausePlay()
 
