@@ -53,12 +53,12 @@ Partial Public Class VIMediaPlayerLocalControl
 
                         ' Factors are fractions of the panel size. On a 640x480 panel, a drag from
                         ' (160,120) to (480,360) gives 0.25, 0.25, 0.75, 0.75.
-                        m_ZoomFactorX = CDbl(m_RegionX) / CDbl(PlayPanel.Width)
-                        m_ZoomFactorY = CDbl(m_RegionY) / CDbl(PlayPanel.Height)
+                        m_ZoomFactorX = Math.Max(0, CDbl(m_RegionX) / CDbl(PlayPanel.Width))
+                        m_ZoomFactorY = Math.Max(0, CDbl(Math.Min(m_RegionY, y)) / CDbl(PlayPanel.Height))
                         ' The end point is capped at 1 because the mouse can be released outside
                         ' the panel.
                         m_ZoomFactorX2 = Math.Min(1, CDbl(x) / CDbl(PlayPanel.Width))
-                        m_ZoomFactorY2 = Math.Min(1, CDbl(y) / CDbl(PlayPanel.Height))
+                        m_ZoomFactorY2 = Math.Min(1, CDbl(Math.Max(m_RegionY, y)) / CDbl(PlayPanel.Height))
                     Else
                         m_Zoomtype = 2
                         m_ZoomFactorX = 0
@@ -137,7 +137,7 @@ Partial Public Class VIMediaPlayerLocalControl
         End Function
         Public ReadOnly Property IsWMV() As Boolean
             Get
-                Return (m_tag.Substring(m_tag.LastIndexOf(".")) = ".wmv")
+                Return m_tag.EndsWith(".wmv", StringComparison.OrdinalIgnoreCase)
             End Get
         End Property
         Private m_Text As String
