@@ -51,6 +51,7 @@ Partial Public Class VIMediaPlayerLocalControl
                 Dim StartMsec As Long = m_ClipStartSec
                 Dim StopMsec As Long = m_ClipStopSec
                 If StopMsec <= StartMsec Then StopMsec = StartMsec + 1
+                m_ClipStopSec = CInt(StopMsec)
             End If
 
             m_fClip = New GeneralMediaClip(m_CurFile, m_ClipStartSec, m_ClipStopSec, m_bAudioClip, False, Nothing, Nothing, Nothing, m_CurFileTimeOffsets, IPCType.PanoramaCameraType.Center, Nothing, Nothing)
@@ -468,8 +469,12 @@ Partial Public Class VIMediaPlayerLocalControl
 
             If 0 = FrmIdx Then
                 curTime = m_CurFileStartTime
+                strCurrentTime = curTime.ToString("HH:mm:ss:fff")
+                Retval = True
             ElseIf (m_TotalNumFrames - 1) = FrmIdx Then
                 curTime = m_CurFileEndTime
+                strCurrentTime = curTime.ToString("HH:mm:ss:fff")
+                Retval = True
             ElseIf Not m_CurFileTimeOffsets Is Nothing Then
                 ' The offsets table holds 4-byte Int32 millisecond offsets from the file start
                 ' time. Frame n reads the entry at byte (n + 1) * 4, so frame 10 reads bytes 44 to
@@ -523,12 +528,13 @@ Partial Public Class VIMediaPlayerLocalControl
                     Return False
                 End If
 
-                g.Dispose()
                 Return True
             End If
 
         Catch ex As Exception
             Return False
+        Finally
+            g.Dispose()
         End Try
 
     End Function
@@ -588,7 +594,9 @@ Partial Public Class VIMediaPlayerLocalControl
 
                     Try
                         bmData = CurGrabImage.LockBits(rectSelected, System.Drawing.Imaging.ImageLockMode.ReadOnly, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
-                        OutputImage = New Bitmap(rectSelected.Width, rectSelected.Height, bmData.Stride, PixelFormat.Format24bppRgb, bmData.Scan0)
+                        Using tmpImage As New Bitmap(rectSelected.Width, rectSelected.Height, bmData.Stride, PixelFormat.Format24bppRgb, bmData.Scan0)
+                            OutputImage = New Bitmap(tmpImage)
+                        End Using
                     Catch Exp As Exception
                     Finally
                         CurGrabImage.UnlockBits(bmData)
@@ -676,7 +684,7 @@ Partial Public Class VIMediaPlayerLocalControl
             End If
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, My.Resources.iPlayer, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
