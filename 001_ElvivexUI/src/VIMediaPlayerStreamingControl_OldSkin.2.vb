@@ -184,6 +184,7 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
         If CameraID <> 0 Then
             m_CameraID = CameraID
         End If
+        m_bNeedTranscode = bUseLowBandWidthMode
         m_TrackBarActing = bDelayPlayback
         lstMediaFiles_SelectedIndexChanged()
     End Sub
