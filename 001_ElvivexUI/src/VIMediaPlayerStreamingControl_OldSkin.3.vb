@@ -274,7 +274,7 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
             m_FrameWidth = 0
             m_FrameHeight = 0
             Dim stFileType As String = String.Empty
-            If m_CurrentMeidaFile.FullPath.Length > 0 Then
+            If m_CurrentMeidaFile.FullPath.LastIndexOf(".") >= 0 Then
                 stFileType = m_CurrentMeidaFile.FullPath.Substring(m_CurrentMeidaFile.FullPath.LastIndexOf(".")).ToLower()
             End If
 
