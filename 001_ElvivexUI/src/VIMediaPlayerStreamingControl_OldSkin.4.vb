@@ -73,7 +73,7 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
 
         m_bEndOfTransmission = False
 
-        ' The Try wraps the whole loop, so any exception silently ends streaming without clearing
+        ' The Try wraps the whole loop, so any exception ends streaming and clears
         ' m_bDoStreaming. A zero StreamingTotalFrameNumber or TotalAudioSamples in the mappings
         ' below throws an overflow this way.
         Try
@@ -231,6 +231,7 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
                 End If
             End While
         Catch ex As Exception
+            m_bDoStreaming = False
         End Try
     End Sub
 
@@ -295,7 +296,7 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
 
                             ' The sample count is read only when the stream has audio. Without
                             ' audio, size is not advanced past these four bytes.
-                            If size + 4 < aReturn.Length Then      'retrieve Total number of audio samples
+                            If size + 4 <= aReturn.Length Then      'retrieve Total number of audio samples
                                 If m_StreamingTrace.HasAudio Then
                                     nTotalFrames = CInt(BitConverter.ToInt32(aReturn, size))
                                     size += 4
@@ -672,13 +673,13 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
             strFile = GetPrevNextFile(True)
             If strFile IsNot Nothing Then
                 '===========================================
-                PrepareForResolutionChange()
-
-                ' Decoder, display, buffers and A/V player are closed before listeners hear of the
-                ' new file and before both loops are told to stop.
-                RaiseEvent FileNameChanged(strFile)
                 m_bDoDisplay = False
                 m_bDoStreaming = False
+                PrepareForResolutionChange()
+
+                ' Both loops are told to stop before decoder, display, buffers and A/V player are
+                ' closed, and all are closed before listeners hear of the new file.
+                RaiseEvent FileNameChanged(strFile)
 
                 m_CurrentMeidaFile.FullPath = strFile
                 m_NewFilePlayThread = New Threading.Thread(AddressOf lstMediaFiles_SelectedIndexChanged)
