@@ -507,9 +507,9 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
 
         ' This runs after the index has been set, so the display loop resumes at the new position.
         ' The next progressive read and the next streaming both start from a key frame.
-        m_TrackBarActing = False
         m_bNeedSearchKeyFrame = True
         m_bMustStreamingFromKeyFrame = True
+        m_TrackBarActing = False
     End Sub
 
     Public Sub TrackBar_ValueChanged(ByVal sender As Object, ByVal value As Decimal) Handles MediaTrackBar.ValueChanged
@@ -626,8 +626,11 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
                             bIsKeyFrame = OneFrame.IsKey
 
 
-                            If m_ViDecoder.DecodingOneFrm(OneFrame.MyDataObject, OneFrame.MyDataLen, dwImagePtr, bIsKeyFrame, dwImageLen, dwImageWidth, dwImageHeight _
-                            , False, MediaShare.ScalableQuality.Large) Then
+                            SyncLock m_dLock
+                                bRet = m_ViDecoder.DecodingOneFrm(OneFrame.MyDataObject, OneFrame.MyDataLen, dwImagePtr, bIsKeyFrame, dwImageLen, dwImageWidth, dwImageHeight _
+                                , False, MediaShare.ScalableQuality.Large)
+                            End SyncLock
+                            If bRet Then
                                 If i = framenumber Then
                                     If m_PanoramaCameraType <> IPCType.PanoramaCameraType.Normal Then
                                         If m_DoUnWarp Then ''when unwarp the view then show the image.
