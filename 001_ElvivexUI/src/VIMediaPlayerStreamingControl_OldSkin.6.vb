@@ -542,7 +542,7 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
     ''' </summary>
     Private Sub RefreshClipArrows()
         Dim vx As Integer
-        If MediaTrackBar.Value >= m_TotalNumFrames - 1 Then
+        If MediaTrackBar.StopPos >= m_TotalNumFrames - 1 Then
             picStopArrow.Location = New Point(MediaTrackBar.Right - 1, CLIP_ARROW_Y)
         Else
             If m_TotalNumFrames > 0 Then
@@ -675,7 +675,7 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
             Dim lngRight As Integer
 
             lngLeft = controlPanel.PointToClient(Cursor.Position).X
-            vx = lngLeft - MediaTrackBar.Left
+            vx = lngLeft
 
             If m_bStopDown Then
                 If vx > MediaTrackBar.Left + MediaTrackBar.Width - picStopArrow.Width Then
