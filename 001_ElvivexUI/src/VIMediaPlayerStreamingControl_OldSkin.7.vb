@@ -134,9 +134,10 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
 
     Private Sub picVideoClip_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picVideoClip.Click
         ResetObjSrchRefresh()
-        ' Re-enabled at the end of GetVideoClip once the clip window is shown.
+        ' Re-enabled once GetVideoClip returns.
         picVideoClip.Enabled = False
         GetVideoClip()
+        picVideoClip.Enabled = True
     End Sub
 
     Private Sub DownloadMediaFile()
@@ -542,7 +543,6 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
 
                 If Not BurnTimeStamp_RGB24(ImageAddr, m_TimeBackground, ImageWidth) Then Return False
 
-                g.Dispose()
                 Return True
 
             Else
@@ -550,6 +550,8 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
             End If
         Catch ex As Exception
             Return False
+        Finally
+            g.Dispose()
         End Try
     End Function
 
@@ -692,7 +694,9 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
                 ObjZoom.CameraName = GetCameraName()
                 ' The audio path dates the image by the snapshot's frame index; other paths
                 ' use the displayed frame's index.
-                If (m_StreamingTrace.HasAudio AndAlso m_SyncAVPlayer IsNot Nothing AndAlso m_Playspeed = 0) Then
+                If (m_StreamingTrace.HasAudio AndAlso m_SyncAVPlayer IsNot Nothing AndAlso m_Playspeed = 0) AndAlso _
+                    (m_SyncAVPlayer.Status = SyncAVPlayerStatus.Pause OrElse m_SyncAVPlayer.Status = SyncAVPlayerStatus.Play OrElse _
+                     m_SyncAVPlayer.Status = SyncAVPlayerStatus.TrackSliderPlay) Then
                     ObjZoom.ImageDate = GetImageTime(sFrameIdx)
                 Else
                     ObjZoom.ImageDate = GetImageTime(CInt(m_CurDisplayFrame.FrameIndex))
