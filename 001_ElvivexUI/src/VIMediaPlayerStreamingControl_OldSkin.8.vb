@@ -353,7 +353,7 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
         orgSearchRect.Height = CInt((Me.m_rectObjectRect.Height * orgHeight) / Me.lblPlayback.Height)
         ' If playback sits within five frames of the last hit, step five frames on so the search
         ' does not return the same hit again.
-        If Math.Abs(LastSearchResult - m_StreamingTrace.CurrentFrameIndex) < 5 Then
+        If LastSearchResult >= 0 AndAlso Math.Abs(LastSearchResult - m_StreamingTrace.CurrentFrameIndex) < 5 Then
             m_StreamingTrace.CurrentFrameIndex += 5
         End If
         ' Pauses and copies the frame on screen into m_CurDisplayImagePtr, which
@@ -398,7 +398,8 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
                 StartFrameIndex = 0
             End If
         Catch ex As Exception
-
+            Me.Cursor = Cursors.Default
+            MessageBox.Show(ex.Message, My.Resources.iPlayer, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
