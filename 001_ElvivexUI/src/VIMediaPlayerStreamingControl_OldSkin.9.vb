@@ -50,9 +50,9 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
                         If m_RegionX < iX Then
                             m_Zoomtype = 3
                             m_ZoomFactorX = CDbl(m_RegionX) / CDbl(Me.lblPlayback.Width)
-                            m_ZoomFactorY = CDbl(m_RegionY) / CDbl(Me.lblPlayback.Height)
+                            m_ZoomFactorY = CDbl(System.Math.Min(m_RegionY, iY)) / CDbl(Me.lblPlayback.Height)
                             m_ZoomFactorX2 = System.Math.Min(1, CDbl(iX) / CDbl(Me.lblPlayback.Width))
-                            m_ZoomFactorY2 = System.Math.Min(1, CDbl(iY) / CDbl(Me.lblPlayback.Height))
+                            m_ZoomFactorY2 = System.Math.Min(1, CDbl(System.Math.Max(m_RegionY, iY)) / CDbl(Me.lblPlayback.Height))
 
                         Else
                             m_Zoomtype = 2
@@ -299,6 +299,7 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
                     ' subtracted so iFlag keeps only the remainder, which is later compared as a
                     ' frame index. The larger threshold is tested first so that only one
                     ' subtraction applies.
+                    IsKey = False
                     If (iFlag >= 50331648) Then
                         iFlag -= 50331648
                         IsKey = True
@@ -439,7 +440,7 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
                                                              CurCmdHeader)
         ReplyMsgFromServer = GetRemoteRequest(m_LSI.IPAddress, RequestMsgToServer, m_LSI.Port)
         bRet = False
-        If ReplyMsgFromServer.Length <= 8 Then
+        If ReplyMsgFromServer Is Nothing OrElse ReplyMsgFromServer.Length <= 8 Then
             Exit Sub
         End If
 
@@ -477,9 +478,9 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
                         End If
 
                         System.Array.Copy(ReplyMsgFromServer, sndidx + 8, m_ImageBuffer, 0, imglen)
+                        ' Each image is saved under the number the server returned for it.
+                        SaveToJPEGEx(m_ImageBuffer, imglen, "d:\temp\" & num & ".jpg")
                     End If
-                    ' Each image is saved under the number the server returned for it.
-                    SaveToJPEGEx(m_ImageBuffer, imglen, "d:\temp\" & num & ".jpg")
                     sndidx += MsgLen
                 Next
 
