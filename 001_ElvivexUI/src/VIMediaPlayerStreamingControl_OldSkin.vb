@@ -329,6 +329,7 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
             ' Zero means no buffer is held, so there is nothing to free.
             If Me.m_CurDisplayImagePtr <> IntPtr.Zero Then
                 Marshal.FreeCoTaskMem(Me.m_CurDisplayImagePtr)
+                Me.m_CurDisplayImagePtr = IntPtr.Zero
             End If
         Catch ex As Exception
 
