@@ -176,7 +176,7 @@ Public Class VIOnCam360Ctrl
         End If
     End Function
 
-    Private Function GetPanoramaView(ByVal handle As IntPtr, ByVal InImageAddr As IntPtr, ByVal InImageSize As Integer, ByVal InImageWidth As Integer, ByVal InImageHeight As Integer, ByVal SrcVideoFcc As MediaShare.FourCCValue, ByVal SrcVideoBpp As Short, ByVal dpan As Double, ByRef OutImageAddr As IntPtr, ByRef OutImageSize As Integer, ByRef OutWidth As Integer, ByRef OutHeight As Integer, ByVal OutVideoFcc As MediaShare.FourCCValue, ByRef OutBpp As Short) As Integer
+    Private Function GetPanoramaView(ByVal handle As IntPtr, ByVal InImageAddr As IntPtr, ByVal InImageSize As Integer, ByVal InImageWidth As Integer, ByVal InImageHeight As Integer, ByVal SrcVideoFcc As MediaShare.FourCCValue, ByVal SrcVideoBpp As Short, ByVal dpan As Double, ByRef OutImageAddr As IntPtr, ByRef OutImageSize As Integer, ByRef OutWidth As Integer, ByRef OutHeight As Integer, ByRef OutVideoFcc As MediaShare.FourCCValue, ByRef OutBpp As Short) As Integer
         If m_bIs64BitOS Then
             Return GetPanoramaView64(handle, InImageAddr, InImageSize, InImageWidth, InImageHeight, SrcVideoFcc, SrcVideoBpp, dpan, OutImageAddr, OutImageSize, OutWidth, OutHeight, OutVideoFcc, OutBpp)
         Else
@@ -184,7 +184,7 @@ Public Class VIOnCam360Ctrl
         End If
     End Function
 
-    Private Function GetPanoramaView(ByVal handle As IntPtr, ByVal InImageAddr() As Byte, ByVal InImageSize As Integer, ByVal InImageWidth As Integer, ByVal InImageHeight As Integer, ByVal SrcVideoFcc As MediaShare.FourCCValue, ByVal SrcVideoBpp As Short, ByVal dpan As Double, ByRef OutImageAddr As IntPtr, ByRef OutImageSize As Integer, ByRef OutWidth As Integer, ByRef OutHeight As Integer, ByVal OutVideoFcc As MediaShare.FourCCValue, ByRef OutBpp As Short) As Integer
+    Private Function GetPanoramaView(ByVal handle As IntPtr, ByVal InImageAddr() As Byte, ByVal InImageSize As Integer, ByVal InImageWidth As Integer, ByVal InImageHeight As Integer, ByVal SrcVideoFcc As MediaShare.FourCCValue, ByVal SrcVideoBpp As Short, ByVal dpan As Double, ByRef OutImageAddr As IntPtr, ByRef OutImageSize As Integer, ByRef OutWidth As Integer, ByRef OutHeight As Integer, ByRef OutVideoFcc As MediaShare.FourCCValue, ByRef OutBpp As Short) As Integer
         If m_bIs64BitOS Then
             Return GetPanoramaView64(handle, InImageAddr, InImageSize, InImageWidth, InImageHeight, SrcVideoFcc, SrcVideoBpp, dpan, OutImageAddr, OutImageSize, OutWidth, OutHeight, OutVideoFcc, OutBpp)
         Else
@@ -262,6 +262,7 @@ Public Class VIOnCam360Ctrl
         Try
             r = SetPTZPosition(m_pHandle, ViewIndex, p, t, z)
         Catch ex As Exception
+            Return False
 
         End Try
 
@@ -282,6 +283,7 @@ Public Class VIOnCam360Ctrl
         Try
             r = GetPTZPosition(m_pHandle, ViewIndex, p, t, z)
         Catch ex As Exception
+            Return False
 
         End Try
 
@@ -297,6 +299,7 @@ Public Class VIOnCam360Ctrl
     ''' dimensions. The native side reports success with 0.
     ''' </summary>
     Public Function RefreshInputImage(ByVal InImage As Object, ByVal InImageSize As Integer, ByVal InWidth As Integer, ByVal InHeight As Integer) As Boolean
+        If Not m_bInit Then Return False
         Dim bRet As Boolean = False
         Dim r As Integer = 0
 
