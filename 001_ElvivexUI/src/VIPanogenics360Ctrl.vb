@@ -125,13 +125,13 @@ Public Class VIPanogenics360Ctrl
         Return GetUnWarpImageWithPTZ32(handle, ViewIndex, p, t, z, InImageAddr, InImageSize, InImageWidth, InImageHeight, SrcVideoFcc, SrcVideoBpp, OutImageAddr, OutImageSize, OutWidth, OutHeight, OutVideoFcc, OutBpp)
     End Function
 
-    Private Function GetPanoramaView(ByVal handle As IntPtr, ByVal InImageAddr As IntPtr, ByVal InImageSize As Integer, ByVal InImageWidth As Integer, ByVal InImageHeight As Integer, ByVal SrcVideoFcc As MediaShare.FourCCValue, ByVal SrcVideoBpp As Short, ByVal dpan As Double, ByRef OutImageAddr As IntPtr, ByRef OutImageSize As Integer, ByRef OutWidth As Integer, ByRef OutHeight As Integer, ByVal OutVideoFcc As MediaShare.FourCCValue, ByRef OutBpp As Short) As Integer
+    Private Function GetPanoramaView(ByVal handle As IntPtr, ByVal InImageAddr As IntPtr, ByVal InImageSize As Integer, ByVal InImageWidth As Integer, ByVal InImageHeight As Integer, ByVal SrcVideoFcc As MediaShare.FourCCValue, ByVal SrcVideoBpp As Short, ByVal dpan As Double, ByRef OutImageAddr As IntPtr, ByRef OutImageSize As Integer, ByRef OutWidth As Integer, ByRef OutHeight As Integer, ByRef OutVideoFcc As MediaShare.FourCCValue, ByRef OutBpp As Short) As Integer
         If m_bIs64BitOS Then
             Return GetPanoramaView64(handle, InImageAddr, InImageSize, InImageWidth, InImageHeight, SrcVideoFcc, SrcVideoBpp, dpan, OutImageAddr, OutImageSize, OutWidth, OutHeight, OutVideoFcc, OutBpp)
         End If
         Return GetPanoramaView32(handle, InImageAddr, InImageSize, InImageWidth, InImageHeight, SrcVideoFcc, SrcVideoBpp, dpan, OutImageAddr, OutImageSize, OutWidth, OutHeight, OutVideoFcc, OutBpp)
     End Function
-    Private Function GetPanoramaView(ByVal handle As IntPtr, ByVal InImageAddr As Byte(), ByVal InImageSize As Integer, ByVal InImageWidth As Integer, ByVal InImageHeight As Integer, ByVal SrcVideoFcc As MediaShare.FourCCValue, ByVal SrcVideoBpp As Short, ByVal dpan As Double, ByRef OutImageAddr As IntPtr, ByRef OutImageSize As Integer, ByRef OutWidth As Integer, ByRef OutHeight As Integer, ByVal OutVideoFcc As MediaShare.FourCCValue, ByRef OutBpp As Short) As Integer
+    Private Function GetPanoramaView(ByVal handle As IntPtr, ByVal InImageAddr As Byte(), ByVal InImageSize As Integer, ByVal InImageWidth As Integer, ByVal InImageHeight As Integer, ByVal SrcVideoFcc As MediaShare.FourCCValue, ByVal SrcVideoBpp As Short, ByVal dpan As Double, ByRef OutImageAddr As IntPtr, ByRef OutImageSize As Integer, ByRef OutWidth As Integer, ByRef OutHeight As Integer, ByRef OutVideoFcc As MediaShare.FourCCValue, ByRef OutBpp As Short) As Integer
         If m_bIs64BitOS Then
             Return GetPanoramaView64(handle, InImageAddr, InImageSize, InImageWidth, InImageHeight, SrcVideoFcc, SrcVideoBpp, dpan, OutImageAddr, OutImageSize, OutWidth, OutHeight, OutVideoFcc, OutBpp)
         End If
@@ -269,7 +269,7 @@ Public Class VIPanogenics360Ctrl
         ElseIf TypeOf InImage Is IntPtr Then
             InFrameAddr = InImage
         End If
-        Dim ret As Integer = 0
+        Dim ret As Integer = -1
         Dim UnWarpFrameAddr As IntPtr = IntPtr.Zero
         ' Preset to the input format, so the caller always receives a FourCC even when no
         ' conversion takes place.
@@ -349,6 +349,7 @@ Public Class VIPanogenics360Ctrl
             Catch ex As Exception
             Finally
                 m_pHandle = IntPtr.Zero
+                m_bInit = False
             End Try
         End If
     End Sub
