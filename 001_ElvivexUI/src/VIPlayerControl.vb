@@ -127,6 +127,7 @@ Partial Public Class VIPlayerControl
         Dim tmpVIUniversalLayout As VIUniversalLayout = Me.GetUniversalLayout(aryNewCameras, pnlMain, pageGridType)
         Dim oneServerLayout As ServerLayoutItem
 
+        If tmpVIUniversalLayout IsNot Nothing Then
         For Each oneServerLayout In tmpVIUniversalLayout.ServerLayoutCollection.Values()
             If oneServerLayout IsNot Nothing AndAlso oneServerLayout.CameraLayoutCollection.Count > 0 Then
                 Dim lsi As LocalServerItem = oneServerLayout.LSI
@@ -146,6 +147,7 @@ Partial Public Class VIPlayerControl
                 tmpSPCC.AddCameraListNew(aryCameralist)
             End If
         Next
+        End If
         pnlMain.Visible = True
         ' The new layout is published under m_locker, so DisplayImage never sees a half-built
         ' layout.
@@ -485,7 +487,11 @@ Partial Public Class VIPlayerControl
                 ' triggers another pass.
                 If m_SPCloseWriterFlag Then
                     m_SPCloseWriterFlag = False
-                    HandleSPWriterClose(m_aryCameras)
+                    Dim aryCamerasCopy As List(Of CamLayout) = Nothing
+                    SyncLock (m_locker)
+                        If m_aryCameras IsNot Nothing Then aryCamerasCopy = New List(Of CamLayout)(m_aryCameras)
+                    End SyncLock
+                    HandleSPWriterClose(aryCamerasCopy)
                 End If
 
                 ' This runs about once a second, every 10th pass of the 100 ms sleep.
@@ -761,7 +767,7 @@ Partial Public Class VIPlayerControl
                                                                        cHeader.IsKey, MediaShare.StreamingMode2Fourcc(cHeader.StreamingMode),
                                                                        cHeader.CameraID, ImageDataPtr, ImageWidth, ImageHeight, ImageDataLen, FourccValue, ImageBpp)
                         If bDecodeOk Then
-                            DisplayImage(cHeader.CameraID, cHeader.FrameTime, ImageDataPtr, ImageWidth, ImageHeight, ImageDataLen, FourccValue, ImageBpp)
+                            DisplayImage(cHeader.CameraID, cHeader.FrameTime, ImageDataPtr, ImageDataLen, ImageWidth, ImageHeight, FourccValue, ImageBpp)
                         End If
                     End If
                 End If
