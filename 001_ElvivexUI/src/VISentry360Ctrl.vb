@@ -299,7 +299,7 @@ Public Class VISentry360Ctrl
             If 0 < value AndAlso value <> m_zoomfactor AndAlso IntPtr.Zero <> m_pHandle Then
                 Try
                     iRet = CtrlSetZoomFactor(m_pHandle, value)
-                    m_zoomfactor = value
+                    If iRet = ICERR_OK Then m_zoomfactor = value
                 Catch ex As Exception
                 End Try
             End If
@@ -515,11 +515,11 @@ Public Class VISentry360Ctrl
             ' it. Setting CurPan or CurTilt changes the cache without calling the library, so a
             ' later call with the same values sends nothing.
             If m_pan <> pan OrElse m_tilt <> tilt Then
-                CtrlSetPanTilt(m_pHandle, pan, tilt)
+                iRet = CtrlSetPanTilt(m_pHandle, pan, tilt)
                 If iRet <> ICERR_OK Then Return False Else m_pan = pan : m_tilt = tilt
             End If
             If m_zoomfactor <> zoom Then
-                CtrlSetZoomFactor(m_pHandle, zoom)
+                iRet = CtrlSetZoomFactor(m_pHandle, zoom)
                 If iRet <> ICERR_OK Then Return False Else m_zoomfactor = zoom
             End If
             If pbImage IsNot Nothing Then
@@ -568,8 +568,12 @@ Public Class VISentry360Ctrl
 
 
         If iRet = ICERR_OK Then
-            iRet = CtrlSetPanTilt(m_pHandle, pan, tilt)
-            Return True
+            Try
+                iRet = CtrlSetPanTilt(m_pHandle, pan, tilt)
+            Catch ex As Exception
+                iRet = 1
+            End Try
+            Return iRet = ICERR_OK
         Else
             Return False
         End If
@@ -623,22 +627,24 @@ Public Class VISentry360Ctrl
     End Function
 
     ''' <summary>
-    ''' Nothing is released unless SetParameters succeeded at least once. The rotator is closed in
+    ''' Nothing is released unless the native handle was created. The rotator is closed in
     ''' its own Try, so a failure there does not affect the handle.
     ''' </summary>
     Public Sub Close()
-        If m_bInit Then
+        If m_bInit OrElse m_pHandle <> IntPtr.Zero Then
             If (m_pHandle <> IntPtr.Zero) Then
                 Try
                     CtrlClose(m_pHandle)
                 Catch ex As Exception
-                    m_pHandle = IntPtr.Zero
                 End Try
+                m_pHandle = IntPtr.Zero
             End If
+            m_bInit = False
             Try
                 m_Rotate.Close()
             Catch ex As Exception
             End Try
+            m_Rotate = Nothing
         End If
 
     End Sub
