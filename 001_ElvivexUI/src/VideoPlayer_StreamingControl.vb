@@ -395,6 +395,7 @@ Public Class VideoPlayer_StreamingControl
             ' If the camera ID is not found, cam is Nothing and this line throws. The Catch then
             ' closes every player.
             lblTitle.Text = lsi.Server.ServerName + ". " + cam.CameraName + ". " + strFileName
+            m_lblText = lsi.Server.ServerName + ". " + cam.CameraName + ". "
             m_iPlayerStreamingControl.HideTitleSection(0, 0)
             pnlMain.Controls.Add(m_iPlayerStreamingControl)
             pnlMain.Controls.Remove(m_iPlayerLocalControl)
@@ -458,6 +459,7 @@ Public Class VideoPlayer_StreamingControl
             End If
             pnlTitle.Width = m_iPlayerStreamingControl.Width
             lblTitle.Text = lsi.Server.ServerName + ". " + lsi.Server.Cameras.GetCameraID(iCameraID).CameraName + ". " + strFileName
+            m_lblText = lsi.Server.ServerName + ". " + lsi.Server.Cameras.GetCameraID(iCameraID).CameraName + ". "
             m_iPlayerStreamingControl.HideTitleSection(0, 0)
             pnlMain.Controls.Add(m_iPlayerStreamingControl)
             pnlMain.Controls.Remove(m_iPlayerLocalControl)
@@ -516,6 +518,7 @@ Public Class VideoPlayer_StreamingControl
                 m_iPlayerLocalControl2 = Nothing
             End Try
         End If
+        m_ActiveiPlayerLocalControl = Nothing
 
         If Not m_FullScreenHandler Is Nothing Then
             m_FullScreenHandler.Close()
@@ -1303,7 +1306,7 @@ Public Class VideoPlayer_StreamingControl
 
     End Sub
     ''' <summary>
-    ''' The new title is the prefix saved in ServerLaunchFile plus the file name. If that was never
+    ''' The new title is the prefix saved when a server file is launched plus the file name. If that was never
     ''' set, only the file name appears.
     ''' </summary>
     Public Sub FileNameChanged(strFileName As String)
