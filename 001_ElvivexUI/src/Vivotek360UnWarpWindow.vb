@@ -402,7 +402,7 @@ Public Class Vivotek360UnWarpWindow
 
         ' A rejected position aborts the tick before any frame is rendered.
         If Not m_Vivotek360Ctrl.SetYPRZ(m_iSelectedView - 1, yaw, pitch, roll, zoom) Then Return
-        If (yaw = m_iSelectedViewUnit.yaw) AndAlso (pitch = m_iSelectedViewUnit.pitch) AndAlso (roll = m_iSelectedViewUnit.roll) Then
+        If (yaw = m_iSelectedViewUnit.yaw) AndAlso (pitch = m_iSelectedViewUnit.pitch) AndAlso (roll = m_iSelectedViewUnit.roll) AndAlso (zoom = CInt(m_iSelectedViewUnit.zoom)) Then
             Return
         End If
 
@@ -592,12 +592,19 @@ Public Class Vivotek360UnWarpWindow
             Select Case m_OutVideoFcc
                 Case CType([LIB].MediaShare.FourCCValue.YUY2, [LIB].MediaShare.FourCCValue)
                     ' Convert rgb24 to rgb32, so that movie player player can handle rgb32
-                    If IntPtr.Zero = m_InputImageBufRGB32 Then
-                        ' Four bytes per pixel, sized from the frame dimensions at the time of
-                        ' first allocation; the buffer is kept across frames and only freed in
-                        ' UnwarpReleaseAll.
-                        m_InputImageBufRGB32Size = CInt(m_Width * m_Height) << 2
-                        m_InputImageBufRGB32 = Marshal.AllocCoTaskMem(m_InputImageBufRGB32Size)
+                    Dim NeededRGB32Size As Integer = CInt(m_Width * m_Height) << 2
+                    If IntPtr.Zero = m_InputImageBufRGB32 OrElse m_InputImageBufRGB32Size <> NeededRGB32Size Then
+                        ' Four bytes per pixel, sized from the current frame dimensions; the
+                        ' buffer is kept across frames, reallocated when the frame size changes,
+                        ' and otherwise only freed in UnwarpReleaseAll.
+                        SyncLock (m_CurFrameLock)
+                            If IntPtr.Zero <> m_InputImageBufRGB32 Then
+                                Marshal.FreeCoTaskMem(m_InputImageBufRGB32)
+                                m_InputImageBufRGB32 = IntPtr.Zero
+                            End If
+                            m_InputImageBufRGB32Size = NeededRGB32Size
+                            m_InputImageBufRGB32 = Marshal.AllocCoTaskMem(m_InputImageBufRGB32Size)
+                        End SyncLock
                     End If
                     Dim LineWid As Integer = m_Width * 3
                     Dim LineWidRGB32 As Integer = m_Width << 2
