@@ -218,7 +218,7 @@ Partial Public Class WavePlayerControl
         ' The designer starts the timer at 2000 ms, and from the first tick on it runs every 1000
         ' ms. It is stopped here and restarted at the end. Each section has its own Try, so a
         ' failing section neither blocks the others nor leaves the timer off.
-        If Me.timerDisplay.Interval > 2000 Then Me.timerDisplay.Interval = 1000
+        If Me.timerDisplay.Interval >= 2000 Then Me.timerDisplay.Interval = 1000
         Me.timerDisplay.Enabled = False
 
         Try
