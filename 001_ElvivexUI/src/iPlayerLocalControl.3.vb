@@ -408,8 +408,8 @@ Partial Public Class iPlayerLocalControl
                     m_CurForwardSpeedRatio = 2
                 End If
             End If
-            m_backFromScroll = False
         End If
+        m_backFromScroll = False
         If m_CurForwardSpeedRatio > 1 Then
             lblForwardSpeed.Text = "x" & CInt(m_CurForwardSpeedRatio).ToString()
             lblForwardSpeed.Visible = True
