@@ -37,7 +37,7 @@ Partial Public Class iPlayerLocalControl
                     NewLocation = tbSeek.StartPos + 10 'don't allow to bypass two arrows
                 End If
                 tbSeek.StopPos = NewLocation
-                picStopArrow.Location = New Point(NewLocation + picStopArrow.Width, CLIP_ARROW_Y)
+                picStopArrow.Location = New Point(NewLocation, CLIP_ARROW_Y)
                 StartLeftBoundary = tbSeek.Left + picStartArrow.Width
                 EndLeftBoundary = tbSeek.Left + tbSeek.Width - picStopArrow.Width
 
@@ -457,12 +457,13 @@ Partial Public Class iPlayerLocalControl
                 If Not BurnTimeStamp_RGB24(ImageAddr, m_TimeBackground, ImageWidth) Then
                     Return False
                 End If
-                g2.Dispose()
                 Return True
             End If
 
         Catch ex As Exception
             Return False
+        Finally
+            g2.Dispose()
         End Try
 
     End Function
@@ -510,7 +511,9 @@ Partial Public Class iPlayerLocalControl
 
                     Try
                         bmData = CurGrabImage.LockBits(destRect, ImageLockMode.[ReadOnly], PixelFormat.Format24bppRgb)
-                        bmp = New System.Drawing.Bitmap(destRect.Width, destRect.Height, bmData.Stride, PixelFormat.Format24bppRgb, bmData.Scan0)
+                        Using wrapBmp As New System.Drawing.Bitmap(destRect.Width, destRect.Height, bmData.Stride, PixelFormat.Format24bppRgb, bmData.Scan0)
+                            bmp = New System.Drawing.Bitmap(wrapBmp)
+                        End Using
                     Catch exp1 As Exception
                     Finally
                         CurGrabImage.UnlockBits(bmData)
@@ -574,7 +577,7 @@ Partial Public Class iPlayerLocalControl
             End If
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, My.Resources.iPlayer, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
