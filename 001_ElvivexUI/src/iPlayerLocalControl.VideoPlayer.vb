@@ -62,8 +62,8 @@ Partial Public Class iPlayerLocalControl
                     m_CurReverseSpeedRatio = 2
                 End If
             End If
-            m_backFromScroll = False
         End If
+        m_backFromScroll = False
 
         If m_CurReverseSpeedRatio > 1 Then
             lblReverseSpeed.Text = "x" & CInt(m_CurReverseSpeedRatio).ToString
@@ -112,15 +112,18 @@ Partial Public Class iPlayerLocalControl
         Select Case m_CurPlayState
             Case PlayState.Running
                 Dim hr As Integer = m_MediaCtrl.Run()
+                Me.TimerPlayProgress.Enabled = True
                 Exit Select
             Case PlayState.Forward
                 ' Fast forwarding in process
                 m_backFromScroll = True
+                Reset(PlayState.Forward)
                 FastForward_Click()
                 Exit Select
             Case PlayState.Reverse
                 ' Fast reversing in process
                 m_backFromScroll = True
+                Reset(PlayState.Reverse)
                 FastReverse_Click()
                 Exit Select
             Case PlayState.NextFrame
@@ -191,7 +194,11 @@ Partial Public Class iPlayerLocalControl
     End Sub
 
     Public Sub tbSeek_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbSeek.Scroll
+        Dim prevState = m_CurPlayState
         TrackBarSeekingProcess()
+        ' A drag holds the mouse, and its mouse-up resumes the earlier state; a seek by keys or
+        ' the wheel has no mouse-up and stays paused.
+        If tbSeek.Capture Then m_CurPlayState = prevState
     End Sub
 
     Private Sub TimerPlayProgress_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerPlayProgress.Tick
@@ -664,10 +671,12 @@ Partial Public Class iPlayerLocalControl
                 clipFile = New GeneralVideoClip(m_CurFile, iStartPos, iStopPos, btmp, False, Nothing, Nothing, Nothing, m_CurFileTimeOffsets)
                 clipFile.SetToSimplifiedMode(m_bForceMjpeg, m_bWatermark)
                 ' ShowDialog blocks until the clip form closes. Any failure while building or
-                ' showing it is swallowed.
+                ' showing it is reported in a message box.
                 If Not clipFile Is Nothing Then clipFile.ShowDialog()
-            Catch
+            Catch ex As Exception
+                MessageBox.Show(ex.Message, My.Resources.iPlayer, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally
+                If Not clipFile Is Nothing Then clipFile.Dispose()
                 clipFile = Nothing
             End Try
         End If
