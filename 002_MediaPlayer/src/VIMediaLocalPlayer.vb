@@ -19,6 +19,7 @@ Public Class VIMediaLocalPlayer
     Private m_WaterMarkThread As System.Threading.Thread
     Private m_bWaterMarkVerified As Boolean
     Private m_bShowThumbNail As Boolean = False
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
     ''' <summary>
     ''' Falls back to the built-in name and no logo image. Any failure is swallowed and leaves
     ''' whatever was set so far.
@@ -166,6 +167,7 @@ Public Class VIMediaLocalPlayer
     End Sub
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
         Dim aboutDlg As New AboutDialog
+        Dim hIcon As IntPtr = IntPtr.Zero
 
         aboutDlg.BackColor = System.Drawing.Color.FromArgb(CType(CType(234, Byte), Integer), CType(CType(244, Byte), Integer), CType(CType(246, Byte), Integer))
         aboutDlg.SetProductName("Media Player")
@@ -176,7 +178,9 @@ Public Class VIMediaLocalPlayer
             aboutDlg.SetImage(m_LogoImg)
             Try
                 Dim bmp As Bitmap = New Bitmap(m_LogoImg)
-                Dim ico As Icon = Icon.FromHandle(bmp.GetHicon())
+                hIcon = bmp.GetHicon()
+                bmp.Dispose()
+                Dim ico As Icon = Icon.FromHandle(hIcon)
                 aboutDlg.SetIcon(ico)
             Catch ex As System.Exception
             Finally
@@ -186,6 +190,13 @@ Public Class VIMediaLocalPlayer
             aboutDlg.SetImage(My.Resources.Logo)
         End If
         aboutDlg.ShowDialog()
+        aboutDlg.Dispose()
+        If hIcon <> IntPtr.Zero Then
+            Try
+                DestroyIcon(hIcon)
+            Catch ex As System.Exception
+            End Try
+        End If
     End Sub
     Private Sub VIMediaLocalPlayer_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragDrop
         Dim ext As String
@@ -308,9 +319,9 @@ Public Class VIMediaLocalPlayer
             Me.Text = "Media Player"
         Finally
         End Try
-        ' Completion is taken from the control's progress value, not from the thread ending. The
+        ' Completion is taken from the control's progress value and from the thread ending. The
         ' result is read from m_bWaterMarkVerified.
-        If m_PlayerLocalControl.VerifyWaterMarkProgress >= 100 Then
+        If m_PlayerLocalControl.VerifyWaterMarkProgress >= 100 AndAlso (m_WaterMarkThread Is Nothing OrElse Not m_WaterMarkThread.IsAlive) Then
             TimerWaterMark.Enabled = False
             Me.Text = "Media Player"
             CheckWaterMarkToolStripMenuItem.Enabled = True
@@ -341,7 +352,7 @@ Public Class VIMediaLocalPlayer
     End Sub
     Private Sub VIMediaLocalPlayer_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' Outside full screen, the menu entry is shown again after any resize.
-        If Not m_bToFullScreen Then
+        If Not m_bToFullScreen OrElse m_FullScreenHandler Is Nothing OrElse Not m_FullScreenHandler.bIsFullScreen Then
             FullScreenToolStripMenuItem.Visible = True
             FullScreenToolStripMenuItem.Text = "Full Screen"
         End If
@@ -376,6 +387,7 @@ Public Class VIMediaLocalPlayer
                 m_FSWidth = Me.Width
                 m_FSHeight = Me.Height
             End If
+            m_bToFullScreen = Not fullScreenFlag
             ' Called in both directions. The branch below follows the state read before this call.
             m_FullScreenHandler.SetFullScreen()
             If Not fullScreenFlag Then
