@@ -532,6 +532,7 @@ Public Class AccessView
         tmplbl.Height = m_lblLive.Height
         tmplbl.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         tmplbl.BackColor = DispLayout.BlankImageColor
+        Dim oldLbl As System.Windows.Forms.Label = m_lblLive
         pnlLive.Controls.Remove(m_lblLive)
         pnlLive.Controls.Add(tmplbl)
         m_lblLive = tmplbl
@@ -543,6 +544,7 @@ Public Class AccessView
         If IsNothing(m_universalLayout) = False Then
             DataStreamingManager.LocalDataStreamManager.AddRemoveUniveralLayout(m_universalLayout, Nothing)
         End If
+        oldLbl.Dispose()
 
         Dim doorCameraID As Integer
 
@@ -640,10 +642,12 @@ Public Class AccessView
     ''' throws.
     ''' </summary>
     Private Sub BeginPhotoDownload(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs)
-        picPerson.Image = Nothing
         m_lastPhotoUserKey = e.Argument(1).ToString() & m_photoKeyDelimiter & e.Argument(2).ToString()
-        ProgressBar1.Visible = True
-        ProgressBar1.BringToFront()
+        Me.Invoke(New MethodInvoker(Sub()
+                                        picPerson.Image = Nothing
+                                        ProgressBar1.Visible = True
+                                        ProgressBar1.BringToFront()
+                                    End Sub))
         Try
             e.Result = GetUserPhoto(MainLayoutControl.GetLsiByCameraID(m_aryLsi, CInt(e.Argument(0))), CInt(e.Argument(1)), CStr(e.Argument(2)))
         Catch ex As Exception
