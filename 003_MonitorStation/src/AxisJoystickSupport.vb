@@ -263,7 +263,7 @@ Partial Public Class AxisJoystickSupport
         Dim iJoystickID As Integer
 
         Try
-            For iJoystickID = 0 To m_iActiveJoysticks
+            For iJoystickID = 0 To (m_iActiveJoysticks - 1)
                 ajJoystick = m_ajhHandler.GetJoystick(iJoystickID)
                 ajJoystick.DeActivate()
                 ajJoystick.Close()
@@ -320,12 +320,13 @@ Partial Public Class AxisJoystickSupport
         If strValue Is Nothing Then
             strValue = "0"
         End If
-        ' This test can only set the flag to True. A value below 1 leaves the current flag
-        ' unchanged, so it is not reset to False on reload. An empty string gives Val 0 and counts
+        ' A value of 1 or more sets the flag to True and a value below 1 resets it to False on
+        ' reload. An empty string gives Val 0 and counts
         ' as not inverted.
         If Val(strValue) >= 1 Then
             m_bPanInvert = True
-
+        Else
+            m_bPanInvert = False
         End If
 
         strValue = Elvivex.LIB.VIConfig.VIGetConfigureValue("JoystickTiltSensitivity")
@@ -343,7 +344,8 @@ Partial Public Class AxisJoystickSupport
         End If
         If Val(strValue) >= 1 Then
             m_bTiltInvert = True
-
+        Else
+            m_bTiltInvert = False
         End If
 
 
@@ -362,7 +364,8 @@ Partial Public Class AxisJoystickSupport
         End If
         If Val(strValue) >= 1 Then
             m_bZoomInvert = True
-
+        Else
+            m_bZoomInvert = False
         End If
 
         strValue = Elvivex.LIB.VIConfig.VIGetConfigureValue("JoystickPrefix")
