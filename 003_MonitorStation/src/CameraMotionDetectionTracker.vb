@@ -59,8 +59,9 @@ Public Class CameraMotionDetectionTracker
 			If Not (m_aryLsi Is Nothing) Then
 				Try
 					For Each lsi As LocalServerItem In m_aryLsi
+						Try
 						If Not (lsi.Server Is Nothing) Then
-							If lsi.Server.Version > "5.5.20" Then
+							If lsi.Server.CheckMinVersion(5, 5, 20, 1) Then
 								Dim strMotionStatus As String
 								strMotionStatus = CommandChannelCommands.GetCameraMotionStatus(lsi)
 								' The reply is comma-separated pairs of camera ID and status, e.g.
@@ -73,6 +74,14 @@ Public Class CameraMotionDetectionTracker
 								End If
 							End If
 						End If
+						Catch ex As Exception
+							' The cameras of a server that failed this pass keep their previous state.
+							If lsi.Server IsNot Nothing Then
+								For Each cam As Elvivex.LIB.Camera In lsi.Server.Cameras
+									If m_hshLastMotion.ContainsKey(cam.CameraID) Then hshCurrentMotion(cam.CameraID) = m_hshLastMotion(cam.CameraID)
+								Next
+							End If
+						End Try
 					Next
 				Catch ex As Exception
 					'Ignore it and hope it'll work out better next time
