@@ -77,6 +77,7 @@ Public Class CustomLayoutCycle
         If frmSetup.ShowDialog = DialogResult.OK Then
             LoadCustom()
         End If
+        frmSetup.Dispose()
 
 
     End Sub
@@ -88,7 +89,7 @@ Public Class CustomLayoutCycle
             item.Name = selitem.Name
             item.ClassString = selitem.ClassString
             item.Type = selitem.Type
-            lvCycleOrder.Items.Add(selitem)
+            lvCycleOrder.Items.Add(item)
         Next
     End Sub
 
