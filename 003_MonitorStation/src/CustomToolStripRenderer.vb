@@ -16,9 +16,11 @@ Public Class CustomToolStripRenderer
     ''' inside the rectangle.
     ''' </summary>
     Private Sub DrawTitleBar(g As Graphics, rect As Rectangle)
-        g.DrawLine(New Pen(titlebarColorWhite), rect.X, rect.Y, rect.X + rect.Width, rect.Y)
-        g.DrawLine(New Pen(titlebarColorDark), rect.X, rect.Y + rect.Height - 1, rect.X + rect.Width, rect.Y + rect.Height - 1)
-        g.DrawLine(New Pen(titlebarColorDark), rect.X + rect.Width - 1, rect.Y, rect.X + rect.Width - 1, rect.Y + rect.Height - 1)
+        Using whitePen As New Pen(titlebarColorWhite), darkPen As New Pen(titlebarColorDark)
+            g.DrawLine(whitePen, rect.X, rect.Y, rect.X + rect.Width, rect.Y)
+            g.DrawLine(darkPen, rect.X, rect.Y + rect.Height - 1, rect.X + rect.Width, rect.Y + rect.Height - 1)
+            g.DrawLine(darkPen, rect.X + rect.Width - 1, rect.Y, rect.X + rect.Width - 1, rect.Y + rect.Height - 1)
+        End Using
     End Sub
 
     ''' <summary>
