@@ -79,7 +79,8 @@ Public Class CustomToolbar
     Public Shared Sub DeleteByName(ByVal strToolbarName As Integer)
         Dim ds As DataSet = GetAllToolbars()
         For Each dr As DataRow In ds.Tables(0).Rows
-            If CDbl(dr("Name").ToString) = strToolbarName Then
+            Dim dblName As Double
+            If Double.TryParse(dr("Name").ToString, dblName) AndAlso dblName = strToolbarName Then
                 ds.Tables(0).Rows.Remove(dr)
                 SaveAllToolbars(ds)
                 Return
