@@ -5,9 +5,10 @@ Imports Elvivex.LIB.Webclient
 Public Class ErrorCameraWrite
     Dim m_arylsi As ArrayList
     Dim m_sei As [LIB].ServerEventItem
+    Dim m_bOwnsActive As Boolean = False
     ''' <summary>
-    ''' Shared across instances so that only one write-error dialog stays open. It is cleared when a
-    ''' dialog is disposed.
+    ''' Shared across instances so that only one write-error dialog stays open. It is cleared when the
+    ''' dialog that set it is disposed.
     ''' </summary>
     Public Shared bActive As Boolean = False
 
@@ -22,7 +23,9 @@ Public Class ErrorCameraWrite
     End Sub
 
     Private Sub ErrorCameraWrite_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
-        bActive = False
+        If m_bOwnsActive Then
+            bActive = False
+        End If
     End Sub
 
     Private Sub ErrorCameraWrite_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -30,8 +33,10 @@ Public Class ErrorCameraWrite
         ' A second dialog closes itself if one is already showing.
         If bActive = True Then
             Me.Close()
+            Return
         End If
         bActive = True
+        m_bOwnsActive = True
         If m_sei Is Nothing Then
             Return
         End If
