@@ -23,18 +23,23 @@ Public Class FacilityMapRenderer
         End If
 
         Dim doorRectangle As New Rectangle(startPoint.X, startPoint.Y, _doorSize.Width - 1, _doorSize.Height - 1)
-        g.FillRectangle(New SolidBrush(doorBackgroundColor), doorRectangle)
+        Using doorBrush As New SolidBrush(doorBackgroundColor)
+            g.FillRectangle(doorBrush, doorRectangle)
+        End Using
         g.DrawRectangle(Pens.Black, doorRectangle)
         Dim drawingImage As Image = GetDoorImage(ImageManagement.GeneralImageList.Door_closed)
         If Not di Is Nothing Then
             If di.DoorOpen Then
+                drawingImage.Dispose()
                 drawingImage = GetDoorImage(ImageManagement.GeneralImageList.Door_open)
             ElseIf di.DoorLocked Then
+                drawingImage.Dispose()
                 drawingImage = GetDoorImage(ImageManagement.GeneralImageList.Door_closed_locked)
             End If
         End If
 
         g.DrawImage(drawingImage, startPoint)
+        drawingImage.Dispose()
     End Sub
 
     Public Shared Sub DrawDoorStatusCaption(ByRef g As Graphics, ByVal di As DoorItem, ByVal startPoint As Point, ByVal textFont As Font, ByVal textColor As Color)
@@ -55,9 +60,11 @@ Public Class FacilityMapRenderer
         Dim statusStringLenght As SizeF = g.MeasureString(statusString, textFont)
         Dim captionLocation As New Point(startPoint.X, startPoint.Y + _doorSize.Height)
         Dim captionRectangle As New Rectangle(captionLocation.X, captionLocation.Y + 1, statusStringLenght.Width, statusStringLenght.Height + 2)
-        g.FillRectangle(New SolidBrush(Color.White), captionRectangle)
-        g.DrawRectangle(New Pen(textColor), captionRectangle)
-        g.DrawString(statusString, textFont, New SolidBrush(textColor), New Point(captionLocation.X + 1, captionLocation.Y + 2))
+        Using captionBrush As New SolidBrush(Color.White), captionPen As New Pen(textColor), textBrush As New SolidBrush(textColor)
+            g.FillRectangle(captionBrush, captionRectangle)
+            g.DrawRectangle(captionPen, captionRectangle)
+            g.DrawString(statusString, textFont, textBrush, New Point(captionLocation.X + 1, captionLocation.Y + 2))
+        End Using
     End Sub
 
 End Class
