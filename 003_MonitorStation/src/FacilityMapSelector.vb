@@ -78,12 +78,12 @@ Public Class FacilityMapSelector
         ' The ID comes back as the text written into the grid, so CInt turns it back into an
         ' integer.
         Dim id As Integer = CInt(dgFacilityMaps.SelectedRows(0).Cells.Item("clmID").Value)
+        Dim serverName As String = CStr(dgFacilityMaps.SelectedRows(0).Cells.Item("clmServer").Value)
         For Each lsi As LocalServerItem In m_aryLsi
             If lsi.FacilityMapArray Is Nothing = False Then
                 For Each fm As FaciltyMap In lsi.FacilityMapArray
-                    ' Every map whose ID matches opens its own viewer, so an ID shared by maps on
-                    ' two servers opens one window per match.
-                    If fm.FacilityMapID = id Then
+                    ' Only the map whose ID and server both match the selected row opens a viewer.
+                    If fm.FacilityMapID = id AndAlso lsi.Server.ServerName = serverName Then
                         Dim showMap As FacilityMapShow = New FacilityMapShow(fm, lsi, m_ctl, m_Layout, m_aryLsi)
                         showMap.AryLsi = m_aryLsi
                         showMap.Show()
