@@ -498,6 +498,7 @@ The_End:
                 ' Positions are stored as fractions of the image, so multiplying by the zoomed
                 ' m_img size keeps icons in place at every zoom level.
                 ptIcon = New Point(fmi.X_Percent * m_img.Width, fmi.Y_Percent * m_img.Height)
+                bIsRange = False
                 Try
                     Select Case fmi.LinkType
                         Case VITypes.FacilityMapItemTypes.Camera
@@ -610,7 +611,9 @@ The_End:
             g.Dispose()
         End Try
 
+        Dim imgOld As Image = picMap.Image
         picMap.Image = img2
+        If imgOld IsNot Nothing AndAlso imgOld IsNot m_img AndAlso imgOld IsNot m_fmLocal.MapImage Then imgOld.Dispose()
         picMap.Refresh()
 
     End Sub
@@ -956,10 +959,13 @@ The_End:
         rectImage.Height = imgTemp.Height
 
         g.DrawImage(m_fmLocal.MapImage, rectImage, 0, 0, m_fmLocal.MapImage.Width, m_fmLocal.MapImage.Height, GraphicsUnit.Pixel)
+        If m_img IsNot Nothing AndAlso m_img IsNot m_fmLocal.MapImage AndAlso m_img IsNot picMap.Image Then m_img.Dispose()
         m_img = imgTemp
         picMap.Height = imgTemp.Height
         picMap.Width = imgTemp.Width
+        Dim imgShown As Image = picMap.Image
         picMap.Image = m_img
+        If imgShown IsNot Nothing AndAlso imgShown IsNot m_fmLocal.MapImage Then imgShown.Dispose()
         g.Dispose()
 
         DrawFacilityMapItems()
@@ -1107,6 +1113,7 @@ The_End:
                                                 End If
                                                 lstToRemove.Add(m_aryNewEntries.IndexOf(se))
                                                 If imgDoor IsNot Nothing Then grpTemp.DrawImage(imgDoor, ptPlace)
+                                                grpTemp.Dispose()
 
                                             Case ServerEventItem.EventType.DoorLock
                                                 Dim imgDoor As Image = Nothing
@@ -1125,16 +1132,15 @@ The_End:
                                                 End If
                                                 lstToRemove.Add(m_aryNewEntries.IndexOf(se))
                                                 If imgDoor IsNot Nothing Then grpTemp.DrawImage(imgDoor, ptPlace)
+                                                grpTemp.Dispose()
                                         End Select
                                     End If
                                 End If
                             Next
                         Next
 
-                        ' Removes one entry from the front of the queue for each handled event.
-                        For Each i As Integer In lstToRemove
-                            m_aryNewEntries.RemoveAt(0)
-                        Next
+                        ' Every entry read in this batch is consumed, so none is handled twice.
+                        m_aryNewEntries.Clear()
                     Catch ex As Exception
                     Finally
                         picMap.Refresh()
@@ -1160,14 +1166,15 @@ The_End:
                     End If
 
                     For Each se As ServerEventItem In m_aryNewAlarms
+                        selUser = Nothing
+                        Beepable = False
                         For Each lsiLoop As LocalServerItem In m_aryLsi
                             If lsiLoop.DoorItems IsNot Nothing Then
                                 For Each diLoop As DoorItem In lsiLoop.DoorItems
                                     ' The third "~"-separated field of strData1 is matched against
                                     ' each door's DeviceAddressID, and the last match wins. With
-                                    ' fewer than three fields the index throws; the outer Catch
-                                    ' ends the batch and Finally still clears every queued alarm.
-                                    If diLoop.DeviceAddressID = se.strData1.Split("~"c)(2) Then
+                                    ' fewer than three fields no door matches.
+                                    If se.strData1.Split("~"c).Length > 2 AndAlso diLoop.DeviceAddressID = se.strData1.Split("~"c)(2) Then
                                         selUser = lsiLoop
                                     End If
                                 Next
@@ -1237,6 +1244,7 @@ The_End:
                                             Beepable = True
                                     End Select
                                     If imgDoor IsNot Nothing Then grpTemp.DrawImage(imgDoor, ptPlace)
+                                    grpTemp.Dispose()
                                 End If
                             End If
                         Next
