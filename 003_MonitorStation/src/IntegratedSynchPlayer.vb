@@ -168,8 +168,9 @@ Public Class IntegratedSynchPlayer
                     ' seconds are always zero. A value of 1440 or more makes the constructor
                     ' throw, and the Catch then ends the command with nothing played.
                     Dim dt As DateTime = New DateTime(m_dtDay.Year, m_dtDay.Month, m_dtDay.Day, iData1 \ 60, iData1 Mod 60, 0)
-                    vdcControl.SetSpeed(m_sSpeed)
-                    m_ctlSynchPlayback.Play(m_sSpeed, dt)
+                    vdcControl.SetSpeed(m_sPlaySpeed)
+                    m_ctlSynchPlayback.Play(m_sPlaySpeed, dt)
+                    If (m_PlayMode = Elvivex.UI.SynchPlayerOverview.PlayerPlayMode.PLAYERPLAYMODE_STOP) Then m_PlayMode = Elvivex.UI.SynchPlayerOverview.PlayerPlayMode.PLAYERPLAYMODE_NORMAL
                 Catch e As Exception
 
                 End Try
@@ -193,8 +194,8 @@ Public Class IntegratedSynchPlayer
                         MessageBox.Show(My.Resources.Resources.WarningNoSynchCameras, My.Resources.OEMManagement.MonitorStation, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Else
                         InitializeSynchPlayer()
-                        ' m_dtDay is midnight of the day the window was created, so the first Play
-                        ' starts there.
+                        ' m_dtDay is midnight of the day SetInitialTime gave, or else of the day
+                        ' the window was created, so the first Play starts there.
                         m_ctlSynchPlayback.Play(m_sPlaySpeed, m_dtDay)
                     End If
                 End If
@@ -236,6 +237,8 @@ Public Class IntegratedSynchPlayer
         If m_ctlSynchPlayback Is Nothing Then
             m_ctlSynchPlayback = New VIPlayerControl()
             m_ctlSynchPlayback.UID = m_lSynchUID
+            AddHandler m_ctlSynchPlayback.OnNewTime, AddressOf SynchTimeChange
+            AddHandler m_ctlSynchPlayback.GenericPanelEvent, AddressOf PlayerGenericEvent
         End If
         m_Status = IntegratedViewStatus.Recorded
 
@@ -244,8 +247,6 @@ Public Class IntegratedSynchPlayer
         m_ctlSynchPlayback.Left = 0
         m_ctlSynchPlayback.Top = pnlMain.Top
         If (m_mOptions.UseSynchCachingMode) Then m_ctlSynchPlayback.EnableCachingMode(True)
-        AddHandler m_ctlSynchPlayback.OnNewTime, AddressOf SynchTimeChange
-        AddHandler m_ctlSynchPlayback.GenericPanelEvent, AddressOf PlayerGenericEvent
         pnlMain.Controls.Add(m_ctlSynchPlayback)
         m_ctlSynchPlayback.SetCameraLayouts(m_lstCams)
         m_ctlSynchPlayback.Show()
@@ -306,6 +307,7 @@ Public Class IntegratedSynchPlayer
         ' colon. Without a space, or with fewer than two slashes or colons, this throws.
         Dim dt As DateTime = New Date(str(2).Substring(0, str(2).IndexOf(" ")), str(0), str(1), strTime(0).Substring(strTime(0).LastIndexOf(" ")), strTime(1), strTime(2))
         vdcControl.VideoDate = dt
+        m_dtDay = dt.Date
         InitializeSynchPlayer()
         m_ctlSynchPlayback.Play(m_sSpeed, dt)
     End Sub
