@@ -346,7 +346,7 @@ Partial Class JoystickConfig
         'numPan
         '
         resources.ApplyResources(Me.numPan, "numPan")
-        Me.numPan.Maximum = New Decimal(New Integer() {254, 0, 0, 0})
+        Me.numPan.Maximum = New Decimal(New Integer() {255, 0, 0, 0})
         Me.numPan.Name = "numPan"
         Me.numPan.Value = New Decimal(New Integer() {1, 0, 0, 0})
         '
