@@ -142,7 +142,8 @@ Public Class Last30SecVideo
                 End If
 
             Catch ex As Exception
-
+                MessageBox.Show(ex.Message, My.Resources.OEMManagement.MonitorStation(), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Me.Close()
             End Try
 
         End If
