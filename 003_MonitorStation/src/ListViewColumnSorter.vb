@@ -31,8 +31,8 @@ Public Class ListViewColumnSorter
 
         ' Only X decides whether the column is compared as dates.
         If IsItemDateTime(listviewX.SubItems.Item(ColumnToSort).Text) = True Then
-            ' A "-" placeholder in Y always places a dated X after it in ascending order.
-            If listviewY.SubItems.Item(ColumnToSort).Text = "-" Then
+            ' A "-" placeholder or other non-date text in Y always places a dated X after it in ascending order.
+            If listviewY.SubItems.Item(ColumnToSort).Text = "-" OrElse Not IsDate(listviewY.SubItems.Item(ColumnToSort).Text) Then
                 compareResult = 1
             Else
                 Dim DateX As Date = CDate(listviewX.SubItems.Item(ColumnToSort).Text)
