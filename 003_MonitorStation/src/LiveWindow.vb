@@ -212,6 +212,7 @@ Public Class LiveWindow
         lbl.Width = m_lblLive.Width
         lbl.Height = m_lblLive.Height
         lbl.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
+        Dim lblOld As Label = m_lblLive
         Me.Controls.Remove(m_lblLive)
         Me.Controls.Add(lbl)
         m_lblLive = lbl
@@ -230,6 +231,7 @@ Public Class LiveWindow
         ' only after this call.
         DataStreamingManager.LocalDataStreamManager.AddRemoveUniveralLayout(m_CurrentVIUniversalLayout, vul)
         m_CurrentVIUniversalLayout = vul
+        If lblOld IsNot lblLive Then lblOld.Dispose()
         ' Resizes the window to the image once the stream reports its dimensions.
         Me.TimerAspectAdjust.Enabled = True
     End Sub
@@ -288,6 +290,7 @@ Public Class LiveWindow
             End If
 
         Next
+        bSelect = Me.m_lsi IsNot Nothing
         If cboServer.Items.Count > 0 Then
 
             If bSelect Then
@@ -362,6 +365,7 @@ Public Class LiveWindow
             LoadLayoutBox()
             m_bLoaded = True
             If cboCamera.Items.Count > 0 Then
+                cboCamera.SelectedIndex = -1
                 cboCamera.SelectedIndex = 0
             End If
         End If
@@ -399,6 +403,7 @@ Public Class LiveWindow
         Me.Text = My.Resources.LiveWindow & " - " & m_lsi.Server.ServerName & " - " & lc.Name
         ' Clears the single-camera selection while a multi-camera layout is shown.
         m_iCameraID = 0
+        m_CameraLayoutItem = Nothing
         ctl.Controls.Clear()
         ' Entries are comma-separated. "1-33" means server 1, camera 33; a bare "5" means camera 5
         ' on lc.ServerID. Entries with more than one dash are skipped.
