@@ -118,6 +118,8 @@ Public Class MS
         Finally
             m_objGraphic.ReleaseHdc()
             m_objGraphic2.ReleaseHdc()
+            m_objGraphic2.Dispose()
+            m_objGraphic.Dispose()
         End Try
 
         Return objBitMap
