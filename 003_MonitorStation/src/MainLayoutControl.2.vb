@@ -410,8 +410,8 @@ Partial Public Class MainLayoutControl
                             For Each elm As String In item.Trim.Split("*")                      ''{8888-88888,9999-99999-335138}
                                 Dim sCmrs() As String = elm.Split("-")
                                 ' Only "server-camera" pairs count; the server part is converted
-                                ' to Int32 for Contains and Add, so a non-numeric part throws.
-                                If sCmrs.Length = 2 AndAlso Not aryServers.Contains(sCmrs(0)) Then
+                                ' to Int32 for Contains and Add, and a non-numeric part is skipped.
+                                If sCmrs.Length = 2 AndAlso IsNumeric(sCmrs(0)) AndAlso Not aryServers.Contains(sCmrs(0)) Then
                                     aryServers.Add(sCmrs(0))
                                 End If
                             Next
@@ -446,7 +446,8 @@ Partial Public Class MainLayoutControl
                                 'do nothing
                             ElseIf strArray.Length = 2 Then
                                 '222-111 => 111
-                                Dim cam As Camera = GetCameraFromAryLsi(CInt(CLng(strArray(1))), aryLsi)
+                                Dim cam As Camera = Nothing
+                                If IsNumeric(strArray(1)) Then cam = GetCameraFromAryLsi(CInt(CLng(strArray(1))), aryLsi)
                                 Dim cl As New CamLayout
                                 ' An unknown camera becomes a blank entry with ID 0 on the first
                                 ' server of m_aryLsi, so the cell still appears.
@@ -491,9 +492,10 @@ Partial Public Class MainLayoutControl
                                 ' the Tour case skips because it does not start with "{".
                                 Dim childArray As String() = item.Split("*") '{Tour1 - 8888-1, '{8888-88888,9999-99999-335138}  8888-3 9998-99988}
                                 For Each strItem As String In childArray '{Tour1  8888-1,  8888-3 9999-2}
-                                    Dim values2() As String = strItem.Split("-")
-                                    If values2.Length = 2 Then
-                                        cam = GetCameraFromAryLsi(CInt(CLng(values2(0))), CInt(CLng(values2(1))), aryLsi)
+                                    Dim values2() As String = strItem.Trim.TrimEnd("}"c).Split("-")
+                                    If values2.Length = 2 AndAlso IsNumeric(values2(0)) Then
+                                        cam = Nothing
+                                        If IsNumeric(values2(1)) Then cam = GetCameraFromAryLsi(CInt(CLng(values2(0))), CInt(CLng(values2(1))), aryLsi)
                                         Dim childCamLayout As New CamLayout
 
                                         ' An unknown child camera keeps its slot as a blank entry
