@@ -348,6 +348,7 @@ Partial Public Class MainLayoutControl
             m_CurrentVIUniversalLayout = vuCurrent
 
         Catch ex As Exception
+            m_ServerForCurrentLayout = Nothing
         End Try
 
     End Sub
