@@ -562,7 +562,7 @@ Partial Public Class MainLayoutControl
 
             ' Same paging rule, but counted against the selected server's own camera list.
             If m_iLastLayoutType = iType Then
-                If lsNew.Cameras.Count > (m_iLastLayoutIndex + iCameraValue) Then
+                If lsNew IsNot Nothing AndAlso lsNew.Cameras.Count > (m_iLastLayoutIndex + iCameraValue) Then
                     m_iLastLayoutIndex = m_iLastLayoutIndex + iCameraValue
                 Else
                     m_iLastLayoutIndex = 0
