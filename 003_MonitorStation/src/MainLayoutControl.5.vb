@@ -308,6 +308,7 @@ Partial Public Class MainLayoutControl
                 ctl.Visible = False
                 ' Handlers come off the old children before Clear removes them.
                 RemoveHandles(ctl)
+                Dim oldCtls As New ArrayList(ctl.Controls)
                 ctl.Controls.Clear()
                 For Each pnl As Control In pnlList
                     ctl.Controls.Add(pnl)
@@ -327,6 +328,9 @@ Partial Public Class MainLayoutControl
                 ' The cells must be sized before the layout is handed to the stream manager.
                 vul.SetWindowSize()
                 m_MainDataStreamManager.AddUniveralLayout(vul, m_mOptions.MachineType, False)
+                For Each oldCtl As Control In oldCtls
+                    If Not pnlList.Contains(oldCtl) Then oldCtl.Dispose()
+                Next
 
                 ctl.Visible = True
                 ' This is assigned last. If anything above throws, the exception is swallowed and
