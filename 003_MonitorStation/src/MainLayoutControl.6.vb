@@ -624,7 +624,7 @@ Partial Public Class MainLayoutControl
         img2.Top = 4
         img2.Tag = "QuadView"
         img2.SizeMode = PictureBoxSizeMode.Normal
-        tt.SetToolTip(img1, My.Resources.PanoramaView)
+        tt.SetToolTip(img2, My.Resources.QuadView)
         img2.Visible = True
         AddHandler img2.Click, AddressOf SwitchToQuadView
         panHeader.Controls.Add(img2)
