@@ -181,13 +181,13 @@ Partial Public Class MainLayoutControl
 
 
     ''' <summary>
-    ''' Returns the first camera with the given ID, searching servers in list order and skipping
-    ''' entries without a Server; Nothing if none.
+    ''' Returns the first camera with the given ID on the server with the given ID, searching servers
+    ''' in list order and skipping entries without a Server; Nothing if none.
     ''' </summary>
     Public Shared Function GetCameraFromAryLsi(ByVal iServerID As Integer, ByVal iCameraID As Integer, ByRef aryLsi As ArrayList) As Elvivex.LIB.Camera
         Dim retCamera As Elvivex.LIB.Camera = Nothing
         For Each lsi2 As LocalServerItem In aryLsi
-            If Not lsi2.Server Is Nothing Then
+            If Not lsi2.Server Is Nothing AndAlso lsi2.Server.ServerID = iServerID Then
                 Dim server As Elvivex.LIB.Server = lsi2.Server
                 For Each c As Elvivex.LIB.Camera In server.Cameras
                     If c.CameraID = iCameraID Then retCamera = c : Return retCamera
@@ -441,7 +441,7 @@ Partial Public Class MainLayoutControl
     End Function
 
     ''' <summary>
-    ''' Elapsed time is the difference in minutes since midnight, rounded to whole minutes on
+    ''' Elapsed time is the minutes since the last layout time, rounded to whole minutes on
     ''' assignment. Example: last layout at 10:00, now 10:07 gives 7; servers with timeouts 5 and 10
     ''' mean 5 &lt; 7 pauses every camera in the layout, and since the largest timeout, 10, is not
     ''' below 7, the reference time is kept. A timeout of 0 or less never pauses.
@@ -449,7 +449,7 @@ Partial Public Class MainLayoutControl
     Public Shared Sub TimeoutCheck()
         Dim iLastCheck As Integer = m_dtLastLayoutTime.TimeOfDay.TotalMinutes
         Dim iCurrentTime As Integer = Now.TimeOfDay.TotalMinutes
-        Dim iThresh As Integer = iCurrentTime - iLastCheck
+        Dim iThresh As Integer = CInt(Now.Subtract(m_dtLastLayoutTime).TotalMinutes)
         Dim iMax As Integer = 0
         If m_CurrentVIUniversalLayout Is Nothing Then Exit Sub
         For Each lsi As LocalServerItem In m_aryLsi
