@@ -18,6 +18,9 @@ Public Class MainPtzFunctions
         DownRight
     End Enum
 
+    ' Region of the last press, so the release stops the same direction that was started.
+    Private Shared m_rPressRegion As Quadrent? = Nothing
+
     ''' <summary>
     ''' Takes height before width, unlike GetLengthOfArrow and GetSpeedFromArrowSize; callers must
     ''' pass Height then Width here.
@@ -102,19 +105,17 @@ Public Class MainPtzFunctions
         Dim xMid As Integer = iWidth / 2
         Dim DeltaY, DeltaX As Integer
         Dim SideLine As Integer = System.Math.Sqrt(yMid * yMid + xMid * xMid)
-        Dim rndPercent As Integer
+        Dim rndPercent As Double
         Select Case rtype
 
             Case Quadrent.UpLeft, Quadrent.UpRigth, Quadrent.DownLeft, Quadrent.DownRight
-                ' The divisor is rounded to whole pixels, so on 400x300 the half-diagonal 250
-                ' gives 2.5, rounded to 2, and a corner reads 125.
+                ' The divisor keeps its fraction, so on 400x300 the half-diagonal 250
+                ' gives 2.5, and a corner reads 100.
                 rndPercent = SideLine / 100
                 DeltaX = System.Math.Sqrt((iX - xMid) * (iX - xMid) + (iY - yMid) * (iY - yMid))
                 Return DeltaX / rndPercent
             Case Quadrent.StraightUp, Quadrent.StraightDown
-                ' yMid / 100 rounds to 0 for a half-size of 50 px or less, e.g. a 100 px tall
-                ' tile; the Integer conversion of the quotient then throws, which PtzMouseUp and
-                ' PtzMouseClick swallow, so no command is sent.
+                ' yMid / 100 keeps its fraction, so a 100 px tall tile gives a divisor of 0.5.
                 rndPercent = yMid / 100
                 DeltaY = System.Math.Abs(iY - yMid)
                 Return DeltaY / rndPercent
@@ -332,9 +333,9 @@ Public Class MainPtzFunctions
         Dim lsi As UI.LocalServerItem = Nothing
         Dim MS As MouseEventArgs = CType(e, MouseEventArgs)
         Dim lblSender As Label = CType(sender, Label)
-        ' The stop direction comes from the release point, not the press point, so a drag into
-        ' another region sends the stop for that region.
-        Dim rType As Quadrent = GetRegionFromPoint(MS.X, MS.Y, lblSender.Height, lblSender.Width)
+        ' The stop direction comes from the press point when one was recorded, so a drag into
+        ' another region still stops the direction that was started.
+        Dim rType As Quadrent = If(m_rPressRegion.HasValue, m_rPressRegion.Value, GetRegionFromPoint(MS.X, MS.Y, lblSender.Height, lblSender.Width))
         strSender = UI.CameraLayoutItem.m_CurrentLayoutItem
         If strSender Is Nothing Then Return
         ' The current layout item must split on "_" into exactly four parts: part 1 is matched to
@@ -352,8 +353,7 @@ Public Class MainPtzFunctions
                             Exit For
                         End If
                     Next
-                    ' Non-numeric parts throw here or in CLng; the empty Catch then drops the
-                    ' command without notice.
+                    ' Non-numeric parts throw here or in CLng; the Catch then shows the error.
                     iCameraID = CameraParts(2)
                     ' A speed is sent with the stop too, taken from the release position.
                     iSpeed = GetSpeedFromArrowSize(MS.X, MS.Y, lblSender.Width, lblSender.Height, rType)
@@ -379,6 +379,7 @@ Public Class MainPtzFunctions
                     End Select
                     UI.CommandChannelCommands.SendPTZCommand(lsi, iCameraID, iSpeed, 0, "PTZAction", strSender, "")
                 Catch ex As Exception
+                    MessageBox.Show(ex.Message)
                 End Try
         End Select
 
@@ -399,6 +400,7 @@ Public Class MainPtzFunctions
         Dim MS As MouseEventArgs = CType(e, MouseEventArgs)
         Dim lblSender As Label = CType(sender, Label)
         Dim rType As Quadrent = GetRegionFromPoint(MS.X, MS.Y, lblSender.Height, lblSender.Width)
+        m_rPressRegion = rType
         strSender = UI.CameraLayoutItem.m_CurrentLayoutItem
         If strSender Is Nothing Then Return
         CameraParts = strSender.Split("_")
