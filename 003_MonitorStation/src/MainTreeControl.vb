@@ -107,6 +107,7 @@ Public Class MainTreeControl
         Dim lsi As LocalServerItem
         Dim lay As LayoutClass
         Dim layoutArray As New ArrayList
+        Dim layoutOwners As New Hashtable
 
         'For the sort
         Dim oComparer As New CompareLayout
@@ -135,6 +136,7 @@ Public Class MainTreeControl
                                 tv.Nodes.Add(tempLEN)
                             Else
                                 layoutArray.Add(lay)
+                                layoutOwners(lay) = lsi
                             End If
 
                         End If
@@ -145,9 +147,8 @@ Public Class MainTreeControl
         If Not m_mOptions.LayoutServerName Then
             layoutArray.Sort(oComparer)
             For Each lay In layoutArray
-                ' The first server in aryLsi holding this layout ID becomes the owner. Nothing is
-                ' returned when no server has it.
-                Dim tempLsi As LocalServerItem = GetLsi(lay.LayoutID, aryLsi)
+                ' The server that reported this layout becomes the owner.
+                Dim tempLsi As LocalServerItem = CType(layoutOwners(lay), LocalServerItem)
                 tempLEN = New LayoutElementTreeNode(lay, tempLsi, False)
                 tempLEN.LoadCameraNodes(aryLsi)
                 tv.Nodes.Add(tempLEN)
@@ -297,6 +298,7 @@ Public Class MainTreeControl
                         bAllActionsUpdated = True
                         Dim cnt As Integer = 0
                         For Each lsi As LocalServerItem In aryLsi
+                            If lsi.Tasks Is Nothing Then Continue For
                             For Each task As VITask In lsi.Tasks
                                 If task.Conditions IsNot Nothing Then
                                     For Each cond As TaskCondition In task.Conditions
@@ -323,7 +325,9 @@ Public Class MainTreeControl
                                 bNeedsToUpdateLayouts = True
                                 lsi.NeedsUpdateLayouts = False
                             End If
-                            cnt += lsi.LayoutArray.Count
+                            If lsi.LayoutArray IsNot Nothing Then
+                                cnt += lsi.LayoutArray.Count
+                            End If
                         Next
                         If cnt <> node.Nodes.Count Or bNeedsToUpdateLayouts Then
                             CType(node, AllLayoutsNode).InitializeNode()
@@ -366,6 +370,7 @@ Public Class MainTreeControl
                                                 FMWidow.AryLsi = aryLsi
                                                 FMWidow.Show()
                                                 FMWidow.WindowState = System.Windows.Forms.FormWindowState.Maximized
+                                                bUpdatedFMList = True
 
                                             End If
                                         Next
@@ -378,7 +383,7 @@ Public Class MainTreeControl
                         bAllDecodersUpdated = True
                         Dim cnt As Integer = 0
                         For Each lsi As LocalServerItem In aryLsi
-                            If lsi.Server IsNot Nothing Then
+                            If lsi.Server IsNot Nothing AndAlso lsi.Server.NetworkDecoders IsNot Nothing Then
                                 cnt += lsi.Server.NetworkDecoders.Count
                             End If
                         Next
@@ -413,7 +418,9 @@ Public Class MainTreeControl
                     If lsi.Status = LocalServerItem.ConnectionStatus.CONNECTED Then
                     End If
                     If lsi.FacilityMapArray IsNot Nothing Then
-                        cnt += lsi.FacilityMapArray.Count()
+                        For Each fm As FaciltyMap In lsi.FacilityMapArray
+                            If IsMapRootNode(fm, aryLsi) Then cnt += 1
+                        Next
                     End If
                 Next
 
@@ -448,13 +455,12 @@ Public Class MainTreeControl
                     Dim iLayoutGroupsCount As Integer = 0
 
                     For Each lsi As LocalServerItem In aryLsi
-                        ' FacilityMapArray, LayoutArray, Tasks and LayoutGroups are read without
-                        ' null checks. Any exception ends the whole update silently in the catch
-                        ' below.
-                        iFacilityMapCount += lsi.FacilityMapArray.Count
-                        iLayoutCount += lsi.LayoutArray.Count
-                        iAlertTaskCount += lsi.Tasks.Count
-                        iLayoutGroupsCount += lsi.LayoutGroups.Count
+                        ' FacilityMapArray, LayoutArray, Tasks and LayoutGroups are skipped while
+                        ' still Nothing.
+                        If lsi.FacilityMapArray IsNot Nothing Then iFacilityMapCount += lsi.FacilityMapArray.Count
+                        If lsi.LayoutArray IsNot Nothing Then iLayoutCount += lsi.LayoutArray.Count
+                        If lsi.Tasks IsNot Nothing Then iAlertTaskCount += lsi.Tasks.Count
+                        If lsi.LayoutGroups IsNot Nothing Then iLayoutGroupsCount += lsi.LayoutGroups.Count
                         If Not lsi.Server Is Nothing AndAlso Not lsi.Server.NetworkDecoders Is Nothing Then
                             iAudioDecodersCount += lsi.Server.NetworkDecoders.Count
                         End If
