@@ -100,13 +100,13 @@ Public Class MonitorLogin
             End If
 
             ' Exceptions are swallowed and reported through the Nothing or empty check below. If
-            ' the call throws, m_aryLsiLoginServer keeps its earlier value.
+            ' the call throws, m_aryLsiLoginServer is cleared.
             Try
                 Cursor = Cursors.WaitCursor
                 m_aryLsiLoginServer = CommandChannelCommands.GetServerConnectionInformation(GetLoginServerLsi)
 
             Catch ex As Exception
-
+                m_aryLsiLoginServer = Nothing
             Finally
                 Cursor = Cursors.Default
             End Try
@@ -315,6 +315,7 @@ Public Class MonitorLogin
         If m_mode = Mode.Advanced Then
             m_mode = Mode.Standard
             rdoUser.TabStop = False
+            rdoDatabase.TabStop = False
             rdoUseLocal.TabStop = False
             txtLocation.TabStop = False
             btnBrowse.TabStop = False
@@ -324,6 +325,7 @@ Public Class MonitorLogin
             'USERNAME TAB STOPS
             rdoUseLocal.TabStop = True
             rdoUser.TabStop = True
+            rdoDatabase.TabStop = True
             txtLocation.TabStop = True
             btnBrowse.TabStop = True
             chkWindowsLogin.TabStop = True
@@ -417,6 +419,7 @@ Public Class MonitorLogin
             txtDatabase.Text = dbAdvDialog.GetDBIPAddress()
             m_strDB = dbAdvDialog.GetDBString()
         End If
+        dbAdvDialog.Dispose()
     End Sub
 
     Private Sub rdoDatabase_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdoDatabase.CheckedChanged
