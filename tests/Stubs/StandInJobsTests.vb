@@ -120,6 +120,16 @@ Public Class StandInJobsTests
         End Using
     End Sub
 
+    ''' <summary>The registration dialog of a server that sent no registration record takes OK.</summary>
+    <Fact>
+    Public Sub RegistrationDialogWithoutARegistrationRecordTakesOk()
+        Using dlg As New RemoteRegistration(New LocalServerItem)
+            dlg.Show()
+            CType(Member(dlg, "btnOK"), Button).PerformClick()
+            Assert.Equal(DialogResult.OK, dlg.DialogResult)
+        End Using
+    End Sub
+
     ''' <summary>
     ''' Servers' status, Availability: the server is up since the stand-in started, and a restart
     ''' (server menu) is a stop and a start, not a failure.

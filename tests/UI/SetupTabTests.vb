@@ -227,6 +227,24 @@ Public Class SetupTabTests
             Assert.Equal("Gate west", updated.CameraName)
         End Using
     End Sub
+
+    ''' <summary>A zone drawn by a drag in the motion tab's full-size dialog has the dragged size.</summary>
+    <Fact>
+    Public Sub AZoneDrawnInTheFullSizeMotionDialogHasTheDraggedSize()
+        Using bmp As New Bitmap(400, 200), dlg As New MotionActualSize
+            Dim zones As New ArrayList
+            dlg.OriginalImage = bmp
+            dlg.MotionZones = zones
+            dlg.Show()
+            Dim pic As Control = dlg.Controls.Find("picImage", True)(0)
+            Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+            For Each pair In {Tuple.Create("OnMouseDown", 100, 50), Tuple.Create("OnMouseMove", 300, 150), Tuple.Create("OnMouseUp", 300, 150)}
+                GetType(Control).GetMethod(pair.Item1, flags).Invoke(pic, {New MouseEventArgs(MouseButtons.Left, 1, pair.Item2, pair.Item3, 0)})
+            Next
+            Dim zone As MotionZone = CType(zones.Cast(Of Object).Single(), MotionZone)
+            Assert.Equal({25000, 25000, 50000, 50000}, {zone.X1, zone.Y1, zone.Width, zone.Height})
+        End Using
+    End Sub
 End Class
 
 End Namespace
