@@ -182,7 +182,7 @@ Public Class VIActi360360Ctrl
     End Function
 
     Private Function GetPanoramaView(ByVal handle As IntPtr, ByVal InImageAddr As IntPtr, ByVal InImageSize As Integer, ByVal InImageWidth As Integer, ByVal InImageHeight As Integer, ByVal SrcVideoFcc As FourCCValue, _
-                                                    ByVal SrcVideoBpp As Short, ByVal delta As Integer, ByRef OutImageAddr As IntPtr, ByRef OutImageSize As Integer, ByRef OutWidth As Integer, ByRef OutHeight As Integer, ByVal OutVideoFcc As FourCCValue, ByRef OutBpp As Short) As Integer
+                                                    ByVal SrcVideoBpp As Short, ByVal delta As Integer, ByRef OutImageAddr As IntPtr, ByRef OutImageSize As Integer, ByRef OutWidth As Integer, ByRef OutHeight As Integer, ByRef OutVideoFcc As FourCCValue, ByRef OutBpp As Short) As Integer
         If m_bIs64BitOS Then
             Return GetPanoramaView64(handle, InImageAddr, InImageSize, InImageWidth, InImageHeight, SrcVideoFcc, SrcVideoBpp, delta, OutImageAddr, OutImageSize, OutWidth, OutHeight, OutVideoFcc, OutBpp)
         End If
@@ -190,7 +190,7 @@ Public Class VIActi360360Ctrl
     End Function
 
     Private Function GetPanoramaView(ByVal handle As IntPtr, ByVal InImageAddr As Byte(), ByVal InImageSize As Integer, ByVal InImageWidth As Integer, ByVal InImageHeight As Integer, ByVal SrcVideoFcc As FourCCValue, _
-                                                    ByVal SrcVideoBpp As Short, ByVal delta As Integer, ByRef OutImageAddr As IntPtr, ByRef OutImageSize As Integer, ByRef OutWidth As Integer, ByRef OutHeight As Integer, ByVal OutVideoFcc As FourCCValue, ByRef OutBpp As Short) As Integer
+                                                    ByVal SrcVideoBpp As Short, ByVal delta As Integer, ByRef OutImageAddr As IntPtr, ByRef OutImageSize As Integer, ByRef OutWidth As Integer, ByRef OutHeight As Integer, ByRef OutVideoFcc As FourCCValue, ByRef OutBpp As Short) As Integer
         If m_bIs64BitOS Then
             Return GetPanoramaView64(handle, InImageAddr, InImageSize, InImageWidth, InImageHeight, SrcVideoFcc, SrcVideoBpp, delta, OutImageAddr, OutImageSize, OutWidth, OutHeight, OutVideoFcc, OutBpp)
         End If
@@ -318,8 +318,7 @@ Public Class VIActi360360Ctrl
         End If
         Dim res As Integer = 0
         Dim pOutImage As IntPtr = IntPtr.Zero
-        ' Callers always get the input format back from this method. The GetPanoramaView wrappers
-        ' take OutVideoFcc ByVal, so any format the native call writes is not passed back here.
+        ' Default for the caller. The native call may replace it with the format it writes.
         OutVideoFcc = InVideoFcc
         GetPanoramaImage = False
         ' Lazy init happens here rather than in New because the frame size and format are only
