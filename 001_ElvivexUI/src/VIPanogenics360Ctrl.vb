@@ -222,7 +222,7 @@ Public Class VIPanogenics360Ctrl
             Return False
         End If
 
-        Dim ret As Integer = 0
+        Dim ret As Integer = -1
         Dim bRet As Boolean = False
         Try
             ret = SetPTZPosition(m_pHandle, ViewIndex, p, t, z)
@@ -242,7 +242,7 @@ Public Class VIPanogenics360Ctrl
             Return False
         End If
 
-        Dim ret As Integer = 0
+        Dim ret As Integer = -1
         Dim bRet As Boolean = False
         Try
             ret = GetPTZPosition(m_pHandle, ViewIndex, p, t, z)
