@@ -577,7 +577,7 @@ Public Class VIImmerVisionCtrl
 		If Not m_bInit Then
 			Return False
 		End If
-		Dim err As Integer = 0
+		Dim err As Integer = -1
 		Dim bret As Boolean = False
 		Try
 			' Pan, tilt and zoom are narrowed from Double to Single on the way in.
@@ -596,7 +596,7 @@ Public Class VIImmerVisionCtrl
 		If Not m_bInit Then
 			Return False
 		End If
-		Dim err As Integer = 0
+		Dim err As Integer = -1
 		Dim bret As Boolean = False
 		Dim m_pan As Single
 		Dim m_tilt As Single
@@ -623,7 +623,7 @@ Public Class VIImmerVisionCtrl
 		If Not m_bInit Then
 			Return False
 		End If
-		Dim err As Integer = 0
+		Dim err As Integer = -1
 		Dim bret As Boolean = False
 		Dim m_pan As Single
 		Dim m_tilt As Single
