@@ -89,6 +89,39 @@ Public Class ViewerJobsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A paused lane browsed back stays on its event while new ones push the oldest out: Next
+    ''' shows the event after the one shown.
+    ''' </summary>
+    <Fact>
+    Public Sub APausedLaneBrowsesOnFromTheEventShownWhileNewEventsPushOutTheOldest()
+        Using lv As New LaneViewer()
+            lv.AryLsi = New ArrayList
+            lv.Show()
+            Dim pnl As Control = CType(Member(lv, "pnlViewer"), Control)
+            Member(Of Hashtable)(lv, "m_hshDoorTable")(1) = "7"
+            Dim pass = Sub(i As Integer)
+                           LaneViewer.m_lstLaneEvents.Add(New ServerEventItem With {.GetEvent = ServerEventItem.EventType.evAccessGranted,
+                                                                                   .strData1 = "0~0~7", .strData2 = i & "~User " & i})
+                           Station.Until(Function() LaneViewer.m_lstLaneEvents.Count = 0)
+                       End Sub
+            Dim press = Sub(strHandler As String, strButton As String)
+                            lv.GetType().GetMethod(strHandler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lv, {pnl.Controls(strButton), EventArgs.Empty})
+                        End Sub
+            ' The lane keeps the last five events.
+            For i As Integer = 1 To 5
+                pass(i)
+            Next
+            CType(pnl.Controls("PauseButton1"), Button).PerformClick()
+            press("BackButtonPressed", "BackButton1")
+            press("BackButtonPressed", "BackButton1")
+            Assert.Equal("User 3", pnl.Controls("UserName1").Text)
+            pass(6)
+            press("NextButtonPressed", "NextButton1")
+            Assert.Equal("User 4", pnl.Controls("UserName1").Text)
+        End Using
+    End Sub
+
 End Class
 
 End Namespace
