@@ -431,17 +431,17 @@ Public Class miniPtzControl
         ' single step is still sent.
         For Each cam As Camera In m_lsi.Server.Cameras
             If cam.CameraID = m_iCameraID Then
-                If cam.IPCType.IsPTZContinuousMove Then
-                    ' Continuous-move cameras are driven by MouseDown and MouseUp instead.
-                    ' Returning here means a press on such a camera does not also send a single
-                    ' step when Click fires after MouseUp.
+                If cam.IPCType.IsPTZContinuousMove AndAlso Not sender Is btnStop Then
+                    ' Continuous-move cameras are driven by MouseDown and MouseUp instead, except
+                    ' for Home, which starts no held move. Returning here means a press on such a
+                    ' camera does not also send a single step when Click fires after MouseUp.
                     Return
                 End If
             End If
         Next
 
-        ' The button's Tag is the command name, set in the designer. The click path only sends for
-        ' cameras without continuous move, because those cameras return at the check above.
+        ' The button's Tag is the command name, set in the designer. For cameras with continuous
+        ' move the click path sends only Home, because the check above returns for the others.
         CommandChannelCommands.SendPTZCommand(m_lsi, m_iCameraID, 50, 0, "PTZAction", CStr(CType(sender, PictureBox).Tag), "")
     End Sub
 
