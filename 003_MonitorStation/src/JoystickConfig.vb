@@ -49,8 +49,8 @@ Public Class JoystickConfig
         txtPrefix.Text = m_ajMain.Prefix
         txtSuffix.Text = m_ajMain.Suffix
 
-        ' The track bar accepts 0 to 100, and the pan box 0 to 254 while tilt and zoom take 0 to
-        ' 255; a stored value outside these ranges throws when assigned.
+        ' The track bar accepts 0 to 100, and the pan, tilt and zoom boxes 0 to 255; a stored
+        ' value outside these ranges throws when assigned.
         trkDeadzone.Value = m_ajMain.DeadZone
         ' The Scroll handler only fires on user moves, so code that sets the track bar must
         ' refresh this text itself.
