@@ -121,6 +121,23 @@ Public Class TileJobsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A press on the right of a PTZ camera's tile that is dragged to the top before the release
+    ''' stops the move to the right that it started.
+    ''' </summary>
+    <Fact>
+    Public Sub PtzReleaseAfterADragStopsTheDirectionThatWasPressed()
+        Using st As New Station, srv As New UI.FakeRecordingServer
+            st.Lsi.Port = srv.Port
+            Dim cli As CameraLayoutItem = st.Tile(3)
+            Dim ctl As Control = Station.TilePicture(cli)
+            cli.SetCurrentLabel(ctl, New MouseEventArgs(MouseButtons.Left, 1, ctl.Width - 2, ctl.Height \ 2, 0))
+            cli.SendMouseEvent(ctl, New MouseEventArgs(MouseButtons.Left, 1, ctl.Width \ 2, 2, 0))
+            Dim sent = srv.Received(VITypes.CommandCodes.PTZ_Command).Select(Function(r) CType(r.Payload, CommonCMDHeader)).ToList
+            Assert.Equal({"3 cmdPanRight", "3 cmdPanRightStop"}, sent.Select(Function(h) h.IntParameter1 & " " & h.StrParameter2).ToArray)
+        End Using
+    End Sub
+
 End Class
 
 End Namespace
