@@ -1482,6 +1482,7 @@ Public Class GenUnWarpWindow
 
                 If (m_WindowOverview.X1 = 0 And m_WindowOverview.X2 = 100 And m_WindowOverview.Y1 = 0 And m_WindowOverview.Y2 = 100) Then
                     PanelPanorama.Controls.Remove(m_WindowOverview)
+                    m_WindowOverview.Dispose()
                     m_WindowOverview = Nothing
                 Else
                     m_bIsZoomChangeSet = True
@@ -1608,6 +1609,7 @@ Public Class GenUnWarpWindow
                     m_bHighLight = False
                     If (Not (m_WindowOverview Is Nothing)) Then
                         PanelPanorama.Controls.Remove(m_WindowOverview)
+                        m_WindowOverview.Dispose()
                         m_WindowOverview = Nothing
                     End If
                 End If
