@@ -1113,6 +1113,7 @@ The_End:
                                                 End If
                                                 lstToRemove.Add(m_aryNewEntries.IndexOf(se))
                                                 If imgDoor IsNot Nothing Then grpTemp.DrawImage(imgDoor, ptPlace)
+                                                If imgDoor IsNot Nothing Then imgDoor.Dispose()
                                                 grpTemp.Dispose()
 
                                             Case ServerEventItem.EventType.DoorLock
@@ -1132,6 +1133,7 @@ The_End:
                                                 End If
                                                 lstToRemove.Add(m_aryNewEntries.IndexOf(se))
                                                 If imgDoor IsNot Nothing Then grpTemp.DrawImage(imgDoor, ptPlace)
+                                                If imgDoor IsNot Nothing Then imgDoor.Dispose()
                                                 grpTemp.Dispose()
                                         End Select
                                     End If
@@ -1244,6 +1246,7 @@ The_End:
                                             Beepable = True
                                     End Select
                                     If imgDoor IsNot Nothing Then grpTemp.DrawImage(imgDoor, ptPlace)
+                                    If imgDoor IsNot Nothing Then imgDoor.Dispose()
                                     grpTemp.Dispose()
                                 End If
                             End If
