@@ -91,4 +91,26 @@ Public Class LiveGridTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub EachTourOfASavedLayoutCyclesThroughAllOfItsOwnCameras()
+        Dim lsi As LocalServerItem = ConnectedServer(3)
+        Dim aryLsi As New ArrayList From {lsi}
+        Dim mlc As New MainLayoutControl(aryLsi)
+        Dim s As String = lsi.Server.ServerID.ToString
+        Dim lc As New LayoutClass With {.Cameras = "{Tour1*" & s & "-1*" & s & "-2}," & "{Tour2*" & s & "-3}"}
+        MainLayoutControl.ChangeLayoutToMultiLayoutClass(lc, aryLsi, m_pnl)
+        Dim tours As List(Of CameraLayoutItem) = Jobs.Station.GridTiles().Where(Function(c) c.CameraID = -1).OrderBy(Function(c) c.TourNumber).ToList
+        Assert.Equal({1, 2}, tours(0).TourList)
+        Assert.Equal({3}, tours(1).TourList)
+    End Sub
+
+    <Fact>
+    Public Sub ACameraOfALayoutIsTakenFromItsOwnServerWhenTwoServersShareItsID()
+        Dim lsi1 As LocalServerItem = ConnectedServer(1)
+        Dim lsi2 As LocalServerItem = ConnectedServer(1)
+        lsi2.Server.ServerID = lsi1.Server.ServerID + 1
+        Dim aryLsi As New ArrayList From {lsi1, lsi2}
+        Assert.Same(lsi2.Server.Cameras(0), MainLayoutControl.GetCameraFromAryLsi(lsi2.Server.ServerID, 1, aryLsi))
+    End Sub
+
 End Class
