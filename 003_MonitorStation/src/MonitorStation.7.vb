@@ -56,7 +56,7 @@ Partial Public Class MonitorStation
         Try
 
             If m_aryActionsToService.Count > 0 Then
-                Static hshCamerasAlarmLaunched As Dictionary(Of Integer, Integer) = New Dictionary(Of Integer, Integer)
+                Static hshCamerasAlarmLaunched As Dictionary(Of Integer, Date) = New Dictionary(Of Integer, Date)
 
                 For Each items As ServerEventItem In m_aryActionsToService
                     Select Case items.GetEvent
@@ -175,18 +175,18 @@ Partial Public Class MonitorStation
                                         If licenseplate.LicenseID = items.iData3 Then
                                             ' The throttle is per plate ID. An alarm relaunches
                                             ' only when no time is stored or at least 5 minutes
-                                            ' have passed. For example, stored 600 and an event at
-                                            ' 603 gives 3, so the alarm is suppressed.
-                                            If Not hshCamerasAlarmLaunched.ContainsKey(items.iData3) OrElse (Now.TimeOfDay.TotalMinutes - hshCamerasAlarmLaunched(items.iData3)) >= 5 Then
+                                            ' have passed. For example, stored 10:00 and an event at
+                                            ' 10:03 gives 3, so the alarm is suppressed.
+                                            If Not hshCamerasAlarmLaunched.ContainsKey(items.iData3) OrElse Now.Subtract(hshCamerasAlarmLaunched(items.iData3)).TotalMinutes >= 5 Then
                                                 LaunchLPRAlarm(licenseplate)
                                             End If
 
                                             ' The timestamp is refreshed on every matching event,
                                             ' even a suppressed one. A plate reported every few
                                             ' minutes therefore stays quiet until it has been
-                                            ' silent for 5 minutes. TotalMinutes is stored into an
-                                            ' Integer value.
-                                            hshCamerasAlarmLaunched(items.iData3) = Now.TimeOfDay.TotalMinutes
+                                            ' silent for 5 minutes. The event's time is stored, so
+                                            ' the minutes passed also count across midnight.
+                                            hshCamerasAlarmLaunched(items.iData3) = Now
                                             bFound = True
                                             Exit For
                                         End If
