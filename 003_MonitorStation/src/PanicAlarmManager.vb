@@ -23,9 +23,9 @@ Public Class PanicAlarmManager
             Return False
         End If
 
-        Dim timeCurrent As TimeSpan = CDate(hshPanicStatus(iPanicID)).TimeOfDay
+        Dim timeCurrent As TimeSpan = Now.Subtract(CDate(hshPanicStatus(iPanicID)))
 
-        If timeCurrent.TotalMinutes + m_iMinutesOk >= Now.TimeOfDay.TotalMinutes Then
+        If timeCurrent.TotalMinutes <= m_iMinutesOk Then
             Return True
         Else
             ' Only if this panic fails receiving a panic on time will we reset the alarm.
