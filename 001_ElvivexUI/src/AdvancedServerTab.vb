@@ -72,7 +72,7 @@ Public Class AdvancedServerTab
                 Me.numFileSize.Value = .FileSize
                 ' GetServerChanges uses the same version test. Keep the two in step, so a timeout
                 ' that is hidden here is never written back.
-                If .Version > "4.1.5.10" Then
+                If .CheckMinVersion(4, 1, 5, 11) Then
                     ' Unlike the other fields, this value is not clamped. A stored timeout outside
                     ' the control's range throws here.
                     Me.numTimeout.Value = .ClientStreamingTimeout
@@ -152,7 +152,7 @@ Public Class AdvancedServerTab
             .FileSize = numFileSize.Value
             .IsFailOverServer = chkFailOverServer.Checked
             .IsInternational = chkUseInternational.Checked
-            If .Version > "4.1.5.10" Then
+            If .CheckMinVersion(4, 1, 5, 11) Then
                 .ClientStreamingTimeout = numTimeout.Value
             End If
 
