@@ -270,7 +270,7 @@ Public Class LicensePlateRecognition
             If lsi.Server Is Nothing Then Continue For
             ' One server passing both checks is enough, and cnt keeps the count of the last one
             ' that did.
-            If lsi.Server.Version > "5.5.21" AndAlso lsi.Server.LPRCount > 0 Then
+            If lsi.Server.CheckMinVersion(5, 5, 21, 1) AndAlso lsi.Server.LPRCount > 0 Then
                 cnt = lsi.Server.LPRCount
                 bValid = True
             End If
