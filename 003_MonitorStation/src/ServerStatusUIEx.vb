@@ -399,9 +399,9 @@ Public Class ServerStatusUIEx
 
             For Each lsi As LocalServerItem In m_aryLsi
                 If Not lsi.Server Is Nothing Then
-                    ' Only servers whose Version compares greater than "4.2.9" are asked for
+                    ' Only servers whose version is above 4.2.9 are asked for
                     ' online users; older ones add nothing.
-                    If lsi.Server.Version > "4.2.9" Then
+                    If lsi.Server.CheckMinVersion(4, 2, 9, 1) Then
                         Dim aryUsers As List(Of String) = CommandChannelCommands.GetOnlineUserList(lsi)
 
                         ' ht maps each login to a comma-separated list of the servers it is on,
