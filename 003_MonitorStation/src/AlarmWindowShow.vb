@@ -595,7 +595,7 @@ Public Class AlarmWindowShow
         Dim camStored As Camera
         For Each lsi As LocalServerItem In m_aryLsi
             If lsi.Server IsNot Nothing Then
-                If lsi.Server.Version > "5.0.34" Then
+                If lsi.Server.CheckMinVersion(5, 0, 34, 1) Then
                     camStored = lsi.Server.Cameras.GetCameraID(iCamID)
                     If camStored IsNot Nothing Then
                         Return camStored.CameraName
