@@ -89,6 +89,22 @@ Public Class TreeJobsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The layout view without server names gives each layout the server that holds it, also when
+    ''' a second server numbers its layout alike.
+    ''' </summary>
+    <Fact>
+    Public Sub TheLayoutViewGivesEachLayoutTheServerThatHoldsIt()
+        Using st As New Station, tv As New TreeView
+            Dim second As New LocalServerItem With {.Name = "Second"}
+            second.LayoutArray.Add(New LayoutClass With {.LayoutID = CType(st.Lsi.LayoutArray(0), LayoutClass).LayoutID, .Name = "Second's layout"})
+            Dim mode As MonitorStation.MainTreeControl.TreeControlMode = MonitorStation.MainTreeControl.StartupMode
+            MonitorStation.MainTreeControl.LoadLayoutNodes(tv, New ArrayList From {st.Lsi, second}, New Label)
+            MonitorStation.MainTreeControl.StartupMode = mode
+            Assert.Same(second, tv.Nodes.OfType(Of LayoutElementTreeNode).Single(Function(n) n.Text = "Second's layout").LSI)
+        End Using
+    End Sub
+
 End Class
 
 End Namespace

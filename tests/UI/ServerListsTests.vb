@@ -32,6 +32,24 @@ Public Class ServerListsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A camera whose last picture came a day ago shows as down in the server tree, and its
+    ''' connected server shows the warning image.
+    ''' </summary>
+    <Fact>
+    Public Sub TheServerTreeWarnsOfACameraSilentSinceYesterday()
+        Dim l As LocalServerItem = Lsi("North", LocalServerItem.ConnectionStatus.CONNECTED)
+        l.Server.Cameras.Add(New Camera With {.CameraID = 5, .CameraName = "Gate", .Active = True})
+        Dim si As New ServerItem(l, 0, True)
+        l.HealthStatus = New HealthMonitorStatus
+        l.HealthStatus.Cameras.Add(New HealthCamera With {.ID = 5, .LastRecievedTime = Now.AddDays(-1)})
+        l.NeedsUpdateCameras = True
+        si.UpdateStatus()
+        si.UpdateStatus()
+        Assert.Equal(CameraItem.CameraStatus.CameraDown, CType(si.Nodes(0), CameraItem).Status)
+        Assert.Equal(27, si.ImageIndex)
+    End Sub
+
 End Class
 
 End Namespace
