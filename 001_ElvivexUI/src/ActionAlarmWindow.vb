@@ -70,7 +70,7 @@ Public Class ActionAlarmWindow
         clstUsers.Items.Clear()
         For Each user As Elvivex.LIB.Setup_User In listUsers
             clstUsers.Items.Add(user.UserName.Trim)
-            If userStr IsNot Nothing AndAlso userStr.IndexOf("," + user.UserName + ",") >= 0 Then
+            If userStr IsNot Nothing AndAlso userStr.IndexOf("," + user.UserName.Trim + ",") >= 0 Then
                 idx = clstUsers.Items.Count - 1
                 clstUsers.SetItemChecked(idx, True)
             End If
@@ -90,7 +90,7 @@ Public Class ActionAlarmWindow
         clstUsers.Items.Clear()
         For Each group As Elvivex.LIB.Setup_Group In listGroups
             clstUsers.Items.Add(group.GroupName.Trim)
-            If userStr IsNot Nothing AndAlso userStr.IndexOf("," + group.GroupName + ",") >= 0 Then
+            If userStr IsNot Nothing AndAlso userStr.IndexOf("," + group.GroupName.Trim + ",") >= 0 Then
                 idx = clstUsers.Items.Count - 1
                 clstUsers.SetItemChecked(idx, True)
             End If
