@@ -432,10 +432,13 @@ Partial Public Class GeneralTab
             Else
                 chkAltPorts.Checked = True
                 ' NumericUpDown throws when Value is set outside its Minimum and Maximum, so
-                ' stored ports must lie in 1 to 65536. Only HTTP is clamped here, and the clamp
-                ' also changes c.
+                ' stored ports must lie in 1 to 65536. Only HTTP and RTSP (whose boxes end at
+                ' 65535) are clamped here, and the clamp also changes c.
                 If c.HTTPPort > 65535 Then
                     c.HTTPPort = 65535
+                End If
+                If c.RTSPPort > 65535 Then
+                    c.RTSPPort = 65535
                 End If
                 numHttp.Value = c.HTTPPort
                 numFTP.Value = c.FTPPort
