@@ -66,6 +66,26 @@ Public Class SetupTabTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TheContactTabKeepsTheBuildingAndCityOfACamerasStoredContact()
+        Using srv As New FakeRecordingServer()
+            Dim lsi As LocalServerItem = srv.NewLsi()
+            Dim cam As New Camera With {.CameraID = 12, .CameraName = "Dock door", .IPAddress = "127.0.0.1"}
+            cam.IPCType = New IPCType With {.Brand = "Axis", .Description = "Dome"}
+            cam.ContactInfo = New ContactInformation With {.CameraID = 12, .Building = "North Building", .City = "Austin"}
+            Using tab As New ContactSettingsTab(lsi)
+                Dim iface As TabSetupInterface = tab
+                iface.LoadCamera(cam, lsi)
+                Assert.Equal("North Building", Box(tab, "txtBuilding").Text)
+                Assert.Equal("Austin", Box(tab, "txtCity").Text)
+                iface.GetCameraChanges(cam)
+            End Using
+
+            Assert.Equal("North Building", cam.ContactInfo.Building)
+            Assert.Equal("Austin", cam.ContactInfo.City)
+        End Using
+    End Sub
+
     Private Shared Function Ctl(Of T As Control)(ByVal f As Control, ByVal strName As String) As T
         Return CType(f.Controls.Find(strName, True)(0), T)
     End Function
@@ -219,12 +239,14 @@ Public Class SetupTabTests
                 iface.LoadCamera(cam, lsi)
                 Assert.Equal("Gate", Box(tab, "txtCameraName").Text)
                 Box(tab, "txtCameraName").Text = "Gate west"
+                Ctl(Of CheckBox)(tab, "chkEnableCamera").Checked = False
                 iface.SaveCameraInfo()
                 tab.Destroy()
             End Using
             Dim updated As Camera = CType(srv.Received(VITypes.CommandCodes.Camera_SettingsUpdate).Single().Payload, Camera)
             Assert.Equal(9, updated.CameraID)
             Assert.Equal("Gate west", updated.CameraName)
+            Assert.False(updated.Active)
         End Using
     End Sub
 
