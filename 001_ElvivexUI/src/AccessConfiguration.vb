@@ -677,7 +677,7 @@ Public Class AccessConfiguration
         If servIn IsNot Nothing Then
             ' Only one of the two panels is ever visible. With no server given, both keep their
             ' designer visibility.
-            If servIn.Version < "4.1.5" Then
+            If Not servIn.CheckMinVersion(4, 1, 5, 0) Then
                 pnlNotSupported.Visible = True
                 pnlAccessControl.Visible = False
             Else
