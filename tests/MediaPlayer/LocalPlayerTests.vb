@@ -70,6 +70,32 @@ Public Class LocalPlayerTests
     End Sub
 
     <Fact>
+    Public Sub PreviousFileStepsFromTheFileOpenedLastInTheSameFolder()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Dim form As New Form With {.ClientSize = New Size(600, 440)}
+        Dim player As New VIMediaPlayerLocalControl
+        Try
+            Dim strClip As String = ExportedClip(folder)
+            File.Copy(strClip, Path.Combine(folder, "File2.avi"))
+            File.Copy(strClip, Path.Combine(folder, "File3.avi"))
+            form.Controls.Add(player)
+            form.Show()
+            Assert.True(player.OpenMediaFile(strClip, 0, 1, True))
+            ' Another file of the same folder is opened; Previous then steps back from that file.
+            Dim files As ArrayList = Member(Of ArrayList)(player, "m_FileNodesArray")
+            Dim i As Integer = If(CType(files(2), FileInfo).FullName = strClip, 1, 2)
+            Assert.True(player.OpenMediaFile(CType(files(i), FileInfo).FullName, 0, 1, True))
+            player.BTN_PrevFile_Click(Nothing, EventArgs.Empty)
+            Assert.Equal(CType(files(i - 1), FileInfo).FullName, player.CurFile)
+        Finally
+            player.CloseFile()
+            form.Close()
+            Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ThePlayersClipDialogSavesACutOfTheFile()
         Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)

@@ -53,6 +53,22 @@ Public Class PlayerSeekBarTests
     End Sub
 
     <Fact>
+    Public Sub FastForwardGoesOnAfterASeekDragAndItsSpeedStillSteps()
+        WithOpenClip(Sub(player)
+            player.FastForward_Click()
+            Dim tbSeek As Object = Member(player, "tbSeek")
+            tbSeek.Value = tbSeek.Minimum + (tbSeek.Maximum - tbSeek.Minimum) \ 4
+            tbSeek.Capture = True
+            player.tbSeek_Scroll(tbSeek, EventArgs.Empty)
+            player.tbSeek_MouseUp(tbSeek, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+            ' The drag ends in fast forward again, and the next click doubles the speed.
+            Assert.True(Member(Of System.Windows.Forms.Timer)(player, "TimerFastForward").Enabled)
+            player.FastForward_Click()
+            Assert.Equal(4.0R, Member(Of Double)(player, "m_CurForwardSpeedRatio"))
+        End Sub)
+    End Sub
+
+    <Fact>
     Public Sub PlaybackStopsWhereTheStopMarkIsDragged()
         WithOpenClip(Sub(player)
             Dim arrow As Control = player.Controls.Find("picStopArrow", True)(0)
