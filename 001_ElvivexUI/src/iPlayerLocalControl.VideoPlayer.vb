@@ -571,8 +571,13 @@ Partial Public Class iPlayerLocalControl
                 Return
             End If
 
-            ' The folder is rescanned only when it differs from the previous one.
+            ' The folder is rescanned only when it differs from the previous one; for the same
+            ' folder only the index is looked up again.
             If m_CurPath = m_PrevPath Then
+                m_CurFileNodeIndex = -1
+                For k As Integer = 0 To m_FileNodesArray.Count - 1
+                    If CType(m_FileNodesArray(k), FileInfo).FullName = m_CurFile Then m_CurFileNodeIndex = k
+                Next
                 Return
             End If
 
