@@ -503,6 +503,7 @@ Partial Public Class MonitorStation
         Catch ex As Exception
 
         End Try
+        frmAbout.Dispose()
 
     End Sub
 
