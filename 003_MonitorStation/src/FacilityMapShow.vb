@@ -1059,7 +1059,6 @@ The_End:
 
     Private Sub tmrAlarmCheck_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrAlarmCheck.Tick
         Static iChecker As Long = 0
-        Dim lstToRemove As New List(Of Integer)
         Dim Beepable As Boolean
 
         'Logic for the Countdown
@@ -1111,7 +1110,6 @@ The_End:
                                                         End If
                                                     End If
                                                 End If
-                                                lstToRemove.Add(m_aryNewEntries.IndexOf(se))
                                                 If imgDoor IsNot Nothing Then grpTemp.DrawImage(imgDoor, ptPlace)
                                                 If imgDoor IsNot Nothing Then imgDoor.Dispose()
                                                 grpTemp.Dispose()
@@ -1131,7 +1129,6 @@ The_End:
                                                         imgDoor = FacilityMapRenderer.GetDoorImage(Elvivex.RES.ImageManagement.GeneralImageList.bigorangedoor)
                                                     End If
                                                 End If
-                                                lstToRemove.Add(m_aryNewEntries.IndexOf(se))
                                                 If imgDoor IsNot Nothing Then grpTemp.DrawImage(imgDoor, ptPlace)
                                                 If imgDoor IsNot Nothing Then imgDoor.Dispose()
                                                 grpTemp.Dispose()

@@ -447,8 +447,6 @@ Partial Public Class MainLayoutControl
     ''' below 7, the reference time is kept. A timeout of 0 or less never pauses.
     ''' </summary>
     Public Shared Sub TimeoutCheck()
-        Dim iLastCheck As Integer = m_dtLastLayoutTime.TimeOfDay.TotalMinutes
-        Dim iCurrentTime As Integer = Now.TimeOfDay.TotalMinutes
         Dim iThresh As Integer = CInt(Now.Subtract(m_dtLastLayoutTime).TotalMinutes)
         Dim iMax As Integer = 0
         If m_CurrentVIUniversalLayout Is Nothing Then Exit Sub

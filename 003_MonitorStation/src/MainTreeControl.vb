@@ -175,20 +175,6 @@ Public Class MainTreeControl
     End Sub
 
 
-    Private Shared Function GetLsi(ByVal iLayoutID As Integer, ByRef aryLsi As ArrayList) As LocalServerItem
-        For Each lsi As LocalServerItem In aryLsi
-            If lsi.LayoutArray IsNot Nothing Then
-                For Each lay As LayoutClass In lsi.LayoutArray
-                    If lay.LayoutID = iLayoutID Then
-                        Return lsi
-                    End If
-                Next
-            End If
-        Next
-        Return Nothing
-
-    End Function
-
     ''' <summary>
     ''' Disconnected servers are skipped and not queried.
     ''' </summary>
