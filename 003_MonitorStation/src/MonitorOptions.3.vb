@@ -134,16 +134,17 @@ Partial Public Class MonitorOptions
                 m_opts.StartLayoutName = Me.cboCustomLayouts.Text
             End If
 
-            ' If no player size is selected, SelectedIndex is -1 and Items(-1) throws. The Catch
-            ' then ends this block, so every setting assigned after this point keeps its earlier
-            ' value.
+            ' If no player size is selected, SelectedIndex is -1 and the stored player size keeps
+            ' its earlier value.
             Dim i As Integer = Me.cboPlayerSize.SelectedIndex
-            Dim s As String = CStr(Me.cboPlayerSize.Items(i))
-            ' Val reads only the leading number, so "640x480" gives a width of 640.
-            m_opts.iPlayerWidth = CInt(Val(s))
-            ' The text after the first "x" is the height, so "640x480" gives 480. With no "x",
-            ' IndexOf returns -1, the whole string is parsed, and the height equals the width.
-            m_opts.iPlayerHeight = CInt(Val(s.Substring(s.IndexOf("x") + 1)))
+            If i >= 0 Then
+                Dim s As String = CStr(Me.cboPlayerSize.Items(i))
+                ' Val reads only the leading number, so "640x480" gives a width of 640.
+                m_opts.iPlayerWidth = CInt(Val(s))
+                ' The text after the first "x" is the height, so "640x480" gives 480. With no "x",
+                ' IndexOf returns -1, the whole string is parsed, and the height equals the width.
+                m_opts.iPlayerHeight = CInt(Val(s.Substring(s.IndexOf("x") + 1)))
+            End If
 
             m_opts.ToolbarsAlwaysOnTop = Me.chkAlwaysOnTop.Checked
             m_opts.TaskAudioFile = Me.txtTaskSoundFile.Text
@@ -233,6 +234,8 @@ Partial Public Class MonitorOptions
             ' stored values mean.
             VIConfig.VISetConfigureValue("DirectXMode", cboDirectX.SelectedIndex.ToString)
         Catch ex As Exception
+            MessageBox.Show(ex.Message, My.Resources.OEMManagement.MonitorStation(), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            btnApply.Enabled = True
         End Try
 
         ' AutoUpdate has its own Try, so it still runs when the settings block above stopped part
@@ -242,6 +245,10 @@ Partial Public Class MonitorOptions
         Catch ex As Exception
         End Try
     End Sub
+
+    Private Shared Function ClampValue(ByVal value As Decimal, ByVal min As Decimal, ByVal max As Decimal) As Decimal
+        Return Math.Min(Math.Max(value, min), max)
+    End Function
 
     Private Sub MonitorOptions_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Icon = My.Resources.OEMManagement.viewer()
@@ -293,11 +300,10 @@ Partial Public Class MonitorOptions
             End If
 
             chkExitConfirm.Checked = m_opts.ExitConfirm
-            ' If a stored value lies outside the control's Minimum..Maximum, this throws. The
-            ' Catch then skips every remaining step of Load, though Apply is still turned off and
-            ' m_bLoaded still set.
-            numCycleTime.Value = CDec(m_opts.CycleTime)
-            numPtzCycleTime.Value = CDec(m_opts.PTZCycleTime)
+            ' A stored value outside the control's Minimum..Maximum is brought into that range
+            ' before it is assigned.
+            numCycleTime.Value = ClampValue(CDec(m_opts.CycleTime), numCycleTime.Minimum, numCycleTime.Maximum)
+            numPtzCycleTime.Value = ClampValue(CDec(m_opts.PTZCycleTime), numPtzCycleTime.Minimum, numPtzCycleTime.Maximum)
             chkShowLayout.Checked = m_opts.ShowLayout
             ' The same enabling rule lives in chkShowLayout_CheckedChanged. Both must agree so the
             ' name boxes are greyed out exactly when the layout label is hidden.
@@ -331,7 +337,7 @@ Partial Public Class MonitorOptions
             chkAutoUpgrade.Checked = m_opts.AutoUpgrade
             chkMainPause.Checked = m_opts.PauseMainScreenOnLive
             chkDxPtz.Checked = m_opts.UseDXForPTZ
-            numTour.Value = CDec(m_opts.LayoutCycleTime)
+            numTour.Value = ClampValue(CDec(m_opts.LayoutCycleTime), numTour.Minimum, numTour.Maximum)
             chkWatermark.Checked = m_opts.EnableWatermark
             chkForceMjpgVideoClip.Checked = m_opts.UseMJPEG
             chkStartJoystick.Checked = m_opts.AxisJoystickStartup
@@ -340,7 +346,7 @@ Partial Public Class MonitorOptions
             chkIntegrateFM.Checked = m_opts.IntegrateFacilityMap
             chkDownsample.Checked = m_opts.DownsamplePlayback
             chkRedFlash.Checked = m_opts.RedFlash
-            numDuration.Value = CDec(m_opts.RedFlashTime)
+            numDuration.Value = ClampValue(CDec(m_opts.RedFlashTime), numDuration.Minimum, numDuration.Maximum)
             chkFullScreen.Checked = m_opts.FullScreenStartup
             chkAutoLoginEnable.Checked = m_opts.EnableAutoLogin
             txtUser.Text = m_opts.AutoLoginUser
@@ -354,7 +360,7 @@ Partial Public Class MonitorOptions
             chkUseMaintenance.Checked = m_opts.UseMaintenaceMode
             chkRedLiveWindow.Checked = m_opts.RedOutlineLiveWindow
             chkFourCameraFM.Checked = m_opts.FMShow4Camera
-            numForceRecMinutes.Value = CDec(m_opts.ForceRecordMinutes)
+            numForceRecMinutes.Value = ClampValue(CDec(m_opts.ForceRecordMinutes), numForceRecMinutes.Minimum, numForceRecMinutes.Maximum)
             chkUseSynchCaching.Checked = m_opts.UseSynchCachingMode
             chkSynchSingle.Checked = m_opts.SynchSingleCam
             chkSynchQuad.Checked = m_opts.SynchQuadCam
@@ -371,8 +377,8 @@ Partial Public Class MonitorOptions
             txtAlarmSound.Text = m_opts.AlarmSound
             chkUsePtzZoomWindow.Checked = m_opts.UsePTZZoom
             chkShowEvents.Checked = m_opts.ShowEventViewer
-            tbDownsample.Value = m_opts.UnwarpDownSample
-            numEventCount.Value = CDec(m_opts.EventItems)
+            tbDownsample.Value = CInt(ClampValue(CDec(m_opts.UnwarpDownSample), tbDownsample.Minimum, tbDownsample.Maximum))
+            numEventCount.Value = ClampValue(CDec(m_opts.EventItems), numEventCount.Minimum, numEventCount.Maximum)
             If (m_opts.DecodeMotionOnly) Then
                 ' A negative count means "always". Zero or more means "reduce only above this many
                 ' cameras".
@@ -553,8 +559,10 @@ Partial Public Class MonitorOptions
             chkDoubleClick.Checked = m_opts.DoubleClickSelect
 
             ' MachineType is stored as a combo index in Save. A value outside the item range
-            ' throws here and ends the Try.
-            cboMachineType.SelectedIndex = m_opts.MachineType
+            ' is not applied.
+            If m_opts.MachineType >= -1 AndAlso m_opts.MachineType < cboMachineType.Items.Count Then
+                cboMachineType.SelectedIndex = m_opts.MachineType
+            End If
 
             ' DirectDraw and any renderer not listed both map to entry 0.
             Select Case VIDisplay.DefaultViType
@@ -611,8 +619,8 @@ Partial Public Class MonitorOptions
         ' Save runs only when Validate returns True. Otherwise Apply stays enabled so the user can
         ' retry.
         If Validate() Then
-            Save()
             btnApply.Enabled = False
+            Save()
         End If
     End Sub
 
