@@ -276,7 +276,7 @@ Public Class MonitorOptionsUserBased
     End Sub
 
     ''' <summary>
-    ''' Applies one name and password to every server. The version query runs before the new
+    ''' Applies one name and password to every server. The version query runs after the new
     ''' credentials are assigned. When it returns Nothing, the name is stored in the form returned
     ''' by GetTopDomainAndUserName.
     ''' </summary>
@@ -285,6 +285,8 @@ Public Class MonitorOptionsUserBased
         Dim strRes As String
 
         For Each lsi In aryLsi
+            lsi.UserName = strUser
+            lsi.Password = strPass
             strRes = CommandChannelCommands.GetServerVersion(lsi)
             If strRes Is Nothing Then
                 lsi.UserName = ActiveDirectoryFunctionsEX.GetTopDomainAndUserName(strUser)
