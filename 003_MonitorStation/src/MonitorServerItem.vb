@@ -57,14 +57,14 @@ Public Class MonitorServerItem
 
                         ' The error may carry a result code as "//<code>:<text>". For "//25:text",
                         ' the colon is at index 4, tmp is "25", the code becomes 25 and the
-                        ' message becomes "text". With a one-digit code the colon sits at index 3,
-                        ' so nothing is parsed.
+                        ' message becomes "text". A one-digit code, with the colon at index 3, is
+                        ' parsed the same way.
                         If (Len(m_ADErrorMSG) >= 4) Then
                             If (m_ADErrorMSG.Substring(0, 2) = "//") Then
                                 Try
 
                                     Dim iIndex As Integer = m_ADErrorMSG.IndexOf(":")
-                                    If (iIndex > 3) Then
+                                    If (iIndex > 2) Then
                                         Dim tmp As String = m_ADErrorMSG.Substring(2, iIndex - 2)
                                         If (IsNumeric(tmp) = True) Then
 
