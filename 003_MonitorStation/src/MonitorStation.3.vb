@@ -85,6 +85,7 @@ Partial Public Class MonitorStation
             newSearchWin.SearchTree = tvNetwork
             ' Modal; this handler does not return until the search window is closed.
             newSearchWin.ShowDialog()
+            newSearchWin.Dispose()
         ElseIf e.Control AndAlso e.KeyCode.ToString = "A" Then
 
             ' Ctrl+A only shows the main menu; nothing here hides it again.
