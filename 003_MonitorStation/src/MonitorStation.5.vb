@@ -419,9 +419,15 @@ Partial Public Class MonitorStation
         d.Filter = My.Resources.FileOpenDialogOptionsXML
 
         If (d.ShowDialog = DialogResult.OK) Then
-            XMLArchive.SaveToXmlFile(d.FileName)
-            ' Success is judged only by the file existing after the save.
-            If File.Exists(d.FileName) = True Then
+            Dim bSaved As Boolean = False
+            Try
+                XMLArchive.SaveToXmlFile(d.FileName)
+                bSaved = File.Exists(d.FileName)
+            Catch ex As Exception
+            End Try
+            ' Success is judged by the save ending without an error and the file existing after it,
+            ' so a file left at the path by a save that failed is not reported as saved.
+            If bSaved = True Then
                 MessageBox.Show(My.Resources.XmlFileSaved, My.Resources.OEMManagement.MonitorStation, MessageBoxButtons.OK)
             Else
                 MessageBox.Show(My.Resources.ErrorXmlSaveFailed, My.Resources.OEMManagement.MonitorStation, MessageBoxButtons.OK, MessageBoxIcon.Error)
