@@ -260,7 +260,7 @@ Partial Public Class MonitorStation
             grpNew.SetProperties(DirectCast(m_tnCurrent, ServersGroupNode))
         End If
 
-        If grpNew.ShowDialog = Windows.Forms.DialogResult.OK Then
+        If grpNew.ShowDialog = Windows.Forms.DialogResult.OK AndAlso TypeOf m_tnCurrent Is ServersGroupNode Then
             DirectCast(m_tnCurrent, ServersGroupNode).LoadGroupInformationFromArray(grpNew.GetSelectedArray())
         End If
     End Sub
