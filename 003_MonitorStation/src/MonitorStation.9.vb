@@ -318,6 +318,7 @@ Partial Public Class MonitorStation
                     ' The layout is sent to the server only when the dialog is confirmed with OK.
                     CommandChannelCommands.SetServerLayout(.LayoutItem, CType(m_tnCurrent, LayoutElementTreeNode).LSI)
                 End If
+                .Dispose()
             End With
 
         End If
@@ -641,6 +642,7 @@ Partial Public Class MonitorStation
         win.SearchTree = tvNetwork
         ' Modal, unlike the other windows opened from this menu.
         win.ShowDialog()
+        win.Dispose()
 
     End Sub
 
