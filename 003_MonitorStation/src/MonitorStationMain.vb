@@ -358,7 +358,9 @@ Partial Public Class MonitorStation
                 ' shared m_aryLsi.
                 aryLsi.Add(lsi)
                 wndExistingInstantReplay = New Last30SecVideo(aryLsi)
-                wndExistingInstantReplay.UniqueServerID = lsi.Server.UniqueServerID
+                If Not lsi.Server Is Nothing Then
+                    wndExistingInstantReplay.UniqueServerID = lsi.Server.UniqueServerID
+                End If
                 wndExistingInstantReplay.CameraID = iCameraID
 
                 m_hTaskInstantReplayWindows(iServerID & "-" & iCameraID) = wndExistingInstantReplay
@@ -372,7 +374,9 @@ Partial Public Class MonitorStation
             aryLsi.Add(lsi)
 
             wndExistingInstantReplay = New Last30SecVideo(aryLsi)
-            wndExistingInstantReplay.UniqueServerID = lsi.Server.UniqueServerID
+            If Not lsi.Server Is Nothing Then
+                wndExistingInstantReplay.UniqueServerID = lsi.Server.UniqueServerID
+            End If
             wndExistingInstantReplay.CameraID = iCameraID
 
             m_hTaskInstantReplayWindows(iServerID & "-" & iCameraID) = wndExistingInstantReplay
