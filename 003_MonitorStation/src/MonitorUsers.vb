@@ -89,6 +89,17 @@ Public Class MonitorUsers
                 ' SetToProperties splits them again.
                 frmNewUser.SetToProperties(rowUser.Cells("clmUser").Value.ToString(), rowUser.Cells("clmPassword").Value.ToString(), CBool(rowUser.Cells("clmAdmin").Value), CBool(rowUser.Cells("clmAllServers").Value), CStr(rowUser.Cells("clmGroups").Value))
                 If frmNewUser.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                    Dim oldName As String = rowUser.Cells("clmUser").Value.ToString()
+                    For Each storedUser As MonitorUser In MonitorStation.m_mOptions.Users
+                        If storedUser.Name = oldName Then
+                            storedUser.Name = frmNewUser.txtUser.Text
+                            storedUser.Password = frmNewUser.txtPassword.Text
+                            storedUser.IsAdmin = frmNewUser.chkAdmin.Checked
+                            storedUser.Groups = frmNewUser.GetGroups()
+                            storedUser.IsAllServers = frmNewUser.chkAllServers.Checked
+                            Exit For
+                        End If
+                    Next
                     rowUser.Cells("clmUser").Value = frmNewUser.txtUser.Text
                     rowUser.Cells("clmPassword").Value = frmNewUser.txtPassword.Text
                     rowUser.Cells("clmAdmin").Value = frmNewUser.chkAdmin.Checked
@@ -105,6 +116,7 @@ Public Class MonitorUsers
                     rowUser.Cells("clmGroups").Value = group
                 End If
             Catch ex As Exception
+                MessageBox.Show(ex.Message, My.Resources.OEMManagement.MonitorStation, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If
     End Sub
