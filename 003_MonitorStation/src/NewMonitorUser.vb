@@ -13,7 +13,7 @@ Public Class NewMonitorUser
             chkAdmin.Enabled = False
             chkAdmin.Checked = True
         End If
-        chkAdmin.Checked = bAdmin
+        chkAdmin.Checked = bAdmin Or txtUser.Text = "Administrator"
         chkAllServers.Checked = bAllServers
         txtPassword.Text = strPass
         '
