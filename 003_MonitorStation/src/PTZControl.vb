@@ -454,8 +454,9 @@ Public Class PTZControl
     End Sub
 
     ''' <summary>
-    ''' Activate failures are swallowed, and the event handler is attached only when Activate
-    ''' succeeds. The joystick timer is started either way.
+    ''' When Activate fails, m_Joystick is set back to Nothing, so callers see that no joystick is
+    ''' attached. The event handler is attached only when Activate succeeds. The joystick timer is
+    ''' started either way.
     ''' </summary>
     Private Sub startJoystick()
         If m_Joystick Is Nothing Then
@@ -465,6 +466,7 @@ Public Class PTZControl
             m_Joystick.Activate()
             AddHandler m_Joystick.JoystickPTZCmd, AddressOf onJoystickPTZCmd
         Catch ex As Exception
+            m_Joystick = Nothing
         Finally
             tmrJoystick.Start()
         End Try
@@ -584,7 +586,6 @@ Public Class PTZControl
                         If m_bDebug Then
                             Debug_Joystick("" & Now.ToLongTimeString & " - " & jme.ptzAction & " speed = " & percentage.ToString & " skip")
                         End If
-                        iLastSpeed = CInt(percentage)
                         Continue For
                     End If
                     If m_bDebug Then
@@ -917,10 +918,18 @@ Public Class PTZControl
                 Dim strJPTZ As String = VIConfig.VIGetConfigureValue("EnableJoystick")
 
                 If Val(strJPTZ) = 1 Then
-                    ' The handler is detached, so checking the box here neither writes the setting
-                    ' back nor calls startJoystick.
+                    ' The handler is detached, so checking the box here does not write the setting
+                    ' back. The joystick is started directly instead, and with none attached the box
+                    ' is cleared again while the stored setting stays.
                     RemoveHandler chkJPTZ.CheckedChanged, AddressOf chkJPTZ_CheckedChanged
                     chkJPTZ.Checked = True
+                    Call startJoystick()
+                    If m_Joystick Is Nothing Then
+                        chkJPTZ.Checked = False
+                    Else
+                        m_bCloseJoystick = False
+                        tmrJoystick.Enabled = True
+                    End If
                     AddHandler chkJPTZ.CheckedChanged, AddressOf chkJPTZ_CheckedChanged
                 End If
                 m_bInitialized = True
@@ -958,6 +967,11 @@ Public Class PTZControl
                             Dim tmpcam As Camera = m_lsi.Server.Cameras.GetCameraID(m_iCameraID)
                             ' A camera ID the server does not know leaves the buttons disabled.
                             If tmpcam Is Nothing Then Exit For
+                            ' The layout item is taken before chkDptz changes, so its
+                            ' CheckedChanged sets HandleZoom on this item, not the previous one.
+                            ' Nothing when the item is not in the main layout.
+                            Dim tmp As CameraLayoutItem = MainLayoutControl.GetCameraLayoutByID(CULng(strArray(3)))
+                            m_cli = tmp
                             ' Only PTZ cameras outside group -1 get PTZ mode. Every other camera
                             ' gets digital zoom, with chkDptz checked and locked.
                             If tmpcam.IPCType.IsPTZ And Not tmpcam.CameraGroup = -1 Then
@@ -994,11 +1008,9 @@ Public Class PTZControl
                                 Else
                                     btnStop.Visible = False
                                 End If
-                                Dim tmp As CameraLayoutItem = MainLayoutControl.GetCameraLayoutByID(CULng(strArray(3)))
 
                                 If Not tmp Is Nothing Then
                                     tmp.GetZoomRegionParams(Zoom_Left, Zoom_Top, X, Y)
-                                    m_cli = tmp
                                     bValidCamera = True
                                 End If
                             Else
@@ -1013,11 +1025,9 @@ Public Class PTZControl
                                 btnFocusFar.Visible = False
                                 btnFocusNear.Visible = False
 
-                                Dim tmp As CameraLayoutItem = MainLayoutControl.GetCameraLayoutByID(CULng(strArray(3)))
                                 If Not tmp Is Nothing Then
 
                                     tmp.GetZoomRegionParams(Zoom_Left, Zoom_Top, X, Y)
-                                    m_cli = tmp
                                     bValidCamera = True
                                     m_Mode = PTZ_Mode.Zoom_Camera
                                 Else
