@@ -100,6 +100,7 @@ Public Class SaveMonitorPosition
         If dsScheme Is Nothing Then
             dsScheme = New DisplayScheme
             dsScheme.Name = strName
+            m_lstSchemes.Add(dsScheme)
         End If
         ' A new scheme starts with no item list, so this must run before any Add, or Add would
         ' fail on Nothing.
@@ -132,6 +133,7 @@ Public Class SaveMonitorPosition
         If Not dlg Is Nothing Then
             diitem = SetStandardProperties(dlg)
             diitem.eType = DisplayWindowType.LiveWindow
+            dsScheme.Items.Add(diitem)
         End If
 
     End Sub
