@@ -11,6 +11,7 @@ Public Class ScrollingEventViewer
 
     Private m_aryLsi As ArrayList
     Private m_efi As EventFilterInfo
+    Private m_bFilterChanged As Boolean = False
 
     Public Property AryLsi() As ArrayList
         Get
@@ -56,13 +57,17 @@ Public Class ScrollingEventViewer
 
         Static eLast As Integer = 0
 
+        Monitor.Enter(m_EventList)
+        Try
+
         If m_EventList.Count = 0 Then
             Return
         End If
 
-        ' The grid is only rebuilt when the newest EventID differs from the one drawn last. eLast
-        ' is a Static local, so it keeps its value between ticks for this instance.
-        If m_EventList(m_EventList.Count - 1).EventID = eLast Then
+        ' The grid is only rebuilt when the newest EventID differs from the one drawn last, or when
+        ' the filter has changed. eLast is a Static local, so it keeps its value between ticks for
+        ' this instance.
+        If m_EventList(m_EventList.Count - 1).EventID = eLast AndAlso Not m_bFilterChanged Then
             Return
         End If
 
@@ -72,7 +77,7 @@ Public Class ScrollingEventViewer
         Dim bFirst As Boolean
         Dim row() As String
 
-        Monitor.Enter(m_EventList)
+        m_bFilterChanged = False
 
         bFirst = True
 
@@ -101,7 +106,9 @@ Public Class ScrollingEventViewer
 
         Next
 
-        Monitor.Exit(m_EventList)
+        Finally
+            Monitor.Exit(m_EventList)
+        End Try
 
     End Sub
 
@@ -378,6 +385,7 @@ Public Class ScrollingEventViewer
         If mEventFilter.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' A new EventFilterInfo is built only after OK; Cancel keeps the current filter.
             m_efi = New EventFilterInfo()
+            m_bFilterChanged = True
         End If
     End Sub
 End Class
