@@ -30,7 +30,9 @@ Public Class UpgradeSoftware
 
         For Each lsi As LocalServerItem In m_aryLsi
             If Not (lsi.Server Is Nothing) Then
-                If lsi.Server.Version > strVersion Then
+                ' The parts are compared as numbers, so 10.0 ranks above 9.9.
+                Dim aryPart As String() = (lsi.Server.Version & "...").Split("."c)
+                If Not String.IsNullOrEmpty(lsi.Server.Version) AndAlso Not VI.CheckMinVersion(strVersion, CInt(Val(aryPart(0))), CInt(Val(aryPart(1))), CInt(Val(aryPart(2))), CInt(Val(aryPart(3)))) Then
                     strVersion = lsi.Server.Version
                     m_lsi = lsi
                 End If
@@ -72,6 +74,7 @@ Public Class UpgradeSoftware
                 proc.StartInfo.Arguments = "/T=AUTO /LAUNCH 1"
                 proc.StartInfo.CreateNoWindow = True
                 proc.Start()
+                proc.Dispose()
                 ' Exit
                 Me.Close()
             Else
