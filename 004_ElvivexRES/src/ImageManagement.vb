@@ -1443,12 +1443,12 @@ Public Class ImageManagement
                 retimg = My.Resources.lay3_down
 
             Case GeneralImageList.Lay13
-                retimg = My.Resources.lay13_2
+                retimg = My.Resources.lay13
             Case GeneralImageList.Lay13_Down
                 retimg = My.Resources.Lay13_down
 
             Case GeneralImageList.Lay13_2
-                retimg = My.Resources.lay13
+                retimg = My.Resources.lay13_2
             Case GeneralImageList.Lay13_2_Down
                 retimg = My.Resources.Lay13_2_down
 
@@ -1581,9 +1581,9 @@ Public Class ImageManagement
             Case GeneralImageList.PTZ_DownR_Disabled
                 retimg = My.Resources.ptz_DownR_disabled
             Case GeneralImageList.PTZ_DownR_Down
-                retimg = My.Resources.ptz_DownR_over
-            Case GeneralImageList.PTZ_DownR_Over
                 retimg = My.Resources.downrighto
+            Case GeneralImageList.PTZ_DownR_Over
+                retimg = My.Resources.ptz_DownR_over
             Case GeneralImageList.PTZ_FocusFar
                 retimg = My.Resources.ptz_focusFar
             Case GeneralImageList.PTZ_FocusFar_Disabled
