@@ -64,6 +64,24 @@ Public Class MonitorStationOptionsTests
     End Sub
 
     <Fact>
+    Public Sub StoredValuesTheBoxesCannotShowLeaveTheRestOfTheOptionsShownAndSaved()
+        Dim opts As New MonitorStationOptions
+        opts.ForceRecordMinutes = 300
+        opts.iPlayerWidth = 1920
+        opts.AWAudioFile = "alarm.wav"
+        Using frm As New MonitorOptions(opts, New ArrayList)
+            frm.Show()
+            Assert.Equal(200D, CType(frm.Controls.Find("numForceRecMinutes", True)(0), NumericUpDown).Value)
+            Assert.Equal("alarm.wav", frm.Controls.Find("txtAWSoundFile", True)(0).Text)
+            CType(frm.Controls.Find("numEventCount", True)(0), NumericUpDown).Value = 75
+            CType(frm.Controls.Find("btnApply", True)(0), Button).PerformClick()
+        End Using
+        Assert.Equal(75, opts.EventItems)
+        Assert.Equal(1920, opts.iPlayerWidth)
+        Assert.Equal("alarm.wav", opts.AWAudioFile)
+    End Sub
+
+    <Fact>
     Public Sub TheSecurityLevelSavedIsTheOneTheSettingsExportCarries()
         Dim opts As New MonitorStationOptions
         opts.BypassSecurity = False
