@@ -145,6 +145,17 @@ Public Class MonitorStationJobsTests
     End Sub
 
     <Fact>
+    Public Sub TheUpgradeComesFromTheServerOfTheNewestVersion()
+        Dim lsi9 As New LocalServerItem With {.Server = New Elvivex.LIB.Server With {.Version = "9.5.0.0"}}
+        Dim lsi10 As New LocalServerItem With {.Server = New Elvivex.LIB.Server With {.Version = "10.0.0.0"}}
+        Using frm As New UpgradeSoftware(New ArrayList From {lsi10, lsi9})
+            frm.Show()
+            Assert.Equal("10.0.0.0", Member(frm, "txtUpgrade").Text)
+            Assert.Same(lsi10, Member(frm, "m_lsi"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub EveryEventTheChannelReceivesGoesIntoTheEventLog()
         Using st As New StationWithStandIn
             st.StartStation()
