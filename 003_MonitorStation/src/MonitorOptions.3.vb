@@ -661,11 +661,16 @@ Partial Public Class MonitorOptions
         SaveFileDialog.Filter = My.Resources.FileOpenDialogOptionsXML
 
         If SaveFileDialog.ShowDialog() = DialogResult.OK Then
-            ' Success is judged afterwards by File.Exists alone, so a file already at the chosen
-            ' path counts as saved.
-            XMLArchive.SaveToXmlFile(SaveFileDialog.FileName)
+            ' Success is judged by the save ending without an error and the file existing after it,
+            ' so a file left at the path by a save that failed is not reported as saved.
+            Dim bSaved As Boolean = False
+            Try
+                XMLArchive.SaveToXmlFile(SaveFileDialog.FileName)
+                bSaved = File.Exists(SaveFileDialog.FileName)
+            Catch ex As Exception
+            End Try
 
-            If File.Exists(SaveFileDialog.FileName) Then
+            If bSaved Then
                 MessageBox.Show(My.Resources.XmlFileSaved, My.Resources.OEMManagement.MonitorStation(), MessageBoxButtons.OK)
             Else
                 MessageBox.Show(My.Resources.ErrorXmlSaveFailed, My.Resources.OEMManagement.MonitorStation(), MessageBoxButtons.OK, MessageBoxIcon.Error)
