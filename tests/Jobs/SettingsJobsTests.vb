@@ -67,6 +67,20 @@ Public Class SettingsJobsTests
     End Sub
 
     ''' <summary>
+    ''' File > Export to a folder that is not there (a drive taken out) says that it failed.
+    ''' </summary>
+    <Fact>
+    Public Sub AnExportThatCannotWriteTheFileSaysItFailed()
+        Using st As New Station
+            st.FileAnswer = Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString("N"), "settings.xml")
+            st.Click("mnuExportXml")
+            Station.Until(Function() st.Messages.Count = 1)
+            Assert.Empty(st.Errors)
+            Assert.Equal(Station.Resource("ErrorXmlSaveFailed"), st.Messages.Single)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Export security data writes each user and group of the server, administrators marked.
     ''' </summary>
     <Fact>
