@@ -395,14 +395,14 @@ Partial Public Class MonitorStation
         End If
 
         'Configure Any Video Wall Options
-        If Me.m_mOptions.SupportVideoWall Then
+        If Me.m_mOptions.SupportVideoWall AndAlso Me.m_aryLsi.Count > 0 Then
             'Start the Videowall widget
             Dim vw As New VideoWallControl
             ' A Form must have TopLevel False before it can be added to another control's Controls
             ' collection; otherwise the add throws.
             vw.TopLevel = False
-            ' Uses the first server only. An empty server list makes this index throw
-            ' ArgumentOutOfRangeException.
+            ' Uses the first server only. The widget is not created when the server list is
+            ' empty.
             vw.LSI = m_aryLsi(0)
             vw.Anchor = AnchorStyles.Bottom Or AnchorStyles.Right
             vw.Dock = DockStyle.Bottom
@@ -667,9 +667,10 @@ Partial Public Class MonitorStation
 
 
     ''' <summary>
-    ''' Opens the first server's camera 0. An empty server list makes this index throw.
+    ''' Opens the first server's camera 0. Does nothing when the server list is empty.
     ''' </summary>
     Private Sub mnuLiveWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLiveWindow.Click
+        If Me.m_aryLsi.Count = 0 Then Return
         Me.LaunchLiveWindow(Me.m_aryLsi(0), 0, True)
     End Sub
 
