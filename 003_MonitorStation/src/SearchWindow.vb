@@ -276,6 +276,7 @@ Public Class SearchWindow
                 m_tvTree.SelectedNode = tnPicked
                 m_tvTree.Focus()
             End If
+            frmResults.Dispose()
         End If
     End Sub
 End Class
