@@ -119,6 +119,33 @@ Public Class ServerJobsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The properties of a local user of the station changed and confirmed with OK are the ones the
+    ''' users window shows when it is opened again.
+    ''' </summary>
+    <Fact>
+    Public Sub ALocalUsersChangedPropertiesAreKept()
+        Using st As New Station
+            st.Click("mnuUsers")
+            Dim users As MonitorStation.MonitorUsers = st.Opened(Of MonitorStation.MonitorUsers)()
+            Member(Of DataGridView)(users, "dgUsers").ClearSelection()
+            Station.Rows(Member(users, "dgUsers")).Single(Function(r) CStr(r.Cells("clmUser").Value) = "Guest").Selected = True
+            st.Answer(Of MonitorStation.NewMonitorUser)(Sub(u)
+                                                           Member(Of TextBox)(u, "txtPassword").Text = "pw"
+                                                           Member(Of CheckBox)(u, "chkAdmin").Checked = True
+                                                           Member(Of Button)(u, "btnOK").PerformClick()
+                                                       End Sub)
+            Station.Press(users, "btnProperties")
+            users.Close()
+
+            st.Click("mnuUsers")
+            users = st.Opened(Of MonitorStation.MonitorUsers)()
+            Dim row As DataGridViewRow = Station.Rows(Member(users, "dgUsers")).Single(Function(r) CStr(r.Cells("clmUser").Value) = "Guest")
+            Assert.Equal({"pw", "True"}, {CStr(row.Cells("clmPassword").Value), CStr(row.Cells("clmAdmin").Value)})
+            Assert.Empty(st.Messages)
+        End Using
+    End Sub
+
 End Class
 
 End Namespace
