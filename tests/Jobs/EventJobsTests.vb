@@ -43,6 +43,26 @@ Public Class EventJobsTests
     End Sub
 
     ''' <summary>
+    ''' Filter settings of the event viewer, with camera motion turned off and OK, take the motion
+    ''' rows the stand-in's pictures gave off the grid without waiting for a new event.
+    ''' </summary>
+    <Fact>
+    Public Sub TheEventViewersFilterAppliesAtOnce()
+        Using st As New Station
+            st.Click("mnuEventViewer")
+            Dim viewer As Control = st.Form.Controls.Find("dgEvents", True).First
+            Dim motion = Function(r As DataGridViewRow) CStr(r.Cells(1).Value) = ServerEventItem.EventType.CameraMotion.ToString
+            Assert.True(Station.Until(Function() Station.Rows(viewer).Any(motion), 30))
+            st.Answer(Of MonitorStation.EventViewerFilter)(Sub(f)
+                                                               Member(Of CheckBox)(f, "chkCameraMotion").Checked = False
+                                                               Station.Press(f, "btnOk")
+                                                           End Sub)
+            CType(Member(Member(st.Form, "m_EventViewer"), "cmnuFilterSettings"), ToolStripMenuItem).PerformClick()
+            Assert.True(Station.Until(Function() Not Station.Rows(viewer).Any(motion), 3))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' An alarm window the server launches lists the alarm with the server's open alarms, and
     ''' acknowledging the one shown (Space) takes it off the list.
     ''' </summary>

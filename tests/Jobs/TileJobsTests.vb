@@ -138,6 +138,31 @@ Public Class TileJobsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The camera panel's digital PTZ box, checked on a PTZ camera's tile, acts on the tile
+    ''' selected: choosing the PTZ tile again after another camera's clears the box for the PTZ
+    ''' tile, and the other tile keeps its digital zoom.
+    ''' </summary>
+    <Fact>
+    Public Sub TheDigitalPtzBoxActsOnTheTileSelected()
+        Using st As New Station
+            Dim cliPtz As CameraLayoutItem = st.Tile(3), cliFixed As CameraLayoutItem = st.Tile(1)
+            Dim chkDptz As CheckBox = Member(Member(st.Form, "ptzIntegrated"), "chkDptz")
+            Dim choose = Sub(cli As CameraLayoutItem, bPtz As Boolean)
+                             cli.SetCurrentLabel(Station.TilePicture(cli), New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+                             cli.SendMouseEvent(Station.TilePicture(cli), New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+                             Assert.True(Station.Until(Function() chkDptz.Enabled = bPtz AndAlso chkDptz.Checked = Not bPtz))
+                         End Sub
+            choose(cliPtz, True)
+            chkDptz.Checked = True
+            choose(cliFixed, False)
+            Assert.True(cliFixed.HandleZoom)
+            choose(cliPtz, True)
+            Assert.False(cliPtz.HandleZoom)
+            Assert.True(cliFixed.HandleZoom)
+        End Using
+    End Sub
+
 End Class
 
 End Namespace

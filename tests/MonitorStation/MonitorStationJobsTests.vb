@@ -144,6 +144,37 @@ Public Class MonitorStationJobsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' With no joystick attached, the camera panel's joystick box is clear at a start with the
+    ''' joystick stored as on, and checking it says that no joystick is found and clears it.
+    ''' </summary>
+    <Fact>
+    Public Sub TheJoystickBoxStaysClearWithNoJoystickAttached()
+        Using st As New StationWithStandIn
+            VIConfig.VISetConfigureValue("EnableJoystick", "1")
+            st.StartStation()
+            Dim ptz As Control = Member(st.Station, "ptzIntegrated")
+            Dim chkJPTZ As CheckBox = Member(ptz, "chkJPTZ")
+            Assert.True(StandInServer.WaitFor(Function() CBool(Member(ptz, "m_bInitialized")), 5))
+            Assert.False(chkJPTZ.Checked)
+
+            Dim strShown As String = Nothing
+            Dim tmr As New Timer With {.Interval = 200}
+            AddHandler tmr.Tick, Sub()
+                                     Dim f As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(o) o.GetType.Name = "MessageBoxForm")
+                                     If f Is Nothing Then Return
+                                     tmr.Stop()
+                                     strShown = CStr(Member(f, "msgbox_text"))
+                                     f.Close()
+                                 End Sub
+            tmr.Start()
+            chkJPTZ.Checked = True
+            tmr.Dispose()
+            Assert.Equal("No attached joystick found ", strShown)
+            Assert.False(chkJPTZ.Checked)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TheUpgradeComesFromTheServerOfTheNewestVersion()
         Dim lsi9 As New LocalServerItem With {.Server = New Elvivex.LIB.Server With {.Version = "9.5.0.0"}}
