@@ -229,9 +229,11 @@ Public Class ServerStatusUIEx
         Dim cam As [LIB].Camera
 
         ' EndUpdate sits in Finally so the list repaints again even when the loop throws.
-        ' LoadHmStatus runs before the Try, so its exceptions reach the caller.
+        ' LoadHmStatus runs before the Try, so its exceptions reach the caller. A server that
+        ' did not answer has no status and adds no rows.
         Try
             For Each hms As HealthMonitorStatus In m_lstHms
+                If hms Is Nothing Then Continue For
                 For Each hc As HealthCamera In hms.Cameras
                     If ShouldCameraBeDisplayed(hc.ID()) = True Then
                         Dim lvItem As New ListViewItem
@@ -309,7 +311,7 @@ Public Class ServerStatusUIEx
 
             Next
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, My.Resources.OEMManagement.MonitorStation(), MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             lvStatus.EndUpdate()
 
@@ -350,12 +352,14 @@ Public Class ServerStatusUIEx
     End Sub
 
     Private Sub LoadServerStatus()
-        ' Any exception ends the fill silently and keeps the rows added so far.
+        ' Any exception ends the fill with a message and keeps the rows added so far. A server
+        ' that did not answer has no status and adds no row.
         Try
             LoadHmStatus()
             lvServerStatus.Items.Clear()
 
             For Each hms As HealthMonitorStatus In m_lstHms
+                If hms Is Nothing Then Continue For
                 Dim lvItem As New ListViewItem
                 ' Both the name and the x64/x86 lookup match hms.UniqueServerID against
                 ' Server.ServerID. If no server matches, the row has no architecture column.
@@ -382,7 +386,7 @@ Public Class ServerStatusUIEx
                 lvServerStatus.Items.Add(lvItem)
             Next
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, My.Resources.OEMManagement.MonitorStation(), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -399,30 +403,38 @@ Public Class ServerStatusUIEx
 
             For Each lsi As LocalServerItem In m_aryLsi
                 If Not lsi.Server Is Nothing Then
-                    ' Only servers whose version is above 4.2.9 are asked for
-                    ' online users; older ones add nothing.
-                    If lsi.Server.CheckMinVersion(4, 2, 9, 1) Then
-                        Dim aryUsers As List(Of String) = CommandChannelCommands.GetOnlineUserList(lsi)
+                    Try
+                        ' Only servers whose version is above 4.2.9 are asked for
+                        ' online users; older ones add nothing.
+                        If lsi.Server.CheckMinVersion(4, 2, 9, 1) Then
+                            Dim aryUsers As List(Of String) = CommandChannelCommands.GetOnlineUserList(lsi)
+                            ' A server that does not answer gives Nothing and adds no users.
+                            If aryUsers Is Nothing Then Continue For
 
-                        ' ht maps each login to a comma-separated list of the servers it is on,
-                        ' e.g. "srvA, srvB". The Contains check keeps a server from being listed
-                        ' twice for one login.
-                        For Each strLogin As String In aryUsers
-                            strUser = String.Empty
-                            If Not ht(strLogin) Is Nothing Then
-                                strUser = ht(strLogin)
-                            End If
-
-                            If Not strUser.Contains(lsi.Server.ServerName) Then
-                                If strUser.Length > 1 Then
-                                    strUser &= ", "
+                            ' ht maps each login to a comma-separated list of the servers it is on,
+                            ' e.g. "srvA, srvB". The Contains check keeps a server from being listed
+                            ' twice for one login.
+                            For Each strLogin As String In aryUsers
+                                strUser = String.Empty
+                                If Not ht(strLogin) Is Nothing Then
+                                    strUser = ht(strLogin)
                                 End If
-                                strUser &= lsi.Server.ServerName
-                            End If
 
-                            ht(strLogin) = strUser
-                        Next
-                    End If
+                                If Not strUser.Contains(lsi.Server.ServerName) Then
+                                    If strUser.Length > 1 Then
+                                        strUser &= ", "
+                                    End If
+                                    strUser &= lsi.Server.ServerName
+                                End If
+
+                                ht(strLogin) = strUser
+                            Next
+                        End If
+                    Catch ex As Exception
+                        ' A server whose answer fails is named in a message, and the next
+                        ' servers are still asked.
+                        MessageBox.Show(lsi.Server.ServerName & ": " & ex.Message, My.Resources.OEMManagement.MonitorStation(), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    End Try
                 End If
             Next
         Catch ex As Exception
@@ -489,9 +501,9 @@ Public Class ServerStatusUIEx
                             ' Each entry looks like "camera-size". For example, in "12-52428800"
                             ' Val stops at the dash and gives camera 12, and the part after the
                             ' dash gives 52428800 bytes, shown as 50 MB. Entries whose camera part
-                            ' is 0 or not numeric are skipped.
+                            ' is 0, not numeric or not in the server's camera list are skipped.
                             cam = Val(s)
-                            If cam > 0 Then
+                            If cam > 0 AndAlso Not lsi.Server.Cameras.GetCameraID(cam) Is Nothing Then
                                 lDirSize = Val(s.Substring(s.IndexOf("-") + 1))
                                 days = CommandChannelCommands.GetNumberOfDaysOfVideo(cam, lsi)
                                 Dim lviCam As New ListViewItem
@@ -758,7 +770,7 @@ Public Class ServerStatusUIEx
                             ' one hour later adds 1 h down. The rest up to now is added as up
                             ' after the loop.
                             stLast = Now.AddDays(-7)
-                            rows = dsData.Tables(0).Select("LogTime > #" & stLast.ToShortDateString & " " & stLast.ToShortTimeString & "#")
+                            rows = dsData.Tables(0).Select("LogTime > #" & stLast.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#")
 
                             ' Rows are walked in the order Select returns them, and each step
                             ' measures from the previous row, so the history must come oldest
@@ -902,9 +914,13 @@ Public Class ServerStatusUIEx
     Private Sub tmrStatus_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrStatus.Tick
         ' The designer sets this timer to tick every 500 ms. When checked, each tick reloads the
         ' current tab as if it had just been selected, including its server queries. The first tab
-        ' does nothing. The tick runs on the UI thread, so a slow reload holds up the window.
+        ' does nothing. The tick runs on the UI thread, so a slow reload holds up the window. The
+        ' timer stops while the tab reloads, so an error message it shows is not shown again by
+        ' ticks that come while it is open.
         If chkUpdateStatus.Checked = True Then
+            tmrStatus.Stop()
             tabMain_SelectedIndexChanged(Nothing, Nothing)
+            tmrStatus.Start()
         End If
     End Sub
 
@@ -944,7 +960,7 @@ Public Class ServerStatusUIEx
 
         ' Every selected row is counted in the message, whether or not its request was sent.
         For Each lvItem As ListViewItem In lvStatus.SelectedItems
-            If Not lvItem.SubItems(13) Is Nothing Then
+            If lvItem.SubItems.Count > 13 Then
                 [LIB].VI.SendHTTPCommand(lvItem.SubItems(13).Text, "", "", 5)
             End If
             i += 1
@@ -957,9 +973,12 @@ Public Class ServerStatusUIEx
         If lvStatus.SelectedItems.Count > 0 And m_tvTree IsNot Nothing Then
             Dim lvi As ListViewItem = lvStatus.SelectedItems(0)
             Dim iCameraID As Integer = CInt(lvi.Tag)
-            ' TopNode is the first node visible in the tree view, so the search covers only that
-            ' node's subtree.
-            Dim tn As TreeNode = GetTreeNode(iCameraID, m_tvTree.TopNode)
+            ' Every root node of the tree view is searched in turn.
+            Dim tn As TreeNode = Nothing
+            For Each tnRoot As TreeNode In m_tvTree.Nodes
+                tn = GetTreeNode(iCameraID, tnRoot)
+                If Not tn Is Nothing Then Exit For
+            Next
 
             If Not tn Is Nothing Then
                 m_tvTree.SelectedNode = tn
