@@ -521,7 +521,7 @@ Partial Public Class MonitorStation
 
     Private Sub tsbLayout13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbLayout13.Click, mnu13CameraLayout.Click
         InitalizeLayoutButtons()
-        tsbLayout13.Image = Elvivex.RES.ImageManagement.GetImage(192)
+        tsbLayout13.Image = Elvivex.RES.ImageManagement.GetImage(190)
         If Not m_Layout Is Nothing Then
 
             m_Layout.LayoutButton13Pressed(pnlFront)
@@ -532,7 +532,7 @@ Partial Public Class MonitorStation
 
     Private Sub tsbLayout13_2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbLayout13_2.Click, mnu13CameraLayout2.Click
         InitalizeLayoutButtons()
-        tsbLayout13_2.Image = Elvivex.RES.ImageManagement.GetImage(190)
+        tsbLayout13_2.Image = Elvivex.RES.ImageManagement.GetImage(192)
         If Not m_Layout Is Nothing Then
 
             m_Layout.LayoutButton13bPressed(pnlFront)
