@@ -78,6 +78,43 @@ Public Class ServerJobsTests
     End Sub
 
     ''' <summary>
+    ''' Servers' status with a camera of the server that the station's list of it lacks: Storage
+    ''' still lists the other cameras, Reboot with that camera's live row selected sends nothing,
+    ''' and a double click on a row finds its camera in the tree whatever node shows first.
+    ''' </summary>
+    <Fact>
+    Public Sub ServerStatusGoesPastACameraTheStationDoesNotKnowAndFindsCamerasInAScrolledTree()
+        Using st As New Station
+            MonitorStation.MonitorStation.m_mOptions.RebootOption = True
+            Dim camGone As Camera = st.Lsi.Server.Cameras(0)
+            st.Lsi.Server.Cameras.Remove(camGone.CameraID)
+            st.Click("mnuServersStatus")
+            Dim ss As MonitorStation.ServerStatusUIEx = st.Opened(Of MonitorStation.ServerStatusUIEx)()
+            Dim lvStatus As ListView = Member(Of ListView)(ss, "lvStatus")
+            Station.Until(Function() lvStatus.Items.Count = 3)
+
+            Dim tabMain As TabControl = Member(Of TabControl)(ss, "tabMain")
+            tabMain.SelectedTab = Member(Of TabPage)(ss, "tabStorage")
+            Dim names As String() = st.Lsi.Server.Cameras.Cast(Of Camera).Select(Function(c) c.CameraName).OrderBy(Function(x) x).ToArray
+            Assert.Equal(names, Member(Of ListView)(ss, "lvStorage").Items.Cast(Of ListViewItem).Select(Function(i) i.Text).OrderBy(Function(x) x).ToArray)
+
+            tabMain.SelectedTab = Member(Of TabPage)(ss, "tabLive")
+            lvStatus.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = camGone.CameraName).Selected = True
+            Station.Press(ss, "btnReboot")
+            Assert.Equal({Station.Resource("RebootSent") & "1 " & Station.Resource("Camera") & "(s)"}, st.Messages.ToArray)
+
+            ' The tree scrolled down to its last nodes, as a short window shows it.
+            st.Tree.Height = 40
+            st.Tree.Nodes(st.Tree.Nodes.Count - 1).EnsureVisible()
+            Station.Pump(200)
+            lvStatus.SelectedItems.Clear()
+            lvStatus.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = names(0)).Selected = True
+            GetType(MonitorStation.ServerStatusUIEx).GetMethod("lvStatus_DoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(ss, New Object() {lvStatus, EventArgs.Empty})
+            Assert.Same(st.CameraNode(names(0)), st.Tree.SelectedNode)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' A server group made from the tree holds the server, comes back as the tree loads it, and a
     ''' local user of the station is added in that group; the name Administrator is refused.
     ''' </summary>

@@ -148,4 +148,25 @@ Public Class StandInJobsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Servers' status, Availability on a machine that writes dates and times another way (Korean):
+    ''' the server is up since the stand-in started.
+    ''' </summary>
+    <Fact>
+    Public Sub AvailabilityIsCountedOnAMachineWithAnotherDateFormat()
+        Dim ciUser As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Using st As New Jobs.Station
+            st.Click("mnuServersStatus")
+            Dim ss As MonitorStation.ServerStatusUIEx = st.Opened(Of MonitorStation.ServerStatusUIEx)()
+            Try
+                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ko-KR")
+                Member(Of TabControl)(ss, "tabMain").SelectedTab = Member(Of TabPage)(ss, "tabAvailability")
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = ciUser
+            End Try
+            Dim row As ListViewItem = Member(Of ListView)(ss, "lvAvailability").Items(0)
+            Assert.Equal({"Test Recorder", "0 d 0 h", "6 d 23 h", "0"}, {row.Text, Left(row.SubItems(2).Text, 7), Left(row.SubItems(3).Text, 8), row.SubItems(4).Text})
+        End Using
+    End Sub
+
 End Class
