@@ -59,52 +59,51 @@ Public Class ScrollingEventViewer
 
         Monitor.Enter(m_EventList)
         Try
-
-        If m_EventList.Count = 0 Then
-            Return
-        End If
-
-        ' The grid is only rebuilt when the newest EventID differs from the one drawn last, or when
-        ' the filter has changed. eLast is a Static local, so it keeps its value between ticks for
-        ' this instance.
-        If m_EventList(m_EventList.Count - 1).EventID = eLast AndAlso Not m_bFilterChanged Then
-            Return
-        End If
-
-        dgEvents.Rows.Clear()
-
-        Dim ec As ServerEventItemExtended
-        Dim bFirst As Boolean
-        Dim row() As String
-
-        m_bFilterChanged = False
-
-        bFirst = True
-
-        For i As Integer = m_EventList.Count - 1 To 0 Step -1
-
-            ec = m_EventList.Item(i)
-
-            ' The newest ID is recorded even when the filter hides that event, so a hidden event
-            ' still counts as already shown.
-            If bFirst = True Then
-                eLast = ec.EventID
-                bFirst = False
+            If m_EventList.Count = 0 Then
+                Return
             End If
 
-            If m_efi.IsEventEnabled(ec.ServerItem.GetEvent) = True Then
-
-                ' The hidden SID column holds EventID. dgEvents_Click reads it back to find the
-                ' event.
-                row = New String() {ec.TimeCreated.ToLongTimeString, ec.ServerItem.GetEvent.ToString, _
-                                    GetCameraString(ec.ServerItem), GetDescriptionString(ec.ServerItem), _
-                                    ec.EventID}
-
-                dgEvents.Rows.Add(row)
-
+            ' The grid is only rebuilt when the newest EventID differs from the one drawn last,
+            ' or when the filter has changed. eLast is a Static local, so it keeps its value
+            ' between ticks for this instance.
+            If m_EventList(m_EventList.Count - 1).EventID = eLast AndAlso Not m_bFilterChanged Then
+                Return
             End If
 
-        Next
+            dgEvents.Rows.Clear()
+
+            Dim ec As ServerEventItemExtended
+            Dim bFirst As Boolean
+            Dim row() As String
+
+            m_bFilterChanged = False
+
+            bFirst = True
+
+            For i As Integer = m_EventList.Count - 1 To 0 Step -1
+
+                ec = m_EventList.Item(i)
+
+                ' The newest ID is recorded even when the filter hides that event, so a hidden event
+                ' still counts as already shown.
+                If bFirst = True Then
+                    eLast = ec.EventID
+                    bFirst = False
+                End If
+
+                If m_efi.IsEventEnabled(ec.ServerItem.GetEvent) = True Then
+
+                    ' The hidden SID column holds EventID. dgEvents_Click reads it back to find the
+                    ' event.
+                    row = New String() {ec.TimeCreated.ToLongTimeString, ec.ServerItem.GetEvent.ToString, _
+                                        GetCameraString(ec.ServerItem), GetDescriptionString(ec.ServerItem), _
+                                        ec.EventID}
+
+                    dgEvents.Rows.Add(row)
+
+                End If
+
+            Next
 
         Finally
             Monitor.Exit(m_EventList)
