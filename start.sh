@@ -9,4 +9,4 @@ export ALSA_CONFIG_PATH="$PWD/stubs/Sound/asound.conf"
 mono stubs/RecordingServer/bin/Debug/net48/RecordingServer.exe 4011 <&0 &
 server=$!
 trap 'kill $server 2>/dev/null' EXIT
-MONO_IOMAP=all mono 003_MonitorStation/src/bin/Debug/net48/MonitorStation.exe "$@"
+MONO_IOMAP=all mono MonitorStation/bin/Debug/net48/MonitorStation.exe "$@"
