@@ -616,7 +616,7 @@ Public Class GeneralCSyncAVPlayer
     ''' clock.
     ''' </summary>
     Protected Overrides Function IsOKToDisplay() As Boolean
-        Dim CurPlayPos As Integer, CurNumPcmDataSize As Integer, CurPlayPosInDA As Long, CurPosInSeconds As Double
+        Dim CurPlayPos As Integer, CurNumPcmDataSize As Integer, CurPlayPosInDA As Long, CurPosInMs As Double
         Dim ret As Integer = 0
         Dim bIsOK As Boolean = False
         Dim CurTime As Date = Date.Now
@@ -688,9 +688,9 @@ Public Class GeneralCSyncAVPlayer
             Catch ex As Exception
             End Try
 
-            ' Despite the name, this value is in milliseconds: 42000 bytes at 16000 bytes per
+            ' This value is in milliseconds: 42000 bytes at 16000 bytes per
             ' second gives 2625.
-            CurPosInSeconds = 1000.0 * CurPlayPosInDA / m_numAvePcmBytesPerSec
+            CurPosInMs = 1000.0 * CurPlayPosInDA / m_numAvePcmBytesPerSec
 
             Dim Key As Double
             ' The time of frame n, in ms, sits at byte 4 + 4n of m_Inx. Without a usable table,
@@ -709,8 +709,8 @@ Public Class GeneralCSyncAVPlayer
             ' half interval is about 16.7 ms, so a frame stamped 2640 ms shows once audio reaches
             ' about 2623.3 ms. Past the total duration every frame is released, so the tail is not
             ' held back.
-            If Key - CurPosInSeconds < m_RefHalfFrameInterval _
-                OrElse CurPosInSeconds >= m_st.TotalDurationInMs Then
+            If Key - CurPosInMs < m_RefHalfFrameInterval _
+                OrElse CurPosInMs >= m_st.TotalDurationInMs Then
                 bIsOK = True
             End If
             Return bIsOK
