@@ -323,10 +323,10 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
     End Sub
 
     ''' <summary>
-    ''' Despite its name, this shows the volume and mute controls when the stream has audio and
+    ''' Shows the volume and mute controls when the stream has audio and
     ''' hides them otherwise.
     ''' </summary>
-    Public Sub HideAudioControls()
+    Public Sub UpdateAudioControls()
         ' m_StreamingTrace must already exist when this is called.
         If m_StreamingTrace.HasAudio Then
             Sound_Track.Visible = True

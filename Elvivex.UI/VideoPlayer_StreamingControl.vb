@@ -367,7 +367,7 @@ Public Class VideoPlayer_StreamingControl
             cam = lsi.Server.Cameras.GetCameraID(iCameraID)
             If Not cam Is Nothing Then
                 If Not cam.CaptureAudio Then
-                    m_iPlayerStreamingControl.HideAudioControls()
+                    m_iPlayerStreamingControl.UpdateAudioControls()
                 End If
             End If
 

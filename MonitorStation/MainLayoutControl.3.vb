@@ -394,7 +394,7 @@ Partial Public Class MainLayoutControl
             'Disables audioControls if no sound is provided
             If lsi.Server.Cameras.GetCameraID(iCameraID) IsNot Nothing Then
                 If lsi.Server.Cameras.GetCameraID(iCameraID).CaptureAudio = False Then
-                    m_iPlayerStreamingControl.HideAudioControls()
+                    m_iPlayerStreamingControl.UpdateAudioControls()
                 End If
             End If
 
