@@ -188,7 +188,7 @@ Public Class DataStreamingUnit
     Private VIBytes() As Byte = New Byte() {86, 65}
     Private m_DataFrameHeader As DataFrameHeader = Nothing
     Private m_DataFrameHeaderLen As Integer = Marshal.SizeOf(m_DataFrameHeader)
-    Private m_DataFrameHeaderPtr As IntPtr = Marshal.AllocCoTaskMem(CInt(m_DataFrameHeaderLen))
+    Private m_DataFrameHeaderPtr As IntPtr = Marshal.AllocCoTaskMem(m_DataFrameHeaderLen)
     ''' <summary>
     ''' The marker length, which is skipped before the header in each frame.
     ''' </summary>
@@ -811,7 +811,7 @@ Public Class DataStreamingUnit
                 lDownSampler = CType(m_DownSamplerCollection(i), DownSampler)
                 If Not lDownSampler Is Nothing Then
                     If lDownSampler.OrigWidth = OrigWidth AndAlso lDownSampler.OrigHeight = OrigHeight AndAlso lDownSampler.SrcBpp = SrcBpp AndAlso lDownSampler.SrcFourcc = SrcFourcc Then
-                        Return CType(lDownSampler, DownSampler)
+                        Return lDownSampler
                     End If
                 End If
             Next
@@ -819,7 +819,7 @@ Public Class DataStreamingUnit
         ' if the down sampler for this size is not found, create a new one
         lDownSampler = New DownSampler(OrigWidth, OrigHeight, SrcFourcc, SrcBpp, SrcFourcc, SrcBpp, dsRatio, MethodID)
         m_DownSamplerCollection.Add(lDownSampler)
-        Return CType(lDownSampler, DownSampler)
+        Return lDownSampler
 
     End Function
     Private Sub ObtainDownSampledImage(ByRef DispImage As Object, ByRef DispImageSize As Integer, ByVal OrigWidth As Integer, ByVal OrigHeight As Integer, ByVal SrcFourcc As FourCCValue, ByVal SrcBpp As Short, ByRef Width As Integer, ByRef Height As Integer, Optional ByVal dsRatio As Integer = 0, Optional ByVal dsMethodID As Integer = 0)
@@ -1337,7 +1337,7 @@ Public Class DataStreamingUnit
                 tmpObject = CType(m_MotionDetectorCollection(i), MotionDetectorBase)
                 If Not (tmpObject Is Nothing) Then
                     If tmpObject.FrameWidth = Width AndAlso tmpObject.FrameHeight = Height Then
-                        Return CType(tmpObject, MotionDetectorBase)
+                        Return tmpObject
                     End If
                 End If
             Next
@@ -1437,9 +1437,9 @@ Public Class DataStreamingUnit
         If VIIndex >= 0 And endIndex > VIIndex + m_DataFrameHeaderLen + m_LeftReserved Then
             ' The header memory is allocated again if it has been released.
             If m_DataFrameHeaderPtr.Equals(IntPtr.Zero) Then
-                m_DataFrameHeaderPtr = Marshal.AllocCoTaskMem(CInt(m_DataFrameHeaderLen))
+                m_DataFrameHeaderPtr = Marshal.AllocCoTaskMem(m_DataFrameHeaderLen)
             End If
-            Marshal.Copy(buffer, VIIndex + m_LeftReserved, m_DataFrameHeaderPtr, CInt(m_DataFrameHeaderLen))
+            Marshal.Copy(buffer, VIIndex + m_LeftReserved, m_DataFrameHeaderPtr, m_DataFrameHeaderLen)
             ' Reads the next streaming header
             Dim tmpPtr As Object = Marshal.PtrToStructure(m_DataFrameHeaderPtr, GetType(DataFrameHeader))
 

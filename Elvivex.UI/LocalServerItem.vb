@@ -522,9 +522,9 @@ Public Class LocalServerItem
         strRaw = VIConfig.VIGetConfigureValue(LOCAL_SERVER_ITEM)
         If strRaw IsNot Nothing Then
             Try
-                strConfig = Crypto.DecryptString(CStr(strRaw))
+                strConfig = Crypto.DecryptString(strRaw)
             Catch ex As Exception
-                strConfig = CStr(strRaw)
+                strConfig = strRaw
             End Try
             aryConfig = strConfig.Split(";"c)
             For Each tokenServer As String In aryConfig

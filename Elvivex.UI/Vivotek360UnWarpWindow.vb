@@ -619,7 +619,7 @@ Public Class Vivotek360UnWarpWindow
                     ' Destination starts at the last 32-bit row and moves up one row per source
                     ' row, so the copy also flips the image vertically. For 640x480 the buffer is
                     ' 1,228,800 bytes and the first source row lands at offset 1,226,240.
-                    Dim iDestRGB32Index As Integer = (CInt(m_Width) * CInt(m_Height) << 2) - LineWidRGB32
+                    Dim iDestRGB32Index As Integer = (m_Width * m_Height << 2) - LineWidRGB32
                     Dim iDestIndex As Integer
                     Dim y, x As Integer
 
