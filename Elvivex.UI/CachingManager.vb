@@ -1668,8 +1668,7 @@ Public Class CachingManager
 
         Public Function LoadOneGop(ByVal cFrameIndex As Integer) As Boolean
             If m_CamCacher Is Nothing OrElse m_DecoderList Is Nothing OrElse m_DecoderList.Count = 0 Then Return False
-            Dim bRet As Boolean = False
-            Return bRet
+            Return False
         End Function
     End Class
 

@@ -927,8 +927,7 @@ Public Class CommandChannelCommands
         Parameters.IntParameter1 = iCust_ID
         Parameters.StrParameter1 = strCustomerID
         Dim mHeader As Byte() = VI.SetRequestHeaderObj(VITypes.ClientType.ClientType_WindowsClient, CommandCodes.AccessControl_GetCustomerPhoto, lsi.UserName, lsi.Password, lsi.UID, Parameters)
-        Dim img As Byte() = VI.GetRemoteRequest(lsi.IPAddress, mHeader, lsi.Port)
-        Return img
+        Return VI.GetRemoteRequest(lsi.IPAddress, mHeader, lsi.Port)
     End Function
 #End Region
 #End Region

@@ -391,8 +391,7 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
 
         ' m_CurSrcRect selects the part of the frame to show, which is how zoom regions take
         ' effect.
-        Dim bDisplayed As Boolean = Me.m_VIDisplay.Draw(ImageData, ImageDataSize, DispHandle, 0, 0, CtrlWidth, CtrlHeight, m_CurSrcRect.X, m_CurSrcRect.Y, m_CurSrcRect.Width, m_CurSrcRect.Height, m_CurDispImageWidth, m_CurDispImageHeight, 0, 24, False)
-        Return bDisplayed
+        Return Me.m_VIDisplay.Draw(ImageData, ImageDataSize, DispHandle, 0, 0, CtrlWidth, CtrlHeight, m_CurSrcRect.X, m_CurSrcRect.Y, m_CurSrcRect.Width, m_CurSrcRect.Height, m_CurDispImageWidth, m_CurDispImageHeight, 0, 24, False)
     End Function
     Private Sub CameraTitleWatermark(ByVal lImgData As Object, ByVal lImgSize As Integer,
                  ByVal width As Integer, ByVal height As Integer, ByVal cTime As DateTime)
