@@ -448,7 +448,7 @@ Public Class CameraVideoSettingsAdvanced : Implements TabSetupInterface
         SetApply()
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnConfig.Click
+    Private Sub btnConfig_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnConfig.Click
         Dim cSentry360 As New Sentry360Parameters
         Dim hs As [LIB].HealthMonitorStatus
         Dim img() As Byte = Nothing
@@ -519,7 +519,7 @@ Public Class CameraVideoSettingsAdvanced : Implements TabSetupInterface
         End If
     End Sub
 
-    Private Sub Label5_Click(sender As Object, e As EventArgs) Handles LabelCamPosition.Click
+    Private Sub LabelCamPosition_Click(sender As Object, e As EventArgs) Handles LabelCamPosition.Click
 
     End Sub
 End Class

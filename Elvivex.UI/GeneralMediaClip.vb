@@ -1684,7 +1684,7 @@ Public Class GeneralMediaClip
     ''' Handles only rdoPlayer, but the two radio buttons share a group, so this fires whenever
     ''' either changes.
     ''' </summary>
-    Private Sub rdoCD_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdoPlayer.CheckedChanged
+    Private Sub rdoPlayer_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdoPlayer.CheckedChanged
         txtFolderName.Enabled = rdoFile.Checked
         txtFileName.Enabled = rdoFile.Checked
 

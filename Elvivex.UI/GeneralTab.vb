@@ -316,7 +316,7 @@ Partial Public Class GeneralTab
     ''' <summary>
     ''' Without a server item, a new Server object supplies the type version and the 64-bit flag.
     ''' </summary>
-    Private Sub cboType_SelectedIndexChanged1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboManufacturer.SelectedIndexChanged
+    Private Sub cboManufacturer_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboManufacturer.SelectedIndexChanged
         If m_lsi Is Nothing Then
             Dim newServer As New Server
             m_colIPCTypes = IPCTypeResourceClient.Load(newServer.IPCTypeVersion, cboManufacturer.Items(cboManufacturer.SelectedIndex), newServer.Is64BitOS)
