@@ -192,7 +192,7 @@ Partial Public Class MonitorStation
     ''' built from it must be WM_USER plus an offset to stay clear of the system message range.
     ''' </summary>
     Private Const WM_USER As Integer = 1024
-    ' tbIDC_MAXIMIZE (2026) is declared with the window messages in MonitorStation.8.vb.
+    ' tbIDC_MAXIMIZE (2026) is declared with the window messages in MonitorStation.FullScreenAndTools.vb.
 #End Region
 
 #End Region
