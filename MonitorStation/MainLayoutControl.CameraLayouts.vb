@@ -64,7 +64,7 @@ Partial Public Class MainLayoutControl
 
             Dim panoType As Elvivex.LIB.IPCType.PanoramaCameraType = c.CurPanoramaCameraType
             ' Panorama types 1 and 3 are opened in the unwarp view instead of the single grid.
-            If panoType = CType(1, Elvivex.LIB.IPCType.PanoramaCameraType) Or panoType = CType(3, Elvivex.LIB.IPCType.PanoramaCameraType) Then
+            If panoType = Elvivex.LIB.IPCType.PanoramaCameraType.IMMERVISION Or panoType = Elvivex.LIB.IPCType.PanoramaCameraType.SENTRY_360 Then
                 ChangeLayoutToGenUnwarp(c, lsi, ctl, lShowTitle)
                 Return
             End If
@@ -153,10 +153,10 @@ Partial Public Class MainLayoutControl
                             ' 1 reads PTZ values and 2 reads fisheye values; any other model
                             ' leaves the window's own views.
                             For iView As Integer = 0 To 3
-                                If lenModel = CType(1, VITypes.LenModelType) Then
+                                If lenModel = VITypes.LenModelType.PTZ Then
                                     ps.GetCurViewPTZSet(iView, dPan, dTilt, dZoom)
                                     cli.GenericWarpWindow.SetCurViewSet(iView, dPan, dTilt, dZoom)
-                                ElseIf lenModel = CType(2, VITypes.LenModelType) Then
+                                ElseIf lenModel = VITypes.LenModelType.W360 Then
                                     ps.GetCurViewFisheyeSet(iView, dFisheyePan, dFisheyeTilt, dFisheyeRotate, dZoom)
                                     cli.GenericWarpWindow.SetCurViewSet(iView, dFisheyePan, dFisheyeTilt, dFisheyeRotate, dZoom)
                                 End If
@@ -275,7 +275,7 @@ Partial Public Class MainLayoutControl
         ' quad.
         For Each cli As Elvivex.UI.CameraLayoutItem In firstSli.CameraLayoutCollection
             If m_mOptions.SentryQuadView Then
-                cli.WarpDisplayType = CType(1, UnWarpCombinationWindow_Live.DisplayViewType)
+                cli.WarpDisplayType = UnWarpCombinationWindow_Live.DisplayViewType.QuadView
             End If
 
             ' A MultiBroadCastIP of three dot-separated numbers is read as warp centre X, centre Y
@@ -759,16 +759,16 @@ Partial Public Class MainLayoutControl
 
     Public Sub LayoutButton9Pressed(ByRef ctl As WFM.Control)
 
-        ' Pages nine cameras at a time into grid value 201.
-        GenericLayoutButtonPressed(ctl, 9, DisplayType.LayoutButton9, CType(201, VITypes.LAYOUT_GRID))
+        ' Pages nine cameras at a time into the NinePresentation grid.
+        GenericLayoutButtonPressed(ctl, 9, DisplayType.LayoutButton9, VITypes.LAYOUT_GRID.NinePresentation)
         Return
 
     End Sub
 
     Public Sub LayoutButton10Pressed(ByRef ctl As WFM.Control)
 
-        ' Pages ten cameras at a time into grid value 4.
-        GenericLayoutButtonPressed(ctl, 10, DisplayType.LayoutButton10, CType(4, VITypes.LAYOUT_GRID))
+        ' Pages ten cameras at a time into the TenPresentation grid.
+        GenericLayoutButtonPressed(ctl, 10, DisplayType.LayoutButton10, VITypes.LAYOUT_GRID.TenPresentation)
         Return
 
     End Sub

@@ -258,7 +258,7 @@ Public Class MonitorStationOptions
             VIConfig.VISetConfigureValue("AudioMode", CInt(value).ToString)
         End Set
     End Property
-    Private m_amAudioLPR As VITypes.AudioMode = CType(1, VITypes.AudioMode)
+    Private m_amAudioLPR As VITypes.AudioMode = VITypes.AudioMode.SystemDefaultBeepAudio
     Public Property LPRAudioMode() As VITypes.AudioMode
         Get
             Return m_amAudioLPR
@@ -1292,7 +1292,7 @@ Public Class MonitorStationOptions
             VIConfig.VISetConfigureValue("LiveWindowOnTop", CStr(IIf(value, "1", "0")))
         End Set
     End Property
-    Private m_amAudioOnMotion As VITypes.AudioMode = CType(1, VITypes.AudioMode)
+    Private m_amAudioOnMotion As VITypes.AudioMode = VITypes.AudioMode.SystemDefaultBeepAudio
     ''' <summary>
     ''' Beep on motion setting.
     ''' </summary>
@@ -1305,7 +1305,7 @@ Public Class MonitorStationOptions
             VIConfig.VISetConfigureValue("BeepOnMotion", CInt(m_amAudioOnMotion).ToString)
         End Set
     End Property
-    Private m_amAudioAW As VITypes.AudioMode = CType(1, VITypes.AudioMode)
+    Private m_amAudioAW As VITypes.AudioMode = VITypes.AudioMode.SystemDefaultBeepAudio
     ''' <summary>
     ''' Beep on Alarm option.
     ''' </summary>
