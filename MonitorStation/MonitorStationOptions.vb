@@ -924,7 +924,7 @@ Public Class MonitorStationOptions
             m_bShowLayout = value
         End Set
     End Property
-    Private m_clrBackColor As Color = Color.FromArgb(CType(211, Integer), CType(212, Integer), CType(214, Integer))
+    Private m_clrBackColor As Color = Color.FromArgb(211, 212, 214)
     ''' <summary>
     ''' Get/Set the back color
     ''' </summary>
@@ -935,7 +935,7 @@ Public Class MonitorStationOptions
         Set(ByVal value As Color)
         End Set
     End Property
-    Private m_clrFontColor As Color = Color.FromArgb(CType(0, Integer), CType(0, Integer), CType(0, Integer))
+    Private m_clrFontColor As Color = Color.FromArgb(0, 0, 0)
     ''' <summary>
     ''' Get/Set the font color
     ''' </summary>
