@@ -175,7 +175,7 @@ Partial Public Class MainLayoutControl
     Public Shared Sub ResetMotionIndicator(ByVal sender As Object, ByVal e As EventArgs)
         ' Exact type check: controls derived from PictureBox are not reset.
         If sender.GetType Is GetType(PictureBox) Then
-            DirectCast(sender, PictureBox).Image = ImageManagement.GetImage(212)
+            DirectCast(sender, PictureBox).Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.MotionIndicator_off)
         End If
     End Sub
 
@@ -315,7 +315,7 @@ Partial Public Class MainLayoutControl
             sei.iData1 = 0
             MonitorStation.m_aryActionsToService.Add(sei)
         Else
-            tsbPause.Image = ImageManagement.GetImage(233)
+            tsbPause.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Pause_Down)
             tsbPause.Tag = "Paused"
         End If
 

@@ -355,9 +355,9 @@ Partial Public Class MainLayoutControl
 
         'Put in the image that represents the recording 
         If iCameraID = 0 Then
-            imgMain.Image = ImageManagement.GetImage(128)
+            imgMain.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.CameraNullGrey)
         Else
-            imgMain.Image = ImageManagement.GetImage(121)
+            imgMain.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.CameraGray)
         End If
         imgMain.Height = 18
         imgMain.Width = 18
@@ -370,7 +370,7 @@ Partial Public Class MainLayoutControl
 
         img4.Height = 18
         img4.Width = 18
-        img4.Image = ImageManagement.GetImage(338)
+        img4.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Single_Mode)
         img4.Top = 2
         img4.Left = panHeader.Width - 20
         ' Button names are 20, 40, 60 and so on in creation order, so each is unique within one
@@ -384,7 +384,7 @@ Partial Public Class MainLayoutControl
 
         img3.Height = 18
         img3.Width = 18
-        img3.Image = ImageManagement.GetImage(212)
+        img3.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.MotionIndicator_off)
         img3.Top = 2
         img3.Left = panHeader.Width - 40
         img3.Tag = LIVE_WINDOW_TAG
@@ -397,7 +397,7 @@ Partial Public Class MainLayoutControl
         If MonitorStation.m_mOptions.CameraRecordTypeChange Then
             img1.Height = 18
             img1.Width = 18
-            img1.Image = ImageManagement.GetImage(135)
+            img1.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.ChangeRecord_off)
             img1.Top = 2
             img1.Left = panHeader.Width - 60
             img1.Tag = CHANGERECORD
@@ -455,7 +455,7 @@ Partial Public Class MainLayoutControl
 
         If bHasAudio Then
             Dim img2o As New PictureBox
-            img2o.Image = ImageManagement.GetImage(221)
+            img2o.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.NoSound)
             tt.SetToolTip(img2o, My.Resources.FrontPanel_EnableDisableAudio)
             img2o.Visible = True
             img2o.Top = 2
@@ -482,7 +482,7 @@ Partial Public Class MainLayoutControl
             ' The lock button sits two slots left of the pop-out button, at 120.
             img6b.Left = img3.Left - 40
             img6b.SizeMode = PictureBoxSizeMode.Normal
-            img6b.Image = ImageManagement.GetImage(204)
+            img6b.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Lock)
             img6b.Enabled = True
             img6b.Name = iImageCount * 20
             ' The lock tag is built from the same number used as the button's name.
@@ -583,9 +583,9 @@ Partial Public Class MainLayoutControl
 
         'Put in the image that represents the recording 
         If iCameraID = 0 Then
-            imgMain.Image = ImageManagement.GetImage(128)
+            imgMain.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.CameraNullGrey)
         Else
-            imgMain.Image = ImageManagement.GetImage(121)
+            imgMain.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.CameraGray)
         End If
         imgMain.Height = 18
         imgMain.Width = 18
@@ -631,7 +631,7 @@ Partial Public Class MainLayoutControl
 
         img4.Height = 18
         img4.Width = 18
-        img4.Image = ImageManagement.GetImage(338)
+        img4.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Single_Mode)
         img4.Top = 4
         img4.Left = panHeader.Width - 20
         ' Names here are fixed at 60 and 80 rather than counted.
@@ -646,7 +646,7 @@ Partial Public Class MainLayoutControl
         If MonitorStation.m_mOptions.CameraRecordTypeChange Then
             img3.Height = 18
             img3.Width = 18
-            img3.Image = ImageManagement.GetImage(135)
+            img3.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.ChangeRecord_off)
             img3.Top = 4
             img3.Left = panHeader.Width - 60
             img3.Tag = CHANGERECORD

@@ -428,11 +428,11 @@ Partial Public Class MainLayoutControl
             pSideText.Tag = "Title"
 
             ' Add snapshot button
-            picSnapshot.Image = Elvivex.RES.ImageManagement.GetImage(156)
+            picSnapshot.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Film)
             picSnapshot.Size = New Size(20, 20)
             picSnapshot.Location = New Point(2, 2)
             tt.SetToolTip(picSnapshot, My.Resources.Snapshot)
-            picAudio.Image = Elvivex.RES.ImageManagement.GetImage(347)
+            picAudio.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Snapshot)
             picAudio.Size = New Size(18, 18)
             AddHandler picAudio.MouseDown, AddressOf SnapshotPlayerImage
             ' Placed 21 pixels in from the panel's right edge. BringToFront below keeps the

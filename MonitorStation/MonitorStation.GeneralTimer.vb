@@ -367,10 +367,10 @@ Partial Public Class MonitorStation
                             If items.iData1 = 0 Then
                                 ' The Tag set here is read by the blackout check further down.
                                 ' "Paused" stops that check from running.
-                                tsbPause.Image = ImageManagement.GetImage(233)
+                                tsbPause.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Pause_Down)
                                 tsbPause.Tag = "Paused"
                             Else
-                                tsbPause.Image = ImageManagement.GetImage(232)
+                                tsbPause.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Pause)
                                 tsbPause.Tag = "OK"
                             End If
                         Case ServerEventItem.EventType.RequestClientTaskUI

@@ -433,30 +433,30 @@ Partial Public Class MonitorStation
     ''' </summary>
     Private Sub InitalizeLayoutButtons()
 
-        tsVideoPlayer.Image = Elvivex.RES.ImageManagement.GetImage(338)
+        tsVideoPlayer.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Single_Mode)
         ' Is is a reference comparison. The pause image follows Tag only when Tag holds this same
         ' string object.
         If tsbPause.Tag Is "Paused" Then
-            tsbPause.Image = Elvivex.RES.ImageManagement.GetImage(233)
+            tsbPause.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Pause_Down)
         Else
-            tsbPause.Image = Elvivex.RES.ImageManagement.GetImage(232)
+            tsbPause.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Pause)
         End If
-        tsSynchPlayer.Image = Elvivex.RES.ImageManagement.GetImage(361)
+        tsSynchPlayer.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.SynchPlayer)
 
-        tsbLayout1.Image = Elvivex.RES.ImageManagement.GetImage(179)
-        tsbLayout4.Image = Elvivex.RES.ImageManagement.GetImage(181)
-        tsbLayout8.Image = Elvivex.RES.ImageManagement.GetImage(183)
-        tsbLayout9.Image = Elvivex.RES.ImageManagement.GetImage(185)
-        tsbLayout10.Image = Elvivex.RES.ImageManagement.GetImage(187)
-        tsbLayout13.Image = Elvivex.RES.ImageManagement.GetImage(189)
-        tsbLayout13_2.Image = Elvivex.RES.ImageManagement.GetImage(191)
-        tsbLayout16.Image = Elvivex.RES.ImageManagement.GetImage(193)
-        tsbLayout19.Image = Elvivex.RES.ImageManagement.GetImage(195)
-        tsbLayout25.Image = Elvivex.RES.ImageManagement.GetImage(197)
-        tsbLayout32.Image = Elvivex.RES.ImageManagement.GetImage(199)
+        tsbLayout1.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Lay1)
+        tsbLayout4.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Lay4)
+        tsbLayout8.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Lay8)
+        tsbLayout9.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Lay9)
+        tsbLayout10.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Lay10)
+        tsbLayout13.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Lay13)
+        tsbLayout13_2.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Lay13_2)
+        tsbLayout16.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Lay16)
+        tsbLayout19.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Lay19)
+        tsbLayout25.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Lay25)
+        tsbLayout32.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Lay32)
 
-        tsbLayoutWide18.Image = Elvivex.RES.ImageManagement.GetImage(379)
-        tsbLayoutWide24.Image = Elvivex.RES.ImageManagement.GetImage(381)
+        tsbLayoutWide18.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.WideScreen6x3_18)
+        tsbLayoutWide24.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.WideScreen8x3_24)
     End Sub
 
     ''' <summary>
@@ -465,7 +465,7 @@ Partial Public Class MonitorStation
     ''' </summary>
     Private Sub tsbLayout1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbLayout1.Click, mnu1CameraLayout.Click
         InitalizeLayoutButtons()
-        tsbLayout1.Image = Elvivex.RES.ImageManagement.GetImage(180)
+        tsbLayout1.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Lay1_Down)
 
         If Not m_Layout Is Nothing Then
 
@@ -477,7 +477,7 @@ Partial Public Class MonitorStation
 
     Private Sub tsbLayout4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbLayout4.Click, mnu4CameraLayout.Click
         InitalizeLayoutButtons()
-        tsbLayout4.Image = Elvivex.RES.ImageManagement.GetImage(182)
+        tsbLayout4.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Lay4_Down)
         If Not m_Layout Is Nothing Then
 
             m_Layout.LayoutButton4Pressed(pnlFront)
@@ -488,7 +488,7 @@ Partial Public Class MonitorStation
 
     Private Sub tsbLayout8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbLayout8.Click, mnu8CameraLayout.Click
         InitalizeLayoutButtons()
-        tsbLayout8.Image = Elvivex.RES.ImageManagement.GetImage(184)
+        tsbLayout8.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Lay8_Down)
         If Not m_Layout Is Nothing Then
 
             m_Layout.LayoutButton8Pressed(pnlFront)
@@ -499,7 +499,7 @@ Partial Public Class MonitorStation
 
     Private Sub tsbLayout9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbLayout9.Click, mnu9CameraLayout.Click
         InitalizeLayoutButtons()
-        tsbLayout9.Image = Elvivex.RES.ImageManagement.GetImage(186)
+        tsbLayout9.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Lay9_Down)
         If Not m_Layout Is Nothing Then
 
             m_Layout.LayoutButton9Pressed(pnlFront)
@@ -510,7 +510,7 @@ Partial Public Class MonitorStation
 
     Private Sub tsbLayout10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbLayout10.Click, mnu10CameraLayout.Click
         InitalizeLayoutButtons()
-        tsbLayout10.Image = Elvivex.RES.ImageManagement.GetImage(188)
+        tsbLayout10.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Lay10_Down)
         If Not m_Layout Is Nothing Then
 
             m_Layout.LayoutButton10Pressed(pnlFront)
@@ -521,7 +521,7 @@ Partial Public Class MonitorStation
 
     Private Sub tsbLayout13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbLayout13.Click, mnu13CameraLayout.Click
         InitalizeLayoutButtons()
-        tsbLayout13.Image = Elvivex.RES.ImageManagement.GetImage(190)
+        tsbLayout13.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Lay13_Down)
         If Not m_Layout Is Nothing Then
 
             m_Layout.LayoutButton13Pressed(pnlFront)
@@ -532,7 +532,7 @@ Partial Public Class MonitorStation
 
     Private Sub tsbLayout13_2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbLayout13_2.Click, mnu13CameraLayout2.Click
         InitalizeLayoutButtons()
-        tsbLayout13_2.Image = Elvivex.RES.ImageManagement.GetImage(192)
+        tsbLayout13_2.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Lay13_2_Down)
         If Not m_Layout Is Nothing Then
 
             m_Layout.LayoutButton13bPressed(pnlFront)
@@ -543,7 +543,7 @@ Partial Public Class MonitorStation
 
     Private Sub tsbLayout16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbLayout16.Click, mnu16CameraLayout.Click
         InitalizeLayoutButtons()
-        tsbLayout16.Image = Elvivex.RES.ImageManagement.GetImage(194)
+        tsbLayout16.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Lay16_Down)
         If Not m_Layout Is Nothing Then
 
             m_Layout.LayoutButton16Pressed(pnlFront)
@@ -554,7 +554,7 @@ Partial Public Class MonitorStation
 
     Private Sub tsbLayout19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbLayout19.Click, mnu19CameraLayout.Click
         InitalizeLayoutButtons()
-        tsbLayout19.Image = Elvivex.RES.ImageManagement.GetImage(196)
+        tsbLayout19.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Lay19_Down)
         If Not m_Layout Is Nothing Then
 
             m_Layout.LayoutButton19Pressed(pnlFront)
@@ -566,7 +566,7 @@ Partial Public Class MonitorStation
 
     Private Sub tsbLayout25_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbLayout25.Click, mnu25CameraLayout.Click
         InitalizeLayoutButtons()
-        tsbLayout25.Image = Elvivex.RES.ImageManagement.GetImage(198)
+        tsbLayout25.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Lay25_Down)
         If Not m_Layout Is Nothing Then
 
             m_Layout.LayoutButton25Pressed(pnlFront)
@@ -577,7 +577,7 @@ Partial Public Class MonitorStation
 
     Private Sub tsbLayout32_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbLayout32.Click, mnu32CameraLayout.Click
         InitalizeLayoutButtons()
-        tsbLayout32.Image = Elvivex.RES.ImageManagement.GetImage(200)
+        tsbLayout32.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Lay32_Down)
         If Not m_Layout Is Nothing Then
 
             m_Layout.LayoutButton36Pressed(pnlFront)
@@ -595,7 +595,7 @@ Partial Public Class MonitorStation
     ''' </summary>
     Private Sub tsbLayoutWide18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbLayoutWide18.Click
         InitalizeLayoutButtons()
-        tsbLayoutWide18.Image = Elvivex.RES.ImageManagement.GetImage(380)
+        tsbLayoutWide18.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.WideScreen6x3_18_Down)
         If Not m_Layout Is Nothing Then
 
             m_Layout.LayoutButtonWide18Pressed(pnlFront)
@@ -606,7 +606,7 @@ Partial Public Class MonitorStation
 
     Private Sub tsbLayoutWide24_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbLayoutWide24.Click
         InitalizeLayoutButtons()
-        tsbLayoutWide24.Image = Elvivex.RES.ImageManagement.GetImage(382)
+        tsbLayoutWide24.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.WideScreen8x3_24_Down)
 
         If Not m_Layout Is Nothing Then
             m_Layout.LayoutButtonWide24Pressed(pnlFront)

@@ -19,7 +19,7 @@ Public Class NetworkDecoderControl
     Private Sub NetworkDecoderControl_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         m_tt = New ToolTip
 
-        picMaxMin.Image = Elvivex.RES.ImageManagement.GetImage(137)
+        picMaxMin.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Control_Down)
     End Sub
 
     ''' <summary>
@@ -31,13 +31,13 @@ Public Class NetworkDecoderControl
         If Me.Height = MIN_HEIGHT Then
             m_tt.SetToolTip(picMaxMin, My.Resources.Minimize)
             Me.Height = REG_HEIGHT
-            picMaxMin.Image = Elvivex.RES.ImageManagement.GetImage(137)
+            picMaxMin.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Control_Down)
             ' The camera refresh timer runs only while the panel is expanded.
             tmrUpdateCamera.Start()
         Else
             m_tt.SetToolTip(picMaxMin, My.Resources.Maximize)
             Me.Height = MIN_HEIGHT
-            picMaxMin.Image = Elvivex.RES.ImageManagement.GetImage(143)
+            picMaxMin.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Control_Up)
             tmrUpdateCamera.Stop()
         End If
     End Sub

@@ -29,8 +29,8 @@ Public Class SearchNode
 #End Region
 
     Private Sub SearchNode_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        picMaxMin.Image = GetImage(137)
-        pnlTitle.BackgroundImage = GetImage(238)
+        picMaxMin.Image = GetImage(GeneralImageList.Control_Down)
+        pnlTitle.BackgroundImage = GetImage(GeneralImageList.Panel_Background)
         Me.Height = REG_HEIGHT
         Me.Tag = CONTROL_TAG
         m_tt.SetToolTip(picMaxMin, My.Resources.Minimize)
@@ -40,7 +40,7 @@ Public Class SearchNode
     Public Sub SetToMin()
         Me.Height = MIN_HEIGHT
         m_tt.SetToolTip(picMaxMin, "Maximize")
-        picMaxMin.Image = GetImage(143)
+        picMaxMin.Image = GetImage(GeneralImageList.Control_Up)
     End Sub
     ''' <summary>
     ''' The tooltip is created here because Load and SetToMin both use it.
@@ -62,11 +62,11 @@ Public Class SearchNode
         If Me.Height = MIN_HEIGHT Then
             m_tt.SetToolTip(picMaxMin, My.Resources.Minimize)
             Me.Height = REG_HEIGHT
-            picMaxMin.Image = GetImage(137)
+            picMaxMin.Image = GetImage(GeneralImageList.Control_Down)
         Else
             m_tt.SetToolTip(picMaxMin, My.Resources.Maximize)
             Me.Height = MIN_HEIGHT
-            picMaxMin.Image = GetImage(143)
+            picMaxMin.Image = GetImage(GeneralImageList.Control_Up)
         End If
     End Sub
 
@@ -274,22 +274,22 @@ Public Class SearchNode
     Private Sub SetBackgrounds()
         If Me.Height = MIN_HEIGHT Then
             If m_bMouseOver = True Then
-                picMaxMin.Image = GetImage(144)
-                pnlTitle.BackgroundImage = GetImage(239)
+                picMaxMin.Image = GetImage(GeneralImageList.Conrtol_Up_Sel)
+                pnlTitle.BackgroundImage = GetImage(GeneralImageList.Panel_Background_Sel)
                 lblTitle.BackColor = System.Drawing.Color.FromArgb(194, 224, 255)
             Else
-                picMaxMin.Image = GetImage(143)
-                pnlTitle.BackgroundImage = GetImage(238)
+                picMaxMin.Image = GetImage(GeneralImageList.Control_Up)
+                pnlTitle.BackgroundImage = GetImage(GeneralImageList.Panel_Background)
                 lblTitle.BackColor = System.Drawing.Color.FromArgb(217, 220, 229)
             End If
         Else
             If m_bMouseOver = True Then
-                picMaxMin.Image = GetImage(138)
-                pnlTitle.BackgroundImage = GetImage(239)
+                picMaxMin.Image = GetImage(GeneralImageList.Control_Down_Sel)
+                pnlTitle.BackgroundImage = GetImage(GeneralImageList.Panel_Background_Sel)
                 lblTitle.BackColor = System.Drawing.Color.FromArgb(194, 224, 255)
             Else
-                picMaxMin.Image = GetImage(137)
-                pnlTitle.BackgroundImage = GetImage(238)
+                picMaxMin.Image = GetImage(GeneralImageList.Control_Down)
+                pnlTitle.BackgroundImage = GetImage(GeneralImageList.Panel_Background)
                 lblTitle.BackColor = System.Drawing.Color.FromArgb(217, 220, 229)
             End If
 

@@ -40,11 +40,11 @@ Public Class miniCycleLayout
         ' CycleTime is in seconds and Interval is in milliseconds, so 5 becomes 5000. This
         ' replaces the designer's fixed value.
         Me.tmrMain.Interval = m_mOptions.CycleTime * 1000
-        btnOne.Image = ImageManagement.GetImage(180)
-        btnFour.Image = ImageManagement.GetImage(181)
-        btnNine.Image = ImageManagement.GetImage(185)
-        btnLayout.Image = ImageManagement.GetImage(201)
-        btnStart.Image = ImageManagement.GetImage(327)
+        btnOne.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Lay1_Down)
+        btnFour.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Lay4)
+        btnNine.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Lay9)
+        btnLayout.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.LayCustom)
+        btnStart.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.RightArrow)
         m_aryCycle = CType(VIConfig.VIGetSerializedObject("MiniCycleLayouts"), ArrayList)
     End Sub
     ''' <summary>
@@ -67,30 +67,30 @@ Public Class miniCycleLayout
     ''' </summary>
     Private Sub btnOne_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOne.Click
         m_Mode = Layout_Mode.Single_Layout
-        btnOne.Image = ImageManagement.GetImage(180)
-        btnFour.Image = ImageManagement.GetImage(181)
-        btnNine.Image = ImageManagement.GetImage(185)
-        btnLayout.Image = ImageManagement.GetImage(201)
+        btnOne.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Lay1_Down)
+        btnFour.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Lay4)
+        btnNine.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Lay9)
+        btnLayout.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.LayCustom)
         SetTitleBar()
         Me.m_Layout.LayoutButton1Pressed(Me.m_ctlMain)
     End Sub
     
     Private Sub btnFour_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFour.Click
         m_Mode = Layout_Mode.Four_Layout
-        btnOne.Image = ImageManagement.GetImage(179)
-        btnFour.Image = ImageManagement.GetImage(182)
-        btnNine.Image = ImageManagement.GetImage(185)
-        btnLayout.Image = ImageManagement.GetImage(201)
+        btnOne.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Lay1)
+        btnFour.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Lay4_Down)
+        btnNine.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Lay9)
+        btnLayout.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.LayCustom)
         SetTitleBar()
         Me.m_Layout.LayoutButton4Pressed(Me.m_ctlMain)
     End Sub
 
     Private Sub btnNine_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNine.Click
         m_Mode = Layout_Mode.Nine_Layout
-        btnOne.Image = ImageManagement.GetImage(179)
-        btnFour.Image = ImageManagement.GetImage(181)
-        btnNine.Image = ImageManagement.GetImage(186)
-        btnLayout.Image = ImageManagement.GetImage(201)
+        btnOne.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Lay1)
+        btnFour.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Lay4)
+        btnNine.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Lay9_Down)
+        btnLayout.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.LayCustom)
         SetTitleBar()
         Me.m_Layout.LayoutButton9Pressed(Me.m_ctlMain)
     End Sub
@@ -114,12 +114,12 @@ Public Class miniCycleLayout
     Private Sub btnStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStart.Click
         If (m_bStarted) Then
             Me.tmrMain.Stop()
-            btnStart.Image = ImageManagement.GetImage(327)
+            btnStart.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.RightArrow)
             Me.m_bStarted = False
             m_ttStart.SetToolTip(btnStart, My.Resources.StartCycle)
         Else
             Me.tmrMain.Start()
-            btnStart.Image = ImageManagement.GetImage(328)
+            btnStart.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.RightArrow_Down)
             Me.m_bStarted = True
             m_ttStart.SetToolTip(btnStart, My.Resources.StopCycle)
         End If
@@ -132,17 +132,17 @@ Public Class miniCycleLayout
     ''' </summary>
     Private Sub btnStart_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStart.MouseEnter
         If (m_bStarted) Then
-            btnStart.Image = ImageManagement.GetImage(358)
+            btnStart.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.StopButton_Down)
         Else
-            btnStart.Image = ImageManagement.GetImage(328)
+            btnStart.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.RightArrow_Down)
         End If
     End Sub
 
     Private Sub btnStart_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStart.MouseLeave
         If (m_bStarted) Then
-            btnStart.Image = ImageManagement.GetImage(357)
+            btnStart.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.StopButton)
         Else
-            btnStart.Image = ImageManagement.GetImage(327)
+            btnStart.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.RightArrow)
         End If
     End Sub
 
@@ -236,10 +236,10 @@ Public Class miniCycleLayout
     ''' is cancelled.
     ''' </summary>
     Private Sub btnLayout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLayout.Click
-        btnOne.Image = ImageManagement.GetImage(179)
-        btnFour.Image = ImageManagement.GetImage(181)
-        btnNine.Image = ImageManagement.GetImage(185)
-        btnLayout.Image = ImageManagement.GetImage(202)
+        btnOne.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Lay1)
+        btnFour.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Lay4)
+        btnNine.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Lay9)
+        btnLayout.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.LayCustom_Down)
         m_Mode = Layout_Mode.Custom_Layout
         'throw up a new form for them to build their custom layout
         Dim ccl As CustomLayoutCycle
