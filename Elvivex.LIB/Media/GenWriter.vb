@@ -97,8 +97,8 @@ Public Class GenWriter
         m_Bw.Write(0) : m_Bw.Write(0) : m_Bw.Write(0) : m_Bw.Write(m_Scale) : m_Bw.Write(m_Rate) : m_Bw.Write(0) : m_Bw.Write(0)
         m_Bw.Write(0) : m_Bw.Write(-1) : m_Bw.Write(0) : m_Bw.Write(CShort(0)) : m_Bw.Write(CShort(0)) : m_Bw.Write(CShort(Width)) : m_Bw.Write(CShort(Height))
         WriteTag("strf") : m_Bw.Write(40)
-        m_Bw.Write(40) : m_Bw.Write(Width) : m_Bw.Write(Height) : m_Bw.Write(CShort(1)) : m_Bw.Write(CShort(24))
-        m_Bw.Write(CInt(m_Fcc)) : m_Bw.Write(VI.DibStride(Width, 24) * Height) : m_Bw.Write(0) : m_Bw.Write(0) : m_Bw.Write(0) : m_Bw.Write(0)
+        m_Bw.Write(40) : m_Bw.Write(Width) : m_Bw.Write(Height) : m_Bw.Write(CShort(1)) : m_Bw.Write(VI.BPP24)
+        m_Bw.Write(CInt(m_Fcc)) : m_Bw.Write(VI.DibStride(Width, VI.BPP24) * Height) : m_Bw.Write(0) : m_Bw.Write(0) : m_Bw.Write(0) : m_Bw.Write(0)
         If m_HasAudio Then
             WriteTag("LIST") : m_Bw.Write(strlA) : WriteTag("strl")
             WriteTag("strh") : m_Bw.Write(56) : WriteTag("auds") : m_Bw.Write(0)
@@ -204,7 +204,7 @@ Public Class GenWriter
             m_File.Position = 140 : m_Bw.Write(m_Frames)
             m_File.Position = 160 : m_Bw.Write(CShort(Width)) : m_Bw.Write(CShort(Height))
             m_File.Position = 176 : m_Bw.Write(Width) : m_Bw.Write(Height)
-            m_File.Position = 192 : m_Bw.Write(VI.DibStride(Width, 24) * Height)
+            m_File.Position = 192 : m_Bw.Write(VI.DibStride(Width, VI.BPP24) * Height)
         Finally
             m_Bw.Dispose()
             m_Bw = Nothing
@@ -243,10 +243,10 @@ Public Class AviClipGenerator
             If last < first Then Return False
             Dim reencode As Boolean = m_BurnLogo OrElse (fmt = VideoClipFormatType.AVIFILE_MJPEG AndAlso core.SrcVideoCodecFourcc <> MediaShare.FourCCValue.MJPG)
             Dim outFcc As MediaShare.FourCCValue = If(reencode, MediaShare.FourCCValue.MJPG, core.SrcVideoCodecFourcc)
-            writer = New GenWriter(dst, core.Width, core.Height, CInt(core.FrameRate * 1000), 1000, outFcc, 24, VITypes.FileFormat.AVIFORMAT, 0, 4,
+            writer = New GenWriter(dst, core.Width, core.Height, CInt(core.FrameRate * 1000), 1000, outFcc, VI.BPP24, VITypes.FileFormat.AVIFORMAT, 0, 4,
                                    False, 0, 0, core.PanoramaCameraType, Nothing, False)
             writer.EnableTimeIndex = bIndex AndAlso core.HasTimeIndex
-            If m_BurnLogo Then logo = New LogoBurner(core.Width, core.Height, 24, MediaShare.FourCCValue.UNKNOWN, False)
+            If m_BurnLogo Then logo = New LogoBurner(core.Width, core.Height, VI.BPP24, MediaShare.FourCCValue.UNKNOWN, False)
             NumFrmsWritten = 0
             For i As Integer = first To last
                 If Terminate Then Return False

@@ -153,6 +153,6 @@ Public Class GeneralLocalPlayer
         End If
         Dim w As Integer = m_Core.ScaleDecWidth, h As Integer = m_Core.ScaleDecHeight
         m_Display.Draw(p, n, m_Handle, m_Left, m_Top, m_Width, m_Height, CurSrcRect.X, CurSrcRect.Y, CurSrcRect.Width, CurSrcRect.Height,
-                       w, h, MediaShare.FourCCValue.RGB, 24, False)
+                       w, h, MediaShare.FourCCValue.RGB, VI.BPP24, False)
     End Sub
 End Class

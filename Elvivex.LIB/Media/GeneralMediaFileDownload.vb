@@ -45,7 +45,7 @@ Partial Public NotInheritable Class VI
             If m_Trace Is Nothing OrElse m_Buffer Is Nothing Then Return 0
             Dim total As Integer = m_Trace.StreamingTotalFrameNumber
             Dim writer As New GenWriter(fileName, m_Trace.StreamingWidth, m_Trace.StreamingHeight, CInt(m_Trace.StreamingFrameRate * 1000), 1000,
-                                        m_Trace.VideoFourCC, 24, VITypes.FileFormat.AVIFORMAT, 0, 0, False, 0, 0, m_Panorama, m_Camera, False)
+                                        m_Trace.VideoFourCC, BPP24, VITypes.FileFormat.AVIFORMAT, 0, 0, False, 0, 0, m_Panorama, m_Camera, False)
             Dim saved As Integer = 0
             Try
                 m_Progress.Maximum = Math.Max(1, total)

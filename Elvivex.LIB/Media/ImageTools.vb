@@ -13,7 +13,7 @@ Friend Class DibImage
     Public ReadOnly Size As Integer
 
     Public Sub New(ByVal image As Object, ByVal w As Integer, ByVal h As Integer)
-        Size = VI.DibStride(w, 24) * h
+        Size = VI.DibStride(w, VI.BPP24) * h
         If TypeOf image Is Byte() Then
             m_Handle = GCHandle.Alloc(image, GCHandleType.Pinned)
             Ptr = m_Handle.AddrOfPinnedObject()
@@ -24,7 +24,7 @@ Friend Class DibImage
     End Sub
 
     Public Sub Save()
-        If Bmp IsNot Nothing Then VI.BitmapToDib(Bmp, Ptr, VI.DibStride(Bmp.Width, 24), False)
+        If Bmp IsNot Nothing Then VI.BitmapToDib(Bmp, Ptr, VI.DibStride(Bmp.Width, VI.BPP24), False)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -66,7 +66,7 @@ Public Class DownSampler
             Using small As New Bitmap(w, h, PixelFormat.Format24bppRgb), g As Graphics = Graphics.FromImage(small)
                 g.InterpolationMode = Drawing2D.InterpolationMode.Bilinear
                 g.DrawImage(src.Bmp, 0, 0, w, h)
-                Dim stride As Integer = VI.DibStride(w, 24)
+                Dim stride As Integer = VI.DibStride(w, VI.BPP24)
                 If stride * h > m_OutLen Then
                     If m_Out <> IntPtr.Zero Then Marshal.FreeHGlobal(m_Out)
                     m_OutLen = stride * h
@@ -103,7 +103,7 @@ Public Class RotateImage
     ''' </summary>
     Public Function RotateImage(ByRef image As IntPtr, ByRef w As Integer, ByRef h As Integer, ByVal bpp As Short, ByVal fcc As Integer,
                                 ByVal method As VITypes.eImageTransformMethod, Optional ByVal reserved As Integer = 0) As Boolean
-        If image = IntPtr.Zero OrElse w <= 0 OrElse h <= 0 OrElse bpp <> 24 Then Return False
+        If image = IntPtr.Zero OrElse w <= 0 OrElse h <= 0 OrElse bpp <> VI.BPP24 Then Return False
         Dim flip As RotateFlipType
         Select Case method
             Case VITypes.eImageTransformMethod.IPP, VITypes.eImageTransformMethod.GDI_PLUS, VITypes.eImageTransformMethod.TRANS_ROT180
@@ -126,7 +126,7 @@ Public Class RotateImage
                 d.Save()
                 Return True
             End If
-            Dim stride As Integer = VI.DibStride(d.Bmp.Width, 24)
+            Dim stride As Integer = VI.DibStride(d.Bmp.Width, VI.BPP24)
             If stride * d.Bmp.Height > m_OutLen Then
                 If m_Out <> IntPtr.Zero Then Marshal.FreeHGlobal(m_Out)
                 m_OutLen = stride * d.Bmp.Height
@@ -175,7 +175,7 @@ Public Class MotionDetectorBase
     Public Function DetectMotion(ByVal image As Object, ByVal imageSize As Integer, ByVal camera As Object, ByVal w As Integer, ByVal h As Integer,
                                  ByRef motionValue As Integer, ByRef labeledIndex As Integer, ByVal bGrayOnly As Boolean, ByRef zoneHasMotion As Boolean()) As Boolean
         Dim pic() As Byte = VI.ToByteArray(image, imageSize)
-        Dim stride As Integer = VI.DibStride(w, 24)
+        Dim stride As Integer = VI.DibStride(w, VI.BPP24)
         If pic Is Nothing OrElse w <= 0 OrElse h <= 0 OrElse pic.Length < stride * h Then Return False
         Dim bw As Integer = (w + BLOCK - 1) \ BLOCK, bh As Integer = (h + BLOCK - 1) \ BLOCK
         Dim cur(bw * bh - 1) As Integer, cnt(bw * bh - 1) As Integer
@@ -434,7 +434,7 @@ Public Class VIDeWarp
 
     Public Function GetSphereParams(ByVal image As Object, ByVal imageSize As Integer, ByVal w As Integer, ByVal h As Integer,
                                     ByRef centerX As Integer, ByRef centerY As Integer, ByRef radius As Integer) As Boolean
-        Dim stride As Integer = VI.DibStride(w, 24)
+        Dim stride As Integer = VI.DibStride(w, VI.BPP24)
         If w <= 0 OrElse h <= 0 OrElse imageSize < stride * h Then Return False
         Dim pic() As Byte
         If TypeOf image Is IntPtr AndAlso CType(image, IntPtr) <> IntPtr.Zero Then

@@ -110,7 +110,7 @@ Partial Public NotInheritable Class VI
     ''' </summary>
     Public Shared Function RGB24ToBitmap(ByVal pData As IntPtr, ByVal dataSize As Integer, ByVal width As Integer, ByVal height As Integer) As Bitmap
         If pData = IntPtr.Zero OrElse width <= 0 OrElse height <= 0 Then Return Nothing
-        Dim stride As Integer = DibStride(width, 24)
+        Dim stride As Integer = DibStride(width, BPP24)
         If dataSize < stride * height Then Return Nothing
         Dim bmp As New Bitmap(width, height, PixelFormat.Format24bppRgb)
         Dim bd As BitmapData = bmp.LockBits(New Rectangle(0, 0, width, height), ImageLockMode.WriteOnly, PixelFormat.Format24bppRgb)

@@ -54,7 +54,7 @@ Public Class VI_Decoder
     End Property
     Public ReadOnly Property RecBpp() As Short
         Get
-            Return 24
+            Return VI.BPP24
         End Get
     End Property
     ''' <summary>Size of the last decoded frame, or the size the decoder was made for.</summary>
@@ -139,7 +139,7 @@ Public Class VI_Decoder
     End Sub
 
     Protected Function EnsureOutBuffer(ByVal w As Integer, ByVal h As Integer) As Integer
-        Dim stride As Integer = VI.DibStride(w, 24)
+        Dim stride As Integer = VI.DibStride(w, VI.BPP24)
         Dim need As Integer = stride * h
         If need > m_OutBufLen Then
             If m_OutBuf <> IntPtr.Zero Then Marshal.FreeHGlobal(m_OutBuf)

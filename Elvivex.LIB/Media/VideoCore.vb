@@ -96,7 +96,7 @@ Public MustInherit Class VideoCoreBase
         If fmt = ReturnImageFormat.RAW_JPEG OrElse (fmt = ReturnImageFormat.JPEG AndAlso isJpeg) Then
             result = raw
         Else
-            If m_Decoder Is Nothing Then m_Decoder = MediaShare.GetDecoder(Width, Height, 24, 24, SrcVideoCodecFourcc, 0, 1, 1, VI_Decoder.CodecsType.Native, True, False)
+            If m_Decoder Is Nothing Then m_Decoder = MediaShare.GetDecoder(Width, Height, VI.BPP24, VI.BPP24, SrcVideoCodecFourcc, 0, 1, 1, VI_Decoder.CodecsType.Native, True, False)
             Dim p As IntPtr, n, w, h As Integer
             If m_Decoder Is Nothing OrElse Not m_Decoder.DecodingOneFrm(raw, raw.Length, p, isKey, n, w, h, False, quality) Then Return False
             Select Case fmt
@@ -129,7 +129,7 @@ Public MustInherit Class VideoCoreBase
         bw.Write(14 + 40 + n)
         bw.Write(0)
         bw.Write(14 + 40)
-        bw.Write(40) : bw.Write(w) : bw.Write(h) : bw.Write(CShort(1)) : bw.Write(CShort(24))
+        bw.Write(40) : bw.Write(w) : bw.Write(h) : bw.Write(CShort(1)) : bw.Write(VI.BPP24)
         bw.Write(0) : bw.Write(n) : bw.Write(0) : bw.Write(0) : bw.Write(0) : bw.Write(0)
         Dim rows(n - 1) As Byte
         Marshal.Copy(p, rows, 0, n)

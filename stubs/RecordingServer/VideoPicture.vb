@@ -280,7 +280,7 @@ Public Module VideoPicture
         Dim strCamera As String = CameraLabel(data, f.CameraID)
         Dim strTemp As String = Path.GetTempFileName()
         Try
-            Dim w As New GenWriter(strTemp, PictureWidth, PictureHeight, FramesPerSecond * 1000, 1000, MediaShare.FourCCValue.MJPG, 24,
+            Dim w As New GenWriter(strTemp, PictureWidth, PictureHeight, FramesPerSecond * 1000, 1000, MediaShare.FourCCValue.MJPG, VI.BPP24,
                                    VITypes.FileFormat.AVIFORMAT, 0, 0)
             w.EnableTimeIndex = True
             For i As Integer = 0 To f.Frames - 1
