@@ -153,7 +153,9 @@ Public Class LayoutClass
                                                            "13 Cameras (B)", "16 Cameras", "19 Cameras", "25 Cameras", "36 Cameras"}
     Private Shared ReadOnly m_StandardCounts As Integer() = {1, 4, 8, 9, 10, 13, 13, 16, 19, 25, 36}
     ' Their grids, as the layout buttons pass them.
-    Private Shared ReadOnly m_StandardGrids As Integer() = {1, 2, 9, 201, 4, 13, 113, 7, 19, 25, 36}
+    Private Shared ReadOnly m_StandardGrids As Integer() = {VITypes.LAYOUT_GRID.Single, VITypes.LAYOUT_GRID.Quad, VITypes.LAYOUT_GRID.Nine, VITypes.LAYOUT_GRID.NinePresentation, _
+                                                            VITypes.LAYOUT_GRID.TenPresentation, VITypes.LAYOUT_GRID.GRID_13A, VITypes.LAYOUT_GRID.GRID_13B, _
+                                                            VITypes.LAYOUT_GRID.GRID_16, VITypes.LAYOUT_GRID.GRID_19, VITypes.LAYOUT_GRID.GRID_25, VITypes.LAYOUT_GRID.GRID_36}
     Private Const CUSTOM_NAME As String = "Custom"
 
     Public Property LayoutID As Integer

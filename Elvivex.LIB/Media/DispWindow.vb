@@ -134,18 +134,18 @@ Public Class DispWindow
         Dim cols, rows As Integer
         Dim bigs As New List(Of Rectangle)
         Select Case layout
-            Case 2 : cols = 2 : rows = 2
-            Case 6, 106 : cols = 3 : rows = 3 : bigs.Add(New Rectangle(0, 0, 2, 2))
-            Case 8, 108 : cols = 4 : rows = 4 : bigs.Add(New Rectangle(0, 0, 3, 3))
-            Case 9, 201 : cols = 3 : rows = 3
-            Case 4 : cols = 4 : rows = 4 : bigs.Add(New Rectangle(0, 0, 2, 2)) : bigs.Add(New Rectangle(2, 0, 2, 2))
-            Case 13, 113 : cols = 4 : rows = 4 : bigs.Add(New Rectangle(1, 1, 2, 2))
-            Case 7 : cols = 4 : rows = 4
-            Case 18 : cols = 6 : rows = 3
-            Case 19 : cols = 5 : rows = 5 : bigs.Add(New Rectangle(0, 0, 2, 2)) : bigs.Add(New Rectangle(2, 0, 2, 2))
-            Case 24 : cols = 6 : rows = 4
-            Case 25, 125 : cols = 5 : rows = 5
-            Case 36 : cols = 6 : rows = 6
+            Case VITypes.LAYOUT_GRID.Quad : cols = 2 : rows = 2
+            Case VITypes.LAYOUT_GRID.GRID_FIVEPLUSONE, VITypes.LAYOUT_GRID.GRID_ONEPLUSFIVE : cols = 3 : rows = 3 : bigs.Add(New Rectangle(0, 0, 2, 2))
+            Case VITypes.LAYOUT_GRID.EightPresentation, VITypes.LAYOUT_GRID.OnePlusSevenHotSpot : cols = 4 : rows = 4 : bigs.Add(New Rectangle(0, 0, 3, 3))
+            Case VITypes.LAYOUT_GRID.Nine, VITypes.LAYOUT_GRID.NinePresentation : cols = 3 : rows = 3
+            Case VITypes.LAYOUT_GRID.TenPresentation : cols = 4 : rows = 4 : bigs.Add(New Rectangle(0, 0, 2, 2)) : bigs.Add(New Rectangle(2, 0, 2, 2))
+            Case VITypes.LAYOUT_GRID.GRID_13A, VITypes.LAYOUT_GRID.GRID_13B : cols = 4 : rows = 4 : bigs.Add(New Rectangle(1, 1, 2, 2))
+            Case VITypes.LAYOUT_GRID.GRID_16 : cols = 4 : rows = 4
+            Case VITypes.LAYOUT_GRID.GRID_WIDE_18 : cols = 6 : rows = 3
+            Case VITypes.LAYOUT_GRID.GRID_19 : cols = 5 : rows = 5 : bigs.Add(New Rectangle(0, 0, 2, 2)) : bigs.Add(New Rectangle(2, 0, 2, 2))
+            Case VITypes.LAYOUT_GRID.GRID_WIDE_24 : cols = 6 : rows = 4
+            Case VITypes.LAYOUT_GRID.GRID_25, VITypes.LAYOUT_GRID.SixteenPlusNineHotSpot : cols = 5 : rows = 5
+            Case VITypes.LAYOUT_GRID.GRID_36 : cols = 6 : rows = 6
             Case Else : cols = 1 : rows = 1
         End Select
         Dim cells As New List(Of Rectangle)(bigs)
