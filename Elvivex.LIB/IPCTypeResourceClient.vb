@@ -35,8 +35,7 @@ Public Module IPCTypeResourceClient
     ' The models every client knows without asking a server.
     Private Function BuiltInTypes() As List(Of IPCType)
         Dim lst As New List(Of IPCType)
-        Dim http As IPCType = NewType("generichttp", "Universal", "Universal HTTP MJPEG")
-        lst.Add(http)
+        lst.Add(NewType("generichttp", "Universal", "Universal HTTP MJPEG"))
         Dim rtsp As IPCType = NewType("genericrtsp", "Universal", "Universal RTSP/RTP UDP")
         rtsp.isAudio = True
         lst.Add(rtsp)

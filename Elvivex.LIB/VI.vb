@@ -320,8 +320,7 @@ Partial Public NotInheritable Class VI
     End Function
 
     Public Shared Function GetDiskFreeSpace(ByVal strFolder As String) As Long
-        Dim drive As New DriveInfo(Path.GetPathRoot(Path.GetFullPath(strFolder)))
-        Return drive.AvailableFreeSpace
+        Return New DriveInfo(Path.GetPathRoot(Path.GetFullPath(strFolder))).AvailableFreeSpace
     End Function
 
     Public Shared Sub SaveToText(ByVal strText As String, ByVal strFile As String)
