@@ -895,7 +895,7 @@ Public Class ImageManagement
     End Enum
 
     Public Enum ImageContainer
-        Images399 = GeneralImageList.NoPhoto
+        NoPhoto = GeneralImageList.NoPhoto
     End Enum
 
     ' GetAuxImage's numbers are camera aux types 1 to 7; any other number gets the default aux images.

@@ -688,7 +688,7 @@ Public Class AccessView
             End If
 
             If dataPhoto Is Nothing Then
-                Return ImageManagement.GetImage(ImageManagement.ImageContainer.Images399)
+                Return ImageManagement.GetImage(ImageManagement.ImageContainer.NoPhoto)
             End If
 
             ' The stream is not disposed because a Bitmap created from a stream needs that stream
@@ -696,7 +696,7 @@ Public Class AccessView
             Dim ms As MemoryStream = New MemoryStream(dataPhoto)
             Return New Bitmap(ms)
         Catch ex As Exception
-            Return ImageManagement.GetImage(ImageManagement.ImageContainer.Images399)
+            Return ImageManagement.GetImage(ImageManagement.ImageContainer.NoPhoto)
         End Try
 
     End Function
