@@ -987,35 +987,35 @@ Public Class ImageManagement
         tempstr = strIn.Trim
         Select Case tempstr
             Case "1 Camera Layout"
-                retindex = 0
+                retindex = imgIndex.Layout1
             Case "4 Camera Layout"
-                retindex = 1
+                retindex = imgIndex.Layout4
             Case "6 Camera Layout"
-                retindex = 2
+                retindex = imgIndex.Layout6
             Case "9 Camera Layout"
-                retindex = 3
+                retindex = imgIndex.Layout9
             Case "10 Camera Layout"
-                retindex = 4
+                retindex = imgIndex.Layout10
             Case "13 Camera Layout"
-                retindex = 5
+                retindex = imgIndex.Layout13
             Case "13-2 Camera Layout"
-                retindex = 6
+                retindex = imgIndex.Layout13_2
             Case "16 Camera Layout"
-                retindex = 7
+                retindex = imgIndex.Layout16
             Case "25 Camera Layout"
-                retindex = 8
+                retindex = imgIndex.Layout25
             Case "Up Arrow"
-                retindex = 9
+                retindex = imgIndex.UpArrow
             Case "Down Arrow"
-                retindex = 10
+                retindex = imgIndex.DownArrow
             Case "Left Arrow"
-                retindex = 11
+                retindex = imgIndex.LeftArrow
             Case "Right Arrow"
-                retindex = 12
+                retindex = imgIndex.RightArrow
             Case "Zoom Out"
-                retindex = 14
+                retindex = imgIndex.ZoomOut
             Case "Zoom In"
-                retindex = 13
+                retindex = imgIndex.ZoomIn
         End Select
         Return retindex
     End Function
@@ -1028,39 +1028,39 @@ Public Class ImageManagement
     Public Shared Function GetActionImg(ByVal iIndex As Integer) As System.Drawing.Image
         Dim retimg As System.Drawing.Image = Nothing
         Select Case iIndex
-            Case 0
+            Case imgIndex.Layout1
                 retimg = My.Resources.lay1
-            Case 1
+            Case imgIndex.Layout4
                 retimg = My.Resources.layout4
-            Case 2
+            Case imgIndex.Layout6
                 retimg = My.Resources.layout6
-            Case 3
+            Case imgIndex.Layout9
                 retimg = My.Resources.lay9
-            Case 4
+            Case imgIndex.Layout10
                 retimg = My.Resources.lay10
-            Case 5
+            Case imgIndex.Layout13
                 retimg = My.Resources.lay13
-            Case 6
+            Case imgIndex.Layout13_2
                 retimg = My.Resources.lay13_2
-            Case 7
+            Case imgIndex.Layout16
                 retimg = My.Resources.lay16
-            Case 16
+            Case imgIndex.Layout19
                 retimg = My.Resources.lay19
-            Case 8
+            Case imgIndex.Layout25
                 retimg = My.Resources.lay25
-            Case 9
+            Case imgIndex.UpArrow
                 retimg = My.Resources.ptz_Up
-            Case 12
+            Case imgIndex.RightArrow
                 retimg = My.Resources.ptz_Right
-            Case 11
+            Case imgIndex.LeftArrow
                 retimg = My.Resources.ptz_Left
-            Case 10
+            Case imgIndex.DownArrow
                 retimg = My.Resources.ptz_Down
-            Case 13
+            Case imgIndex.ZoomIn
                 retimg = My.Resources.ZoomIn
-            Case 14
+            Case imgIndex.ZoomOut
                 retimg = My.Resources.ZoomOut
-            Case 15
+            Case imgIndex.Layout36
                 retimg = My.Resources.lay36
         End Select
         Return retimg
