@@ -970,9 +970,7 @@ Public Class ImageManagement
     ''' trims before matching, so they still resolve.
     ''' </summary>
     Public Shared Function GetActionImgNames() As String()
-        Dim retarr As String() = {"1 Camera Layout ", "4 Camera Layout ", "6 Camera Layout ", "9 Camera Layout ", "10 Camera Layout ", "13 Camera Layout ", "13-2 Camera Layout ", "Up Arrow ", "Down Arrow", "Left Arrow", "Right Arrow", "Zoom In", "Zoom Out"}
-
-        Return retarr
+        Return New String() {"1 Camera Layout ", "4 Camera Layout ", "6 Camera Layout ", "9 Camera Layout ", "10 Camera Layout ", "13 Camera Layout ", "13-2 Camera Layout ", "Up Arrow ", "Down Arrow", "Left Arrow", "Right Arrow", "Zoom In", "Zoom Out"}
     End Function
 
     ''' <summary>
@@ -983,9 +981,7 @@ Public Class ImageManagement
     Public Shared Function GetActionIndex(ByVal strIn As String) As Integer
         ' 0 doubles as the result for unmatched text.
         Dim retindex As Integer = 0
-        Dim tempstr As String
-        tempstr = strIn.Trim
-        Select Case tempstr
+        Select Case strIn.Trim
             Case "1 Camera Layout"
                 retindex = imgIndex.Layout1
             Case "4 Camera Layout"
@@ -1982,8 +1978,7 @@ Public Class ImageManagement
     End Function
 
     Public Shared Function GetSplashScreen() As System.Drawing.Image
-        Dim retimg As System.Drawing.Image = My.Resources.splash2
-        Return retimg
+        Return My.Resources.splash2
     End Function
 
     ''' <summary>
