@@ -239,7 +239,7 @@ Public Class VIMediaLocalPlayer
             e.Effect = DragDropEffects.None
         End If
     End Sub
-    Private Sub FormSyncAVPlayer_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub VIMediaLocalPlayer_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim ext As String
 
         If Not m_bInit Then
