@@ -85,8 +85,7 @@ Public Class VIMediaLocalPlayer
         If m_LogoImg IsNot Nothing Then
             Try
                 Dim bmp As Bitmap = New Bitmap(m_LogoImg)
-                Dim ico As Icon = Icon.FromHandle(bmp.GetHicon())
-                Me.Icon = ico
+                Me.Icon = Icon.FromHandle(bmp.GetHicon())
             Catch ex As System.Exception
             Finally
             End Try
@@ -180,8 +179,7 @@ Public Class VIMediaLocalPlayer
                 Dim bmp As Bitmap = New Bitmap(m_LogoImg)
                 hIcon = bmp.GetHicon()
                 bmp.Dispose()
-                Dim ico As Icon = Icon.FromHandle(hIcon)
-                aboutDlg.SetIcon(ico)
+                aboutDlg.SetIcon(Icon.FromHandle(hIcon))
             Catch ex As System.Exception
             Finally
             End Try
