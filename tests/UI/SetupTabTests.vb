@@ -124,7 +124,7 @@ Public Class SetupTabTests
             Assert.Equal(3, sent.ServerID)
             Assert.True(sent.OneLoginPerUser)
             Assert.Equal(1000, sent.MotionLogHistory)
-            Assert.Equal(VITypes.StreamingMode.FavorBandwidth, CType(sent.StreamingMode, VITypes.StreamingMode))
+            Assert.Equal(VITypes.StreamingMode.FavorBandwidth, sent.StreamingMode)
             Assert.Equal(45, sent.ClientStreamingTimeout)
         End Using
     End Sub
