@@ -538,8 +538,7 @@ Public Class EventChannel
 #End Region
 
     Public Function IsLsiInEventList(ByRef lsi As UI.LocalServerItem) As Boolean
-        Dim bAns As Boolean = False
-        Return bAns
+        Return False
     End Function
 
     Public Shared Function UserDisplayName(ByVal strIn As String) As String
