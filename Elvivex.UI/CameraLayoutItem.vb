@@ -1585,30 +1585,30 @@ Public Class CameraLayoutItem
                         Case "Pause"
                             ctlChild.Left = m_HeaderControl.Width - 62
                             If (m_bPause = True) Then
-                                CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(233)
+                                CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Pause_Down)
                                 ' This runs after the background was chosen above, so a paused
                                 ' tile turns grey even while it is flashing red.
                                 m_HeaderControl.BackColor = Color.FromArgb(&H6E, &H70, &H72)
 
                             Else
-                                CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(232)
+                                CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Pause)
                             End If
                         Case "LiveWindow"
-                            CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(212)
+                            CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.MotionIndicator_off)
 
                             ctlChild.Left = m_HeaderControl.Width - 42
                         Case "EnableSound"
                             If (bSelected) Then
                                 If (WavePlayerControl.m_CurrentCameraID = m_CameraID) Then
-                                    CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(350)
+                                    CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Sound_Blue)
                                 Else
-                                    CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(223)
+                                    CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.NoSound_Blue)
                                 End If
                             Else
                                 If (WavePlayerControl.m_CurrentCameraID = m_CameraID) Then
-                                    CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(351)
+                                    CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Sound_Grey)
                                 Else
-                                    CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(222)
+                                    CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.NoSound_Grey)
                                 End If
                             End If
                             ' bHasAudio only becomes True when the loop reaches the "Change Record
@@ -1622,7 +1622,7 @@ Public Class CameraLayoutItem
 
                         Case "Motion Indicator"
                             If (DataStreamingControl.CameraStatus.IsMotion(m_CameraID, lServerID)) Then
-                                CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(213)
+                                CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.MotionIndicator_on)
                             End If
                             ctlChild.Left = m_HeaderControl.Width - 82
                         Case "Panorama"
@@ -1650,23 +1650,23 @@ Public Class CameraLayoutItem
                             End If
                             bHasAudio = True
                             If (DataStreamingControl.CameraStatus.IsForceRecord(m_CameraID, lServerID) = True) Then
-                                CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(134)
+                                CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.ChangeRecord)
                             Else
-                                CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(135)
+                                CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.ChangeRecord_off)
                             End If
                         Case "QuadView"
                             ctlChild.Left = m_HeaderControl.Width - 42
                             If (m_WarpDisplaymode = UnWarpCombinationWindow_Live.DisplayViewType.QuadView) Then
-                                CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(323)
+                                CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.QuadView_Sel)
                             Else
-                                CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(321)
+                                CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.QuadView)
                             End If
                         Case "PanoramaView"
                             ctlChild.Left = m_HeaderControl.Width - 62
                             If (m_WarpDisplaymode = UnWarpCombinationWindow_Live.DisplayViewType.Panorama) Then
-                                CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(231)
+                                CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Panorama_tb_sel)
                             Else
-                                CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(230)
+                                CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Panorama_tb)
                             End If
                         Case Else
 
@@ -1679,16 +1679,16 @@ Public Class CameraLayoutItem
                                 ctlChild.Left = m_HeaderControl.Width - VICameraAux.GetGenericIndex(ctlChild.Tag.ToString)
                                 If (bSelected) Then
                                     If (m_bLockedPTZ) Then
-                                        CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(205)
+                                        CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Lock_blue)
                                     Else
-                                        CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(378)
+                                        CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Unlock_blue)
                                     End If
                                 Else
                                     If (m_bLockedPTZ) Then
-                                        CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(204)
+                                        CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Lock)
                                     Else
 
-                                        CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(377)
+                                        CType(ctlChild, Windows.Forms.PictureBox).Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Unlock)
                                     End If
                                 End If
                             End If
@@ -1711,9 +1711,9 @@ Public Class CameraLayoutItem
 
         If (bIsTour = True) Then
             If (bIsSelected = True) Then
-                Return ImageManagement.GetImage(132)
+                Return ImageManagement.GetImage(ImageManagement.GeneralImageList.CameraTour_Blue)
             Else
-                Return ImageManagement.GetImage(133)
+                Return ImageManagement.GetImage(ImageManagement.GeneralImageList.CameraTour_Grey)
             End If
         End If
 
@@ -1721,9 +1721,9 @@ Public Class CameraLayoutItem
         ' Check if the camera is active 
         If (bIsActive = False) Then
             If (bIsSelected = True) Then
-                Return ImageManagement.GetImage(129)
+                Return ImageManagement.GetImage(ImageManagement.GeneralImageList.CameraNull_Selected)
             Else
-                Return ImageManagement.GetImage(128)
+                Return ImageManagement.GetImage(ImageManagement.GeneralImageList.CameraNullGrey)
             End If
         End If
 
@@ -1731,15 +1731,15 @@ Public Class CameraLayoutItem
             Case 1
                 If (m_bAnalogPtz) Then
                     If (bIsSelected = True) Then
-                        Return ImageManagement.GetImage(314)
+                        Return ImageManagement.GetImage(ImageManagement.GeneralImageList.PtzCameraOff_blue)
                     Else
-                        Return ImageManagement.GetImage(315)
+                        Return ImageManagement.GetImage(ImageManagement.GeneralImageList.PtzCameraOff_grey)
                     End If
                 Else
                     If (bIsSelected = True) Then
-                        Return ImageManagement.GetImage(129)
+                        Return ImageManagement.GetImage(ImageManagement.GeneralImageList.CameraNull_Selected)
                     Else
-                        Return ImageManagement.GetImage(128)
+                        Return ImageManagement.GetImage(ImageManagement.GeneralImageList.CameraNullGrey)
                     End If
 
                 End If
@@ -1748,44 +1748,44 @@ Public Class CameraLayoutItem
                     'No recording status
                     If (m_bAnalogPtz) Then
                         If (bIsSelected = True) Then
-                            Return ImageManagement.GetImage(314)
+                            Return ImageManagement.GetImage(ImageManagement.GeneralImageList.PtzCameraOff_blue)
                         Else
-                            Return ImageManagement.GetImage(315)
+                            Return ImageManagement.GetImage(ImageManagement.GeneralImageList.PtzCameraOff_grey)
                         End If
                     Else
                         If (bIsSelected = True) Then
-                            Return ImageManagement.GetImage(129)
+                            Return ImageManagement.GetImage(ImageManagement.GeneralImageList.CameraNull_Selected)
                         Else
-                            Return ImageManagement.GetImage(128)
+                            Return ImageManagement.GetImage(ImageManagement.GeneralImageList.CameraNullGrey)
                         End If
                     End If
                 Else
                     If (bIsMotion = False) Then
                         If (bIsSelected = True) Then
                             If (m_bAnalogPtz) Then
-                                Return ImageManagement.GetImage(316)
+                                Return ImageManagement.GetImage(ImageManagement.GeneralImageList.PtzCameraOn_blue)
                             Else
-                                Return ImageManagement.GetImage(122)
+                                Return ImageManagement.GetImage(ImageManagement.GeneralImageList.CameraGray_Selected)
                             End If
                         Else
                             If (m_bAnalogPtz) Then
-                                Return ImageManagement.GetImage(317)
+                                Return ImageManagement.GetImage(ImageManagement.GeneralImageList.PtzCameraOn_grey)
                             Else
-                                Return ImageManagement.GetImage(121)
+                                Return ImageManagement.GetImage(ImageManagement.GeneralImageList.CameraGray)
                             End If
                         End If
                     Else
                         If (bIsSelected = True) Then
                             If (m_bAnalogPtz) Then
-                                Return ImageManagement.GetImage(314)
+                                Return ImageManagement.GetImage(ImageManagement.GeneralImageList.PtzCameraOff_blue)
                             Else
-                                Return ImageManagement.GetImage(124)
+                                Return ImageManagement.GetImage(ImageManagement.GeneralImageList.CameraGrayOff_Selected)
                             End If
                         Else
                             If (m_bAnalogPtz) Then
-                                Return ImageManagement.GetImage(315)
+                                Return ImageManagement.GetImage(ImageManagement.GeneralImageList.PtzCameraOff_grey)
                             Else
-                                Return ImageManagement.GetImage(123)
+                                Return ImageManagement.GetImage(ImageManagement.GeneralImageList.CameraGrayOff)
                             End If
                         End If
                     End If
@@ -1795,43 +1795,43 @@ Public Class CameraLayoutItem
                     ' Return image for CONSTANT recording without any status
                     If (bIsSelected = True) Then
                         If (m_bAnalogPtz) Then
-                            Return ImageManagement.GetImage(314)
+                            Return ImageManagement.GetImage(ImageManagement.GeneralImageList.PtzCameraOff_blue)
                         Else
-                            Return ImageManagement.GetImage(130)
+                            Return ImageManagement.GetImage(ImageManagement.GeneralImageList.CameraRed_Blue)
                         End If
                     Else
                         If (m_bAnalogPtz) Then
-                            Return ImageManagement.GetImage(315)
+                            Return ImageManagement.GetImage(ImageManagement.GeneralImageList.PtzCameraOff_grey)
                         Else
-                            Return ImageManagement.GetImage(131)
+                            Return ImageManagement.GetImage(ImageManagement.GeneralImageList.CameraRed_Grey)
                         End If
                     End If
                 Else
                     If (bIsMotion = True) Then
                         If (m_bAnalogPtz) Then
-                            Return ImageManagement.GetImage(319)
+                            Return ImageManagement.GetImage(ImageManagement.GeneralImageList.PtzCameraRecAlways_blue)
                         Else
-                            Return ImageManagement.GetImage(120)
+                            Return ImageManagement.GetImage(ImageManagement.GeneralImageList.CameraBlue_Motion)
                         End If
                     Else
                         If (bIsSelected = True) Then
                             If (m_bAnalogPtz) Then
-                                Return ImageManagement.GetImage(319)
+                                Return ImageManagement.GetImage(ImageManagement.GeneralImageList.PtzCameraRecAlways_blue)
                             Else
-                                Return ImageManagement.GetImage(126)
+                                Return ImageManagement.GetImage(ImageManagement.GeneralImageList.CameraGrayBlue_Selected)
                             End If
                         Else
                             If (m_bAnalogPtz) Then
-                                Return ImageManagement.GetImage(320)
+                                Return ImageManagement.GetImage(ImageManagement.GeneralImageList.PtzCameraRecAlways_grey)
                             Else
-                                Return ImageManagement.GetImage(125)
+                                Return ImageManagement.GetImage(ImageManagement.GeneralImageList.CameraGrayBlue)
                             End If
                         End If
                     End If
                 End If
             Case Else
 
-                Return ImageManagement.GetImage(317)
+                Return ImageManagement.GetImage(ImageManagement.GeneralImageList.PtzCameraOn_grey)
         End Select
 
     End Function

@@ -785,7 +785,7 @@ Public Class MotionSettingsTab : Inherits Form : Implements TabSetupInterface
     End Function
 
     Private Sub MotionSettingsTab_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        picLevel.Image = Elvivex.RES.ImageManagement.GetImage(353)
+        picLevel.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.StopHalf)
         m_bLoaded = True
     End Sub
 

@@ -80,39 +80,39 @@ Public Class ObjectZoom
     End Sub
 
     Private Sub tsSave_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tsSave.MouseDown
-        tsSave.Image = ImageManagement.GetImage(147)
+        tsSave.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.DiskPress)
     End Sub
 
     Private Sub tsSave_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsSave.MouseEnter
-        tsSave.Image = ImageManagement.GetImage(146)
+        tsSave.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.DiskSel)
     End Sub
 
     Private Sub tsSave_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsSave.MouseLeave
-        tsSave.Image = ImageManagement.GetImage(145)
+        tsSave.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Disk)
     End Sub
 
     Private Sub tsZoomIn_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tsZoomIn.MouseDown
-        tsZoomIn.Image = ImageManagement.GetImage(385)
+        tsZoomIn.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.ZoomIn_Player_Down)
     End Sub
 
     Private Sub tsZoomIn_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsZoomIn.MouseEnter
-        tsZoomIn.Image = ImageManagement.GetImage(386)
+        tsZoomIn.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.ZoomIn_Player_Over)
     End Sub
 
     Private Sub tsZoomIn_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsZoomIn.MouseLeave
-        tsZoomIn.Image = ImageManagement.GetImage(384)
+        tsZoomIn.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.ZoomIn_Player)
     End Sub
 
     Private Sub tsZoomOut_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tsZoomOut.MouseDown
-        tsZoomOut.Image = ImageManagement.GetImage(393)
+        tsZoomOut.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.ZoomOut_Player_Down)
     End Sub
 
     Private Sub tsZoomOut_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsZoomOut.MouseEnter
-        tsZoomOut.Image = ImageManagement.GetImage(394)
+        tsZoomOut.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.ZoomOut_Player_Over)
     End Sub
 
     Private Sub tsZoomOut_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsZoomOut.MouseLeave
-        tsZoomOut.Image = ImageManagement.GetImage(392)
+        tsZoomOut.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.ZoomOut_Player)
     End Sub
 
     Public Property CameraName() As String
@@ -225,10 +225,10 @@ Public Class ObjectZoom
         Me.Icon = My.Resources.OEMManagement.viewer
         picZoom.SizeMode = PictureBoxSizeMode.StretchImage
 
-        tsZoomOut.Image = ImageManagement.GetImage(392)
-        tsZoomIn.Image = ImageManagement.GetImage(384)
-        tsPrint.Image = ImageManagement.GetImage(246)
-        tsSave.Image = ImageManagement.GetImage(145)
+        tsZoomOut.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.ZoomOut_Player)
+        tsZoomIn.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.ZoomIn_Player)
+        tsPrint.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Print)
+        tsSave.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Disk)
         tsZoom.Renderer = New FacilityMapCustomToolStripRenderer()
 
         ' Picks a display scale from the expected size. Tiers are tested from largest down, and

@@ -18,8 +18,8 @@ Public Class PlayerControls
     Private m_tt As ToolTip
     Public Sub New()
         InitializeComponent()
-        Me.picMaxMin.Image = RES.ImageManagement.GetImage(143)
-        Me.pnlTitle.BackgroundImage = RES.ImageManagement.GetImage(238)
+        Me.picMaxMin.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Control_Up)
+        Me.pnlTitle.BackgroundImage = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Panel_Background)
         ' The tooltip is created here because the Load handler and the click handler both call
         ' SetToolTip on it.
         m_tt = New ToolTip
@@ -39,11 +39,11 @@ Public Class PlayerControls
         If Me.Height = MIN_SIZE Then
             Me.Height = REG_SIZE
             m_tt.SetToolTip(picMaxMin, My.Resources.Minimize)
-            Me.picMaxMin.Image = RES.ImageManagement.GetImage(137)
+            Me.picMaxMin.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Control_Down)
         Else
             Me.Height = MIN_SIZE
             m_tt.SetToolTip(picMaxMin, My.Resources.Maximize)
-            Me.picMaxMin.Image = RES.ImageManagement.GetImage(143)
+            Me.picMaxMin.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Control_Up)
         End If
         ' Saved after the change, so SetToLastSize returns to the state picked here.
         m_iLastSize = Me.Height
@@ -55,7 +55,7 @@ Public Class PlayerControls
     Public Sub SetToMin()
         Me.Height = MIN_SIZE
         m_tt.SetToolTip(picMaxMin, My.Resources.Maximize)
-        Me.picMaxMin.Image = RES.ImageManagement.GetImage(143)
+        Me.picMaxMin.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Control_Up)
         m_iLastSize = Me.Height
     End Sub
 
@@ -71,15 +71,15 @@ Public Class PlayerControls
     ''' two must be changed together.
     ''' </summary>
     Private Sub PlayerControls_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.picStopArrow.Image = RES.ImageManagement.GetImage(353)
-        Me.picStartArrow.Image = RES.ImageManagement.GetImage(352)
-        Me.picFastForward.Image = RES.ImageManagement.GetImage(172)
-        Me.picReverse.Image = RES.ImageManagement.GetImage(163)
-        Me.picPreviouseFrame.Image = RES.ImageManagement.GetImage(166)
-        Me.picNextFrame.Image = RES.ImageManagement.GetImage(169)
-        Me.picStop.Image = RES.ImageManagement.GetImage(354)
-        Me.picgo.Image = RES.ImageManagement.GetImage(235)
-        Me.picZoom.Image = RES.ImageManagement.GetImage(224)
+        Me.picStopArrow.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.StopHalf)
+        Me.picStartArrow.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.StartHalf)
+        Me.picFastForward.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Icon12)
+        Me.picReverse.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Icon3)
+        Me.picPreviouseFrame.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Icon6)
+        Me.picNextFrame.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Icon9)
+        Me.picStop.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Stop0)
+        Me.picgo.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Play0)
+        Me.picZoom.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.ObjectZoom)
         m_tt.SetToolTip(Me.picgo, My.Resources.Player_Play)
         m_tt.SetToolTip(Me.picStop, My.Resources.Player_Stop)
         m_tt.SetToolTip(Me.picNextFrame, My.Resources.Player_StepForward)
@@ -96,87 +96,87 @@ Public Class PlayerControls
     ''' is no MouseUp handler, so the pressed image stays until the pointer leaves.
     ''' </summary>
     Private Sub picStop_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picStop.MouseEnter
-        Me.picStop.Image = RES.ImageManagement.GetImage(355)
+        Me.picStop.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Stop1)
     End Sub
 
     Private Sub picStop_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picStop.MouseLeave
-        Me.picStop.Image = RES.ImageManagement.GetImage(354)
+        Me.picStop.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Stop0)
     End Sub
 
     Private Sub picStop_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picStop.MouseDown
-        Me.picStop.Image = RES.ImageManagement.GetImage(356)
+        Me.picStop.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Stop2)
     End Sub
 
     Private Sub picgo_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picgo.MouseEnter
-        Me.picgo.Image = RES.ImageManagement.GetImage(236)
+        Me.picgo.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Play1)
     End Sub
 
     Private Sub picgo_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picgo.MouseLeave
-        Me.picgo.Image = RES.ImageManagement.GetImage(235)
+        Me.picgo.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Play0)
     End Sub
 
     Private Sub picgo_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picgo.MouseDown
-        Me.picgo.Image = RES.ImageManagement.GetImage(237)
+        Me.picgo.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Play2)
     End Sub
 
     Private Sub picFastForward_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picFastForward.MouseDown
-        Me.picFastForward.Image = RES.ImageManagement.GetImage(174)
+        Me.picFastForward.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Icon14)
     End Sub
 
     Private Sub picFastForward_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picFastForward.MouseEnter
-        Me.picFastForward.Image = RES.ImageManagement.GetImage(173)
+        Me.picFastForward.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Icon13)
     End Sub
 
     Private Sub picFastForward_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picFastForward.MouseLeave
-        Me.picFastForward.Image = RES.ImageManagement.GetImage(172)
+        Me.picFastForward.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Icon12)
     End Sub
 
     Private Sub picNextFrame_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picNextFrame.MouseDown
-        Me.picNextFrame.Image = RES.ImageManagement.GetImage(171)
+        Me.picNextFrame.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Icon11)
     End Sub
 
     Private Sub picNextFrame_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picNextFrame.MouseEnter
-        Me.picNextFrame.Image = RES.ImageManagement.GetImage(170)
+        Me.picNextFrame.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Icon10)
     End Sub
 
     Private Sub picNextFrame_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picNextFrame.MouseLeave
-        Me.picNextFrame.Image = RES.ImageManagement.GetImage(169)
+        Me.picNextFrame.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Icon9)
     End Sub
 
     Private Sub picPreviouseFrame_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picPreviouseFrame.MouseDown
-        Me.picPreviouseFrame.Image = RES.ImageManagement.GetImage(168)
+        Me.picPreviouseFrame.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Icon8)
     End Sub
 
     Private Sub picPreviouseFrame_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picPreviouseFrame.MouseEnter
-        Me.picPreviouseFrame.Image = RES.ImageManagement.GetImage(167)
+        Me.picPreviouseFrame.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Icon7)
     End Sub
 
     Private Sub picPreviouseFrame_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picPreviouseFrame.MouseLeave
-        Me.picPreviouseFrame.Image = RES.ImageManagement.GetImage(166)
+        Me.picPreviouseFrame.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Icon6)
     End Sub
 
     Private Sub PicReverse_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picReverse.MouseDown
-        Me.picReverse.Image = RES.ImageManagement.GetImage(165)
+        Me.picReverse.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Icon5)
     End Sub
 
     Private Sub PicReverse_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picReverse.MouseEnter
-        Me.picReverse.Image = RES.ImageManagement.GetImage(164)
+        Me.picReverse.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Icon4)
     End Sub
 
     Private Sub PicReverse_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picReverse.MouseLeave
-        Me.picReverse.Image = RES.ImageManagement.GetImage(163)
+        Me.picReverse.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Icon3)
     End Sub
 
     Private Sub picZoom_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picZoom.MouseDown
-        Me.picZoom.Image = RES.ImageManagement.GetImage(225)
+        Me.picZoom.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.ObjectZoom_Down)
     End Sub
 
     Private Sub picZoom_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picZoom.MouseEnter
-        Me.picZoom.Image = RES.ImageManagement.GetImage(226)
+        Me.picZoom.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.ObjectZoom_Over)
     End Sub
 
     Private Sub picZoom_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picZoom.MouseLeave
-        Me.picZoom.Image = RES.ImageManagement.GetImage(224)
+        Me.picZoom.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.ObjectZoom)
     End Sub
 
 #Region "Title Events"
@@ -201,22 +201,22 @@ Public Class PlayerControls
     Private Sub SetBackgrounds()
         If Me.Height = MIN_SIZE Then
             If m_bMouseOver Then
-                Me.picMaxMin.Image = RES.ImageManagement.GetImage(144)
-                Me.pnlTitle.BackgroundImage = RES.ImageManagement.GetImage(239)
+                Me.picMaxMin.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Conrtol_Up_Sel)
+                Me.pnlTitle.BackgroundImage = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Panel_Background_Sel)
                 lblTitle.BackColor = Color.FromArgb(194, 224, 255)
             Else
-                Me.picMaxMin.Image = RES.ImageManagement.GetImage(143)
-                Me.pnlTitle.BackgroundImage = RES.ImageManagement.GetImage(238)
+                Me.picMaxMin.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Control_Up)
+                Me.pnlTitle.BackgroundImage = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Panel_Background)
                 lblTitle.BackColor = Color.FromArgb(217, 220, 229)
             End If
         Else
             If m_bMouseOver Then
-                Me.picMaxMin.Image = RES.ImageManagement.GetImage(138)
-                Me.pnlTitle.BackgroundImage = RES.ImageManagement.GetImage(239)
+                Me.picMaxMin.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Control_Down_Sel)
+                Me.pnlTitle.BackgroundImage = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Panel_Background_Sel)
                 lblTitle.BackColor = Color.FromArgb(194, 224, 255)
             Else
-                Me.picMaxMin.Image = RES.ImageManagement.GetImage(137)
-                Me.pnlTitle.BackgroundImage = RES.ImageManagement.GetImage(238)
+                Me.picMaxMin.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Control_Down)
+                Me.pnlTitle.BackgroundImage = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Panel_Background)
                 lblTitle.BackColor = Color.FromArgb(217, 220, 229)
             End If
         End If

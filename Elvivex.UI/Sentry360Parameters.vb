@@ -172,12 +172,12 @@ Public Class Sentry360Parameters
     End Sub
 
     Private Sub Sentry360Parameters_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        picUp.Image = RES.ImageManagement.GetImage(306)
-        picDown.Image = RES.ImageManagement.GetImage(255)
-        picLeft.Image = RES.ImageManagement.GetImage(275)
-        picRight.Image = RES.ImageManagement.GetImage(286)
-        picIncrease.Image = RES.ImageManagement.GetImage(384)
-        picDecrease.Image = RES.ImageManagement.GetImage(392)
+        picUp.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Up)
+        picDown.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Down)
+        picLeft.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Left)
+        picRight.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Right)
+        picIncrease.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.ZoomIn_Player)
+        picDecrease.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.ZoomOut_Player)
 
         ' The normalized values exist only once InputImage has been set. Without it, this step
         ' sets the center and radius to 0.
@@ -296,75 +296,75 @@ Public Class Sentry360Parameters
     ''' in Load.
     ''' </summary>
     Private Sub picDown_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picDown.MouseDown
-        picDown.Image = RES.ImageManagement.GetImage(257)
+        picDown.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Down_Down)
     End Sub
 
     Private Sub picDown_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picDown.MouseEnter
-        picDown.Image = RES.ImageManagement.GetImage(258)
+        picDown.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Down_Over)
     End Sub
 
     Private Sub picDown_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picDown.MouseLeave
-        picDown.Image = RES.ImageManagement.GetImage(255)
+        picDown.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Down)
     End Sub
 
     Private Sub picDecrease_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picDecrease.MouseDown
-        picDecrease.Image = RES.ImageManagement.GetImage(393)
+        picDecrease.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.ZoomOut_Player_Down)
     End Sub
 
     Private Sub picDecrease_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picDecrease.MouseEnter
-        picDecrease.Image = RES.ImageManagement.GetImage(394)
+        picDecrease.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.ZoomOut_Player_Over)
     End Sub
 
     Private Sub picDecrease_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picDecrease.MouseLeave
-        picDecrease.Image = RES.ImageManagement.GetImage(392)
+        picDecrease.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.ZoomOut_Player)
     End Sub
 
     Private Sub picIncrease_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picIncrease.MouseDown
-        picIncrease.Image = RES.ImageManagement.GetImage(385)
+        picIncrease.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.ZoomIn_Player_Down)
     End Sub
 
     Private Sub picIncrease_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picIncrease.MouseEnter
-        picIncrease.Image = RES.ImageManagement.GetImage(386)
+        picIncrease.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.ZoomIn_Player_Over)
     End Sub
 
     Private Sub picIncrease_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picIncrease.MouseLeave
-        picIncrease.Image = RES.ImageManagement.GetImage(384)
+        picIncrease.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.ZoomIn_Player)
     End Sub
 
     Private Sub picLeft_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picLeft.MouseDown
-        picLeft.Image = RES.ImageManagement.GetImage(277)
+        picLeft.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Left_Down)
     End Sub
 
     Private Sub picLeft_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picLeft.MouseEnter
-        picLeft.Image = RES.ImageManagement.GetImage(278)
+        picLeft.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Left_Over)
     End Sub
 
     Private Sub picLeft_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picLeft.MouseLeave
-        picLeft.Image = RES.ImageManagement.GetImage(275)
+        picLeft.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Left)
     End Sub
 
     Private Sub picRight_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picRight.MouseDown
-        picRight.Image = RES.ImageManagement.GetImage(288)
+        picRight.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Right_Down)
     End Sub
 
     Private Sub picRight_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picRight.MouseEnter
-        picRight.Image = RES.ImageManagement.GetImage(289)
+        picRight.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Right_Over)
     End Sub
 
     Private Sub picRight_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picRight.MouseLeave
-        picRight.Image = RES.ImageManagement.GetImage(286)
+        picRight.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Right)
     End Sub
 
     Private Sub picUp_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picUp.MouseDown
-        picUp.Image = RES.ImageManagement.GetImage(308)
+        picUp.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Up_Down)
     End Sub
 
     Private Sub picUp_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picUp.MouseEnter
-        picUp.Image = RES.ImageManagement.GetImage(309)
+        picUp.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Up_Over)
     End Sub
 
     Private Sub picUp_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picUp.MouseLeave
-        picUp.Image = RES.ImageManagement.GetImage(306)
+        picUp.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Up)
     End Sub
 
     Private Sub picImage_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles picImage.Paint

@@ -47,160 +47,160 @@ Public Class Sentry360Ptz
     ''' same ones the MouseLeave handlers restore.
     ''' </summary>
     Private Sub Sentry360Ptz_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        btnLeftUp.Image = RES.ImageManagement.GetImage(302)
-        btnUp.Image = RES.ImageManagement.GetImage(306)
-        btnUpRight.Image = RES.ImageManagement.GetImage(310)
-        btnLeft.Image = RES.ImageManagement.GetImage(275)
-        btnStop.Image = RES.ImageManagement.GetImage(298)
-        btnRight.Image = RES.ImageManagement.GetImage(286)
-        btnLeftDown.Image = RES.ImageManagement.GetImage(251)
-        btnDown.Image = RES.ImageManagement.GetImage(255)
-        btnDownRight.Image = RES.ImageManagement.GetImage(259)
-        btnFocusFar.Image = RES.ImageManagement.GetImage(263)
-        btnFocusNear.Image = RES.ImageManagement.GetImage(267)
-        btnZoomIn.Image = RES.ImageManagement.GetImage(271)
-        btnZoomOut.Image = RES.ImageManagement.GetImage(279)
-        btnOpen.Image = RES.ImageManagement.GetImage(294)
-        btnClose.Image = RES.ImageManagement.GetImage(290)
+        btnLeftUp.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_UpL)
+        btnUp.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Up)
+        btnUpRight.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_UpR)
+        btnLeft.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Left)
+        btnStop.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Stop)
+        btnRight.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Right)
+        btnLeftDown.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_DownL)
+        btnDown.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Down)
+        btnDownRight.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_DownR)
+        btnFocusFar.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_FocusFar)
+        btnFocusNear.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_FocusNear)
+        btnZoomIn.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_In)
+        btnZoomOut.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Out)
+        btnOpen.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_ShutterOpen)
+        btnClose.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_ShutterClose)
         ' Runs after the images are set and depends on CameraID already being assigned.
         LoadBox()
     End Sub
     Private Sub btnClose_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnClose.MouseDown
-        btnClose.Image = RES.ImageManagement.GetImage(292)
+        btnClose.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_ShutterClose_Down)
     End Sub
     Private Sub btnClose_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClose.MouseEnter
-        btnClose.Image = RES.ImageManagement.GetImage(293)
+        btnClose.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_ShutterClose_Over)
     End Sub
     Private Sub btnClose_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClose.MouseLeave
         ' Must match the index set in Load, or leaving the button shows a different image from the
         ' first display.
-        btnClose.Image = RES.ImageManagement.GetImage(290)
+        btnClose.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_ShutterClose)
     End Sub
     Private Sub btnDown_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnDown.MouseDown
-        btnDown.Image = RES.ImageManagement.GetImage(257)
+        btnDown.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Down_Down)
     End Sub
     Private Sub btnDown_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDown.MouseEnter
-        btnDown.Image = RES.ImageManagement.GetImage(258)
+        btnDown.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Down_Over)
     End Sub
     Private Sub btnDown_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDown.MouseLeave
-        btnDown.Image = RES.ImageManagement.GetImage(255)
+        btnDown.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Down)
     End Sub
     Private Sub btnDownRight_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnDownRight.MouseDown
-        btnDownRight.Image = RES.ImageManagement.GetImage(261)
+        btnDownRight.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_DownR_Down)
     End Sub
     Private Sub btnDownRight_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDownRight.MouseEnter
-        btnDownRight.Image = RES.ImageManagement.GetImage(262)
+        btnDownRight.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_DownR_Over)
     End Sub
     Private Sub btnDownRight_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDownRight.MouseLeave
-        btnDownRight.Image = RES.ImageManagement.GetImage(259)
+        btnDownRight.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_DownR)
     End Sub
     Private Sub btnFocusFar_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnFocusFar.MouseDown
-        btnFocusFar.Image = RES.ImageManagement.GetImage(265)
+        btnFocusFar.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_FocusFar_Down)
     End Sub
     Private Sub btnFocusFar_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFocusFar.MouseEnter
-        btnFocusFar.Image = RES.ImageManagement.GetImage(266)
+        btnFocusFar.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_FocusFar_Over)
     End Sub
     Private Sub btnFocusFar_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFocusFar.MouseLeave
-        btnFocusFar.Image = RES.ImageManagement.GetImage(263)
+        btnFocusFar.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_FocusFar)
     End Sub
     Private Sub btnFocusNear_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnFocusNear.MouseDown
-        btnFocusNear.Image = RES.ImageManagement.GetImage(269)
+        btnFocusNear.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_FocusNear_Down)
     End Sub
     Private Sub btnFocusNear_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFocusNear.MouseEnter
-        btnFocusNear.Image = RES.ImageManagement.GetImage(270)
+        btnFocusNear.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_FocusNear_Over)
     End Sub
     Private Sub btnFocusNear_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFocusNear.MouseLeave
-        btnFocusNear.Image = RES.ImageManagement.GetImage(267)
+        btnFocusNear.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_FocusNear)
     End Sub
     Private Sub btnLeft_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnLeft.MouseDown
-        btnLeft.Image = RES.ImageManagement.GetImage(277)
+        btnLeft.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Left_Down)
     End Sub
     Private Sub btnLeft_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnLeft.MouseEnter
-        btnLeft.Image = RES.ImageManagement.GetImage(278)
+        btnLeft.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Left_Over)
     End Sub
     Private Sub btnLeft_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnLeft.MouseLeave
-        btnLeft.Image = RES.ImageManagement.GetImage(275)
+        btnLeft.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Left)
     End Sub
     Private Sub btnLeftDown_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnLeftDown.MouseDown
-        btnLeftDown.Image = RES.ImageManagement.GetImage(253)
+        btnLeftDown.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_DownL_Down)
     End Sub
     Private Sub btnLeftDown_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnLeftDown.MouseEnter
-        btnLeftDown.Image = RES.ImageManagement.GetImage(254)
+        btnLeftDown.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_DownL_Over)
     End Sub
     Private Sub btnLeftDown_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnLeftDown.MouseLeave
-        btnLeftDown.Image = RES.ImageManagement.GetImage(251)
+        btnLeftDown.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_DownL)
     End Sub
     Private Sub btnLeftUp_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnLeftUp.MouseDown
-        btnLeftUp.Image = RES.ImageManagement.GetImage(304)
+        btnLeftUp.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_UpL_Down)
     End Sub
     Private Sub btnLeftUp_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnLeftUp.MouseEnter
-        btnLeftUp.Image = RES.ImageManagement.GetImage(305)
+        btnLeftUp.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_UpL_Over)
     End Sub
     Private Sub btnLeftUp_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnLeftUp.MouseLeave
-        btnLeftUp.Image = RES.ImageManagement.GetImage(302)
+        btnLeftUp.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_UpL)
     End Sub
     Private Sub btnOpen_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnOpen.MouseDown
-        btnOpen.Image = RES.ImageManagement.GetImage(296)
+        btnOpen.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_ShutterOpen_Down)
     End Sub
     Private Sub btnOpen_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOpen.MouseEnter
-        btnOpen.Image = RES.ImageManagement.GetImage(297)
+        btnOpen.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_ShutterOpen_Over)
     End Sub
     Private Sub btnOpen_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOpen.MouseLeave
-        btnOpen.Image = RES.ImageManagement.GetImage(294)
+        btnOpen.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_ShutterOpen)
     End Sub
     Private Sub btnRight_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnRight.MouseDown
-        btnRight.Image = RES.ImageManagement.GetImage(288)
+        btnRight.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Right_Down)
     End Sub
     Private Sub btnRight_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRight.MouseEnter
-        btnRight.Image = RES.ImageManagement.GetImage(289)
+        btnRight.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Right_Over)
     End Sub
     Private Sub btnRight_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRight.MouseLeave
-        btnRight.Image = RES.ImageManagement.GetImage(286)
+        btnRight.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Right)
     End Sub
     Private Sub btnStop_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnStop.MouseDown
-        btnStop.Image = RES.ImageManagement.GetImage(300)
+        btnStop.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Stop_Down)
     End Sub
     Private Sub btnStop_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnStop.MouseEnter
-        btnStop.Image = RES.ImageManagement.GetImage(301)
+        btnStop.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Stop_Over)
     End Sub
     Private Sub btnStop_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnStop.MouseLeave
-        btnStop.Image = RES.ImageManagement.GetImage(298)
+        btnStop.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Stop)
     End Sub
     Private Sub btnUp_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnUp.MouseDown
-        btnUp.Image = RES.ImageManagement.GetImage(308)
+        btnUp.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Up_Down)
     End Sub
     Private Sub btnUp_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUp.MouseEnter
-        btnUp.Image = RES.ImageManagement.GetImage(309)
+        btnUp.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Up_Over)
     End Sub
     Private Sub btnUp_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUp.MouseLeave
-        btnUp.Image = RES.ImageManagement.GetImage(306)
+        btnUp.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Up)
     End Sub
     Private Sub btnUpRight_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnUpRight.MouseDown
-        btnUpRight.Image = RES.ImageManagement.GetImage(312)
+        btnUpRight.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_UpR_Down)
     End Sub
     Private Sub btnUpRight_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUpRight.MouseEnter
-        btnUpRight.Image = RES.ImageManagement.GetImage(313)
+        btnUpRight.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_UpR_Over)
     End Sub
     Private Sub btnUpRight_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUpRight.MouseLeave
-        btnUpRight.Image = RES.ImageManagement.GetImage(310)
+        btnUpRight.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_UpR)
     End Sub
     Private Sub btnZoomIn_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnZoomIn.MouseDown
-        btnZoomIn.Image = RES.ImageManagement.GetImage(273)
+        btnZoomIn.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_In_Down)
     End Sub
     Private Sub btnZoomIn_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnZoomIn.MouseEnter
-        btnZoomIn.Image = RES.ImageManagement.GetImage(274)
+        btnZoomIn.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_In_Over)
     End Sub
     Private Sub btnZoomIn_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnZoomIn.MouseLeave
-        btnZoomIn.Image = RES.ImageManagement.GetImage(271)
+        btnZoomIn.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_In)
     End Sub
     Private Sub btnZoomOut_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnZoomOut.MouseDown
-        btnZoomOut.Image = RES.ImageManagement.GetImage(281)
+        btnZoomOut.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Out_Down)
     End Sub
     Private Sub btnZoomOut_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnZoomOut.MouseEnter
-        btnZoomOut.Image = RES.ImageManagement.GetImage(282)
+        btnZoomOut.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Out_Over)
     End Sub
     Private Sub btnZoomOut_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnZoomOut.MouseLeave
-        btnZoomOut.Image = RES.ImageManagement.GetImage(279)
+        btnZoomOut.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PTZ_Out)
     End Sub
     Private Sub btnUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUp.Click
         Dim iRadius As Integer

@@ -141,8 +141,8 @@ Public Class ServerCameraDateSelector
     End Sub
 
     Private Sub ServerCameraDateSelector_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        picMaxMin.Image = Elvivex.RES.ImageManagement.GetImage(137)
-        pnlTitle.BackgroundImage = Elvivex.RES.ImageManagement.GetImage(238)
+        picMaxMin.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Control_Down)
+        pnlTitle.BackgroundImage = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Panel_Background)
         m_tt = New ToolTip
         m_tt.SetToolTip(Me.picMaxMin, My.Resources.Minimize)
         m_tt.SetToolTip(Me.lblTitle, My.Resources.QuickSelect)
@@ -172,7 +172,7 @@ Public Class ServerCameraDateSelector
         If Me.Height = ServerCameraDateSelector.MIN_SIZE Then
             Me.Height = REG_SIZE
             m_tt.SetToolTip(Me.picMaxMin, My.Resources.Minimize)
-            picMaxMin.Image = Elvivex.RES.ImageManagement.GetImage(143)
+            picMaxMin.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Control_Up)
         End If
     End Sub
 
@@ -198,7 +198,7 @@ Public Class ServerCameraDateSelector
     Public Sub SetToMin()
         Me.Height = ServerCameraDateSelector.MIN_SIZE
         m_tt.SetToolTip(Me.picMaxMin, My.Resources.Maximize)
-        picMaxMin.Image = Elvivex.RES.ImageManagement.GetImage(137)
+        picMaxMin.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Control_Down)
     End Sub
 
     Private Sub dtDay_DateChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DateRangeEventArgs) Handles dtDay.DateChanged
@@ -330,24 +330,24 @@ Public Class ServerCameraDateSelector
     Private Sub SetBackgrounds()
         If Me.Height = ServerCameraDateSelector.MIN_SIZE Then
             If m_bMouseOver Then
-                Me.picMaxMin.Image = Elvivex.RES.ImageManagement.GetImage(138)
-                Me.pnlTitle.BackgroundImage = Elvivex.RES.ImageManagement.GetImage(239)
+                Me.picMaxMin.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Control_Down_Sel)
+                Me.pnlTitle.BackgroundImage = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Panel_Background_Sel)
                 Me.lblTitle.BackColor = Color.FromArgb(194, 224, 255)
             Else
 
-                Me.picMaxMin.Image = Elvivex.RES.ImageManagement.GetImage(137)
-                Me.pnlTitle.BackgroundImage = Elvivex.RES.ImageManagement.GetImage(238)
+                Me.picMaxMin.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Control_Down)
+                Me.pnlTitle.BackgroundImage = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Panel_Background)
                 Me.lblTitle.BackColor = Color.FromArgb(217, 220, 229)
             End If
         Else
             If m_bMouseOver Then
-                Me.picMaxMin.Image = Elvivex.RES.ImageManagement.GetImage(144)
-                Me.pnlTitle.BackgroundImage = Elvivex.RES.ImageManagement.GetImage(239)
+                Me.picMaxMin.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Conrtol_Up_Sel)
+                Me.pnlTitle.BackgroundImage = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Panel_Background_Sel)
                 Me.lblTitle.BackColor = Color.FromArgb(194, 224, 255)
             Else
 
-                Me.picMaxMin.Image = Elvivex.RES.ImageManagement.GetImage(143)
-                Me.pnlTitle.BackgroundImage = Elvivex.RES.ImageManagement.GetImage(238)
+                Me.picMaxMin.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Control_Up)
+                Me.pnlTitle.BackgroundImage = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Panel_Background)
                 Me.lblTitle.BackColor = Color.FromArgb(217, 220, 229)
             End If
         End If

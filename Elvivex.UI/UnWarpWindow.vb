@@ -159,7 +159,7 @@ Public Class UnWarpWindow
         Me.StartPosition = FormStartPosition.WindowsDefaultBounds
         Dim mark As Short = 1
         Try
-            Using bmp As Bitmap = New Bitmap(RES.ImageManagement.GetImage(126))
+            Using bmp As Bitmap = New Bitmap(RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.CameraGrayBlue_Selected))
                 Dim hIcon As IntPtr = bmp.GetHicon
                 Try
                     Using windowIcon As Icon = Icon.FromHandle(hIcon)

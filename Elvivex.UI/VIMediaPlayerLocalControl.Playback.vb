@@ -66,15 +66,15 @@ Partial Public Class VIMediaPlayerLocalControl
         Try
             m_LoadProcess = True
             ' Getting the values from dll
-            controlPanel.BackgroundImage = ImageManagement.GetImage(206)
-            PANEL_Fill.BackgroundImage = ImageManagement.GetImage(405)
-            PANEL_Right.BackgroundImage = ImageManagement.GetImage(407)
-            PANEl_Left.BackgroundImage = ImageManagement.GetImage(406)
-            MediaTrackBar.BackgroundImage = ImageManagement.GetImage(420)
-            Sound_Track.BackgroundImage = ImageManagement.GetImage(421)
-            PanelTopStrip.BackgroundImage = ImageManagement.GetImage(422)
-            picStopArrow.BackgroundImage = ImageManagement.GetImage(451)
-            picStartArrow.BackgroundImage = ImageManagement.GetImage(451)
+            controlPanel.BackgroundImage = ImageManagement.GetImage(ImageManagement.GeneralImageList.MediaBorder)
+            PANEL_Fill.BackgroundImage = ImageManagement.GetImage(ImageManagement.GeneralImageList.PANEL_Fill)
+            PANEL_Right.BackgroundImage = ImageManagement.GetImage(ImageManagement.GeneralImageList.PANEL_Right)
+            PANEl_Left.BackgroundImage = ImageManagement.GetImage(ImageManagement.GeneralImageList.PANEL_Left)
+            MediaTrackBar.BackgroundImage = ImageManagement.GetImage(ImageManagement.GeneralImageList.movie_track_back)
+            Sound_Track.BackgroundImage = ImageManagement.GetImage(ImageManagement.GeneralImageList.sound_track_back)
+            PanelTopStrip.BackgroundImage = ImageManagement.GetImage(ImageManagement.GeneralImageList.menu_back)
+            picStopArrow.BackgroundImage = ImageManagement.GetImage(ImageManagement.GeneralImageList.Trimmers_Type1)
+            picStartArrow.BackgroundImage = ImageManagement.GetImage(ImageManagement.GeneralImageList.Trimmers_Type1)
 
             PANEL_Right.BringToFront()
             MediaTrackBar.BringToFront()

@@ -243,7 +243,7 @@ done:
         m_bPrev = True
         ' The timer runs only while the mouse is over an arrow; leaving the arrow stops it.
         ThumbNailTimer.Enabled = True
-        ThumbNailPrevpbox.BackgroundImage = ImageManagement.GetImage(448)
+        ThumbNailPrevpbox.BackgroundImage = ImageManagement.GetImage(ImageManagement.GeneralImageList.BTN_ThumbNailPrevDown)
     End Sub
 
     ''' <summary>
@@ -255,7 +255,7 @@ done:
     Private Sub ThumbNailPrevpbox_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles ThumbNailPrevpbox.MouseLeave
         m_bPrev = False
         ThumbNailTimer.Enabled = False
-        ThumbNailPrevpbox.BackgroundImage = ImageManagement.GetImage(447)
+        ThumbNailPrevpbox.BackgroundImage = ImageManagement.GetImage(ImageManagement.GeneralImageList.BTN_ThumbNailPrevUp)
     End Sub
 
     ''' <summary>
@@ -267,7 +267,7 @@ done:
     Private Sub ThumbNailNextpbox_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles ThumbNailNextpbox.MouseEnter
         m_bNext = True
         ThumbNailTimer.Enabled = True
-        ThumbNailNextpbox.BackgroundImage = ImageManagement.GetImage(450)
+        ThumbNailNextpbox.BackgroundImage = ImageManagement.GetImage(ImageManagement.GeneralImageList.BTN_ThumbNailNextDown)
     End Sub
 
     ''' <summary>
@@ -279,7 +279,7 @@ done:
     Private Sub ThumbNailNextpbox_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles ThumbNailNextpbox.MouseLeave
         m_bNext = False
         ThumbNailTimer.Enabled = False
-        ThumbNailNextpbox.BackgroundImage = ImageManagement.GetImage(449)
+        ThumbNailNextpbox.BackgroundImage = ImageManagement.GetImage(ImageManagement.GeneralImageList.BTN_ThumbNailNextUp)
     End Sub
 
     ''' <summary>

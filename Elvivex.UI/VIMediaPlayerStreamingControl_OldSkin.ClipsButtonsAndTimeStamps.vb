@@ -324,87 +324,87 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
         End If
     End Sub
     Private Sub picgo_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picgo.MouseDown
-        picgo.Image = Elvivex.RES.ImageManagement.GetImage(237)
+        picgo.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Play2)
     End Sub
 
     Private Sub picgo_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picgo.MouseEnter
-        picgo.Image = Elvivex.RES.ImageManagement.GetImage(236)
+        picgo.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Play1)
     End Sub
 
     Private Sub picgo_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picgo.MouseLeave
-        picgo.Image = Elvivex.RES.ImageManagement.GetImage(235)
+        picgo.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Play0)
     End Sub
 
     Private Sub picStop_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picStop.MouseDown
-        picStop.Image = Elvivex.RES.ImageManagement.GetImage(356)
+        picStop.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Stop2)
     End Sub
 
     Private Sub picStop_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picStop.MouseEnter
-        picStop.Image = Elvivex.RES.ImageManagement.GetImage(355)
+        picStop.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Stop1)
     End Sub
 
     Private Sub picStop_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picStop.MouseLeave
-        picStop.Image = Elvivex.RES.ImageManagement.GetImage(354)
+        picStop.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Stop0)
     End Sub
 
     Private Sub PicReverse_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PicReverse.MouseDown
-        PicReverse.Image = Elvivex.RES.ImageManagement.GetImage(165)
+        PicReverse.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Icon5)
     End Sub
 
     Private Sub PicReverse_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PicReverse.MouseEnter
-        PicReverse.Image = Elvivex.RES.ImageManagement.GetImage(164)
+        PicReverse.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Icon4)
     End Sub
 
     Private Sub PicReverse_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PicReverse.MouseLeave
-        PicReverse.Image = Elvivex.RES.ImageManagement.GetImage(163)
+        PicReverse.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Icon3)
     End Sub
 
     Private Sub picFastForward_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picFastForward.MouseDown
-        picFastForward.Image = Elvivex.RES.ImageManagement.GetImage(174)
+        picFastForward.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Icon14)
     End Sub
 
     Private Sub picFastForward_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picFastForward.MouseEnter
-        picFastForward.Image = Elvivex.RES.ImageManagement.GetImage(173)
+        picFastForward.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Icon13)
     End Sub
 
     Private Sub picFastForward_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picFastForward.MouseLeave
-        picFastForward.Image = Elvivex.RES.ImageManagement.GetImage(172)
+        picFastForward.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Icon12)
     End Sub
 
     Private Sub picVideoClip_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picVideoClip.MouseDown
-        picVideoClip.Image = Elvivex.RES.ImageManagement.GetImage(147)
+        picVideoClip.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.DiskPress)
     End Sub
 
     Private Sub picVideoClip_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picVideoClip.MouseEnter
-        picVideoClip.Image = Elvivex.RES.ImageManagement.GetImage(146)
+        picVideoClip.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.DiskSel)
     End Sub
 
     Private Sub picVideoClip_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picVideoClip.MouseLeave
-        picVideoClip.Image = Elvivex.RES.ImageManagement.GetImage(145)
+        picVideoClip.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Disk)
     End Sub
 
     Private Sub picPreviouseFrame_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picPreviouseFrame.MouseDown
-        picPreviouseFrame.Image = Elvivex.RES.ImageManagement.GetImage(168)
+        picPreviouseFrame.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Icon8)
     End Sub
 
     Private Sub picPreviouseFrame_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picPreviouseFrame.MouseEnter
-        picPreviouseFrame.Image = Elvivex.RES.ImageManagement.GetImage(167)
+        picPreviouseFrame.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Icon7)
     End Sub
 
     Private Sub picPreviouseFrame_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picPreviouseFrame.MouseLeave
-        picPreviouseFrame.Image = Elvivex.RES.ImageManagement.GetImage(166)
+        picPreviouseFrame.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Icon6)
     End Sub
 
     Private Sub picNextFrame_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picNextFrame.MouseDown
-        picNextFrame.Image = Elvivex.RES.ImageManagement.GetImage(171)
+        picNextFrame.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Icon11)
     End Sub
 
     Private Sub picNextFrame_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picNextFrame.MouseEnter
-        picNextFrame.Image = Elvivex.RES.ImageManagement.GetImage(170)
+        picNextFrame.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Icon10)
     End Sub
 
     Private Sub picNextFrame_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picNextFrame.MouseLeave
-        picNextFrame.Image = Elvivex.RES.ImageManagement.GetImage(169)
+        picNextFrame.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Icon9)
     End Sub
 
     Private Function BurnTimeStamp_RGB24(ByVal ImageAddr As IntPtr, ByVal sTimestamp As Bitmap, ByVal ImageWidth As Integer) As Boolean
@@ -569,27 +569,27 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
     End Function
 
     Private Sub picMinus_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picMinus.MouseEnter
-        picMinus.Image = Elvivex.RES.ImageManagement.GetImage(395)
+        picMinus.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.ZoomOut_Over)
     End Sub
 
     Private Sub picMinus_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picMinus.MouseLeave
-        picMinus.Image = Elvivex.RES.ImageManagement.GetImage(391)
+        picMinus.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.ZoomOut)
     End Sub
 
     Private Sub picPlus_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picPlus.MouseEnter
-        picPlus.Image = Elvivex.RES.ImageManagement.GetImage(387)
+        picPlus.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.ZoomIn_Over)
     End Sub
 
     Private Sub picPlus_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picPlus.MouseLeave
-        picPlus.Image = Elvivex.RES.ImageManagement.GetImage(383)
+        picPlus.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.ZoomIn)
     End Sub
 
     Private Sub picDownload_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picDownload.MouseEnter
-        picDownload.Image = Elvivex.RES.ImageManagement.GetImage(326)
+        picDownload.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Retrieve_over)
     End Sub
 
     Private Sub picDownload_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picDownload.MouseLeave
-        picDownload.Image = Elvivex.RES.ImageManagement.GetImage(325)
+        picDownload.Image = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.Retrieve)
     End Sub
 
     Public Sub HideTitleSection(ByVal iLeft As Integer, ByVal iTop As Integer)
@@ -605,7 +605,7 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
         controlPanel.Location = New Point(iLeft, lblPlayback.Location.Y + lblPlayback.Height)
         controlPanel.BackColor = Color.FromArgb(243, 244, 246)
         controlPanel.BorderStyle = Windows.Forms.BorderStyle.None
-        controlPanel.BackgroundImage = Elvivex.RES.ImageManagement.GetImage(206)
+        controlPanel.BackgroundImage = Elvivex.RES.ImageManagement.GetImage(Elvivex.RES.ImageManagement.GeneralImageList.MediaBorder)
 
         If m_GenUnWarpWindow IsNot Nothing Then
             ' The unwarp window is kept 8 px below the video's top edge.

@@ -572,8 +572,8 @@ Partial Public Class VIMediaPlayerStreamingControl_OldSkin
 
 
     Private Sub VIMediaPlayerStreamingControl_OldSkin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.BTN_Mute_On.Image = ImageManagement.GetImage(349)
-        Me.BTN_Mute_Off.Image = ImageManagement.GetImage(221)
+        Me.BTN_Mute_On.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Sound)
+        Me.BTN_Mute_Off.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.NoSound)
     End Sub
 
 #Region "Blit Zoom"

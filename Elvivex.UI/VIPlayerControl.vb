@@ -604,14 +604,14 @@ Partial Public Class VIPlayerControl
         Picture2.Top = 4
         Picture2.Tag = "RecordedImage"
         Picture2.SizeMode = PictureBoxSizeMode.Normal
-        Picture2.Image = ImageManagement.GetImage(372)
+        Picture2.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.TapeOn)
         Picture2.Visible = True
         MainPanel.Controls.Add(Picture2)
 
         ' set up for the second picturebox: Remove Camera control
         Picture1.Height = 18
         Picture1.Width = 18
-        Picture1.Image = ImageManagement.GetImage(324)
+        Picture1.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.RemoveItem)
         Picture1.Top = 4
         ' Here this is 180. After that, ResizePanels keeps the button 20 px from the right edge.
         Picture1.Left = MainPanel.Width - 20

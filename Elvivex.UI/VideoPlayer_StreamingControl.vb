@@ -758,21 +758,21 @@ Public Class VideoPlayer_StreamingControl
         Dim vmf As New MediaFileFolder
         Dim lsi As LocalServerItem = Nothing
 
-        pnlToolbar.BackgroundImage = GetImage(376)
+        pnlToolbar.BackgroundImage = GetImage(GeneralImageList.ToolbarBorder)
 
-        picFilm.Image = GetImage(156)
-        picFilm2.Image = GetImage(156)
+        picFilm.Image = GetImage(GeneralImageList.Film)
+        picFilm2.Image = GetImage(GeneralImageList.Film)
 
-        picSingle.Image = GetImage(156)
-        picZoomIn.Image = GetImage(384)
-        picZoomOut.Image = GetImage(392)
-        picObjectZoom.Image = GetImage(224)
-        picFileOpen.Image = GetImage(157)
-        picTimeline.Image = GetImage(373)
-        picMotion.Image = GetImage(209)
-        picSingle.Image = GetImage(338)
-        picQuad.Image = GetImage(322)
-        picPanorama.Image = GetImage(229)
+        picSingle.Image = GetImage(GeneralImageList.Film)
+        picZoomIn.Image = GetImage(GeneralImageList.ZoomIn_Player)
+        picZoomOut.Image = GetImage(GeneralImageList.ZoomOut_Player)
+        picObjectZoom.Image = GetImage(GeneralImageList.ObjectZoom)
+        picFileOpen.Image = GetImage(GeneralImageList.FileOpen)
+        picTimeline.Image = GetImage(GeneralImageList.Timeline)
+        picMotion.Image = GetImage(GeneralImageList.Motion)
+        picSingle.Image = GetImage(GeneralImageList.Single_Mode)
+        picQuad.Image = GetImage(GeneralImageList.QuadView_24)
+        picPanorama.Image = GetImage(GeneralImageList.Panorama_24)
         picQuad.Visible = False
         picPanorama.Visible = False
         pnlTitle.Width = Me.Width - pnlLeft.Width
@@ -996,73 +996,73 @@ Public Class VideoPlayer_StreamingControl
 
 #Region "Object Zoom"
     Private Sub picObjectZoom_MouseDown(sender As Object, e As MouseEventArgs) Handles picObjectZoom.MouseDown
-        picObjectZoom.Image = GetImage(225)
+        picObjectZoom.Image = GetImage(GeneralImageList.ObjectZoom_Down)
     End Sub
     Private Sub picObjectZoom_MouseEnter(sender As Object, e As EventArgs) Handles picObjectZoom.MouseEnter
-        picObjectZoom.Image = GetImage(226)
+        picObjectZoom.Image = GetImage(GeneralImageList.ObjectZoom_Over)
     End Sub
 
 
     Private Sub picObjectZoom_MouseLeave(sender As Object, e As EventArgs) Handles picObjectZoom.MouseLeave
-        picObjectZoom.Image = GetImage(224)
+        picObjectZoom.Image = GetImage(GeneralImageList.ObjectZoom)
     End Sub
 #End Region
 
 #Region "Nudge In"
     Private Sub picZoomIn_MouseDown(sender As Object, e As MouseEventArgs) Handles picZoomIn.MouseDown
-        picZoomIn.Image = GetImage(385)
+        picZoomIn.Image = GetImage(GeneralImageList.ZoomIn_Player_Down)
     End Sub
 
     Private Sub picZoomIn_MouseEnter(sender As Object, e As EventArgs) Handles picZoomIn.MouseEnter
-        picZoomIn.Image = GetImage(386)
+        picZoomIn.Image = GetImage(GeneralImageList.ZoomIn_Player_Over)
     End Sub
 
     Private Sub picZoomIn_MouseLeave(sender As Object, e As EventArgs) Handles picZoomIn.MouseLeave
-        picZoomIn.Image = GetImage(384)
+        picZoomIn.Image = GetImage(GeneralImageList.ZoomIn_Player)
     End Sub
 #End Region
 
 #Region "Nudge Out"
     Private Sub picZoomOut_MouseDown(sender As Object, e As MouseEventArgs) Handles picZoomOut.MouseDown
-        picZoomOut.Image = GetImage(393)
+        picZoomOut.Image = GetImage(GeneralImageList.ZoomOut_Player_Down)
     End Sub
 
     Private Sub picZoomOut_MouseEnter(sender As Object, e As EventArgs) Handles picZoomOut.MouseEnter
-        picZoomOut.Image = GetImage(394)
+        picZoomOut.Image = GetImage(GeneralImageList.ZoomOut_Player_Over)
     End Sub
 
     Private Sub picZoomOut_MouseLeave(sender As Object, e As EventArgs) Handles picZoomOut.MouseLeave
-        picZoomOut.Image = GetImage(392)
+        picZoomOut.Image = GetImage(GeneralImageList.ZoomOut_Player)
     End Sub
 
 #End Region
 
 #Region "Timeline"
     Private Sub picTimeline_MouseDown(sender As Object, e As MouseEventArgs) Handles picTimeline.MouseDown
-        picTimeline.Image = GetImage(374)
+        picTimeline.Image = GetImage(GeneralImageList.Timeline_Down)
     End Sub
 
     Private Sub picTimeline_MouseEnter(sender As Object, e As EventArgs) Handles picTimeline.MouseEnter
-        picTimeline.Image = GetImage(375)
+        picTimeline.Image = GetImage(GeneralImageList.Timeline_Over)
     End Sub
 
     Private Sub picTimeline_MouseLeave(sender As Object, e As EventArgs) Handles picTimeline.MouseLeave
-        picTimeline.Image = GetImage(373)
+        picTimeline.Image = GetImage(GeneralImageList.Timeline)
     End Sub
 
 #End Region
 
 #Region "File Open"
     Private Sub picFileOpen_MouseDown(sender As Object, e As MouseEventArgs) Handles picFileOpen.MouseDown
-        picFileOpen.Image = GetImage(158)
+        picFileOpen.Image = GetImage(GeneralImageList.FileOpen_Down)
     End Sub
 
     Private Sub picFileOpen_MouseEnter(sender As Object, e As EventArgs) Handles picFileOpen.MouseEnter
-        picFileOpen.Image = GetImage(159)
+        picFileOpen.Image = GetImage(GeneralImageList.FileOpen_Over)
     End Sub
 
     Private Sub picFileOpen_MouseLeave(sender As Object, e As EventArgs) Handles picFileOpen.MouseLeave
-        picFileOpen.Image = GetImage(157)
+        picFileOpen.Image = GetImage(GeneralImageList.FileOpen)
     End Sub
 
 #End Region
@@ -1070,29 +1070,29 @@ Public Class VideoPlayer_StreamingControl
 #Region "Motion"
 
     Private Sub picMotion_MouseDown(sender As Object, e As MouseEventArgs) Handles picMotion.MouseDown
-        picMotion.Image = GetImage(210)
+        picMotion.Image = GetImage(GeneralImageList.Motion_Down)
     End Sub
 
     Private Sub picMotion_MouseEnter(sender As Object, e As EventArgs) Handles picMotion.MouseEnter
-        picMotion.Image = GetImage(211)
+        picMotion.Image = GetImage(GeneralImageList.Motion_Over)
     End Sub
 
     Private Sub picMotion_MouseLeave(sender As Object, e As EventArgs) Handles picMotion.MouseLeave
-        picMotion.Image = GetImage(209)
+        picMotion.Image = GetImage(GeneralImageList.Motion)
     End Sub
 #End Region
 
 #Region "Single Player"
     Private Sub picSingle_MouseDown(sender As Object, e As MouseEventArgs) Handles picSingle.MouseDown
-        picSingle.Image = GetImage(339)
+        picSingle.Image = GetImage(GeneralImageList.Single_Mode_Down)
     End Sub
 
     Private Sub picSingle_MouseEnter(sender As Object, e As EventArgs) Handles picSingle.MouseEnter
-        picSingle.Image = GetImage(340)
+        picSingle.Image = GetImage(GeneralImageList.Single_Mode_Over)
     End Sub
 
     Private Sub picSingle_MouseLeave(sender As Object, e As EventArgs) Handles picSingle.MouseLeave
-        picSingle.Image = GetImage(338)
+        picSingle.Image = GetImage(GeneralImageList.Single_Mode)
     End Sub
 #End Region
 

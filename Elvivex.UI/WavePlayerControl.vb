@@ -118,9 +118,9 @@ Partial Public Class WavePlayerControl
         ' write the same values back through SetVolume during load.
         m_bInitialized = True
 
-        pnlTitle.BackgroundImage = RES.ImageManagement.GetImage(238)
-        picMaxMin.Image = RES.ImageManagement.GetImage(137)
-        picMic.Image = RES.ImageManagement.GetImage(207)
+        pnlTitle.BackgroundImage = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Panel_Background)
+        picMaxMin.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Control_Down)
+        picMic.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Microphone)
 
         m_tt = New Windows.Forms.ToolTip()
         m_tt.SetToolTip(picMaxMin, My.Resources.Minimize)
@@ -315,18 +315,18 @@ Partial Public Class WavePlayerControl
         If Me.Height = MIN_SIZE Then 'minimized
             m_tt.SetToolTip(picMaxMin, My.Resources.Minimize)
             Me.Height = REG_SIZE
-            picMaxMin.Image = RES.ImageManagement.GetImage(137)
+            picMaxMin.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Control_Down)
         Else 'max - hide sections
             m_tt.SetToolTip(picMaxMin, My.Resources.Maximize)
             Me.Height = MIN_SIZE
-            picMaxMin.Image = RES.ImageManagement.GetImage(143)
+            picMaxMin.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Control_Up)
         End If
     End Sub
 
     Public Sub SetToMin()
         m_tt.SetToolTip(picMaxMin, My.Resources.Maximize)
         Me.Height = MIN_SIZE
-        picMaxMin.Image = RES.ImageManagement.GetImage(143)
+        picMaxMin.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Control_Up)
     End Sub
 
     Public Sub StopPlaying()
@@ -362,7 +362,7 @@ Partial Public Class WavePlayerControl
             End If
             If m_TWAControl IsNot Nothing Then m_TWAControl.Close()
             m_TWAControl = Nothing
-            Me.picMic.Image = RES.ImageManagement.GetImage(207)
+            Me.picMic.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Microphone)
         Else
             If m_TwoWayType = TwoWayAudioType.Infinova AndAlso Not VI.Is64BitOS() Then
                 If m_Infinovia2WayAudioCtrl Is Nothing Then m_Infinovia2WayAudioCtrl = New Infinova2WayAudioCtrl
@@ -382,7 +382,7 @@ Partial Public Class WavePlayerControl
             ' The active icon is shown only when server-side capture actually started; the
             ' Infinova path keeps the idle icon.
             If m_TWAControl IsNot Nothing AndAlso m_TWAControl.bCaptureStarted Then
-                Me.picMic.Image = RES.ImageManagement.GetImage(208)
+                Me.picMic.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Microphone_on)
             End If
         End If
         m_bSendingAudio = Not m_bSendingAudio
@@ -406,7 +406,7 @@ Partial Public Class WavePlayerControl
     Public Sub SetToMax()
         m_tt.SetToolTip(picMaxMin, My.Resources.Minimize)
         Me.Height = REG_SIZE
-        picMaxMin.Image = RES.ImageManagement.GetImage(137)
+        picMaxMin.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Control_Down)
     End Sub
 
     Private m_bMouseOver As Boolean = False
@@ -428,22 +428,22 @@ Partial Public Class WavePlayerControl
     Private Sub SetBackgrounds()
         If Me.Height = MIN_SIZE Then
             If m_bMouseOver Then
-                picMaxMin.Image = RES.ImageManagement.GetImage(144)
-                pnlTitle.BackgroundImage = RES.ImageManagement.GetImage(239)
+                picMaxMin.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Conrtol_Up_Sel)
+                pnlTitle.BackgroundImage = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Panel_Background_Sel)
                 lblTitle.BackColor = System.Drawing.Color.FromArgb(CType(CType(194, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(255, Byte), Integer))
             Else
-                picMaxMin.Image = RES.ImageManagement.GetImage(143)
-                pnlTitle.BackgroundImage = RES.ImageManagement.GetImage(238)
+                picMaxMin.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Control_Up)
+                pnlTitle.BackgroundImage = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Panel_Background)
                 lblTitle.BackColor = System.Drawing.Color.FromArgb(CType(CType(217, Byte), Integer), CType(CType(220, Byte), Integer), CType(CType(229, Byte), Integer))
             End If
         Else ' maximized
             If m_bMouseOver Then
-                picMaxMin.Image = RES.ImageManagement.GetImage(138)
-                pnlTitle.BackgroundImage = RES.ImageManagement.GetImage(239)
+                picMaxMin.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Control_Down_Sel)
+                pnlTitle.BackgroundImage = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Panel_Background_Sel)
                 lblTitle.BackColor = System.Drawing.Color.FromArgb(CType(CType(194, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(255, Byte), Integer))
             Else
-                picMaxMin.Image = RES.ImageManagement.GetImage(137)
-                pnlTitle.BackgroundImage = RES.ImageManagement.GetImage(238)
+                picMaxMin.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Control_Down)
+                pnlTitle.BackgroundImage = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Panel_Background)
                 lblTitle.BackColor = System.Drawing.Color.FromArgb(CType(CType(217, Byte), Integer), CType(CType(220, Byte), Integer), CType(CType(229, Byte), Integer))
             End If
         End If

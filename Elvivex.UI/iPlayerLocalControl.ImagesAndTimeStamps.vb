@@ -586,89 +586,89 @@ Partial Public Class iPlayerLocalControl
     ''' paired with the same button across the three handlers.
     ''' </summary>
     Private Sub picStop_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picStop.MouseEnter
-        picStop.Image = ImageManagement.GetImage(355)
+        picStop.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Stop1)
     End Sub
 
     Private Sub picStop_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picStop.MouseLeave
-        picStop.Image = ImageManagement.GetImage(354)
+        picStop.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Stop0)
     End Sub
 
     Private Sub picStop_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picStop.MouseDown
-        picStop.Image = ImageManagement.GetImage(356)
+        picStop.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Stop2)
     End Sub
 
     Private Sub picgo_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picgo.MouseEnter
-        picgo.Image = ImageManagement.GetImage(236)
+        picgo.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Play1)
     End Sub
 
     Private Sub picgo_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picgo.MouseLeave
-        picgo.Image = ImageManagement.GetImage(235)
+        picgo.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Play0)
     End Sub
 
     Private Sub picgo_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picgo.MouseDown
-        picgo.Image = ImageManagement.GetImage(237)
+        picgo.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Play2)
     End Sub
 
 
     Private Sub picFastForward_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picFastForward.MouseDown
-        picFastForward.Image = ImageManagement.GetImage(174)
+        picFastForward.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Icon14)
     End Sub
 
     Private Sub picFastForward_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picFastForward.MouseEnter
-        picFastForward.Image = ImageManagement.GetImage(173)
+        picFastForward.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Icon13)
     End Sub
 
     Private Sub picFastForward_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picFastForward.MouseLeave
-        picFastForward.Image = ImageManagement.GetImage(172)
+        picFastForward.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Icon12)
     End Sub
 
     Private Sub picNextFrame_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picNextFrame.MouseDown
-        picNextFrame.Image = ImageManagement.GetImage(171)
+        picNextFrame.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Icon11)
     End Sub
 
     Private Sub picNextFrame_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picNextFrame.MouseEnter
-        picNextFrame.Image = ImageManagement.GetImage(170)
+        picNextFrame.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Icon10)
     End Sub
 
     Private Sub picNextFrame_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picNextFrame.MouseLeave
-        picNextFrame.Image = ImageManagement.GetImage(169)
+        picNextFrame.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Icon9)
     End Sub
 
     Private Sub picPreviousFrame_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picPreviousFrame.MouseDown
-        picPreviousFrame.Image = ImageManagement.GetImage(168)
+        picPreviousFrame.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Icon8)
     End Sub
 
     Private Sub picPreviousFrame_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picPreviousFrame.MouseEnter
-        picPreviousFrame.Image = ImageManagement.GetImage(167)
+        picPreviousFrame.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Icon7)
     End Sub
 
     Private Sub picPreviousFrame_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picPreviousFrame.MouseLeave
-        picPreviousFrame.Image = ImageManagement.GetImage(166)
+        picPreviousFrame.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Icon6)
     End Sub
 
     Private Sub PicReverse_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PicReverse.MouseDown
-        PicReverse.Image = ImageManagement.GetImage(165)
+        PicReverse.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Icon5)
     End Sub
 
     Private Sub PicReverse_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles PicReverse.MouseEnter
-        PicReverse.Image = ImageManagement.GetImage(164)
+        PicReverse.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Icon4)
     End Sub
 
     Private Sub PicReverse_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PicReverse.MouseLeave
-        PicReverse.Image = ImageManagement.GetImage(163)
+        PicReverse.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Icon3)
     End Sub
 
 
     Private Sub picZoom_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picZoom.MouseDown
-        picZoom.Image = ImageManagement.GetImage(225)
+        picZoom.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.ObjectZoom_Down)
     End Sub
 
     Private Sub picZoom_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles picZoom.MouseEnter
-        picZoom.Image = ImageManagement.GetImage(226)
+        picZoom.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.ObjectZoom_Over)
     End Sub
 
     Private Sub picZoom_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picZoom.MouseLeave
-        picZoom.Image = ImageManagement.GetImage(224)
+        picZoom.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.ObjectZoom)
     End Sub
 
     Private Sub ResetThumbNail()

@@ -109,27 +109,27 @@ Partial Public Class iPlayerLocalControl
             m_LoadProcess = True
 
             'Init Buttons
-            picStopArrow.Image = RES.ImageManagement.GetImage(353)
-            picStartArrow.Image = RES.ImageManagement.GetImage(352)
+            picStopArrow.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.StopHalf)
+            picStartArrow.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.StartHalf)
 
-            picCD.Image = RES.ImageManagement.GetImage(146)
+            picCD.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.DiskSel)
 
-            picFastForward.Image = RES.ImageManagement.GetImage(172)
+            picFastForward.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Icon12)
 
-            PicReverse.Image = RES.ImageManagement.GetImage(163)
-            picPreviousFrame.Image = RES.ImageManagement.GetImage(166)
-            picPreviousFile.Image = RES.ImageManagement.GetImage(243)
+            PicReverse.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Icon3)
+            picPreviousFrame.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Icon6)
+            picPreviousFile.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PrevFile)
 
-            picNextFrame.Image = RES.ImageManagement.GetImage(169)
-            picNextFile.Image = RES.ImageManagement.GetImage(218)
-            picStop.Image = RES.ImageManagement.GetImage(354)
-            picgo.Image = RES.ImageManagement.GetImage(235)
-            picZoom.Image = RES.ImageManagement.GetImage(224)
+            picNextFrame.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Icon9)
+            picNextFile.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.NextFile)
+            picStop.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Stop0)
+            picgo.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Play0)
+            picZoom.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.ObjectZoom)
 
-            ThumbNailNextBtn.Image = RES.ImageManagement.GetImage(217)
-            ThumbNailPrevBtn.Image = RES.ImageManagement.GetImage(242)
-            controlPanel.BackgroundImage = RES.ImageManagement.GetImage(206)
-            picSound.Image = RES.ImageManagement.GetImage(349)
+            ThumbNailNextBtn.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.NextBtn)
+            ThumbNailPrevBtn.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.PrevBtn)
+            controlPanel.BackgroundImage = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.MediaBorder)
+            picSound.Image = RES.ImageManagement.GetImage(RES.ImageManagement.GeneralImageList.Sound)
 
             m_tt = New System.Windows.Forms.ToolTip()
             m_tt.SetToolTip(picgo, My.Resources.Player_Play)
