@@ -126,7 +126,7 @@ Partial Public Class MonitorStation
     ''' One SetupContainer is kept in m_hWindows and reused. A disposed one is replaced. The cursor
     ''' is reset to Default on every exit path.
     ''' </summary>
-    Private Sub mnuCameraProperties_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCameraProperties.Click
+    Private Sub mnuCameraProperties_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCameraProperties.Click
         If m_tnCurrent Is Nothing Then Exit Sub
         Cursor = Cursors.WaitCursor
         If m_tnCurrent.Tag Is "IPCameraItem" Then
