@@ -11,8 +11,8 @@ Public Class AlarmNode
         MyBase.New()
         Tag = NODE_TAG
         Text = "Alarms"
-        ImageIndex = 57
-        SelectedImageIndex = 57
+        ImageIndex = RES.ImageManagement.mainImgList.AccessClosed
+        SelectedImageIndex = RES.ImageManagement.mainImgList.AccessClosed
         m_lsi = lsi
         m_fmLocal = fm
     End Sub

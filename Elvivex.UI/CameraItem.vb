@@ -67,7 +67,7 @@ Public Class CameraItem
 
     Public Sub SetCameraStatus(ByVal bActive As Boolean)
         m_Status = If(bActive, CameraStatus.CameraUp, CameraStatus.CameraDown)
-        ImageIndex = If(bActive, 0, 7)
+        ImageIndex = If(bActive, RES.ImageManagement.mainImgList.Camera_Normal, 7)
         SelectedImageIndex = ImageIndex
     End Sub
 

@@ -13,8 +13,8 @@ Public Class CameraNode
             ImageIndex = 7
             SelectedImageIndex = 7
         Else
-            ImageIndex = 0
-            SelectedImageIndex = 0
+            ImageIndex = RES.ImageManagement.mainImgList.Camera_Normal
+            SelectedImageIndex = RES.ImageManagement.mainImgList.Camera_Normal
         End If
         Text = camLocal.CameraName
         m_lsi = lsi
@@ -32,9 +32,9 @@ Public Class CameraNode
             includeNode.ImageIndex = 7
             includeNode.SelectedImageIndex = 7
             bChanged = True
-        ElseIf camLocal.IsOnline = True And includeNode.ImageIndex <> 0 Then
-            includeNode.ImageIndex = 0
-            includeNode.SelectedImageIndex = 0
+        ElseIf camLocal.IsOnline = True And includeNode.ImageIndex <> RES.ImageManagement.mainImgList.Camera_Normal Then
+            includeNode.ImageIndex = RES.ImageManagement.mainImgList.Camera_Normal
+            includeNode.SelectedImageIndex = RES.ImageManagement.mainImgList.Camera_Normal
             bChanged = True
         End If
         If includeNode.Text <> camLocal.CameraName Then

@@ -79,8 +79,8 @@ Public Class ConnectionProfileOverview
         ' Add the new profile node
         Dim tnNewProfile As New TreeNode
         tnNewProfile.Text = "New Profile"
-        tnNewProfile.ImageIndex = 74
-        tnNewProfile.SelectedImageIndex = 74
+        tnNewProfile.ImageIndex = ImageManagement.mainImgList.Connect
+        tnNewProfile.SelectedImageIndex = ImageManagement.mainImgList.Connect
         tvProfiles.Nodes.Add(tnNewProfile)
 
 
@@ -89,8 +89,8 @@ Public Class ConnectionProfileOverview
                 Dim tn As New TreeNode
                 tn.Text = lsItem.LocationName
                 tn.Tag = lsItem.LocationID
-                tn.ImageIndex = 74
-                tn.SelectedImageIndex = 74
+                tn.ImageIndex = ImageManagement.mainImgList.Connect
+                tn.SelectedImageIndex = ImageManagement.mainImgList.Connect
                 tvProfiles.Nodes.Add(tn)
                 hshProfilesAlreadyDisplayed(lsItem.LocationID) = True
             End If

@@ -19,8 +19,8 @@ Public Class ConnectionProfileServerNode
 
         Me.Tag = NODE_TAG
         Me.Text = lsi.Server.ServerName
-        Me.ImageIndex = 19
-        Me.SelectedImageIndex = 19
+        Me.ImageIndex = RES.ImageManagement.mainImgList.ServerGood
+        Me.SelectedImageIndex = RES.ImageManagement.mainImgList.ServerGood
         m_lsi = lsi
 
         ' Placeholder child, tagged 0, so the node can be expanded before the locations arrive.
@@ -66,8 +66,8 @@ Public Class ConnectionProfileServerNode
                     tn = New TreeNode
                     tn.Text = item.LocationName
                     tn.Tag = item.LocationID
-                    tn.ImageIndex = 74
-                    tn.SelectedImageIndex = 74
+                    tn.ImageIndex = RES.ImageManagement.mainImgList.Connect
+                    tn.SelectedImageIndex = RES.ImageManagement.mainImgList.Connect
                     Me.Nodes.Add(tn)
                     ht(item.LocationID) = True
                 End If
@@ -84,8 +84,8 @@ Public Class ConnectionProfileServerNode
         Dim tn As New TreeNode
         tn.Text = LocationItem.LocationName
         tn.Tag = LocationItem.LocationID
-        tn.ImageIndex = 74
-        tn.SelectedImageIndex = 74
+        tn.ImageIndex = RES.ImageManagement.mainImgList.Connect
+        tn.SelectedImageIndex = RES.ImageManagement.mainImgList.Connect
         Me.Nodes.Add(tn)
         Return tn
     End Function

@@ -10,8 +10,8 @@ Public Class LayoutsTreeNode
     Private m_bSynchOnlyLayouts As Boolean
 
     Sub New(ByRef aryLayout As ArrayList, ByRef lsi As LocalServerItem, Optional ByVal bOnlySynchLayouts As Boolean = False)
-        ImageIndex = 12
-        SelectedImageIndex = 13
+        ImageIndex = RES.ImageManagement.mainImgList.LayoutImage
+        SelectedImageIndex = RES.ImageManagement.mainImgList.LayoutImage_Selected
         Tag = NODE_TAG
         Text = My.Resources.Layout_Layout
         m_aryLayouts = aryLayout
@@ -20,8 +20,8 @@ Public Class LayoutsTreeNode
         InitializeNode()
     End Sub
     Sub New()
-        ImageIndex = 12
-        SelectedImageIndex = 13
+        ImageIndex = RES.ImageManagement.mainImgList.LayoutImage
+        SelectedImageIndex = RES.ImageManagement.mainImgList.LayoutImage_Selected
         Tag = NODE_TAG
         Text = My.Resources.Layout_Layout
     End Sub

@@ -71,8 +71,8 @@ Public Class LocalFolderTreeViewItem
     ''' </summary>
     Sub New(ByVal strIn As String, Optional ByRef aryLsi As ArrayList = Nothing)
 
-        ImageIndex = 29
-        SelectedImageIndex = 30
+        ImageIndex = RES.ImageManagement.mainImgList.FolderImage
+        SelectedImageIndex = RES.ImageManagement.mainImgList.FolderOpenImage
 
         m_aryLsi = aryLsi
         Tag = NODE_TAG

@@ -21,8 +21,8 @@ Public Class LocalVideoFileItem
 
     Sub New(ByVal strFileName As String)
 
-        ImageIndex = 31
-        SelectedImageIndex = 32
+        ImageIndex = RES.ImageManagement.mainImgList.VideoFile
+        SelectedImageIndex = RES.ImageManagement.mainImgList.VideoFile_Selected
 
         Tag = NODE_TAG
         Text = [LIB].VI.GetVideoFileDisplayName(strFileName)

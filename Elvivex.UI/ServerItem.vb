@@ -25,8 +25,8 @@ Public Class ServerItem
     ''' </summary>
     Sub New(ByRef lsi As LocalServerItem, Optional ByVal CameraIDToExpand As Integer = 0, Optional ByVal bPlayer As Boolean = False, Optional ByVal bFMSetup As Boolean = False)
         Tag = NODE_TAG
-        ImageIndex = 25
-        SelectedImageIndex = 26
+        ImageIndex = RES.ImageManagement.mainImgList.ServerUnknown
+        SelectedImageIndex = RES.ImageManagement.mainImgList.ServerUnknown_Selected
         m_lsi = lsi
 
         If m_lsi.Server IsNot Nothing Then
@@ -55,8 +55,8 @@ Public Class ServerItem
     Sub New()
 
         Tag = NODE_TAG
-        ImageIndex = 25
-        SelectedImageIndex = 26
+        ImageIndex = RES.ImageManagement.mainImgList.ServerUnknown
+        SelectedImageIndex = RES.ImageManagement.mainImgList.ServerUnknown_Selected
     End Sub
 
     ''' <summary>
@@ -238,7 +238,7 @@ Public Class ServerItem
         Dim bReturn As Boolean = False
         Dim ci As CameraItem
         Dim tnCI As TreeNode
-        Dim iDPerviousImage As Integer = 19
+        Dim iDPerviousImage As Integer = RES.ImageManagement.mainImgList.ServerGood
 
         If m_serLocal IsNot Nothing Then
             ' Keeps the "Unregistered" suffix added for an unactivated server instead of
@@ -308,17 +308,17 @@ Public Class ServerItem
                 End If
                 ' The image check avoids reporting a change that is already shown.
                 If bBDP Then
-                    If ImageIndex <> 27 Then
+                    If ImageIndex <> RES.ImageManagement.mainImgList.ServerWarning Then
                         bReturn = True
                         Text = m_lsi.Server.ServerName
-                        ImageIndex = 27
-                        SelectedImageIndex = 28
+                        ImageIndex = RES.ImageManagement.mainImgList.ServerWarning
+                        SelectedImageIndex = RES.ImageManagement.mainImgList.ServerWarning_Selected
 
                     End If
                 Else
                     ' Images 19 and 75 are set below for the connected state, and 66 also counts
                     ' as already shown. So this branch runs only on the change into connected.
-                    If Not ((ImageIndex = iDPerviousImage Or ImageIndex = 66 Or ImageIndex = 75) _
+                    If Not ((ImageIndex = iDPerviousImage Or ImageIndex = RES.ImageManagement.mainImgList.ServerGood64 Or ImageIndex = RES.ImageManagement.mainImgList.ServerSecure) _
                     Or m_lsi.Server Is Nothing) Then
                         ' Children cleared while disconnected are rebuilt here when the server has
                         ' cameras.
@@ -330,21 +330,21 @@ Public Class ServerItem
                         bReturn = True
                         Text = m_lsi.Server.ServerName
                         If m_lsi.Server.SecurityEnabled Then
-                            ImageIndex = 75
-                            SelectedImageIndex = 75
+                            ImageIndex = RES.ImageManagement.mainImgList.ServerSecure
+                            SelectedImageIndex = RES.ImageManagement.mainImgList.ServerSecure
                         Else
-                            ImageIndex = 19
-                            SelectedImageIndex = 20
+                            ImageIndex = RES.ImageManagement.mainImgList.ServerGood
+                            SelectedImageIndex = RES.ImageManagement.mainImgList.ServerGood_Selected
                         End If
 
                     End If
                 End If
 
             Case LocalServerItem.ConnectionStatus.NOT_CONNECTED
-                If ImageIndex <> 21 Then
+                If ImageIndex <> RES.ImageManagement.mainImgList.ServerBad Then
                     bReturn = True
-                    ImageIndex = 21
-                    SelectedImageIndex = 22
+                    ImageIndex = RES.ImageManagement.mainImgList.ServerBad
+                    SelectedImageIndex = RES.ImageManagement.mainImgList.ServerBad_Selected
                     ' Going offline drops all children; they are rebuilt when the connection
                     ' returns.
                     Me.Nodes.Clear()
@@ -352,27 +352,27 @@ Public Class ServerItem
 
 
             Case LocalServerItem.ConnectionStatus.NOT_Initialized
-                If ImageIndex <> 25 Then
+                If ImageIndex <> RES.ImageManagement.mainImgList.ServerUnknown Then
                     bReturn = True
-                    ImageIndex = 25
-                    SelectedImageIndex = 26
+                    ImageIndex = RES.ImageManagement.mainImgList.ServerUnknown
+                    SelectedImageIndex = RES.ImageManagement.mainImgList.ServerUnknown_Selected
                 End If
             Case LocalServerItem.ConnectionStatus.NOT_ACTIVATED
-                If ImageIndex <> 25 Then
+                If ImageIndex <> RES.ImageManagement.mainImgList.ServerUnknown Then
                     bReturn = True
                     ' The image check keeps the suffix from being appended more than once.
                     Text = Text & " " & My.Resources.Unregistered
-                    ImageIndex = 25
-                    SelectedImageIndex = 26
+                    ImageIndex = RES.ImageManagement.mainImgList.ServerUnknown
+                    SelectedImageIndex = RES.ImageManagement.mainImgList.ServerUnknown_Selected
                 End If
 
 
             Case LocalServerItem.ConnectionStatus.LOGIN_ERROR
-                If ImageIndex <> 27 Then
+                If ImageIndex <> RES.ImageManagement.mainImgList.ServerWarning Then
                     bReturn = True
                     Text = "Login Error - " & m_lsi.Name
-                    ImageIndex = 27
-                    SelectedImageIndex = 28
+                    ImageIndex = RES.ImageManagement.mainImgList.ServerWarning
+                    SelectedImageIndex = RES.ImageManagement.mainImgList.ServerWarning_Selected
                 End If
 
 

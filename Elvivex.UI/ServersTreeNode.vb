@@ -15,8 +15,8 @@ Public Class ServersTreeNode
 
         Tag = NODE_TAG
         Text = My.Resources.IPServers
-        ImageIndex = 4
-        SelectedImageIndex = 5
+        ImageIndex = RES.ImageManagement.mainImgList.ServerImage
+        SelectedImageIndex = RES.ImageManagement.mainImgList.ServerImage_Selected
         m_aryLsi = aryLsi
         If Not bSkipInit Then
             AddServersList()

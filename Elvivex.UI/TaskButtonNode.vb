@@ -39,8 +39,8 @@ Public Class TaskButtonNode
         Else
             Text = m_tbLocal.Name
         End If
-        ImageIndex = 56
-        SelectedImageIndex = 56
+        ImageIndex = RES.ImageManagement.mainImgList.TaskButtonOff
+        SelectedImageIndex = RES.ImageManagement.mainImgList.TaskButtonOff
 
     End Sub
 
@@ -75,12 +75,12 @@ Public Class TaskButtonNode
             m_IsButtonPressed = bState
 
             If m_IsButtonPressed Then
-                ImageIndex = 56
-                SelectedImageIndex = 56
+                ImageIndex = RES.ImageManagement.mainImgList.TaskButtonOff
+                SelectedImageIndex = RES.ImageManagement.mainImgList.TaskButtonOff
                 m_IsButtonPressed = False
             Else
-                ImageIndex = 55
-                SelectedImageIndex = 55
+                ImageIndex = RES.ImageManagement.mainImgList.TaskButtonOn
+                SelectedImageIndex = RES.ImageManagement.mainImgList.TaskButtonOn
                 m_IsButtonPressed = True
             End If
         End If

@@ -12,8 +12,8 @@ Public Class TaskButtonsNode
     Public Sub New(ByRef lsi As LocalServerItem)
         Me.Tag = TaskButtonsNode.NODE_TAG
         Me.Text = My.Resources.Resources.TaskButtons
-        Me.ImageIndex = 54
-        Me.SelectedImageIndex = 54
+        Me.ImageIndex = RES.ImageManagement.mainImgList.TaskButtons
+        Me.SelectedImageIndex = RES.ImageManagement.mainImgList.TaskButtons
         For Each vtTemp As VITask In lsi.Tasks
             If vtTemp.Enabled Then
                 For Each tcTemp As TaskCondition In vtTemp.Conditions

@@ -94,7 +94,7 @@ Public Class HealthMonitorNode
         If AryLsi Is Nothing Then Return
         Nodes.Clear()
         For Each lsi As LocalServerItem In AryLsi
-            Nodes.Add(New TreeNode(lsi.Name) With {.Tag = ServerItem.NODE_TAG, .ImageIndex = 25, .SelectedImageIndex = 26})
+            Nodes.Add(New TreeNode(lsi.Name) With {.Tag = ServerItem.NODE_TAG, .ImageIndex = RES.ImageManagement.mainImgList.ServerUnknown, .SelectedImageIndex = RES.ImageManagement.mainImgList.ServerUnknown_Selected})
         Next
         Expand()
     End Sub

@@ -133,8 +133,8 @@ Public Class AlarmsNode
     Public Sub New(ByVal fm As FaciltyMap, ByVal lsi As LocalServerItem)
         Tag = NODE_TAG
         Text = My.Resources.Alarms
-        ImageIndex = 57
-        SelectedImageIndex = 57
+        ImageIndex = RES.ImageManagement.mainImgList.AccessClosed
+        SelectedImageIndex = RES.ImageManagement.mainImgList.AccessClosed
         m_fm = fm
         m_lsi = lsi
     End Sub

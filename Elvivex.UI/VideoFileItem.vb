@@ -11,8 +11,8 @@ Public Class VideoFileItem
     Private m_iCameraID As Integer
     Public Sub New(ByVal strFileName As String, ByRef lsi As LocalServerItem, ByVal iCameraID As Integer)
         MyBase.New()
-        Me.ImageIndex = 31
-        Me.SelectedImageIndex = 32
+        Me.ImageIndex = RES.ImageManagement.mainImgList.VideoFile
+        Me.SelectedImageIndex = RES.ImageManagement.mainImgList.VideoFile_Selected
         Me.Tag = VideoFileItem.NODE_TAG
         Me.Text = VI.GetVideoFileDisplayName(strFileName)
         m_strFile = strFileName
