@@ -15,8 +15,8 @@ Public Class AllActionNodes
         m_aryLsi = aryLsi
         Tag = NODE_TAG
         Text = "Actions"
-        ImageIndex = 54
-        SelectedImageIndex = 54
+        ImageIndex = Elvivex.RES.ImageManagement.mainImgList.TaskButtons
+        SelectedImageIndex = Elvivex.RES.ImageManagement.mainImgList.TaskButtons
         InitializeNode()
     End Sub
 

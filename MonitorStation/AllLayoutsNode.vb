@@ -17,8 +17,8 @@ Public Class AllLayoutsNode
         m_bServerName = bServerName
         Tag = NODE_TAG
         Text = My.Resources.Layout
-        ImageIndex = 12
-        SelectedImageIndex = 13
+        ImageIndex = Elvivex.RES.ImageManagement.mainImgList.LayoutImage
+        SelectedImageIndex = Elvivex.RES.ImageManagement.mainImgList.LayoutImage_Selected
         InitializeNode()
     End Sub
 

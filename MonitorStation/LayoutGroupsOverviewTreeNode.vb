@@ -14,8 +14,8 @@ Public Class LayoutGroupsOverviewTreeNode
         m_aryLsi = aryLsi
         Tag = NODE_TAG
         Text = My.Resources.Group
-        ImageIndex = 12
-        SelectedImageIndex = 13
+        ImageIndex = Elvivex.RES.ImageManagement.mainImgList.LayoutImage
+        SelectedImageIndex = Elvivex.RES.ImageManagement.mainImgList.LayoutImage_Selected
         InitializeNodes()
     End Sub
 

@@ -57,13 +57,13 @@ Public Class SearchResults
 
             ' apply an image index based on the tag in the main tree nodes
             If nod.Tag.ToString = "IPSERVER_NODE" Then
-                lvItm.ImageIndex = 19
+                lvItm.ImageIndex = ImageManagement.mainImgList.ServerGood
             ElseIf nod.Tag.ToString = "IPCameraItem" Then
-                lvItm.ImageIndex = 0
+                lvItm.ImageIndex = ImageManagement.mainImgList.Camera_Normal
             ElseIf nod.Tag.ToString = "LAYOUTELEMENT_NODE" Then
                 lvItm.ImageIndex = 34
             ElseIf nod.Tag.ToString = "FACILITYMAP_NODE" Then
-                lvItm.ImageIndex = 10
+                lvItm.ImageIndex = ImageManagement.mainImgList.FacilityMap
             End If
 
             lvFound.Items.Add(lvItm)

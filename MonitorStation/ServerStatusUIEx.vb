@@ -303,7 +303,7 @@ Public Class ServerStatusUIEx
                             End If
                         End If
 
-                        lvItem.ImageIndex = 23
+                        lvItem.ImageIndex = RES.ImageManagement.mainImgList.CameraGood
                         lvStatus.Items.Add(lvItem)
                     End If
 
@@ -327,7 +327,7 @@ Public Class ServerStatusUIEx
             lvItem = New ListViewItem
 
             lvItem.Text = lsi.Name
-            lvItem.ImageIndex = 25
+            lvItem.ImageIndex = RES.ImageManagement.mainImgList.ServerUnknown
             ' Entries without a Server show "Unknown" and lsi.IPAddress. Entries whose
             ' HealthStatus is Nothing stop after the IP column.
             If Not lsi.Server Is Nothing Then
@@ -341,7 +341,7 @@ Public Class ServerStatusUIEx
                     lvItem.SubItems.Add(lsi.HealthStatus.Cameras.Count)
                 End If
 
-                lvItem.ImageIndex = 19
+                lvItem.ImageIndex = RES.ImageManagement.mainImgList.ServerGood
             Else
                 lvItem.SubItems.Add(My.Resources.Resources.Unknown)
                 lvItem.SubItems.Add(lsi.IPAddress.ToString)
@@ -364,7 +364,7 @@ Public Class ServerStatusUIEx
                 ' Both the name and the x64/x86 lookup match hms.UniqueServerID against
                 ' Server.ServerID. If no server matches, the row has no architecture column.
                 lvItem.Text = GetServerName(CInt(hms.UniqueServerID))
-                lvItem.ImageIndex = 19
+                lvItem.ImageIndex = RES.ImageManagement.mainImgList.ServerGood
                 lvItem.SubItems.Add(CInt(hms.CPUUsage).ToString & " %")
                 lvItem.SubItems.Add(hms.MemoryUsage.ToString() & " MB")
                 lvItem.SubItems.Add(hms.GetTotalMemoryInMB().ToString & " MB")
@@ -461,7 +461,7 @@ Public Class ServerStatusUIEx
                     End If
                 End If
             Next
-            lvItem.ImageIndex = 14
+            lvItem.ImageIndex = RES.ImageManagement.mainImgList.UsersImage
 
             lvUsers.Items.Add(lvItem)
         Next
@@ -507,7 +507,7 @@ Public Class ServerStatusUIEx
                                 lDirSize = Val(s.Substring(s.IndexOf("-") + 1))
                                 days = CommandChannelCommands.GetNumberOfDaysOfVideo(cam, lsi)
                                 Dim lviCam As New ListViewItem
-                                lviCam.ImageIndex = 23
+                                lviCam.ImageIndex = RES.ImageManagement.mainImgList.CameraGood
                                 lviCam.Text = lsi.Server.Cameras.GetCameraID(cam).CameraName
                                 lviCam.SubItems.Add(days)
                                 lviCam.SubItems.Add(GetDisplayString(lDirSize))

@@ -10,8 +10,8 @@ Public Class ServersGroupNode
     Public Sub New(strGroupName As String)
         Me.Tag = NODE_TAG
         Me.Text = strGroupName
-        Me.ImageIndex = 4
-        Me.SelectedImageIndex = 5
+        Me.ImageIndex = Elvivex.RES.ImageManagement.mainImgList.ServerImage
+        Me.SelectedImageIndex = Elvivex.RES.ImageManagement.mainImgList.ServerImage_Selected
 
         m_aryLsi = New ArrayList
         ' Each server loaded goes through AddServer, which rewrites the saved group entry once per
