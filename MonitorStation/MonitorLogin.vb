@@ -124,7 +124,7 @@ Public Class MonitorLogin
         If chkWindowsLogin.Checked And MonitorStation.m_mOptions.VerifyADLogin Then
             'Need to check that this is a valid User Name and Password
 
-            'SI00046911 - instead of doing a badexceptions.show here, simply check if theres a valid nameformat and use that to popup the alert
+            ' Instead of doing a badexceptions.show here, simply check if theres a valid nameformat and use that to popup the alert
             Dim bValidUser As Boolean = False
             Dim strDetails As String = String.Empty
             ' A blank domain is rejected before the directory is contacted.
@@ -302,7 +302,6 @@ Public Class MonitorLogin
                 cboDomain.Text = d
 
             Catch ex As Exception
-                'SI00046911
                 m_bEnableAD = False
             End Try
         End If

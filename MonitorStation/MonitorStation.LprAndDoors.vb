@@ -189,7 +189,6 @@ Partial Public Class MonitorStation
 #End Region
 
 #Region "Door Status"
-    ' BV-8593
     Public Sub StartMonitoringDoor(ByVal doorId As Integer)
         ' These door calls pass straight to m_DoorStatusManager, so it must be set before any of
         ' them is used.

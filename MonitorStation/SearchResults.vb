@@ -76,7 +76,7 @@ Public Class SearchResults
         ' select the first one
         lvFound.Items(0).Selected = True
 
-        '//EDGE-4358 Camera search pop up menu remove when only one entry is found
+        ' Camera search pop up menu remove when only one entry is found
         ' did we only find one node
         If lvFound.Items.Count = 1 Then
 
