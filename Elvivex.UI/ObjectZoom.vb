@@ -345,7 +345,7 @@ Public Class ObjectZoom
                                 ' m_CurSrcRect picks the part of the frame to show, which is how
                                 ' region zoom works for DrawDib. 24 is the bit depth also used by
                                 ' the BMP header and the overlay code.
-                                retval = m_Disp.Draw(m_ImageBuf, m_ImageSize, CType(m_H, System.IntPtr), 0, 0, picZoom.Width, picZoom.Height, m_CurSrcRect.X, m_CurSrcRect.Y, m_CurSrcRect.Width, m_CurSrcRect.Height, m_ImageWidth, m_ImageHeight, 0, 24, False)
+                                retval = m_Disp.Draw(m_ImageBuf, m_ImageSize, m_H, 0, 0, picZoom.Width, picZoom.Height, m_CurSrcRect.X, m_CurSrcRect.Y, m_CurSrcRect.Width, m_CurSrcRect.Height, m_ImageWidth, m_ImageHeight, 0, 24, False)
                             End If
                         End If
                     Case VI.DisplayMode.Direct3d
