@@ -86,6 +86,10 @@ Friend Class StationWithStandIn
         t.GetField("m_CurrentVIUniversalLayout", flags).SetValue(Nothing, Nothing)
         t.GetField("m_tmpVIUniversalLayout", flags).SetValue(Nothing, Nothing)
         t.GetField("m_bPaused", flags).SetValue(Nothing, False)
+        ' The event viewers' motion thread ends with the main window; the next window's viewer starts it anew.
+        Dim tracker As Type = GetType(CameraMotionDetectionTracker)
+        tracker.GetField("m_iCountClients", flags).SetValue(Nothing, 0)
+        CType(tracker.GetField("m_CallingThread", flags).GetValue(Nothing), Threading.Thread)?.Join(2000)
     End Sub
 
     ''' <summary>Makes the node the one the tree's menus act on, as a click on it does.</summary>
