@@ -480,7 +480,7 @@ Public Class AccessConfiguration
                         If txtConnectionString.Text.Length > 0 Then returnVal = True _
                         Else returnVal = False
                     Case VITypes.ACCESSCONTROLTYPE.PAXTON
-                        If txtServer.Text.Length > 0 And txtUser.Text.Length > 0 Then returnVal = True _
+                        If txtServer.Text.Length > 0 And txtUser.Text.Length > 0 And IsNumeric(txtPort.Text) Then returnVal = True _
                         Else returnVal = False
                     Case VITypes.ACCESSCONTROLTYPE.INFINIAS
                         If txtServer.Text.Length = 0 Then
@@ -564,6 +564,10 @@ Public Class AccessConfiguration
                         If Not IsNumeric(txtPort.Text) Or txtPort.Text = "0" Then
                             iErrorCount += 1
                             strError = strError & "Port, "
+                        End If
+                        If Not IsNumeric(txtEventPort.Text) Then
+                            iErrorCount += 1
+                            strError = strError & "Event Port, "
                         End If
                         If iErrorCount > 0 Then
                             System.Windows.Forms.MessageBox.Show("The following values are required: " + strError.Trim.TrimEnd(","c), My.Resources.AccessConfig, MessageBoxButtons.OK, MessageBoxIcon.Error)

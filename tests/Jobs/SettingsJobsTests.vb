@@ -149,6 +149,29 @@ Public Class SettingsJobsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The access configuration refuses a port or event port box that holds no number, with the
+    ''' generic type and with Paxton, and Apply stays on.
+    ''' </summary>
+    <Fact>
+    Public Sub TheAccessConfigurationRefusesAPortThatIsNoNumber()
+        Using st As New Station
+            Dim setup As MonitorStation.SetupContainer = OpenSetup(st)
+            Dim access As Object = SetupTab(setup, GetType(AccessConfiguration))
+            Member(Of Control)(access, "txtServer").Text = "door1"
+            Member(Of Control)(access, "txtPort").Text = "8080"
+            Member(Of Control)(access, "txtEventPort").Text = ""
+            Station.Press(setup, "btnApply")
+            Assert.Equal("The following values are required: Event Port", st.Messages.Single)
+            Member(Of ComboBox)(access, "cboxAccCtrlType").SelectedIndex = 3
+            Member(Of Control)(access, "txtUser").Text = "operator"
+            Member(Of Control)(access, "txtPort").Text = ""
+            Station.Press(setup, "btnApply")
+            Assert.Empty(st.Errors)
+            Assert.True(Member(Of Button)(setup, "btnApply").Enabled)
+        End Using
+    End Sub
+
     ''' <summary>Changes on two server tabs both stand after one Apply.</summary>
     <Fact>
     Public Sub ChangesOfTwoServerTabsStandAfterOneApply()
