@@ -86,6 +86,8 @@ Public Class CameraVideoSettingsAdvanced : Implements TabSetupInterface
     Public Sub LoadCamera(ByRef cCamera As Camera, ByRef lsi As LocalServerItem) Implements TabSetupInterface.LoadCamera
         m_cCamera = cCamera
         m_lsi = lsi
+        ' Off again while the lists are refilled, when the tab is loaded a second time.
+        m_bLoaded = False
         ' The list is fetched before the capability check and is discarded when the camera lacks
         ' the setting.
         Dim alList As Collections.ArrayList = CameraSetting.Video.getGainStyleList(cCamera)

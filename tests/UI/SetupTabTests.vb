@@ -213,6 +213,24 @@ Public Class SetupTabTests
         End Using
     End Sub
 
+    ''' <summary>The advanced video tab loaded again with its camera shows it and sends nothing.</summary>
+    <Fact>
+    Public Sub TheAdvancedVideoTabLoadedAgainSendsNothing()
+        Using srv As New FakeRecordingServer()
+            Dim lsi As LocalServerItem = srv.NewLsi()
+            Dim cam As New Camera With {.CameraID = 4, .CameraName = "Yard"}
+            cam.IPCType = New IPCType With {.isGainStyle = True, .isSetGainStyle = True}
+            cam.VideoSettings.GainStyle = 1
+            Using tab As New CameraVideoSettingsAdvanced()
+                Dim iface As TabSetupInterface = tab
+                iface.LoadCamera(cam, lsi)
+                iface.LoadCamera(cam, lsi)
+                Assert.Equal(1, Ctl(Of ComboBox)(tab, "cboGainStyle").SelectedIndex)
+            End Using
+            Assert.Empty(srv.Received(VITypes.CommandCodes.VideoInformation_Set))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TheGeneralTabSendsANewCameraAsAnAddAndAKnownOneAsAnUpdate()
         Using srv As New FakeRecordingServer()
