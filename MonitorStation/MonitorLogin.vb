@@ -431,9 +431,14 @@ Public Class MonitorLogin
 
     Private Sub txtDatabase_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDatabase.TextChanged
         If m_bLoaded = False Then Return
-        ' Each edit after load rebuilds the string from the server box alone, replacing any string
-        ' chosen through btnDatabase.
-        m_strDB = "SERVER=" & txtDatabase.Text & "; UID=sa;PWD=YOUR_DB_PASSWORD;Database=InsightEnt"
+        ' Each edit after load puts the server box into the string and keeps its user, password and
+        ' database, those chosen through btnDatabase or saved.
+        Dim strServer As String = String.Empty
+        Dim strUser As String = String.Empty
+        Dim strPass As String = String.Empty
+        Dim strDBName As String = String.Empty
+        UI.AdvancedDBSetup.SetValuesFromString(m_strDB, strServer, strUser, strPass, strDBName)
+        m_strDB = "SERVER=" & txtDatabase.Text & "; UID=" & strUser & ";PWD=" & strPass & ";Database=" & strDBName
 
     End Sub
 

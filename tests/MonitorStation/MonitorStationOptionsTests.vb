@@ -40,6 +40,17 @@ Public Class MonitorStationOptionsTests
         Assert.Equal("SERVER=127.0.0.1; UID=viewer;PWD=pw;Database=Station", optsNext.LoginDatabaseConnection)
     End Sub
 
+    ''' <summary>A server typed in the login's database box keeps the saved user and password.</summary>
+    <Fact>
+    Public Sub TheLoginDatabaseBoxChangesOnlyTheServer()
+        MonitorStation.MonitorStation.m_mOptions = New MonitorStationOptions With {.LoginDatabaseConnection = "SERVER=db1; UID=viewer;PWD=pw;Database=Station"}
+        Using frm As New MonitorLogin
+            frm.Show()
+            frm.Controls.Find("txtDatabase", True)(0).Text = "db2"
+            Assert.Equal("SERVER=db2; UID=viewer;PWD=pw;Database=Station", Member(frm, "m_strDB"))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TheOptionsDialogShowsTheOptionsKept()
         Dim opts As New MonitorStationOptions
