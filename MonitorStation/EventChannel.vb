@@ -116,6 +116,7 @@ Public Class EventChannel
         Dim passwordchar As String
         Dim port As Integer
         Dim UID As Long
+        Dim lsi As UI.LocalServerItem = m_tmpLsi
 
         UID = m_tmpLsi.UID
         usernamechar = New String(m_tmpLsi.UserName)
@@ -124,7 +125,7 @@ Public Class EventChannel
         port = m_tmpLsi.Port
         m_bHoldLsi = False
         While m_bShutDown = False
-            If m_tmpLsi.Status = UI.LocalServerItem.ConnectionStatus.Paused Then
+            If lsi.Status = UI.LocalServerItem.ConnectionStatus.Paused Then
                 Exit While
             End If
 
