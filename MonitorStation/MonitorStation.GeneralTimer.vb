@@ -59,389 +59,393 @@ Partial Public Class MonitorStation
                 Static hshCamerasAlarmLaunched As Dictionary(Of Integer, Date) = New Dictionary(Of Integer, Date)
 
                 For Each items As ServerEventItem In m_aryActionsToService
-                    Select Case items.GetEvent
-                        Case ServerEventItem.EventType.LiveAlarm
-                            If (m_mOptions.AlarmPlaySound) Then
-                                VI.PlayAudioFile(m_mOptions.AlarmSound)
-                            End If
-                            If (m_mOptions.AlarmOpenFM) Then
-                                For Each lsi As LocalServerItem In m_aryLsi
-                                    If lsi.FacilityMapArray IsNot Nothing Then
-                                        For Each FM As FaciltyMap In lsi.FacilityMapArray
-                                            For Each fmi As FacilityMapItem In FM.FacilityMapItems
-                                                ' And binds tighter than Or. This matches either an
-                                                ' item ID, or a Direction that equals iData1 on an
-                                                ' item linked to a facility map.
-                                                If (fmi.ItemID = items.iData1 Or fmi.Direction = items.iData1 And fmi.LinkType = VITypes.FacilityMapItemTypes.FacilityMap) Then
-                                                    Dim fms As FacilityMapShow = New FacilityMapShow(FM, lsi, pnlFront, m_Layout, m_aryLsi)
-                                                    fms.Integrated = False
-                                                    fms.AryLsi = m_aryLsi
-                                                    fms.Owner = Me
-                                                    fms.Width = pnlFront.Width
-                                                    fms.Height = pnlFront.Height
-                                                    fms.Show()
-                                                    fms.BringToFront()
-                                                    ' This only leaves the item loop for this map. Every
-                                                    ' other map on every server can still open its own
-                                                    ' window for the same alarm.
-                                                    Exit For
-                                                End If
-                                            Next
-                                        Next
-                                    End If
-                                Next
-                            End If
-
-                            If (m_mOptions.AlarmLiveWindow) Then
-                                For Each lsi As LocalServerItem In m_aryLsi
-                                    If lsi.FacilityMapArray IsNot Nothing Then
-                                        For Each FM As FaciltyMap In lsi.FacilityMapArray
-                                            For Each fmi As FacilityMapItem In FM.FacilityMapItems
-                                                If (fmi.ItemID = items.iData1 Or fmi.Direction = items.iData1) Then
-                                                    LaunchLiveWindow(lsi, fmi.LinkID, True)
-                                                    ' Exit Select ends handling of this event after the
-                                                    ' first match. At most one live window opens per
-                                                    ' alarm, and later servers are not searched.
-                                                    Exit Select
-                                                End If
-                                            Next
-                                        Next
-                                    End If
-                                Next
-                            End If
-                        Case ServerEventItem.EventType.ShowMessageBox
-                            If Not m_mOptions.BlockRulesMessagePopups Then
-                                For Each lsi As LocalServerItem In m_aryLsi
-                                    If (lsi.Server IsNot Nothing) Then
-                                        Dim cam As Camera = lsi.Server.Cameras.GetCameraID(items.iData1)
-                                        If cam IsNot Nothing Then
-                                            Dim msgAlert As MessageAlert = New MessageAlert(m_aryLsi, items, cam)
-                                            msgAlert.Show()
-                                        End If
-                                    End If
-                                Next
-                            End If
-                        Case ServerEventItem.EventType.LaunchAlarmWindow
-                            Dim cam As Camera
-                            cam = MainLayoutControl.GetCameraFromAryLsi(items.iData2, m_aryLsi)
-                            Dim strName As String
-                            If (cam Is Nothing) Then
-                                strName = String.Empty
-                            Else
-                                strName = cam.CameraName
-                            End If
-                            Me.LaunchAlarmWindow(items, strName)
-                        Case ServerEventItem.EventType.AutoSwitchToAlarmTab
-                            m_mOptions.ExitConfirm = False
-                            RestartVideoApplication()
-                        Case ServerEventItem.EventType.SwitchLayout
-                            Select Case items.iData1
-                                Case Elvivex.LIB.AppLoad.LoadType.None
-                                    Dim tmpLayout As New LayoutClass()
-                                    tmpLayout.Cameras = items.strData1
-                                    MainLayoutControl.ChangeLayoutToMultiLayoutClass(tmpLayout, m_aryLsi, pnlFront)
-
-                                Case AppLoad.LoadType.LoadAnIPCamera
-                                    Dim tmpCam As Camera = MainLayoutControl.GetCameraFromAryLsi(items.iData3, m_aryLsi)
-                                    Dim tmpLsi As LocalServerItem = MainLayoutControl.GetLsiByCameraID(m_aryLsi, items.iData3)
-                                    MainLayoutControl.ChangeLayoutToCamera(tmpCam, tmpLsi, pnlFront, True)
-                                Case AppLoad.LoadType.LoadAServer
-                                    Dim tmpLsi As LocalServerItem = MainLayoutControl.GetLsiByServerID(m_aryLsi, items.ServerUniqueID)
-                                    MainLayoutControl.ChangeLayoutToServer(tmpLsi, pnlFront, True)
-                                Case AppLoad.LoadType.LoadALayout
-                                    Dim tmpLayout As LayoutClass = MainLayoutControl.GetLayoutByLayoutID(m_aryLsi, items.iData3)
-                                    If tmpLayout IsNot Nothing Then
-                                        MainLayoutControl.ChangeLayoutToMultiLayoutClass(tmpLayout, m_aryLsi, pnlFront)
-                                    End If
-
-                                Case Else
-
-                            End Select
-
-                        Case ServerEventItem.EventType.LaunchLiveWindow
-                            For Each lsi As LocalServerItem In m_aryLsi
-                                If (Not lsi.Server Is Nothing) Then
-                                    If (lsi.Server.ServerID = items.ServerUniqueID) Then
-                                        LaunchLiveWindow(lsi, items.iData2, False)
-                                    End If
+                    Try
+                        Select Case items.GetEvent
+                            Case ServerEventItem.EventType.LiveAlarm
+                                If (m_mOptions.AlarmPlaySound) Then
+                                    VI.PlayAudioFile(m_mOptions.AlarmSound)
                                 End If
-                            Next
-                        Case ServerEventItem.EventType.LPRLicensePlateAdded
-                            Dim bFound As Boolean = False
-
-                            For Each lsi As LocalServerItem In m_aryLsi
-                                If lsi.LicenseItems IsNot Nothing Then
-                                    For Each licenseplate As LicensePlateItem In lsi.LicenseItems
-                                        If licenseplate.LicenseID = items.iData3 Then
-                                            ' The throttle is per plate ID. An alarm relaunches
-                                            ' only when no time is stored or at least 5 minutes
-                                            ' have passed. For example, stored 10:00 and an event at
-                                            ' 10:03 gives 3, so the alarm is suppressed.
-                                            If Not hshCamerasAlarmLaunched.ContainsKey(items.iData3) OrElse Now.Subtract(hshCamerasAlarmLaunched(items.iData3)).TotalMinutes >= 5 Then
-                                                LaunchLPRAlarm(licenseplate)
-                                            End If
-
-                                            ' The timestamp is refreshed on every matching event,
-                                            ' even a suppressed one. A plate reported every few
-                                            ' minutes therefore stays quiet until it has been
-                                            ' silent for 5 minutes. The event's time is stored, so
-                                            ' the minutes passed also count across midnight.
-                                            hshCamerasAlarmLaunched(items.iData3) = Now
-                                            bFound = True
-                                            Exit For
-                                        End If
-                                    Next
-                                    ' bFound stops the search after the first matching plate
-                                    ' across all servers. One event acts on at most one plate.
-                                    If bFound Then Exit For
-                                End If
-                            Next
-
-                        Case ServerEventItem.EventType.LPRLicensePlateRemoved
-                            Dim bFound As Boolean = False
-
-                            For Each lsi As LocalServerItem In m_aryLsi
-                                If lsi.LicenseItems IsNot Nothing Then
-                                    For Each licenseplate As LicensePlateItem In lsi.LicenseItems
-                                        If licenseplate.LicenseID = items.iData3 Then
-                                            RemoveLPRAlarm(licenseplate)
-                                            bFound = True
-                                            If hshCamerasAlarmLaunched.ContainsKey(items.iData3) Then
-                                                ' Dropping the entry means the next add for this
-                                                ' plate raises its alarm immediately.
-                                                hshCamerasAlarmLaunched.Remove(items.iData3)
-                                            End If
-                                            Exit For
-                                        End If
-                                    Next
-                                    If bFound Then Exit For
-                                End If
-                            Next
-
-                        Case ServerEventItem.EventType.UpdateCameras
-                            If (m_Layout IsNot Nothing) Then
-                                m_Layout.UpdateCameras(m_aryLsi, pnlFront)
-                            End If
-                        Case ServerEventItem.EventType.CameraDown
-                            SetCameraStatus(items, False)
-                            If Not m_mOptions.BlockWarningPopups Then
-                                Dim errorMessage As ErrorCameraWrite = New ErrorCameraWrite(m_aryLsi, items)
-                                errorMessage.Text = My.Resources.CameraDown
-                                errorMessage.Show()
-                            End If
-                        Case ServerEventItem.EventType.CameraRestored
-                            SetCameraStatus(items, True)
-                            If Not m_mOptions.BlockWarningPopups Then
-                                Dim errorMessage As ErrorCameraWrite = New ErrorCameraWrite(m_aryLsi, items)
-                                errorMessage.Text = My.Resources.CameraRestored
-                                errorMessage.Show()
-                            End If
-
-
-                        Case ServerEventItem.EventType.IPCameraStarted
-                            SetCameraStatus(items, True)
-                            If Not m_mOptions.BlockWarningPopups Then
-                                Dim errorMessage As ErrorCameraWrite = New ErrorCameraWrite(m_aryLsi, items)
-                                errorMessage.Show()
-                            End If
-                        Case ServerEventItem.EventType.IPCameraStopped
-                        Case ServerEventItem.EventType.ServerConnected
-                            For Each lsi As LocalServerItem In m_aryLsi
-                                If (lsi.Port = items.iData1 And lsi.IPAddress = items.strData1) Then
-                                End If
-                            Next
-                        Case ServerEventItem.EventType.ViewingPauseCompletely, ServerEventItem.EventType.ViewingResume
-                            ' The event channel lost or regained a server: each server's status is checked again.
-                            PollServers()
-                        Case ServerEventItem.EventType.CannotWriteToRemoteDB
-                            For Each lsi As LocalServerItem In m_aryLsi
-                                If (Not lsi.Server Is Nothing) Then
-                                    If (lsi.Server.ServerID = items.iData1) Then
-                                        ' This switches the server to its backup database and
-                                        ' flags it for update. The restored event reverses both
-                                        ' settings.
-                                        lsi.Server.UseBackupDB = True
-                                        lsi.NeedsUpdate = True
-                                    End If
-                                End If
-                            Next
-                        Case ServerEventItem.EventType.WriteToRemoteDBRestored
-                            For Each lsi As LocalServerItem In m_aryLsi
-                                If (Not lsi.Server Is Nothing) Then
-                                    If (lsi.Server.ServerID = items.iData1) Then
-                                        lsi.Server.UseBackupDB = False
-                                        lsi.NeedsUpdate = True
-                                    End If
-                                End If
-                            Next
-                        Case ServerEventItem.EventType.SQLServerOffline, ServerEventItem.EventType.SQLServerOnline
-                            bNeedsIPCamSort = True
-                        Case ServerEventItem.EventType.SendMessageBox
-                            If Not m_mOptions.BlockRulesMessagePopups Then
-                                Dim showmessage As MessageAlert = New MessageAlert(m_aryLsi, items)
-                                showmessage.Show()
-                            End If
-                        Case ServerEventItem.EventType.RoaredByAlert
-                            Dim iServerID As Integer
-                            Dim iCameraID As Integer
-
-                            iServerID = items.iData1
-                            iCameraID = items.iData2
-
-                            If Not m_mOptions.BlockRulesLayoutSwitch Then
-                                Dim lsi As LocalServerItem
-                                lsi = MainLayoutControl.GetLsiByCameraID(m_aryLsi, iCameraID)
-                                If (Not lsi Is Nothing) Then
-                                    If (lsi.Server.ServerID = iServerID) Then
-                                        Dim theCamera As Camera = MainLayoutControl.GetCameraFromAryLsi(lsi.Server.ServerID, iCameraID, m_aryLsi)
-                                        If (theCamera IsNot Nothing) Then
-                                            MainLayoutControl.ChangeLayoutToCamera(theCamera, lsi, pnlFront, True)
-                                        End If
-                                    End If
-                                End If
-                            End If
-
-                        Case ServerEventItem.EventType.SendSwitchLayout
-                            Dim iServerID As Integer
-                            Dim iLayoutID As Integer
-
-                            iServerID = items.iData1
-                            iLayoutID = items.iData2
-
-                            If Not m_mOptions.BlockRulesLayoutSwitch Then
-                                Dim lsi As LocalServerItem
-                                lsi = MainLayoutControl.GetLsiByServerID(m_aryLsi, iServerID)
-                                For Each layout As LayoutClass In lsi.LayoutArray
-                                    If layout.LayoutID = iLayoutID Then
-                                        MainLayoutControl.ChangeLayoutToMultiLayoutClass(layout, m_aryLsi, pnlFront)
-                                    End If
-                                Next
-                            End If
-
-                        Case ServerEventItem.EventType.PlayAudio
-                            Dim iServerID As Integer
-                            Dim iCameraID As Integer
-                            iServerID = items.iData1
-                            iCameraID = items.iData2
-
-                            Dim strWavePlayerMessage As String = My.Resources.WavePlayerMessage
-
-                            ' The current playback is stopped before the server and camera of the
-                            ' player are replaced.
-                            wpcAudio.StopPlaying()
-                            For Each lsi As LocalServerItem In m_aryLsi
-                                If (Not lsi.Server Is Nothing) Then
-                                    If (lsi.Server.ServerID = iServerID) Then
-                                        ' If several entries share the server ID, the last one
-                                        ' wins for both the player's LSI and the camera name in
-                                        ' the message.
-                                        wpcAudio.LSI = lsi
-                                        Dim cam As Camera = lsi.Server.Cameras.GetCameraID(iCameraID)
-                                        If Not cam Is Nothing Then
-                                            strWavePlayerMessage = strWavePlayerMessage + cam.CameraName
-                                        End If
-                                    End If
-                                End If
-                            Next
-                            wpcAudio.CameraID = iCameraID
-                            wpcAudio.SetWavePlayerText(strWavePlayerMessage)
-                            wpcAudio.Start()
-
-                        Case ServerEventItem.EventType.SendInstantReplay
-                            Dim iServerID As Integer
-                            Dim iCameraID As Integer
-                            iServerID = items.iData1
-                            iCameraID = items.iData2
-
-                            If Not m_mOptions.BlockRulesInstantReplay Then
-                                Dim lsi As LocalServerItem
-                                lsi = MainLayoutControl.GetLsiByCameraID(m_aryLsi, iCameraID)
-                                If (lsi.Server.ServerID = iServerID) Then
-
-
-                                    LaunchInstantReplay(lsi, iCameraID)
-                                End If
-                            End If
-
-                        Case ServerEventItem.EventType.PauseState
-                            If items.iData1 = 0 Then
-                                ' The Tag set here is read by the blackout check further down.
-                                ' "Paused" stops that check from running.
-                                tsbPause.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Pause_Down)
-                                tsbPause.Tag = "Paused"
-                            Else
-                                tsbPause.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Pause)
-                                tsbPause.Tag = "OK"
-                            End If
-                        Case ServerEventItem.EventType.RequestClientTaskUI
-                            For Each lsi As LocalServerItem In m_aryLsi
-                                If lsi.Server IsNot Nothing Then
-                                    If lsi.Server.ServerID = items.ServerUniqueID Then
-
-                                        Dim values() As String = items.strData2.Split(",")
-                                        For Each str As String In values
-                                            For Each task As ClientTask In lsi.ClientTasks
-                                                ' Each comma-separated entry is converted with CDbl.
-                                                ' A non-numeric entry throws, which ends the whole
-                                                ' batch in the Catch above. The camera ID conversion
-                                                ' below behaves the same way.
-                                                If task.ClientTaskID <> CDbl(str) Then Continue For
-
-                                                Dim tmpCTQ As New ClientTaskQueue()
-                                                tmpCTQ.UserName = m_mOptions.CurrentUserName
-                                                tmpCTQ.ClientTaskID = task.ClientTaskID
-                                                tmpCTQ.ServerID = task.ServerID
-                                                tmpCTQ.Name = task.Name
-                                                tmpCTQ.TaskType = task.TaskType
-                                                tmpCTQ.DueDate = Now
-                                                tmpCTQ.UserInputRequired = (task.intParameter3 <> 0)
-                                                tmpCTQ.Status = ClientTaskQueue.QueueStatus.Requested
-                                                Dim strCameraIDs As String = task.strParameter1
-                                                For Each strCameraID As String In strCameraIDs.Split(",")
-                                                    Dim cameraID As Integer = CInt(strCameraID)
-                                                    tmpCTQ.Cameras.Add(cameraID)
+                                If (m_mOptions.AlarmOpenFM) Then
+                                    For Each lsi As LocalServerItem In m_aryLsi
+                                        If lsi.FacilityMapArray IsNot Nothing Then
+                                            For Each FM As FaciltyMap In lsi.FacilityMapArray
+                                                For Each fmi As FacilityMapItem In FM.FacilityMapItems
+                                                    ' And binds tighter than Or. This matches either an
+                                                    ' item ID, or a Direction that equals iData1 on an
+                                                    ' item linked to a facility map.
+                                                    If (fmi.ItemID = items.iData1 Or fmi.Direction = items.iData1 And fmi.LinkType = VITypes.FacilityMapItemTypes.FacilityMap) Then
+                                                        Dim fms As FacilityMapShow = New FacilityMapShow(FM, lsi, pnlFront, m_Layout, m_aryLsi)
+                                                        fms.Integrated = False
+                                                        fms.AryLsi = m_aryLsi
+                                                        fms.Owner = Me
+                                                        fms.Width = pnlFront.Width
+                                                        fms.Height = pnlFront.Height
+                                                        fms.Show()
+                                                        fms.BringToFront()
+                                                        ' This only leaves the item loop for this map. Every
+                                                        ' other map on every server can still open its own
+                                                        ' window for the same alarm.
+                                                        Exit For
+                                                    End If
                                                 Next
-                                                CommandChannelCommands.UpdateClientTasksQueue(tmpCTQ, lsi)
                                             Next
+                                        End If
+                                    Next
+                                End If
 
+                                If (m_mOptions.AlarmLiveWindow) Then
+                                    For Each lsi As LocalServerItem In m_aryLsi
+                                        If lsi.FacilityMapArray IsNot Nothing Then
+                                            For Each FM As FaciltyMap In lsi.FacilityMapArray
+                                                For Each fmi As FacilityMapItem In FM.FacilityMapItems
+                                                    If (fmi.ItemID = items.iData1 Or fmi.Direction = items.iData1) Then
+                                                        LaunchLiveWindow(lsi, fmi.LinkID, True)
+                                                        ' Exit Select ends handling of this event after the
+                                                        ' first match. At most one live window opens per
+                                                        ' alarm, and later servers are not searched.
+                                                        Exit Select
+                                                    End If
+                                                Next
+                                            Next
+                                        End If
+                                    Next
+                                End If
+                            Case ServerEventItem.EventType.ShowMessageBox
+                                If Not m_mOptions.BlockRulesMessagePopups Then
+                                    For Each lsi As LocalServerItem In m_aryLsi
+                                        If (lsi.Server IsNot Nothing) Then
+                                            Dim cam As Camera = lsi.Server.Cameras.GetCameraID(items.iData1)
+                                            If cam IsNot Nothing Then
+                                                Dim msgAlert As MessageAlert = New MessageAlert(m_aryLsi, items, cam)
+                                                msgAlert.Show()
+                                            End If
+                                        End If
+                                    Next
+                                End If
+                            Case ServerEventItem.EventType.LaunchAlarmWindow
+                                Dim cam As Camera
+                                cam = MainLayoutControl.GetCameraFromAryLsi(items.iData2, m_aryLsi)
+                                Dim strName As String
+                                If (cam Is Nothing) Then
+                                    strName = String.Empty
+                                Else
+                                    strName = cam.CameraName
+                                End If
+                                Me.LaunchAlarmWindow(items, strName)
+                            Case ServerEventItem.EventType.AutoSwitchToAlarmTab
+                                m_mOptions.ExitConfirm = False
+                                RestartVideoApplication()
+                            Case ServerEventItem.EventType.SwitchLayout
+                                Select Case items.iData1
+                                    Case Elvivex.LIB.AppLoad.LoadType.None
+                                        Dim tmpLayout As New LayoutClass()
+                                        tmpLayout.Cameras = items.strData1
+                                        MainLayoutControl.ChangeLayoutToMultiLayoutClass(tmpLayout, m_aryLsi, pnlFront)
+
+                                    Case AppLoad.LoadType.LoadAnIPCamera
+                                        Dim tmpCam As Camera = MainLayoutControl.GetCameraFromAryLsi(items.iData3, m_aryLsi)
+                                        Dim tmpLsi As LocalServerItem = MainLayoutControl.GetLsiByCameraID(m_aryLsi, items.iData3)
+                                        MainLayoutControl.ChangeLayoutToCamera(tmpCam, tmpLsi, pnlFront, True)
+                                    Case AppLoad.LoadType.LoadAServer
+                                        Dim tmpLsi As LocalServerItem = MainLayoutControl.GetLsiByServerID(m_aryLsi, items.ServerUniqueID)
+                                        MainLayoutControl.ChangeLayoutToServer(tmpLsi, pnlFront, True)
+                                    Case AppLoad.LoadType.LoadALayout
+                                        Dim tmpLayout As LayoutClass = MainLayoutControl.GetLayoutByLayoutID(m_aryLsi, items.iData3)
+                                        If tmpLayout IsNot Nothing Then
+                                            MainLayoutControl.ChangeLayoutToMultiLayoutClass(tmpLayout, m_aryLsi, pnlFront)
+                                        End If
+
+                                    Case Else
+
+                                End Select
+
+                            Case ServerEventItem.EventType.LaunchLiveWindow
+                                For Each lsi As LocalServerItem In m_aryLsi
+                                    If (Not lsi.Server Is Nothing) Then
+                                        If (lsi.Server.ServerID = items.ServerUniqueID) Then
+                                            LaunchLiveWindow(lsi, items.iData2, False)
+                                        End If
+                                    End If
+                                Next
+                            Case ServerEventItem.EventType.LPRLicensePlateAdded
+                                Dim bFound As Boolean = False
+
+                                For Each lsi As LocalServerItem In m_aryLsi
+                                    If lsi.LicenseItems IsNot Nothing Then
+                                        For Each licenseplate As LicensePlateItem In lsi.LicenseItems
+                                            If licenseplate.LicenseID = items.iData3 Then
+                                                ' The throttle is per plate ID. An alarm relaunches
+                                                ' only when no time is stored or at least 5 minutes
+                                                ' have passed. For example, stored 10:00 and an event at
+                                                ' 10:03 gives 3, so the alarm is suppressed.
+                                                If Not hshCamerasAlarmLaunched.ContainsKey(items.iData3) OrElse Now.Subtract(hshCamerasAlarmLaunched(items.iData3)).TotalMinutes >= 5 Then
+                                                    LaunchLPRAlarm(licenseplate)
+                                                End If
+
+                                                ' The timestamp is refreshed on every matching event,
+                                                ' even a suppressed one. A plate reported every few
+                                                ' minutes therefore stays quiet until it has been
+                                                ' silent for 5 minutes. The event's time is stored, so
+                                                ' the minutes passed also count across midnight.
+                                                hshCamerasAlarmLaunched(items.iData3) = Now
+                                                bFound = True
+                                                Exit For
+                                            End If
                                         Next
-                                        Dim frmCTR As ClientTaskRequest
-                                        ' Only one ClientTaskRequest window is kept in m_hWindows.
-                                        ' It is recreated when it has been closed and disposed,
-                                        ' and restored and raised when it is only minimized.
-                                        ' Either way its grid is refreshed with the newly queued
-                                        ' tasks.
-                                        If Me.m_hWindows(MSTypes.Dialogs.ClientTaskRequest) Is Nothing Then
-                                            frmCTR = New ClientTaskRequest(lsi)
-                                            Me.m_hWindows(MSTypes.Dialogs.ClientTaskRequest) = frmCTR
-                                            frmCTR.Show()
-                                        Else
-                                            frmCTR = CType(Me.m_hWindows(MSTypes.Dialogs.ClientTaskRequest), ClientTaskRequest)
-                                            If frmCTR.IsDisposed Then
+                                        ' bFound stops the search after the first matching plate
+                                        ' across all servers. One event acts on at most one plate.
+                                        If bFound Then Exit For
+                                    End If
+                                Next
+
+                            Case ServerEventItem.EventType.LPRLicensePlateRemoved
+                                Dim bFound As Boolean = False
+
+                                For Each lsi As LocalServerItem In m_aryLsi
+                                    If lsi.LicenseItems IsNot Nothing Then
+                                        For Each licenseplate As LicensePlateItem In lsi.LicenseItems
+                                            If licenseplate.LicenseID = items.iData3 Then
+                                                RemoveLPRAlarm(licenseplate)
+                                                bFound = True
+                                                If hshCamerasAlarmLaunched.ContainsKey(items.iData3) Then
+                                                    ' Dropping the entry means the next add for this
+                                                    ' plate raises its alarm immediately.
+                                                    hshCamerasAlarmLaunched.Remove(items.iData3)
+                                                End If
+                                                Exit For
+                                            End If
+                                        Next
+                                        If bFound Then Exit For
+                                    End If
+                                Next
+
+                            Case ServerEventItem.EventType.UpdateCameras
+                                If (m_Layout IsNot Nothing) Then
+                                    m_Layout.UpdateCameras(m_aryLsi, pnlFront)
+                                End If
+                            Case ServerEventItem.EventType.CameraDown
+                                SetCameraStatus(items, False)
+                                If Not m_mOptions.BlockWarningPopups Then
+                                    Dim errorMessage As ErrorCameraWrite = New ErrorCameraWrite(m_aryLsi, items)
+                                    errorMessage.Text = My.Resources.CameraDown
+                                    errorMessage.Show()
+                                End If
+                            Case ServerEventItem.EventType.CameraRestored
+                                SetCameraStatus(items, True)
+                                If Not m_mOptions.BlockWarningPopups Then
+                                    Dim errorMessage As ErrorCameraWrite = New ErrorCameraWrite(m_aryLsi, items)
+                                    errorMessage.Text = My.Resources.CameraRestored
+                                    errorMessage.Show()
+                                End If
+
+
+                            Case ServerEventItem.EventType.IPCameraStarted
+                                SetCameraStatus(items, True)
+                                If Not m_mOptions.BlockWarningPopups Then
+                                    Dim errorMessage As ErrorCameraWrite = New ErrorCameraWrite(m_aryLsi, items)
+                                    errorMessage.Show()
+                                End If
+                            Case ServerEventItem.EventType.IPCameraStopped
+                            Case ServerEventItem.EventType.ServerConnected
+                                For Each lsi As LocalServerItem In m_aryLsi
+                                    If (lsi.Port = items.iData1 And lsi.IPAddress = items.strData1) Then
+                                    End If
+                                Next
+                            Case ServerEventItem.EventType.ViewingPauseCompletely, ServerEventItem.EventType.ViewingResume
+                                ' The event channel lost or regained a server: each server's status is checked again.
+                                PollServers()
+                            Case ServerEventItem.EventType.CannotWriteToRemoteDB
+                                For Each lsi As LocalServerItem In m_aryLsi
+                                    If (Not lsi.Server Is Nothing) Then
+                                        If (lsi.Server.ServerID = items.iData1) Then
+                                            ' This switches the server to its backup database and
+                                            ' flags it for update. The restored event reverses both
+                                            ' settings.
+                                            lsi.Server.UseBackupDB = True
+                                            lsi.NeedsUpdate = True
+                                        End If
+                                    End If
+                                Next
+                            Case ServerEventItem.EventType.WriteToRemoteDBRestored
+                                For Each lsi As LocalServerItem In m_aryLsi
+                                    If (Not lsi.Server Is Nothing) Then
+                                        If (lsi.Server.ServerID = items.iData1) Then
+                                            lsi.Server.UseBackupDB = False
+                                            lsi.NeedsUpdate = True
+                                        End If
+                                    End If
+                                Next
+                            Case ServerEventItem.EventType.SQLServerOffline, ServerEventItem.EventType.SQLServerOnline
+                                bNeedsIPCamSort = True
+                            Case ServerEventItem.EventType.SendMessageBox
+                                If Not m_mOptions.BlockRulesMessagePopups Then
+                                    Dim showmessage As MessageAlert = New MessageAlert(m_aryLsi, items)
+                                    showmessage.Show()
+                                End If
+                            Case ServerEventItem.EventType.RoaredByAlert
+                                Dim iServerID As Integer
+                                Dim iCameraID As Integer
+
+                                iServerID = items.iData1
+                                iCameraID = items.iData2
+
+                                If Not m_mOptions.BlockRulesLayoutSwitch Then
+                                    Dim lsi As LocalServerItem
+                                    lsi = MainLayoutControl.GetLsiByCameraID(m_aryLsi, iCameraID)
+                                    If (Not lsi Is Nothing) Then
+                                        If (lsi.Server.ServerID = iServerID) Then
+                                            Dim theCamera As Camera = MainLayoutControl.GetCameraFromAryLsi(lsi.Server.ServerID, iCameraID, m_aryLsi)
+                                            If (theCamera IsNot Nothing) Then
+                                                MainLayoutControl.ChangeLayoutToCamera(theCamera, lsi, pnlFront, True)
+                                            End If
+                                        End If
+                                    End If
+                                End If
+
+                            Case ServerEventItem.EventType.SendSwitchLayout
+                                Dim iServerID As Integer
+                                Dim iLayoutID As Integer
+
+                                iServerID = items.iData1
+                                iLayoutID = items.iData2
+
+                                If Not m_mOptions.BlockRulesLayoutSwitch Then
+                                    Dim lsi As LocalServerItem
+                                    lsi = MainLayoutControl.GetLsiByServerID(m_aryLsi, iServerID)
+                                    For Each layout As LayoutClass In lsi.LayoutArray
+                                        If layout.LayoutID = iLayoutID Then
+                                            MainLayoutControl.ChangeLayoutToMultiLayoutClass(layout, m_aryLsi, pnlFront)
+                                        End If
+                                    Next
+                                End If
+
+                            Case ServerEventItem.EventType.PlayAudio
+                                Dim iServerID As Integer
+                                Dim iCameraID As Integer
+                                iServerID = items.iData1
+                                iCameraID = items.iData2
+
+                                Dim strWavePlayerMessage As String = My.Resources.WavePlayerMessage
+
+                                ' The current playback is stopped before the server and camera of the
+                                ' player are replaced.
+                                wpcAudio.StopPlaying()
+                                For Each lsi As LocalServerItem In m_aryLsi
+                                    If (Not lsi.Server Is Nothing) Then
+                                        If (lsi.Server.ServerID = iServerID) Then
+                                            ' If several entries share the server ID, the last one
+                                            ' wins for both the player's LSI and the camera name in
+                                            ' the message.
+                                            wpcAudio.LSI = lsi
+                                            Dim cam As Camera = lsi.Server.Cameras.GetCameraID(iCameraID)
+                                            If Not cam Is Nothing Then
+                                                strWavePlayerMessage = strWavePlayerMessage + cam.CameraName
+                                            End If
+                                        End If
+                                    End If
+                                Next
+                                wpcAudio.CameraID = iCameraID
+                                wpcAudio.SetWavePlayerText(strWavePlayerMessage)
+                                wpcAudio.Start()
+
+                            Case ServerEventItem.EventType.SendInstantReplay
+                                Dim iServerID As Integer
+                                Dim iCameraID As Integer
+                                iServerID = items.iData1
+                                iCameraID = items.iData2
+
+                                If Not m_mOptions.BlockRulesInstantReplay Then
+                                    Dim lsi As LocalServerItem
+                                    lsi = MainLayoutControl.GetLsiByCameraID(m_aryLsi, iCameraID)
+                                    If (lsi.Server.ServerID = iServerID) Then
+
+
+                                        LaunchInstantReplay(lsi, iCameraID)
+                                    End If
+                                End If
+
+                            Case ServerEventItem.EventType.PauseState
+                                If items.iData1 = 0 Then
+                                    ' The Tag set here is read by the blackout check further down.
+                                    ' "Paused" stops that check from running.
+                                    tsbPause.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Pause_Down)
+                                    tsbPause.Tag = "Paused"
+                                Else
+                                    tsbPause.Image = ImageManagement.GetImage(ImageManagement.GeneralImageList.Pause)
+                                    tsbPause.Tag = "OK"
+                                End If
+                            Case ServerEventItem.EventType.RequestClientTaskUI
+                                For Each lsi As LocalServerItem In m_aryLsi
+                                    If lsi.Server IsNot Nothing Then
+                                        If lsi.Server.ServerID = items.ServerUniqueID Then
+
+                                            Dim values() As String = items.strData2.Split(",")
+                                            For Each str As String In values
+                                                For Each task As ClientTask In lsi.ClientTasks
+                                                    ' Each comma-separated entry is converted with CDbl.
+                                                    ' A non-numeric entry throws, which ends this event
+                                                    ' in the Catch below; the rest of the batch is still
+                                                    ' handled. The camera ID conversion below behaves the
+                                                    ' same way.
+                                                    If task.ClientTaskID <> CDbl(str) Then Continue For
+
+                                                    Dim tmpCTQ As New ClientTaskQueue()
+                                                    tmpCTQ.UserName = m_mOptions.CurrentUserName
+                                                    tmpCTQ.ClientTaskID = task.ClientTaskID
+                                                    tmpCTQ.ServerID = task.ServerID
+                                                    tmpCTQ.Name = task.Name
+                                                    tmpCTQ.TaskType = task.TaskType
+                                                    tmpCTQ.DueDate = Now
+                                                    tmpCTQ.UserInputRequired = (task.intParameter3 <> 0)
+                                                    tmpCTQ.Status = ClientTaskQueue.QueueStatus.Requested
+                                                    Dim strCameraIDs As String = task.strParameter1
+                                                    For Each strCameraID As String In strCameraIDs.Split(",")
+                                                        Dim cameraID As Integer = CInt(strCameraID)
+                                                        tmpCTQ.Cameras.Add(cameraID)
+                                                    Next
+                                                    CommandChannelCommands.UpdateClientTasksQueue(tmpCTQ, lsi)
+                                                Next
+
+                                            Next
+                                            Dim frmCTR As ClientTaskRequest
+                                            ' Only one ClientTaskRequest window is kept in m_hWindows.
+                                            ' It is recreated when it has been closed and disposed,
+                                            ' and restored and raised when it is only minimized.
+                                            ' Either way its grid is refreshed with the newly queued
+                                            ' tasks.
+                                            If Me.m_hWindows(MSTypes.Dialogs.ClientTaskRequest) Is Nothing Then
                                                 frmCTR = New ClientTaskRequest(lsi)
                                                 Me.m_hWindows(MSTypes.Dialogs.ClientTaskRequest) = frmCTR
                                                 frmCTR.Show()
                                             Else
-                                                If frmCTR.WindowState = FormWindowState.Minimized Then
-                                                    frmCTR.WindowState = FormWindowState.Normal
+                                                frmCTR = CType(Me.m_hWindows(MSTypes.Dialogs.ClientTaskRequest), ClientTaskRequest)
+                                                If frmCTR.IsDisposed Then
+                                                    frmCTR = New ClientTaskRequest(lsi)
+                                                    Me.m_hWindows(MSTypes.Dialogs.ClientTaskRequest) = frmCTR
+                                                    frmCTR.Show()
+                                                Else
+                                                    If frmCTR.WindowState = FormWindowState.Minimized Then
+                                                        frmCTR.WindowState = FormWindowState.Normal
+                                                    End If
+                                                    frmCTR.BringToFront()
                                                 End If
-                                                frmCTR.BringToFront()
-                                            End If
 
+                                            End If
+                                            frmCTR.RefreshGrid()
                                         End If
-                                        frmCTR.RefreshGrid()
                                     End If
-                                End If
-                            Next
-                    End Select
+                                Next
+                        End Select
+                    Catch ex As Exception
+                    End Try
                 Next
             End If
 
         Catch ex As Exception
         Finally
-            ' This runs in Finally, so the pending events are discarded even when handling one of
-            ' them throws. The events after the failing one in that batch are never handled. The
-            ' empty Catch means such failures leave no trace.
+            ' This runs in Finally, so the pending events are discarded even when handling them
+            ' throws. An event whose own handling throws is dropped without a trace, and the events
+            ' after it in the batch are still handled.
             SyncLock m_aryActionsToService
                 If m_aryActionsToService IsNot Nothing Then
                     m_aryActionsToService.Clear()

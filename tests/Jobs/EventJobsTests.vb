@@ -19,6 +19,12 @@ Public Class EventJobsTests
             Station.Until(Function() wpc.CameraID = 2)
             Assert.Equal(2, wpc.CameraID)
             Assert.Equal(Station.Resource("WavePlayerMessage") & "Parking Lot", CType(Member(wpc, "lstStatus"), ListBox).Items(0))
+
+            ' An instant replay of a camera no server holds fails; the event after it is still handled.
+            MonitorStation.MonitorStation.m_aryActionsToService.AddRange(New ServerEventItem() {
+                New ServerEventItem With {.GetEvent = ServerEventItem.EventType.SendInstantReplay, .iData1 = 1, .iData2 = 99},
+                New ServerEventItem With {.GetEvent = ServerEventItem.EventType.PlayAudio, .iData1 = 1, .iData2 = 1}})
+            Assert.True(Station.Until(Function() wpc.CameraID = 1))
         End Using
     End Sub
 
