@@ -268,6 +268,7 @@ Public Class ScrollingEventViewer
         For Each lsi As LocalServerItem In m_aryLsi
             If Not lsi.LayoutArray Is Nothing Then
                 For Each layou As Elvivex.LIB.LayoutClass In lsi.LayoutArray
+                    If layou.LayoutID <> iLayoutID Then Continue For
                     strLayName = "Layout - " & layou.Name
                     Return strLayName
                 Next

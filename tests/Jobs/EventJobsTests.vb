@@ -48,6 +48,19 @@ Public Class EventJobsTests
         End Using
     End Sub
 
+    ''' <summary>A layout change in the event viewer names the layout of its ID.</summary>
+    <Fact>
+    Public Sub TheEventViewerNamesTheChangedLayout()
+        Using st As New Station
+            st.Click("mnuEventViewer")
+            Dim viewer As Control = st.Form.Controls.Find("dgEvents", True).First
+            MonitorStation.ScrollingEventViewer.NewEvent(New ServerEventItemExtended With {.ServerItem = New ServerEventItem With {.GetEvent = ServerEventItem.EventType.LayoutChanged, .iData2 = 2}})
+            Dim changed = Function(r As DataGridViewRow) CStr(r.Cells(1).Value) = ServerEventItem.EventType.LayoutChanged.ToString
+            Assert.True(Station.Until(Function() Station.Rows(viewer).Any(changed)))
+            Assert.Equal("Layout - Entrance", CStr(Station.Rows(viewer).First(changed).Cells(3).Value))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' Filter settings of the event viewer, with camera motion turned off and OK, take the motion
     ''' rows the stand-in's pictures gave off the grid without waiting for a new event.
