@@ -39,8 +39,7 @@ Public Class CameraVideoSettingsAdvanced : Implements TabSetupInterface
         If grpSentry.Visible And Not chkUseDefault.Checked Then
             ' Sentry calibration is stored as five dot-separated fields: X.Y.Radius.unwarp180.1.
             ' For example, X 640, Y 480, radius 400 with unwarp checked gives "640.480.400.1.1".
-            ' IsDefaultWarp reads the fourth field only when there are exactly four fields. With
-            ' five fields it reads the last field as the orientation instead.
+            ' IsDefaultWarp reads the fourth field back as unwarp and the fifth as the orientation.
             cCamera.MultiBroadCastIP = numX.Value.ToString & "." & numY.Value.ToString & "." & numRad.Value.ToString & "." & (IIf(chkUnwarp180.Checked, "1", "0")).ToString & ".1"
         End If
         ' if they are using a panomorph then go out and find the panorama setup values
@@ -165,7 +164,7 @@ Public Class CameraVideoSettingsAdvanced : Implements TabSetupInterface
                     grp360.Visible = False
             End Select
             ' IsDefaultWarp returns the flag and, when it returns False, also fills numX, numY and
-            ' numRad, plus unwarp or orientation, from the stored string.
+            ' numRad, plus unwarp and, with five fields, the orientation, from the stored string.
             chkUseDefault.Checked = IsDefaultWarp(cCamera)
         Else
             grpSentry.Visible = False
@@ -236,6 +235,7 @@ Public Class CameraVideoSettingsAdvanced : Implements TabSetupInterface
                     chkUnwarp180.Checked = False
                 End If
             Case 5
+                chkUnwarp180.Checked = Val(strarray(3)) > 0
                 ' The index must fall within the three orientation items, or setting SelectedIndex
                 ' throws.
                 cboOrientation.SelectedIndex = CInt(Val(strarray(4)))

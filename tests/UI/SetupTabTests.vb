@@ -231,6 +231,27 @@ Public Class SetupTabTests
         End Using
     End Sub
 
+    ''' <summary>A panorama camera's calibration saved with unwarp shows it checked when loaded again.</summary>
+    <Fact>
+    Public Sub TheAdvancedVideoTabShowsTheSavedCalibrationWithItsUnwarp()
+        Dim cam As New Camera With {.CameraID = 5, .TypeKey = "sentry360", .CurPanoramaCameraType = IPCType.PanoramaCameraType.Multi, .IPCType = New IPCType}
+        Using tab As New CameraVideoSettingsAdvanced()
+            Dim iface As TabSetupInterface = tab
+            iface.LoadCamera(cam, Nothing)
+            tab.Show()
+            Ctl(Of CheckBox)(tab, "chkUseDefault").Checked = False
+            Ctl(Of NumericUpDown)(tab, "numX").Value = 640
+            Ctl(Of CheckBox)(tab, "chkUnwarp180").Checked = True
+            iface.GetCameraChanges(cam)
+        End Using
+        Using tab As New CameraVideoSettingsAdvanced()
+            CType(tab, TabSetupInterface).LoadCamera(cam, Nothing)
+            Assert.False(Ctl(Of CheckBox)(tab, "chkUseDefault").Checked)
+            Assert.Equal(640D, Ctl(Of NumericUpDown)(tab, "numX").Value)
+            Assert.True(Ctl(Of CheckBox)(tab, "chkUnwarp180").Checked)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TheGeneralTabSendsANewCameraAsAnAddAndAKnownOneAsAnUpdate()
         Using srv As New FakeRecordingServer()
