@@ -10,6 +10,7 @@ Public Class CameraVideoSettings
     Private m_bLoaded As Boolean = False
     Private m_CurrentVIUniversalLayout As VIUniversalLayout = Nothing
     Private m_bChanged As Boolean = False
+    Private m_vsLoaded As CameraSetting.Video = Nothing
 
     ''' <summary>
     ''' ToString returns DisplayName so the combo shows readable text while keeping the transform
@@ -41,6 +42,11 @@ Public Class CameraVideoSettings
         ' Any exception while filling the sliders is ignored and stops the remaining sliders from
         ' being set, but the rotation list below is still built.
         Try
+            ' The values as loaded, which RestoreCameraSettings sends back after the sliders have
+            ' changed the camera's.
+            m_vsLoaded = New CameraSetting.Video With {.Hue = m_cCamera.VideoSettings.Hue, .Contrast = m_cCamera.VideoSettings.Contrast,
+                .Sharpness = m_cCamera.VideoSettings.Sharpness, .Brightness = m_cCamera.VideoSettings.Brightness, .Saturation = m_cCamera.VideoSettings.Saturation,
+                .Red = m_cCamera.VideoSettings.Red, .Green = m_cCamera.VideoSettings.Green, .Blue = m_cCamera.VideoSettings.Blue}
             If m_cCamera.IPCType.IsSetHue Then
                 scrollHue.Value = ClampToRange(m_cCamera.VideoSettings.Hue, scrollHue.Minimum, scrollHue.Maximum)
                 txtHue.Text = scrollHue.Value.ToString
@@ -343,40 +349,41 @@ Public Class CameraVideoSettings
     End Sub
 
     ''' <summary>
-    ''' Resends the stored value for each supported setting whose slider differs from it. Disabled
-    ''' sliders are skipped, so settings the camera type cannot take are never sent.
+    ''' Resends the value loaded with the camera for each supported setting whose slider differs
+    ''' from it. Disabled sliders are skipped, so settings the camera type cannot take are never
+    ''' sent.
     ''' </summary>
     Public Sub RestoreCameraSettings()
-        If scrollBrightness.Enabled AndAlso scrollBrightness.Value <> m_cCamera.VideoSettings.Brightness Then
-            CommandChannelCommands.SetSingleVideoSetting(m_cCamera, [LIB].VITypes.VideoSetType.VideoSet_Brightness, m_cCamera.VideoSettings.Brightness, m_lsi)
+        If scrollBrightness.Enabled AndAlso scrollBrightness.Value <> m_vsLoaded.Brightness Then
+            CommandChannelCommands.SetSingleVideoSetting(m_cCamera, [LIB].VITypes.VideoSetType.VideoSet_Brightness, m_vsLoaded.Brightness, m_lsi)
         End If
 
-        If scrollHue.Enabled AndAlso scrollHue.Value <> m_cCamera.VideoSettings.Hue Then
-            CommandChannelCommands.SetSingleVideoSetting(m_cCamera, [LIB].VITypes.VideoSetType.VideoSet_Hue, m_cCamera.VideoSettings.Hue, m_lsi)
+        If scrollHue.Enabled AndAlso scrollHue.Value <> m_vsLoaded.Hue Then
+            CommandChannelCommands.SetSingleVideoSetting(m_cCamera, [LIB].VITypes.VideoSetType.VideoSet_Hue, m_vsLoaded.Hue, m_lsi)
         End If
 
-        If scrollSaturation.Enabled AndAlso scrollSaturation.Value <> m_cCamera.VideoSettings.Saturation Then
-            CommandChannelCommands.SetSingleVideoSetting(m_cCamera, [LIB].VITypes.VideoSetType.VideoSet_Saturation, m_cCamera.VideoSettings.Saturation, m_lsi)
+        If scrollSaturation.Enabled AndAlso scrollSaturation.Value <> m_vsLoaded.Saturation Then
+            CommandChannelCommands.SetSingleVideoSetting(m_cCamera, [LIB].VITypes.VideoSetType.VideoSet_Saturation, m_vsLoaded.Saturation, m_lsi)
         End If
 
-        If scrollContrast.Enabled AndAlso scrollContrast.Value <> m_cCamera.VideoSettings.Contrast Then
-            CommandChannelCommands.SetSingleVideoSetting(m_cCamera, [LIB].VITypes.VideoSetType.VideoSet_Contrast, m_cCamera.VideoSettings.Contrast, m_lsi)
+        If scrollContrast.Enabled AndAlso scrollContrast.Value <> m_vsLoaded.Contrast Then
+            CommandChannelCommands.SetSingleVideoSetting(m_cCamera, [LIB].VITypes.VideoSetType.VideoSet_Contrast, m_vsLoaded.Contrast, m_lsi)
         End If
 
-        If scrollSharpness.Enabled AndAlso scrollSharpness.Value <> m_cCamera.VideoSettings.Sharpness Then
-            CommandChannelCommands.SetSingleVideoSetting(m_cCamera, [LIB].VITypes.VideoSetType.VideoSet_Sharpness, m_cCamera.VideoSettings.Sharpness, m_lsi)
+        If scrollSharpness.Enabled AndAlso scrollSharpness.Value <> m_vsLoaded.Sharpness Then
+            CommandChannelCommands.SetSingleVideoSetting(m_cCamera, [LIB].VITypes.VideoSetType.VideoSet_Sharpness, m_vsLoaded.Sharpness, m_lsi)
         End If
 
-        If scrollRed.Enabled AndAlso scrollRed.Value <> m_cCamera.VideoSettings.Red Then
-            CommandChannelCommands.SetSingleVideoSetting(m_cCamera, [LIB].VITypes.VideoSetType.VideoSet_RBGRed, m_cCamera.VideoSettings.Red, m_lsi)
+        If scrollRed.Enabled AndAlso scrollRed.Value <> m_vsLoaded.Red Then
+            CommandChannelCommands.SetSingleVideoSetting(m_cCamera, [LIB].VITypes.VideoSetType.VideoSet_RBGRed, m_vsLoaded.Red, m_lsi)
         End If
 
-        If scrollGreen.Enabled AndAlso scrollGreen.Value <> m_cCamera.VideoSettings.Green Then
-            CommandChannelCommands.SetSingleVideoSetting(m_cCamera, [LIB].VITypes.VideoSetType.VideoSet_RGBGreen, m_cCamera.VideoSettings.Green, m_lsi)
+        If scrollGreen.Enabled AndAlso scrollGreen.Value <> m_vsLoaded.Green Then
+            CommandChannelCommands.SetSingleVideoSetting(m_cCamera, [LIB].VITypes.VideoSetType.VideoSet_RGBGreen, m_vsLoaded.Green, m_lsi)
         End If
 
-        If scrollBlue.Enabled AndAlso scrollBlue.Value <> m_cCamera.VideoSettings.Blue Then
-            CommandChannelCommands.SetSingleVideoSetting(m_cCamera, [LIB].VITypes.VideoSetType.VideoSet_RGBBlue, m_cCamera.VideoSettings.Blue, m_lsi)
+        If scrollBlue.Enabled AndAlso scrollBlue.Value <> m_vsLoaded.Blue Then
+            CommandChannelCommands.SetSingleVideoSetting(m_cCamera, [LIB].VITypes.VideoSetType.VideoSet_RGBBlue, m_vsLoaded.Blue, m_lsi)
         End If
 
     End Sub

@@ -213,6 +213,27 @@ Public Class SetupTabTests
         End Using
     End Sub
 
+    ''' <summary>A slider moved and then undone sends the camera its loaded value again.</summary>
+    <Fact>
+    Public Sub TheVideoTabSendsTheLoadedValueBackWhenASliderIsUndone()
+        Using srv As New FakeRecordingServer()
+            Dim lsi As LocalServerItem = srv.NewLsi()
+            Dim cam As New Camera With {.CameraID = 4, .CameraName = "Yard", .IPCType = New IPCType With {.IsSetBrightness = True}}
+            cam.VideoSettings.Brightness = 40
+            Using tab As New CameraVideoSettings()
+                CType(tab, TabSetupInterface).LoadCamera(cam, lsi)
+                Dim bar As HScrollBar = Ctl(Of HScrollBar)(tab, "scrollBrightness")
+                bar.Value = 70
+                GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(bar, {New ScrollEventArgs(ScrollEventType.ThumbPosition, 70)})
+                tab.RestoreCameraSettings()
+                tab.Destroy()
+            End Using
+            Assert.True(Threading.SpinWait.SpinUntil(Function() srv.Received(VITypes.CommandCodes.VideoInformation_Set).Count = 2, 3000))
+            Dim sent As CommonCMDHeader = CType(srv.Received(VITypes.CommandCodes.VideoInformation_Set).Last().Payload, CommonCMDHeader)
+            Assert.Equal(40, sent.IntParameter3)
+        End Using
+    End Sub
+
     ''' <summary>The advanced video tab loaded again with its camera shows it and sends nothing.</summary>
     <Fact>
     Public Sub TheAdvancedVideoTabLoadedAgainSendsNothing()
