@@ -154,6 +154,14 @@ Partial Public Class MainLayoutControl
             If aryTags.Length = 4 Then
                 Dim oCam As Camera = GetCameraFromAryLsi(CInt(aryTags(2)), m_aryLsi)
                 Dim lsi As LocalServerItem = GetLsiByLsiID(m_aryLsi, CLng(aryTags(1)))
+                ' A camera ID of -1 means the camera comes from the layout item and the server
+                ' from that camera.
+                If CLng(aryTags(2)) = -1 Then
+                    Dim cli As CameraLayoutItem = GetCameraLayoutByID(CULng(aryTags(3)))
+                    lsi = GetLsiByCameraID(m_aryLsi, cli.CameraID)
+                    If lsi Is Nothing Then Return
+                    oCam = lsi.Server.Cameras.GetCameraID(cli.CameraID)
+                End If
 
                 Dim bIsForced As Boolean = DataStreamingControl.CameraStatus.IsForceRecord(oCam.CameraID, lsi.Server.UniqueServerID)
                 ' The local status flips before the command is sent, whatever the server does with

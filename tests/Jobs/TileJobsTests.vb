@@ -79,6 +79,13 @@ Public Class TileJobsTests
             Dim sent = srv.Received(VITypes.CommandCodes.ForcedRecordMode_Set).Select(Function(r) CType(r.Payload, CommonCMDHeader)).ToList
             Assert.Equal({1, CInt(VITypes.ForcedRecordMode.FullFrame)}, {sent(0).IntParameter1, sent(0).IntParameter2})
             Assert.Equal({1, CInt(VITypes.ForcedRecordMode.None)}, {sent(1).IntParameter1, sent(1).IntParameter2})
+
+            ' A tour cell's tag carries camera -1; the camera it shows now is the one forced.
+            Dim aryTags() As String = CameraLayoutItem.m_CurrentLayoutItem.Split("_"c)
+            CameraLayoutItem.m_CurrentLayoutItem = String.Join("_", aryTags(0), aryTags(1), "-1", aryTags(3))
+            MonitorStation.MainLayoutControl.ChangeRecordType(Nothing, EventArgs.Empty)
+            Station.Until(Function() srv.Received(VITypes.CommandCodes.ForcedRecordMode_Set).Count = 3)
+            Assert.Equal(1, CType(srv.Received(VITypes.CommandCodes.ForcedRecordMode_Set).Last.Payload, CommonCMDHeader).IntParameter1)
         End Using
     End Sub
 
