@@ -57,7 +57,7 @@ Public Class CustomToolbar
     End Sub
 
     Public Sub AddButton(ByRef ctb As CustomToolbarButton)
-        m_aryButtons.Add(ctb)
+        m_aryButtons.Add(ctb.Name)
     End Sub
 
     Public Sub AutoUpdate()

@@ -114,9 +114,12 @@ Public Class MonitorStationJobsTests
                 dlg.Show()
                 CType(Member(dlg, "chkShowText"), CheckBox).Checked = True
                 CType(Member(dlg, "lstAction"), ListBox).SelectedItem = "Event Display"
-                CustomToolbarButton.AddButtonToConfigure(dlg.GetCustomButton())
+                Dim ctb As CustomToolbarButton = dlg.GetCustomButton()
+                CustomToolbarButton.AddButtonToConfigure(ctb)
+                Dim tb As New CustomToolbar With {.Name = "Toolbar 1"}
+                tb.AddButton(ctb)
+                CustomToolbar.AddNewToolbar(tb)
             End Using
-            CustomToolbar.AddNewToolbar(New CustomToolbar With {.Name = "Toolbar 1", .Buttons = "Button 1"})
 
             st.StartStation()
             Dim tsc As ToolStripContainer = CType(Member(st.Station, "tscMainToolsStripContainer"), ToolStripContainer)
