@@ -173,8 +173,10 @@ Public Class Last30SecVideo
     End Sub
 
     ''' <summary>
-    ''' Like SetFileToPlay, this must be called before the form loads, and the start frame is
-    ''' the event index.
+    ''' Like SetFileToPlay, this must be called before the form loads. The range runs from
+    ''' PreEventSecond before the event index to PostEventSecond after it, at the camera's
+    ''' recording frame rate: event 650 at 5 frames a second, 15 before and 20 after, plays 575
+    ''' to 750.
     ''' </summary>
     Public Sub SetFileToPlay_AccessControl(ByVal FileName As String, ByVal CameraID As Integer, ByVal EventIndex As Integer, ByVal PreEventSecond As Integer, ByVal PostEventSecond As Integer, ByRef lsi As LocalServerItem)
         m_b30SecondMode = False
@@ -184,7 +186,9 @@ Public Class Last30SecVideo
         m_FileName.IPAddress = lsi.IPAddress
         m_FileName.Port = lsi.Port
 
-        m_StartFrameIndex = EventIndex
+        Dim dRate As Double = lsi.Server.Cameras.GetCameraID(CameraID).RecordingFrameRate
+        m_StartFrameIndex = Math.Max(0, EventIndex - CInt(PreEventSecond * dRate))
+        m_EndFrameIndex = EventIndex + CInt(PostEventSecond * dRate)
         m_iCameraID = CameraID
 
 

@@ -51,6 +51,15 @@ Public Class StandInJobsTests
             ' 08:02:10 less 15 s is frame 115 s * 5 of the file that starts at 08:00:00.
             Assert.Equal(575L, CLng(bar.StartPos))
             Assert.True(Jobs.Station.Until(Function() CLng(bar.Value) > 575, 10))
+
+            ' In the replay window an entry at frame 650 plays from 15 s before it to 20 s after.
+            Dim replay As New MonitorStation.Last30SecVideo(New ArrayList From {st.Lsi})
+            replay.UniqueServerID = st.Lsi.Server.UniqueServerID
+            replay.SetFileToPlay_AccessControl("1\2026-01-05\080000.avi", 1, 650, 15, 20, st.Lsi)
+            replay.Show()
+            Dim barReplay As Object = replay.Controls.Find("MediaTrackBar", True)(0)
+            Assert.Equal({575L, 750L}, {CLng(barReplay.StartPos), CLng(barReplay.StopPos)})
+            replay.Close()
         End Using
     End Sub
 
