@@ -369,6 +369,7 @@ Public Class MonitorOptionsUserBased
                     ctl.Width = tsi.Width
                     ctl.Height = tsi.Height
                 End If
+                If ctl Is Nothing Then Continue For
                 Select Case tsi.Container
                     Case MSTypes.Container.Bottom
                         tss.BottomToolStripPanel.Controls.Add(ctl)
