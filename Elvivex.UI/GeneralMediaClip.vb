@@ -1137,7 +1137,8 @@ Public Class GeneralMediaClip
 
     ''' <summary>
     ''' Runs on the background thread started by the save routines. The export branches set
-    ''' m_isClipFinished in a Finally block, which is what releases the UI thread's wait loop.
+    ''' m_isClipFinished in a Finally block, which is what releases the UI thread's wait loop; a
+    ''' failed export is reported here.
     ''' </summary>
     Private Sub SaveClipToFile()
         If m_DstFileName Is Nothing Then
@@ -1191,7 +1192,7 @@ Public Class GeneralMediaClip
                 ' written is in m_CurTotalNumFrmsInClip.
                 m_ClipLength = Math.Min(m_StreamingTotalNumFrames, (StopPos - StartPos + 1))
             Catch ex As Exception
-                Throw New Exception("Failed to Export Video File " & m_DstFileName)
+                MessageBox.Show("Failed to Export Video File " & m_DstFileName, My.Resources.IPServer, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally
                 m_isClipFinished = True
             End Try
@@ -1220,7 +1221,7 @@ Public Class GeneralMediaClip
                     End If
                     m_ClipLength = m_AviClipGenerator.NumFrmsWritten
                 Catch ex As Exception
-                    Throw New Exception("Failed to Export Video File " & m_DstFileName)
+                    MessageBox.Show("Failed to Export Video File " & m_DstFileName, My.Resources.IPServer, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Finally
                     m_isClipFinished = True
                     If Not m_AviClipGenerator Is Nothing Then
@@ -1256,7 +1257,7 @@ Public Class GeneralMediaClip
                     End If
                 Catch ex As Exception
                     m_isClipSucceeded = False
-                    Throw New Exception(My.Resources.GeneralVideoClip_ErrorFailed & m_DstFileName)
+                    MessageBox.Show(My.Resources.GeneralVideoClip_ErrorFailed & m_DstFileName, My.Resources.IPServer, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Finally
                     m_isClipFinished = True
                     If Not m_WmvCore Is Nothing Then
@@ -1290,8 +1291,9 @@ Public Class GeneralMediaClip
             Application.DoEvents()
         End While
         ' After Cancel, m_bTerminate is set, so no success message and no export record are made;
-        ' a streaming export reports how many frames were saved.
-        If Not m_bTerminate Then
+        ' a streaming export reports how many frames were saved. A failed export has said so on the
+        ' worker and makes neither.
+        If m_isClipSucceeded AndAlso Not m_bTerminate Then
 
             If m_isWmvFile Then
                 MessageBox.Show(My.Resources.GeneralVideoClip_Success & m_DstFileName & My.Resources.GeneralVideoClip_Success_2 & vbCrLf & My.Resources.GeneralVideoClip_ClipDuration & m_ClipLength.ToString & My.Resources.GeneralVideoClip_Seconds, My.Resources.IPServer, MessageBoxButtons.OK)
@@ -1301,7 +1303,7 @@ Public Class GeneralMediaClip
             End If
             CommandChannelCommands.FileExportOccured(m_SrcFileName, m_LSI)
 
-        ElseIf m_bIsStreamingClip Then
+        ElseIf m_bTerminate AndAlso m_bIsStreamingClip Then
             MessageBox.Show("Clip generation is cancelled. " & vbCrLf & "Saved Frames: " & m_CurTotalNumFrmsInClip.ToString(), My.Resources.IPServer, MessageBoxButtons.OK)
 
         End If
@@ -1344,7 +1346,7 @@ Public Class GeneralMediaClip
             Application.DoEvents()
         End While
         Try
-            If Not m_bTerminate Then
+            If m_isClipSucceeded AndAlso Not m_bTerminate Then
                 Dim source As String = System.Windows.Forms.Application.StartupPath
 
                 File.Copy(source & "\ElviVex.Lib.dll", tempZipDir & "\ElviVex.Lib.dll", True)
@@ -1534,7 +1536,7 @@ Public Class GeneralMediaClip
             Application.DoEvents()
         End While
 
-        If Not m_bTerminate Then
+        If m_isClipSucceeded AndAlso Not m_bTerminate Then
             If m_isWmvFile Then
                 MessageBox.Show(My.Resources.GeneralVideoClip_ClipDuration & m_ClipLength.ToString & My.Resources.GeneralVideoClip_Seconds)
             Else
@@ -1548,7 +1550,7 @@ Public Class GeneralMediaClip
             If Not m_CDWriter.Burnit Then
                 MessageBox.Show(My.Resources.GeneralVideoClip_ErrorCDW, My.Resources.IPServer, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
-        ElseIf m_bIsStreamingClip Then
+        ElseIf m_bTerminate AndAlso m_bIsStreamingClip Then
             MessageBox.Show("Clip generation is cancelled. " & vbCrLf & "Saved Frames: " & m_CurTotalNumFrmsInClip.ToString(), My.Resources.IPServer, MessageBoxButtons.OK)
         End If
 

@@ -11,13 +11,15 @@ Namespace UI
 Public Class StreamingClipTests
 
     ''' <summary>
-    ''' Saves the dialog's clip as the named file with OK; the message box that reports the saved
-    ''' clip is closed.
+    ''' Saves the dialog's clip as the named file with OK; the message boxes that report the export
+    ''' are closed and their texts returned.
     ''' </summary>
-    Public Shared Sub SaveToFile(ByVal clip As GeneralMediaClip, ByVal folder As String, ByVal strFile As String)
+    Public Shared Function SaveToFile(ByVal clip As GeneralMediaClip, ByVal folder As String, ByVal strFile As String) As List(Of String)
+        Dim texts As New List(Of String)
         Using closer As New Timer With {.Interval = 200}
             AddHandler closer.Tick, Sub()
                                         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                            If f.GetType.Name = "MessageBoxForm" Then texts.Add(CStr(Member(f, "msgbox_text")))
                                             If f IsNot clip Then f.Close()
                                         Next
                                     End Sub
@@ -27,7 +29,8 @@ Public Class StreamingClipTests
             closer.Start()
             CType(clip.Controls.Find("btnOK", True)(0), Button).PerformClick()
         End Using
-    End Sub
+        Return texts
+    End Function
 
     <Fact>
     Public Sub AClipsFramesAreStampedFromTheRecordingsStartTime()
@@ -57,6 +60,34 @@ Public Class StreamingClipTests
             Assert.Equal(tStart, written.FrameCaptureTime(0))
             Assert.Equal(tStart.AddSeconds(2), written.FrameCaptureTime(2))
             written.Close()
+        Finally
+            Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' An export into a folder that is not there says so, once, and writes nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub AnExportIntoAMissingFolderSaysItFailed()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Dim jpg() As Byte = MediaTests.TwoColourJpeg(32, 24, Color.Red, Color.Blue)
+        Dim trace As New MediaStreamingTrace With {.StreamingWidth = 32, .StreamingHeight = 24, .StreamingFrameRate = 1, .StreamingTotalFrameNumber = 3,
+                                                   .StreamingVideoFormat = VITypes.FileFormat.AVIFORMAT, .VideoFourCC = MediaShare.FourCCValue.MJPG}
+        Dim msb As New MediaFileStreamingBufferManager
+        msb.UpdateMediaFileParams(3, 0)
+        For i As Integer = 0 To 2
+            msb.AddOneFrame(jpg, i, jpg.Length, True)
+        Next
+        Try
+            Using srv As New FakeRecordingServer(),
+                  clip As New GeneralMediaClip("rec.avi", 0, 2, True, True, srv.NewLsi(), trace, msb, Nothing, IPCType.PanoramaCameraType.None, Nothing, Nothing)
+                clip.SetToSimplifiedMode(False, False)
+                Dim texts As List(Of String) = SaveToFile(clip, Path.Combine(folder, "missing"), "clip.avi")
+                Assert.StartsWith("Failed to Export Video File", Assert.Single(texts))
+            End Using
+            Assert.Empty(Directory.GetFileSystemEntries(folder))
         Finally
             Directory.Delete(folder, True)
         End Try
