@@ -1136,19 +1136,21 @@ Public Class GeneralMediaClip
     End Sub
 
     ''' <summary>
-    ''' Runs on the background thread started by the save routines. The export branches set
-    ''' m_isClipFinished in a Finally block, which is what releases the UI thread's wait loop; a
-    ''' failed export is reported here.
+    ''' Runs on the background thread started by the save routines. The checks that refuse the
+    ''' export and the Finally blocks of the export branches set m_isClipFinished, which is what
+    ''' releases the UI thread's wait loop; a failed export is reported here.
     ''' </summary>
     Private Sub SaveClipToFile()
         If m_DstFileName Is Nothing Then
             MessageBox.Show(My.Resources.GeneralVideoClip_NoValidFile, My.Resources.IPServer, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            m_isClipFinished = True
             Return
         End If
 
         ' At least 5 characters, room for a dot and a 3-letter extension.
         If m_DstFileName.Length < 5 Then
             MessageBox.Show(My.Resources.GeneralVideoClip_NoValidFile, My.Resources.IPServer, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            m_isClipFinished = True
             Return
         End If
 
@@ -1177,6 +1179,7 @@ Public Class GeneralMediaClip
         ' of zero frames giving -1.
         If StopPos < StartPos Then
             MessageBox.Show(My.Resources.GeneralVideoClip_ErrorNotEnoughFrames, My.Resources.IPServer, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            m_isClipFinished = True
             Return
         End If
 
