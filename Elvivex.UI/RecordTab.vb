@@ -276,7 +276,7 @@ Partial Public Class RecordTab
             End If
 
 
-            If Camera.IPCType.isVCA Then
+            If Not Camera.IPCType Is Nothing AndAlso Camera.IPCType.isVCA Then
                 Me.chkEnableVCA.Visible = True
                 If .EnableVCA = 0 Then
                     Me.chkEnableVCA.Checked = False
@@ -346,7 +346,7 @@ Partial Public Class RecordTab
 
     Private Sub SetSpecialFields()
         ' Quality and resolution are only ever disabled here, never re-enabled.
-        If Not m_cCamera Is Nothing And Not m_cCamera.IPCType Is Nothing Then
+        If Not m_cCamera Is Nothing AndAlso Not m_cCamera.IPCType Is Nothing Then
             If m_cCamera.IPCType.IsSetCompression = False Then
                 Me.cboQuality.Enabled = False
             End If
@@ -384,7 +384,7 @@ Partial Public Class RecordTab
         Dim bFound As Boolean = False
 
         'capture format
-        If Not m_cCamera Is Nothing AndAlso Not m_cCamera.IPCType Is Nothing AndAlso m_cCamera.IPCType.AvailableVideoFormat Is Nothing Then
+        If m_cCamera Is Nothing OrElse m_cCamera.IPCType Is Nothing OrElse m_cCamera.IPCType.AvailableVideoFormat Is Nothing Then
             Me.lblCapture.Visible = False
             cboCaptureFormat.Visible = False
         Else

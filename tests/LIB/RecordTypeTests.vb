@@ -44,4 +44,23 @@ Public Class RecordTypeTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The tab opens with no camera yet, and with a camera of a type the client does not know,
+    ''' with no capture formats to offer.
+    ''' </summary>
+    <Fact>
+    Public Sub TheRecordTabOpensWithNoCameraOrAnUnknownType()
+        Using srv As New StandInServer, host As New Form
+            host.Show()
+            Dim lsi As LocalServerItem = srv.NewLsi()
+            Dim tab As New RecordTab(lsi) With {.TopLevel = False}
+            host.Controls.Add(tab)
+            tab.Show()
+            Assert.False(tab.Controls.Find("cboCaptureFormat", True)(0).Visible)
+            Dim cam As Camera = CommandChannelCommands.GetServerClass(lsi).Cameras(0)
+            cam.IPCType = Nothing
+            Assert.False(ShownTab(host, cam, lsi).Controls.Find("cboCaptureFormat", True)(0).Visible)
+        End Using
+    End Sub
+
 End Class
