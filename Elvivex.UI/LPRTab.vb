@@ -114,6 +114,8 @@ Public Class LPRTab
 
         m_CurrentPlugin.PlugInType = Elvivex.LIB.VIPlugin.PluginType.LPR
         m_CurrentPlugin.PluginDriveType = PluginDriveType.None
+        Dim lstPlugin As List(Of PlugInBase) = CommandChannelCommands.AddNewPlugin(m_lsi, m_CurrentPlugin)
+        RefreshForm(lstPlugin)
 
     End Sub
 End Class

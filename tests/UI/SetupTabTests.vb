@@ -310,6 +310,25 @@ Public Class SetupTabTests
         End Using
     End Sub
 
+    ''' <summary>A plate reader added on the LPR tab for a camera reaches the server and is listed.</summary>
+    <Fact>
+    Public Sub TheLprTabAddsAPlateReaderToTheServerAndListsIt()
+        Using srv As New StandInServer
+            Dim lsi As LocalServerItem = srv.NewLsi()
+            lsi.Server = CommandChannelCommands.GetServerClass(lsi)
+            Using tab As New LPRTab(lsi)
+                tab.Show()
+                Ctl(Of ComboBox)(tab, "cboCameras").SelectedIndex = 1
+                Box(tab, "txtPluginName").Text = "Gate plates"
+                Ctl(Of Button)(tab, "btnAddNew").PerformClick()
+                Dim listed As VIPlugin.PlugInBase_LPR = Ctl(Of ListBox)(tab, "lstPluginLPR").Items.Cast(Of VIPlugin.PlugInBase_LPR)().Single()
+                Assert.Equal("Gate plates", listed.PlugInName)
+                Assert.Equal(lsi.Server.Cameras(1).CameraID, listed.CameraID)
+            End Using
+            Assert.Equal("Gate plates", CommandChannelCommands.GetPluginCollection(lsi).Single().PlugInName)
+        End Using
+    End Sub
+
     ''' <summary>A zone drawn by a drag in the motion tab's full-size dialog has the dragged size.</summary>
     <Fact>
     Public Sub AZoneDrawnInTheFullSizeMotionDialogHasTheDraggedSize()
