@@ -595,7 +595,8 @@ Public Class miniPtzControl
         End If
         For Each cam As Camera In m_lsi.Server.Cameras
             If cam.CameraID = m_iCameraID Then
-                If Not cam.IPCType.IsPTZContinuousMove Then
+                ' Home starts no held move, so its release owes no stop.
+                If Not cam.IPCType.IsPTZContinuousMove OrElse sender Is btnStop Then
                     Return
                 End If
             End If

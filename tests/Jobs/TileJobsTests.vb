@@ -146,6 +146,28 @@ Public Class TileJobsTests
     End Sub
 
     ''' <summary>
+    ''' Home in the mini PTZ window, pressed and let go on a continuous-move camera with a home
+    ''' position, sends Home and no stop.
+    ''' </summary>
+    <Fact>
+    Public Sub MiniPtzHomeOnAContinuousMoveCameraSendsNoStop()
+        Using st As New Station, srv As New UI.FakeRecordingServer
+            st.Lsi.Port = srv.Port
+            st.Lsi.Server.Cameras.GetCameraID(3).IPCType.isPTZHome = True
+            st.Click("mnuMiniPtz")
+            Dim btn As Control = Member(st.Opened(Of miniPtzControl)(), "btnStop")
+            Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+            Dim e As New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)
+            GetType(Control).GetMethod("OnMouseDown", flags).Invoke(btn, {e})
+            GetType(Control).GetMethod("OnMouseUp", flags).Invoke(btn, {e})
+            GetType(Control).GetMethod("OnClick", flags).Invoke(btn, {EventArgs.Empty})
+            Dim sent = srv.Received(VITypes.CommandCodes.PTZ_Command).Select(Function(r) CType(r.Payload, CommonCMDHeader).StrParameter2).ToList
+            Assert.Contains("cmdHome", sent)
+            Assert.DoesNotContain("cmdHomeStop", sent)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The camera panel's digital PTZ box, checked on a PTZ camera's tile, acts on the tile
     ''' selected: choosing the PTZ tile again after another camera's clears the box for the PTZ
     ''' tile, and the other tile keeps its digital zoom.
