@@ -1123,7 +1123,8 @@ Public Class PTZOperations
         'Now check if the camera is a continuous movement.
         For Each c As Camera In m_lsi.Server.Cameras
             If c.CameraID = m_iCameraID Then
-                If c.IPCType.IsPTZContinuousMove = False Then
+                ' Home starts no held move, so its release owes no stop.
+                If c.IPCType.IsPTZContinuousMove = False OrElse sender Is btnStop Then
                     Exit Sub
                 End If
             End If

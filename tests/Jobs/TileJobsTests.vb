@@ -146,24 +146,31 @@ Public Class TileJobsTests
     End Sub
 
     ''' <summary>
-    ''' Home in the mini PTZ window, pressed and let go on a continuous-move camera with a home
-    ''' position, sends Home and no stop.
+    ''' Home, pressed and let go on a continuous-move camera with a home position, sends Home and
+    ''' no stop, in the mini PTZ window and in the PTZ window.
     ''' </summary>
     <Fact>
-    Public Sub MiniPtzHomeOnAContinuousMoveCameraSendsNoStop()
+    Public Sub HomeOnAContinuousMoveCameraSendsNoStop()
         Using st As New Station, srv As New UI.FakeRecordingServer
             st.Lsi.Port = srv.Port
             st.Lsi.Server.Cameras.GetCameraID(3).IPCType.isPTZHome = True
             st.Click("mnuMiniPtz")
-            Dim btn As Control = Member(st.Opened(Of miniPtzControl)(), "btnStop")
+            st.Click("mnuPtz")
+            Dim ptz As PTZOperations = st.Opened(Of PTZOperations)()
+            ptz.SetInitialState(st.Lsi, 3)
             Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
             Dim e As New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)
-            GetType(Control).GetMethod("OnMouseDown", flags).Invoke(btn, {e})
-            GetType(Control).GetMethod("OnMouseUp", flags).Invoke(btn, {e})
-            GetType(Control).GetMethod("OnClick", flags).Invoke(btn, {EventArgs.Empty})
-            Dim sent = srv.Received(VITypes.CommandCodes.PTZ_Command).Select(Function(r) CType(r.Payload, CommonCMDHeader).StrParameter2).ToList
-            Assert.Contains("cmdHome", sent)
-            Assert.DoesNotContain("cmdHomeStop", sent)
+            For Each btn As Control In {Member(st.Opened(Of miniPtzControl)(), "btnStop"), Member(ptz, "btnStop")}
+                GetType(Control).GetMethod("OnMouseDown", flags).Invoke(btn, {e})
+                GetType(Control).GetMethod("OnMouseUp", flags).Invoke(btn, {e})
+                GetType(Control).GetMethod("OnClick", flags).Invoke(btn, {EventArgs.Empty})
+                Dim sent = srv.Received(VITypes.CommandCodes.PTZ_Command).Select(Function(r) CType(r.Payload, CommonCMDHeader).StrParameter2).ToList
+                Assert.Contains("cmdHome", sent)
+                Assert.DoesNotContain("cmdHomeStop", sent)
+                SyncLock srv.Requests
+                    srv.Requests.Clear()
+                End SyncLock
+            Next
         End Using
     End Sub
 
