@@ -589,11 +589,13 @@ Partial Public Class MonitorStation
     End Sub
 
     ''' <summary>
-    ''' m_lsiReconnect must be set before this is called. A non-empty LoginMessage means a duplicate
-    ''' login, and the method ends without reconnecting.
+    ''' m_lsiReconnect must be set before this is called. It is read once, at the start, so a click
+    ''' on another server while this one's question is open does not change the server reconnected.
+    ''' A non-empty LoginMessage means a duplicate login, and the method ends without reconnecting.
     ''' </summary>
     Public Sub ReconnectServer()
-        If m_lsiReconnect.LoginMessage.Length > 0 Then
+        Dim lsi As LocalServerItem = m_lsiReconnect
+        If lsi.LoginMessage.Length > 0 Then
             'Full message, at which it is displayed that the user has the same account, and to login again.
             MessageBox.Show(My.Resources.ErrorLoginDuplicate1 & vbCrLf & My.Resources.ErrorLoginDuplicate2 & vbCrLf & vbCrLf & OEMControl.ReplaceOEMAppString(My.Resources.ErrorLoginDuplicate3, My.Resources.MonitorStation), My.Resources.OEMManagement.MonitorStation, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
@@ -604,16 +606,16 @@ Partial Public Class MonitorStation
         If MessageBox.Show(My.Resources.Warning_ServerNotConnected + vbCrLf + My.Resources.ConnectQuestion, My.Resources.OEMManagement.MonitorStation, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.Yes Then
             ' Server is overwritten with the result. Nothing means failure, and Status tells which
             ' message to show.
-            m_lsiReconnect.Server = CommandChannelCommands.GetServerClass(m_lsiReconnect)
-            If m_lsiReconnect.Server Is Nothing Then
-                If m_lsiReconnect.Status = LocalServerItem.ConnectionStatus.InvalidPassword Then
+            lsi.Server = CommandChannelCommands.GetServerClass(lsi)
+            If lsi.Server Is Nothing Then
+                If lsi.Status = LocalServerItem.ConnectionStatus.InvalidPassword Then
                     MessageBox.Show(My.Resources.ErrorLoginInvalid, My.Resources.OEMManagement.MonitorStation(), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Else
                     MessageBox.Show(My.Resources.ErrorServerNotConnected, My.Resources.OEMManagement.MonitorStation(), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
             Else
                 'if connected:
-                m_lsiReconnect.Status = LocalServerItem.ConnectionStatus.Connected
+                lsi.Status = LocalServerItem.ConnectionStatus.Connected
                 ' On success the whole tree is rebuilt from m_aryLsi, not just this server's node.
                 MainTreeControl.RefreshTree(tvNetwork, m_aryLsi, lblTitle)
             End If

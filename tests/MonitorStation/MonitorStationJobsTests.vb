@@ -29,6 +29,50 @@ Public Class MonitorStationJobsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A server double-clicked while not connected asks on a thread of its own whether to connect;
+    ''' a click on another server that is not connected, answered No, while that question is open
+    ''' leaves Yes connecting the double-clicked server.
+    ''' </summary>
+    <Fact>
+    Public Sub YesConnectsTheDoubleClickedServerWhenAnotherIsClickedMeanwhile()
+        Using st As New StationWithStandIn
+            st.StartStation()
+            Dim lsi As LocalServerItem = st.ServerNode.LSI
+            Dim svrBefore As Elvivex.LIB.Server = lsi.Server
+            Dim other As New ServerItem(New LocalServerItem With {.IPAddress = "127.0.0.1", .Port = StandInServer.FreePort(), .Name = "Other", .UserName = "admin", .Password = "admin"})
+            Dim texts As New List(Of String)
+            Dim bYes As Boolean = False
+            ' The click's question is the window's own and is answered No; the double-click's
+            ' question, on its thread, Yes once the click is done.
+            Dim tmr As New Timer With {.Interval = 100}
+            AddHandler tmr.Tick, Sub()
+                                     For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(o) o.GetType.Name = "MessageBoxForm").ToArray
+                                         If Not f.InvokeRequired Then
+                                             texts.Add(CStr(Member(f, "msgbox_text")))
+                                             f.Close()
+                                         ElseIf bYes AndAlso f.Tag Is Nothing Then
+                                             f.Tag = "answered"
+                                             texts.Add(CStr(Member(f, "msgbox_text")))
+                                             f.BeginInvoke(New Action(Sub() f.DialogResult = DialogResult.Yes))
+                                         End If
+                                     Next
+                                 End Sub
+            tmr.Start()
+            Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+            lsi.Status = LocalServerItem.ConnectionStatus.NOT_CONNECTED
+            GetType(MonitorStation.MonitorStation).GetMethod("tvNetwork_NodeMouseDoubleClick", flags).Invoke(st.Station, {st.Tree, New TreeNodeMouseClickEventArgs(st.ServerNode, MouseButtons.Left, 2, 0, 0)})
+            Assert.True(StandInServer.WaitFor(Function() Application.OpenForms.Cast(Of Form).Any(Function(f) f.GetType.Name = "MessageBoxForm"), 10))
+            GetType(MonitorStation.MonitorStation).GetMethod("tvNetwork_NodeMouseClick", flags).Invoke(st.Station, {st.Tree, New TreeNodeMouseClickEventArgs(other, MouseButtons.Left, 1, 0, 0)})
+            bYes = True
+            Dim strNotConnected As String = CStr(GetType(MonitorStation.MonitorStation).Assembly.GetType("MonitorStation.My.Resources.Resources").GetProperty("ErrorServerNotConnected", BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Nothing))
+            StandInServer.WaitFor(Function() lsi.Server IsNot svrBefore OrElse texts.Contains(strNotConnected), 20)
+            tmr.Dispose()
+            Assert.DoesNotContain(strNotConnected, texts)
+            Assert.NotSame(svrBefore, lsi.Server)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ApplyInTheSetupWindowSendsTheMotionSettingsOfTheShownCamera()
         Using st As New StationWithStandIn
