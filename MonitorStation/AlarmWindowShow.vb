@@ -665,6 +665,7 @@ Public Class AlarmWindowShow
                         Else
                             CommandChannelCommands.SetServerAlarmState(aeiRemove.EventItem.EventID, True, aeiRemove.lsi)
                             m_aryEvents.Remove(aeiRemove)
+                            dgAlarms.Rows.RemoveAt(dgSelected.RowIndex)
                         End If
                         Exit For
                     End If

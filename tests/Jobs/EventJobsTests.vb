@@ -83,7 +83,8 @@ Public Class EventJobsTests
 
     ''' <summary>
     ''' An alarm window the server launches lists the alarm with the server's open alarms, and
-    ''' acknowledging the one shown (Space) takes it off the list.
+    ''' acknowledging the one shown (Space), or one waiting for a window (a click on its row), takes
+    ''' it off the list.
     ''' </summary>
     <Fact>
     Public Sub AlarmWindowListsTheLaunchedAlarmAndAcknowledgesIt()
@@ -98,6 +99,22 @@ Public Class EventJobsTests
             Dim keyDown As Reflection.MethodInfo = aw.GetType.GetMethod("txtControl_KeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
             keyDown.Invoke(aw, New Object() {Member(aw, "txtControl"), New KeyEventArgs(Keys.Space)})
             Assert.Equal(iListed - 1, Station.Rows(Member(aw, "dgAlarms")).Count)
+
+            ' Alarms past the four windows wait in the list; a click on one's row acknowledges it
+            ' and takes the row off.
+            For i As Integer = 1 To 4
+                st.SendEvent("LaunchAlarmWindow 0 2 0 Parking Lot|Gate open " & i)
+            Next
+            Dim dg As DataGridView = Member(aw, "dgAlarms")
+            Assert.True(Station.Until(Function() Station.Rows(dg).Any(Function(r) CStr(r.Cells("clmAlarm").Value) = "Gate open 4")))
+            ' The window's timer fills the free windows first.
+            Station.Pump(1000)
+            Dim waiting As Object = CType(Member(aw, "m_aryEvents"), IEnumerable).Cast(Of Object).First(Function(a) CInt(Member(a, "Position")) = -1)
+            Dim iID As Integer = CInt(Member(waiting, "ID"))
+            dg.ClearSelection()
+            Station.Rows(dg).Single(Function(r) CInt(r.Cells("clmID").Value) = iID).Cells("clmAlarm").Selected = True
+            aw.GetType.GetMethod("dgAlarms_MouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(aw, New Object() {dg, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+            Assert.DoesNotContain(Station.Rows(dg), Function(r) CInt(r.Cells("clmID").Value) = iID)
         End Using
     End Sub
 
