@@ -29,7 +29,7 @@ Partial Class MonitorUsers
         Me.clmUser = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.clmGroups = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.clmAdmin = New System.Windows.Forms.DataGridViewCheckBoxColumn()
-        Me.clmPassword = New System.Windows.Forms.DataGridViewCheckBoxColumn()
+        Me.clmPassword = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.clmAllServers = New System.Windows.Forms.DataGridViewCheckBoxColumn()
         Me.btnAdd = New System.Windows.Forms.Button()
         Me.btnDelete = New System.Windows.Forms.Button()
@@ -162,6 +162,6 @@ Partial Class MonitorUsers
     Friend WithEvents clmUser As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents clmGroups As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents clmAdmin As System.Windows.Forms.DataGridViewCheckBoxColumn
-    Friend WithEvents clmPassword As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents clmPassword As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents clmAllServers As System.Windows.Forms.DataGridViewCheckBoxColumn
 End Class

@@ -179,6 +179,9 @@ Public Class ServerJobsTests
             users = st.Opened(Of MonitorStation.MonitorUsers)()
             Dim row As DataGridViewRow = Station.Rows(Member(users, "dgUsers")).Single(Function(r) CStr(r.Cells("clmUser").Value) = "Guest")
             Assert.Equal({"pw", "True"}, {CStr(row.Cells("clmPassword").Value), CStr(row.Cells("clmAdmin").Value)})
+            ' The password column shows the password's text, the value its cells hold.
+            Dim cell As DataGridViewCell = row.Cells("clmPassword")
+            Assert.IsType(cell.FormattedValueType, cell.FormattedValue)
             Assert.Empty(st.Messages)
         End Using
     End Sub
