@@ -172,8 +172,8 @@ Public Class ServerPropertiesConnected
     End Sub
 
     ''' <summary>
-    ''' The page's first control is the hosted setup form. Any exception is swallowed and leaves
-    ''' Apply enabled.
+    ''' The page's first control is the hosted setup form. An exception is shown in a message and
+    ''' leaves Apply enabled.
     ''' </summary>
     Private Sub SaveCurrentTab()
         If Me.tabMain.SelectedIndex < 0 Then Exit Sub
@@ -192,6 +192,7 @@ Public Class ServerPropertiesConnected
             End If
             btnApply.Enabled = False
         Catch ex As Exception
+            MessageBox.Show(ex.Message, My.Resources.OEMManagement.MonitorStation(), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
