@@ -82,8 +82,8 @@ Public Class CameraProperties
         dTab.SetApplyButton(btnApply)
         pTab.Tag = dTab.GetName()
         frmSetup = dTab.GetSetupForm()
-        ' Without a setup form the page has no Controls(0), and the Try blocks in Destroy and
-        ' SaveCurrentTab absorb that error.
+        ' Without a setup form the page has no Controls(0); the Try block in Destroy absorbs that
+        ' error, and the one in SaveCurrentTab shows it.
         If (frmSetup IsNot Nothing) Then
             frmSetup.BackColor = System.Drawing.Color.FromArgb(243, 244, 246)
             ' A Form must not be top-level to be added to another control's Controls. The hosted
@@ -155,7 +155,7 @@ Public Class CameraProperties
             ' Apply is disabled only when the save returned without an exception.
             btnApply.Enabled = False
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, My.Resources.OEMManagement.MonitorStation, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
