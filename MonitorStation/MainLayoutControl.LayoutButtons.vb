@@ -304,7 +304,7 @@ Partial Public Class MainLayoutControl
                     End If
                 End If
                 ' ctl is hidden while its children are replaced so a half-built wall is not drawn.
-                ' It is shown again once streaming is set up.
+                ' It is shown again once streaming is set up, or when the rebuild fails.
                 ctl.Visible = False
                 ' Handlers come off the old children before Clear removes them.
                 RemoveHandles(ctl)
@@ -333,12 +333,12 @@ Partial Public Class MainLayoutControl
                 Next
 
                 ctl.Visible = True
-                ' This is assigned last. If anything above throws, the exception is swallowed and
-                ' the previous layout remains current for FindCameraFromPoint.
+                ' This is assigned last. If anything above throws, the exception is swallowed, ctl
+                ' is shown again and the previous layout remains current for FindCameraFromPoint.
                 m_CurrentVIUniversalLayout = vul
             End If
         Catch ex As Exception
-
+            ctl.Visible = True
         End Try
     End Sub
 
