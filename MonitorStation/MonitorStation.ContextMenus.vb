@@ -498,6 +498,8 @@ Partial Public Class MonitorStation
 
         ' LOOP THROUGH EACH FOR RECORD AND STOP IT
         For Each frec In lstRecords
+            ' A camera that no server holds now (removed, or its server disconnected) is skipped.
+            If MainLayoutControl.GetLsiByCameraID(m_aryLsi, frec.iCameraID) Is Nothing Then Continue For
             CommandChannelCommands.ForceRecordMode(frec.iCameraID, 0, MainLayoutControl.GetLsiByCameraID(m_aryLsi, frec.iCameraID))
         Next
     End Sub

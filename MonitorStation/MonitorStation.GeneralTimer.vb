@@ -557,7 +557,7 @@ Partial Public Class MonitorStation
             For Each v As ForceRecordValue In m_hshForceNowCameras.Values()
                 If Not v Is Nothing Then
                     ' Each run lowers the countdown by one. An entry at 1 or below is reverted to
-                    ' no forced recording on this run.
+                    ' no forced recording on this run, if a server holds its camera.
                     If (v.iMinutesTilUndo > 1) Then
                         v.iMinutesTilUndo -= 1
                     Else
@@ -566,6 +566,9 @@ Partial Public Class MonitorStation
                 End If
             Next
             For Each v As ForceRecordValue In forceRecordValuesToRemove
+                ' A camera that no server holds now (removed, or its server disconnected) keeps
+                ' its entry, and is reverted on a later run once a server holds it again.
+                If MainLayoutControl.GetLsiByCameraID(m_aryLsi, v.iCameraID) Is Nothing Then Continue For
                 CommandChannelCommands.ForceRecordMode(v.iCameraID, VITypes.ForcedRecordMode.None, MainLayoutControl.GetLsiByCameraID(m_aryLsi, v.iCameraID))
                 Elvivex.UI.DataStreamingControl.CameraStatus.SetForceRecord(v.iCameraID, MainLayoutControl.GetLsiByCameraID(m_aryLsi, v.iCameraID).Server.UniqueServerID, False)
                 ' The key is kept with a Nothing value rather than removed. The countdown loop

@@ -86,6 +86,19 @@ Public Class TileJobsTests
             MonitorStation.MainLayoutControl.ChangeRecordType(Nothing, EventArgs.Empty)
             Station.Until(Function() srv.Received(VITypes.CommandCodes.ForcedRecordMode_Set).Count = 3)
             Assert.Equal(1, CType(srv.Received(VITypes.CommandCodes.ForcedRecordMode_Set).Last.Payload, CommonCMDHeader).IntParameter1)
+
+            ' A forced camera that its server no longer holds when its time is up keeps its entry,
+            ' through the main timer's minute and the window's closing.
+            st.Lsi.Server.Cameras.Remove(1)
+            CType(MonitorStation.MonitorStation.m_hshForceNowCameras(1), MonitorStation.ForceRecordValue).iMinutesTilUndo = 1
+            Dim tick As Reflection.MethodInfo = GetType(MonitorStation.MonitorStation).GetMethod("tmrGeneral_Tick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            For i As Integer = 1 To 120
+                tick.Invoke(st.Form, New Object() {Nothing, EventArgs.Empty})
+            Next
+            Assert.NotNull(MonitorStation.MonitorStation.m_hshForceNowCameras(1))
+            MonitorStation.MonitorStation.m_mOptions.ExitConfirm = False
+            st.Form.Close()
+            Assert.Empty(st.Errors)
         End Using
     End Sub
 
