@@ -160,11 +160,16 @@ Public Class EventChannel
                         iOffset += iResult
                     End If
                     If iResult > 0 Then 'completing command to send to command channel
-                        Dim objData As Object = [LIB].VISerialization.DeserializeObject(aryReqData, 0, aryReqData.Length)
-                        If objData.GetType Is GetType([LIB].ServerEventItem) Then
+                        ' Nothing while the event's frame is not whole yet: the next chunk is added to it.
+                        Dim objData As Object = [LIB].VISerialization.DeserializeObject(aryReqData, 0, iOffset)
+                        While TypeOf objData Is [LIB].ServerEventItem
                             HandleReceivedEvent(CType(objData, [LIB].ServerEventItem))
-                            iOffset = 0
-                        End If
+                            ' The bytes after this frame (its 4-byte length and the event) begin the next event.
+                            Dim iFrame As Integer = 4 + [LIB].VISerialization.FrameLength(aryReqData, 0, iOffset)
+                            iOffset -= iFrame
+                            Array.Copy(aryReqData, iFrame, aryReqData, 0, iOffset)
+                            objData = [LIB].VISerialization.DeserializeObject(aryReqData, 0, iOffset)
+                        End While
                     End If
                     If Not ClientSocket.Connected Then Exit While
                     If iResult = 0 Then Exit While

@@ -25,6 +25,23 @@ Public Class EventJobsTests
                 New ServerEventItem With {.GetEvent = ServerEventItem.EventType.SendInstantReplay, .iData1 = 1, .iData2 = 99},
                 New ServerEventItem With {.GetEvent = ServerEventItem.EventType.PlayAudio, .iData1 = 1, .iData2 = 1}})
             Assert.True(Station.Until(Function() wpc.CameraID = 1))
+
+            ' An event longer than one read of the event channel is taken whole.
+            st.SendEvent("PlayAudio 1 2 0 " & New String("x"c, 9000))
+            Assert.True(Station.Until(Function() wpc.CameraID = 2))
+
+            ' Two events that reach an event channel in one piece are both taken.
+            Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            listener.Start()
+            Dim lsiTwo As LocalServerItem = st.Server.NewLsi()
+            lsiTwo.Port = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
+            MonitorStation.MonitorStation.EventChannelManager.AddMonitorSocket(lsiTwo)
+            Using sock As Net.Sockets.Socket = listener.AcceptSocket()
+                Dim play = Function(iCamera As Integer) VISerialization.SerializeToArray(New ServerEventItem With {.GetEvent = ServerEventItem.EventType.PlayAudio, .iData1 = 1, .iData2 = iCamera})
+                sock.Send(play(1).Concat(play(3)).ToArray)
+                Assert.True(Station.Until(Function() wpc.CameraID = 3))
+            End Using
+            listener.Stop()
         End Using
     End Sub
 
