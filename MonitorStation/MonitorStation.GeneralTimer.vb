@@ -386,8 +386,10 @@ Partial Public Class MonitorStation
                                                     ' A non-numeric entry throws, which ends this event
                                                     ' in the Catch below; the rest of the batch is still
                                                     ' handled. The camera ID conversion below behaves the
-                                                    ' same way.
+                                                    ' same way. A task with no cameras is passed over, as
+                                                    ' the guard tour launcher refuses one.
                                                     If task.ClientTaskID <> CDbl(str) Then Continue For
+                                                    If task.strParameter1.Length = 0 Then Continue For
 
                                                     Dim tmpCTQ As New ClientTaskQueue()
                                                     tmpCTQ.UserName = m_mOptions.CurrentUserName

@@ -47,6 +47,20 @@ Public Class TaskJobsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The tours the server asks for are queued for the user and listed to begin; a tour with no
+    ''' cameras among them is passed over.
+    ''' </summary>
+    <Fact>
+    Public Sub GuardToursTheServerAsksForAreListedToBegin()
+        Using st As New Station
+            CommandChannelCommands.UpdateClientTask(New ClientTask With {.ServerID = 1, .Name = "Roof Check"}, st.Lsi)
+            st.SendEvent("RequestClientTaskUI 0 0 0 |2,1")
+            Assert.NotNull(st.Opened(Of ClientTaskRequest)())
+            Assert.Equal({"Evening Round"}, st.Lsi.ClientTasksQueue.Select(Function(q) q.Name))
+        End Using
+    End Sub
+
     ''' <summary>The setup's guard tour tab lists each tour with its times and schedule type.</summary>
     <Fact>
     Public Sub TheGuardTourTabShowsEachToursScheduleType()
