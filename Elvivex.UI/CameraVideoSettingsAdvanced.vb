@@ -17,21 +17,21 @@ Public Class CameraVideoSettingsAdvanced : Implements TabSetupInterface
     Public Sub GetCameraChanges(ByRef cCamera As Camera) Implements TabSetupInterface.GetCameraChanges
         Dim sCurItem As String
         m_cCamera = cCamera
-        If cCamera.IPCType.isSetGainStyle Then
-            ' Items(SelectedIndex) needs a selection. An index of -1 throws, so this relies on
-            ' LoadCamera having matched the stored value.
+        If cCamera.IPCType.isSetGainStyle AndAlso cboGainStyle.SelectedIndex > -1 Then
+            ' With no selection, as when LoadCamera matched no entry to the stored value, the
+            ' camera keeps its value.
             sCurItem = cboGainStyle.Items(cboGainStyle.SelectedIndex)
             cCamera.VideoSettings.GainStyle = CameraSetting.Video.getGainStyleEnum(sCurItem)
         End If
-        If cCamera.IPCType.isSetAutoGain Then
+        If cCamera.IPCType.isSetAutoGain AndAlso cboAutoGain.SelectedIndex > -1 Then
             sCurItem = cboAutoGain.Items(cboAutoGain.SelectedIndex)
             cCamera.VideoSettings.AutoGain = CameraSetting.Video.getAutoGainEnum(sCurItem)
         End If
-        If cCamera.IPCType.isSetLightBehavior Then
+        If cCamera.IPCType.isSetLightBehavior AndAlso cboLightBehavior.SelectedIndex > -1 Then
             sCurItem = cboLightBehavior.Items(cboLightBehavior.SelectedIndex)
             cCamera.VideoSettings.LightBehavior = CameraSetting.Video.getLightBehaviorEnum(sCurItem)
         End If
-        If cCamera.IPCType.isSetLightGrabber Then
+        If cCamera.IPCType.isSetLightGrabber AndAlso cboLightGrabber.SelectedIndex > -1 Then
             sCurItem = cboLightGrabber.Items(cboLightGrabber.SelectedIndex)
             cCamera.VideoSettings.LightGrabber = CameraSetting.Video.getListGrabberEnum(sCurItem)
         End If
@@ -332,16 +332,16 @@ Public Class CameraVideoSettingsAdvanced : Implements TabSetupInterface
     Public Sub RestoreCameraSettings()
         ' This undoes the live pushes. It resends the stored value only for enabled combos whose
         ' current selection differs from the camera record.
-        If (cboGainStyle.Enabled AndAlso CameraSetting.Video.getGainStyleEnum(cboGainStyle.Items(cboGainStyle.SelectedIndex)) <> m_cCamera.VideoSettings.GainStyle) Then
+        If (cboGainStyle.Enabled AndAlso cboGainStyle.SelectedIndex > -1 AndAlso CameraSetting.Video.getGainStyleEnum(cboGainStyle.Items(cboGainStyle.SelectedIndex)) <> m_cCamera.VideoSettings.GainStyle) Then
             CommandChannelCommands.SetSingleVideoSetting(m_cCamera, VITypes.VideoSetType.Gain_Style, m_cCamera.VideoSettings.GainStyle, m_lsi)
         End If
-        If (cboAutoGain.Enabled AndAlso CameraSetting.Video.getAutoGainEnum(cboAutoGain.Items(cboAutoGain.SelectedIndex)) <> m_cCamera.VideoSettings.AutoGain) Then
+        If (cboAutoGain.Enabled AndAlso cboAutoGain.SelectedIndex > -1 AndAlso CameraSetting.Video.getAutoGainEnum(cboAutoGain.Items(cboAutoGain.SelectedIndex)) <> m_cCamera.VideoSettings.AutoGain) Then
             CommandChannelCommands.SetSingleVideoSetting(m_cCamera, VITypes.VideoSetType.AutoGain, m_cCamera.VideoSettings.AutoGain, m_lsi)
         End If
-        If (cboLightBehavior.Enabled AndAlso CameraSetting.Video.getLightBehaviorEnum(cboLightBehavior.Items(cboLightBehavior.SelectedIndex)) <> m_cCamera.VideoSettings.LightBehavior) Then
+        If (cboLightBehavior.Enabled AndAlso cboLightBehavior.SelectedIndex > -1 AndAlso CameraSetting.Video.getLightBehaviorEnum(cboLightBehavior.Items(cboLightBehavior.SelectedIndex)) <> m_cCamera.VideoSettings.LightBehavior) Then
             CommandChannelCommands.SetSingleVideoSetting(m_cCamera, VITypes.VideoSetType.LightBehavior, m_cCamera.VideoSettings.LightBehavior, m_lsi)
         End If
-        If (cboLightGrabber.Enabled AndAlso CameraSetting.Video.getListGrabberEnum(cboLightGrabber.Items(cboLightGrabber.SelectedIndex)) <> m_cCamera.VideoSettings.LightGrabber) Then
+        If (cboLightGrabber.Enabled AndAlso cboLightGrabber.SelectedIndex > -1 AndAlso CameraSetting.Video.getListGrabberEnum(cboLightGrabber.Items(cboLightGrabber.SelectedIndex)) <> m_cCamera.VideoSettings.LightGrabber) Then
             CommandChannelCommands.SetSingleVideoSetting(m_cCamera, VITypes.VideoSetType.LightGrabber, m_cCamera.VideoSettings.LightGrabber, m_lsi)
         End If
     End Sub

@@ -234,7 +234,11 @@ Public Class SetupTabTests
         End Using
     End Sub
 
-    ''' <summary>The advanced video tab loaded again with its camera shows it and sends nothing.</summary>
+    ''' <summary>
+    ''' The advanced video tab loaded again with its camera shows it and sends nothing. Loaded with
+    ''' a camera whose gain style the list lacks, it gives the camera its gain style back and has
+    ''' nothing to restore.
+    ''' </summary>
     <Fact>
     Public Sub TheAdvancedVideoTabLoadedAgainSendsNothing()
         Using srv As New FakeRecordingServer()
@@ -247,6 +251,12 @@ Public Class SetupTabTests
                 iface.LoadCamera(cam, lsi)
                 iface.LoadCamera(cam, lsi)
                 Assert.Equal(1, Ctl(Of ComboBox)(tab, "cboGainStyle").SelectedIndex)
+                Dim other As New Camera With {.CameraID = 6, .IPCType = cam.IPCType}
+                other.VideoSettings.GainStyle = 7
+                iface.LoadCamera(other, lsi)
+                iface.GetCameraChanges(other)
+                tab.RestoreCameraSettings()
+                Assert.Equal(7, other.VideoSettings.GainStyle)
             End Using
             Assert.Empty(srv.Received(VITypes.CommandCodes.VideoInformation_Set))
         End Using
