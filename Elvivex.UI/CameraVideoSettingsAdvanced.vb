@@ -177,10 +177,11 @@ Public Class CameraVideoSettingsAdvanced : Implements TabSetupInterface
                 LoadAssociatedCameras()
             End If
             ' Val gives 0 for empty or non-numeric text, so anything below 1 selects the "no
-            ' camera" entry. An ID that is not in the list leaves the previous selection in place.
+            ' camera" entry. So does an ID that is not in the list, as of a deleted camera.
             If Val(cCamera.ProxyServer) < 1 Then
                 cboAssociatedCameras.SelectedIndex = 0
             Else
+                cboAssociatedCameras.SelectedIndex = 0
                 For Each cai As CameraAssociatedItem In cboAssociatedCameras.Items
                     If cai.CameraID = Val(cCamera.ProxyServer) Then
                         cboAssociatedCameras.SelectedItem = cai

@@ -237,13 +237,15 @@ Public Class SetupTabTests
     ''' <summary>
     ''' The advanced video tab loaded again with its camera shows it and sends nothing. Loaded with
     ''' a camera whose gain style the list lacks, it gives the camera its gain style back and has
-    ''' nothing to restore.
+    ''' nothing to restore; associated with a camera no longer there, it shows no association.
     ''' </summary>
     <Fact>
     Public Sub TheAdvancedVideoTabLoadedAgainSendsNothing()
         Using srv As New FakeRecordingServer()
             Dim lsi As LocalServerItem = srv.NewLsi()
-            Dim cam As New Camera With {.CameraID = 4, .CameraName = "Yard"}
+            lsi.Server = New Server
+            lsi.Server.Cameras.Add(New Camera With {.CameraID = 5, .CameraName = "Gate"})
+            Dim cam As New Camera With {.CameraID = 4, .CameraName = "Yard", .ProxyServer = "5"}
             cam.IPCType = New IPCType With {.isGainStyle = True, .isSetGainStyle = True}
             cam.VideoSettings.GainStyle = 1
             Using tab As New CameraVideoSettingsAdvanced()
@@ -251,12 +253,13 @@ Public Class SetupTabTests
                 iface.LoadCamera(cam, lsi)
                 iface.LoadCamera(cam, lsi)
                 Assert.Equal(1, Ctl(Of ComboBox)(tab, "cboGainStyle").SelectedIndex)
-                Dim other As New Camera With {.CameraID = 6, .IPCType = cam.IPCType}
+                Dim other As New Camera With {.CameraID = 6, .IPCType = cam.IPCType, .ProxyServer = "99"}
                 other.VideoSettings.GainStyle = 7
                 iface.LoadCamera(other, lsi)
                 iface.GetCameraChanges(other)
                 tab.RestoreCameraSettings()
                 Assert.Equal(7, other.VideoSettings.GainStyle)
+                Assert.Equal("0", other.ProxyServer)
             End Using
             Assert.Empty(srv.Received(VITypes.CommandCodes.VideoInformation_Set))
         End Using
