@@ -41,6 +41,9 @@ Public Class CameraVideoSettingsAdvanced : Implements TabSetupInterface
             ' For example, X 640, Y 480, radius 400 with unwarp checked gives "640.480.400.1.1".
             ' IsDefaultWarp reads the fourth field back as unwarp and the fifth as the orientation.
             cCamera.MultiBroadCastIP = numX.Value.ToString & "." & numY.Value.ToString & "." & numRad.Value.ToString & "." & (IIf(chkUnwarp180.Checked, "1", "0")).ToString & ".1"
+        ElseIf grpSentry.Visible Then
+            ' The default keeps no calibration, which IsDefaultWarp reads back as the default.
+            cCamera.MultiBroadCastIP = String.Empty
         End If
         ' if they are using a panomorph then go out and find the panorama setup values
         If grp360.Visible Then
@@ -447,7 +450,7 @@ Public Class CameraVideoSettingsAdvanced : Implements TabSetupInterface
     ''' Unlike the gain combos, these do not check m_bLoaded, so values set while loading also reach
     ''' SetApply.
     ''' </summary>
-    Private Sub numX_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles numX.ValueChanged, numRad.ValueChanged, numY.ValueChanged, chkUnwarp180.CheckedChanged, chkPanamorph.CheckedChanged, cboRPL.SelectedIndexChanged, cboOrientation.SelectedIndexChanged
+    Private Sub numX_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles numX.ValueChanged, numRad.ValueChanged, numY.ValueChanged, chkUnwarp180.CheckedChanged, chkUseDefault.CheckedChanged, chkPanamorph.CheckedChanged, cboRPL.SelectedIndexChanged, cboOrientation.SelectedIndexChanged
         SetApply()
     End Sub
 

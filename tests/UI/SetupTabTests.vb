@@ -265,7 +265,10 @@ Public Class SetupTabTests
         End Using
     End Sub
 
-    ''' <summary>A panorama camera's calibration saved with unwarp shows it checked when loaded again.</summary>
+    ''' <summary>
+    ''' A panorama camera's calibration saved with unwarp shows it checked when loaded again, and the
+    ''' default saved after it shows the default.
+    ''' </summary>
     <Fact>
     Public Sub TheAdvancedVideoTabShowsTheSavedCalibrationWithItsUnwarp()
         Dim cam As New Camera With {.CameraID = 5, .TypeKey = "sentry360", .CurPanoramaCameraType = IPCType.PanoramaCameraType.Multi, .IPCType = New IPCType}
@@ -279,10 +282,21 @@ Public Class SetupTabTests
             iface.GetCameraChanges(cam)
         End Using
         Using tab As New CameraVideoSettingsAdvanced()
-            CType(tab, TabSetupInterface).LoadCamera(cam, Nothing)
+            Dim iface As TabSetupInterface = tab
+            iface.LoadCamera(cam, Nothing)
             Assert.False(Ctl(Of CheckBox)(tab, "chkUseDefault").Checked)
             Assert.Equal(640D, Ctl(Of NumericUpDown)(tab, "numX").Value)
             Assert.True(Ctl(Of CheckBox)(tab, "chkUnwarp180").Checked)
+            ' Set back to the default, it is a change to save and shows the default when loaded again.
+            tab.Show()
+            iface.SetApplyButton(New Button)
+            Ctl(Of CheckBox)(tab, "chkUseDefault").Checked = True
+            Assert.True(iface.IsTabChanged())
+            iface.GetCameraChanges(cam)
+        End Using
+        Using tab As New CameraVideoSettingsAdvanced()
+            CType(tab, TabSetupInterface).LoadCamera(cam, Nothing)
+            Assert.True(Ctl(Of CheckBox)(tab, "chkUseDefault").Checked)
         End Using
     End Sub
 
