@@ -208,7 +208,8 @@ Public Class CameraVideoSettingsAdvanced : Implements TabSetupInterface
     End Sub
 
     Public Function SaveCameraInfo() As Boolean Implements TabSetupInterface.SaveCameraInfo
-
+        ' The setup window sends the camera once its tabs have saved into it.
+        GetCameraChanges(m_cCamera)
     End Function
 
     ''' <summary>

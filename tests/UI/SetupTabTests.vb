@@ -260,6 +260,11 @@ Public Class SetupTabTests
                 tab.RestoreCameraSettings()
                 Assert.Equal(7, other.VideoSettings.GainStyle)
                 Assert.Equal("0", other.ProxyServer)
+                ' The setup window saves the tab's choice into the camera it then sends.
+                iface.SetApplyButton(New Button)
+                Ctl(Of ComboBox)(tab, "cboAssociatedCameras").SelectedIndex = 1
+                iface.SaveCameraInfo()
+                Assert.Equal("5", other.ProxyServer)
             End Using
             Assert.Empty(srv.Received(VITypes.CommandCodes.VideoInformation_Set))
         End Using
