@@ -39,7 +39,8 @@ Partial Class LabeledComboBox
         '
         'lbl
         '
-        Me.lbl.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.lbl.AutoSize = True
+        Me.lbl.Dock = System.Windows.Forms.DockStyle.Left
         Me.lbl.Location = New System.Drawing.Point(0, 0)
         Me.lbl.Name = "lbl"
         Me.lbl.Size = New System.Drawing.Size(5, 25)
@@ -47,6 +48,8 @@ Partial Class LabeledComboBox
         '
         'pnlLabel
         '
+        Me.pnlLabel.AutoSize = True
+        Me.pnlLabel.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
         Me.pnlLabel.Controls.Add(Me.lbl)
         Me.pnlLabel.Dock = System.Windows.Forms.DockStyle.Left
         Me.pnlLabel.Location = New System.Drawing.Point(0, 0)

@@ -305,6 +305,18 @@ Public Class SetupTabTests
         End Using
     End Sub
 
+    ''' <summary>The labelled combo box gives its caption its own width, or the width set.</summary>
+    <Fact>
+    Public Sub TheLabeledComboBoxGivesItsCaptionTheWidthSet()
+        Using f As New Form, box As New LabeledComboBox With {.LabelText = "Camera name"}
+            f.Controls.Add(box)
+            f.Show()
+            Assert.Equal(Ctl(Of Label)(box, "lbl").PreferredWidth, Ctl(Of ComboBox)(box, "cbo").Left)
+            box.LabelWidth = 80
+            Assert.Equal(80, Ctl(Of ComboBox)(box, "cbo").Left)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TheGeneralTabSendsANewCameraAsAnAddAndAKnownOneAsAnUpdate()
         Using srv As New FakeRecordingServer()
