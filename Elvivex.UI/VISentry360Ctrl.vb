@@ -312,7 +312,7 @@ Public Class VISentry360Ctrl
 
     ''' <summary>
     ''' These values only reach the native library through the next SetParameters call, which runs
-    ''' only while m_bInit is still False.
+    ''' while m_bInit is still False or when the frame size changes.
     ''' </summary>
     Public Sub UpdateParams(NewCenterX As Integer, NewCenterY As Integer, NewRadius As Integer)
         m_centerX = NewCenterX
@@ -345,9 +345,11 @@ Public Class VISentry360Ctrl
 
         If (InWidth <= 0) Then Return
         If (InHeight <= 0) Then Return
-        ' Once a SetParameters call has succeeded, later calls return here. New frame sizes,
-        ' centre, radius or scale are then never sent to the library.
-        If (m_bInit = True) Then Return
+        ' Once a SetParameters call has succeeded, later calls of the same frame size return here.
+        ' A new frame size closes the handle, so the library is set up again for that size as a
+        ' new control would be.
+        If (m_bInit = True AndAlso InWidth = m_InWidth AndAlso InHeight = m_InHeight) Then Return
+        If (m_bInit = True) Then Close() : m_pan = 0 : m_tilt = 0
 
         Dim iRet As Integer = 0
         m_InWidth = InWidth
@@ -400,9 +402,10 @@ Public Class VISentry360Ctrl
         End If
 
 
-        If Not m_bInit Then
-            ' The first frame triggers setup with 24 bpp and panorama flag 1, whatever mode was
-            ' requested. It uses the current centre, radius, scale and zoom fields.
+        If Not m_bInit OrElse InWidth <> m_InWidth OrElse InHeight <> m_InHeight Then
+            ' The first frame, and the first of a new size, triggers setup with 24 bpp and
+            ' panorama flag 1, whatever mode was requested. It uses the current centre, radius,
+            ' scale and zoom fields.
             SetParameters(InWidth, InHeight, 24, m_centerX, m_centerY, m_radius, m_scale, m_zoomfactor, 1)
         End If
 
@@ -501,7 +504,7 @@ Public Class VISentry360Ctrl
             pInImageAddr = DirectCast(InImage, IntPtr)
         End If
 
-        If Not m_bInit Then
+        If Not m_bInit OrElse InWidth <> m_InWidth OrElse InHeight <> m_InHeight Then
             SetParameters(InWidth, InHeight, 24, m_centerX, m_centerY, m_radius, m_scale, m_zoomfactor, 1)
         End If
 
@@ -582,7 +585,7 @@ Public Class VISentry360Ctrl
     Public Function GetPanTiltFromPos(ByVal posX As Integer, ByVal posY As Integer, ByVal InWidth As Integer, ByVal InHeight As Integer, ByVal bPanorama As Boolean, ByRef pan As Double, ByRef tilt As Double) As Boolean
         Dim bReturn As Boolean = False
 
-        If Not m_bInit Then
+        If Not m_bInit OrElse InWidth <> m_InWidth OrElse InHeight <> m_InHeight Then
             SetParameters(InWidth, InHeight, 24, m_centerX, m_centerY, m_radius, m_scale, m_zoomfactor, 1)
         End If
 
