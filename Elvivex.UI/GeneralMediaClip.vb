@@ -963,6 +963,8 @@ Public Class GeneralMediaClip
                             ' frame is asked for on the next pass.
                             If Me.m_rMSBManager.GetOneFrame(idx, oneFrm) = MediaFileStreamingBufferManager.StreamBufferControlMsg.READY AndAlso Not oneFrm Is Nothing Then
                                 bGotOneFrm = True
+                            Else
+                                bGotOneFrm = False
                             End If
 
                             If bGotOneFrm Then
