@@ -522,15 +522,14 @@ Public Class miniPtzControl
     End Sub
 
     ''' <summary>
-    ''' Selects a camera by ID across all servers, and the first match in list order wins. An ID not
-    ''' in the list leaves the current selection unchanged. This reads m_aryPTZCameras, which is
-    ''' only built during Load.
+    ''' Selects the camera of that ID on the given server. A camera not in the list leaves the
+    ''' current selection unchanged. This reads m_aryPTZCameras, which is only built during Load.
     ''' </summary>
     Public Sub SetInitialState(ByRef m_lsi As LocalServerItem, ByVal iCameraID As Integer)
         Dim idx As Integer = 0
         For Each ptz As PTZ_Cam In m_aryPTZCameras
             If Not ptz.Cam Is Nothing Then
-                If ptz.Cam.CameraID = iCameraID Then
+                If ptz.Cam.CameraID = iCameraID AndAlso ptz.lsi Is m_lsi Then
                     m_iIndex = idx
                     m_iCameraID = iCameraID
                     m_lsi = m_lsi

@@ -188,6 +188,27 @@ Public Class TileJobsTests
     End Sub
 
     ''' <summary>
+    ''' The mini PTZ window started on a camera of the second of two servers whose cameras have the
+    ''' same IDs moves that server's camera.
+    ''' </summary>
+    <Fact>
+    Public Sub MiniPtzStartedOnTheSecondServersCameraMovesThatCamera()
+        Using st As New Station, srvA As New UI.FakeRecordingServer, srvB As New UI.FakeRecordingServer
+            Dim lsiA As LocalServerItem = srvA.NewLsi(), lsiB As LocalServerItem = srvB.NewLsi()
+            lsiA.Server = st.Lsi.Server
+            lsiB.Server = st.Lsi.Server
+            Using mini As New miniPtzControl(New ArrayList From {lsiA, lsiB}, False)
+                mini.Show()
+                mini.SetInitialState(lsiB, 3)
+                Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+                GetType(Control).GetMethod("OnMouseDown", flags).Invoke(Member(mini, "btnDown"), {New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)})
+                Assert.Equal(3, CType(Assert.Single(srvB.Received(VITypes.CommandCodes.PTZ_Command)).Payload, CommonCMDHeader).IntParameter1)
+                Assert.Empty(srvA.Received(VITypes.CommandCodes.PTZ_Command))
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The camera panel's digital PTZ box, checked on a PTZ camera's tile, acts on the tile
     ''' selected: choosing the PTZ tile again after another camera's clears the box for the PTZ
     ''' tile, and the other tile keeps its digital zoom.
