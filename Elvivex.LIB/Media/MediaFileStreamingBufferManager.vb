@@ -66,9 +66,15 @@ Public Class MediaFileStreamingBufferManager
         End SyncLock
     End Function
 
+    ''' <summary>A copy of the frame, which the caller may close; the buffer keeps its own.</summary>
     Public Function GetOneFrame(ByVal index As Integer, ByRef frm As VideoFrame) As StreamBufferControlMsg
+        Dim f As VideoFrame = Nothing
         SyncLock m_Lock
-            If m_Frames.TryGetValue(index, frm) Then Return StreamBufferControlMsg.Succeed
+            If m_Frames.TryGetValue(index, f) Then
+                frm = New VideoFrame
+                frm.AddArray2Array(f.MyDataObject, 0, f.MyDataLen, f.IsKey, f.CaptureTime, f.FrameIndex, f.Tag)
+                Return StreamBufferControlMsg.Succeed
+            End If
         End SyncLock
         frm = Nothing
         Return StreamBufferControlMsg.NotReceived

@@ -60,6 +60,10 @@ Public Class StreamingClipTests
             Assert.Equal(tStart, written.FrameCaptureTime(0))
             Assert.Equal(tStart.AddSeconds(2), written.FrameCaptureTime(2))
             written.Close()
+            ' The export leaves the buffer's frames whole, for the player and a later export.
+            Dim frm As VideoFrame = Nothing
+            msb.GetOneFrame(1, frm)
+            Assert.Equal(jpg.Length, frm.MyDataLen)
         Finally
             Directory.Delete(folder, True)
         End Try
